@@ -1,0 +1,117 @@
+Imports ZalvaRen.Cimera.Common
+''' <summary>
+''' Context menu control class
+''' </summary>
+Public Class ContextMenu_Listview_Buckets
+	Inherits CimeraObjectListViewContextMenu
+
+#Region " Enumerators "
+	''' <summary>
+	''' Context menu item definitions
+	''' </summary>
+	Public Enum MenuItemEntry
+		''' <summary>
+		''' Items are looked up by these values, so this order must match the Add order in New. For
+		''' example, ITEM_NEWBucket = 9 is the tenth item added, MenuItem_CreateBucket.
+		''' </summary>
+		ITEM_DISPLAYBucket
+		ITEM_UPDATEBucket
+		ITEM_CLONEBucket
+		ITEM_DELETEBucket
+		ITEM_DISPLAYHISTORY
+		ITEM_FINDITEMS
+		ITEM_SELECTAllItems
+		ITEM_VALIDATE
+		ITEM_NEWBucket_SEP
+		ITEM_NEWBucket
+		ITEM_XML_SEP
+		ITEM_XMLDISPLAYBucket
+		ITEM_XMLUPDATEBucket
+		ITEM_XMLCLONEBucket
+		ITEM_CUSTOM_SEP
+	End Enum
+#End Region
+
+	''' <summary>
+	''' Construction
+	''' </summary>
+	Public Sub New()
+		MyBase.New()
+
+		With Items
+			.Add(New MenuItem_DisplayItem())
+			.Add(New MenuItem_UpdateItem())
+			.Add(New MenuItem_Clone())
+			.Add(New MenuItem_DeleteItem())
+			.Add(New MenuItem_DisplayHistory())
+			.Add(New MenuItem_FindUse_Bucket())
+			.Add(New Windows.Forms.ToolStripMenuItem("Select All", Nothing, AddressOf SelectAll_MenuItem_Click_Handler))
+			.Add(New MenuItem_Validate_CacheObject())
+			.Add(New ToolStripSeparator())
+			.Add(New MenuItem_CreateBucket())
+			.Add(New ToolStripSeparator())
+			.Add(New MenuItem_DisplayItemXML())
+			.Add(New MenuItem_UpdateItemXML())
+			.Add(New MenuItem_CloneXML())
+			.Add(New ToolStripSeparator())
+		End With
+
+		' Display is the default action.
+		DefaultItem = CType(MenuItemEntry.ITEM_DISPLAYBucket, Integer)
+
+	End Sub
+
+	''' <summary>
+	''' Build menu
+	''' </summary>
+	Public Overrides Sub BuildMenu(ByVal rzSelectedListViewItems As System.Windows.Forms.ListView.SelectedListViewItemCollection)
+		Dim rzItem As ListViewItem
+		Dim rzObj As CacheObject
+		Dim blnContainsSystemObjects As Boolean
+
+		ClearMenu()
+
+		' This is set before the selection check, so Create shows for administrators even with
+		' nothing selected.
+		Items(CType(MenuItemEntry.ITEM_NEWBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+
+		' Add relevant items to selected items list
+		SelectedItems = New ArrayList
+		blnContainsSystemObjects = False
+
+		' One system object in the selection marks the whole selection as containing system
+		' objects.
+		For Each rzItem In rzSelectedListViewItems
+			' Each item's Tag must be a CacheObject, or CType throws.
+			rzObj = CType(rzItem.Tag, CacheObject)
+			If rzObj.IsSystem Then
+				blnContainsSystemObjects = True
+			End If
+			SelectedItems.Add(rzObj)
+		Next
+
+		' Enable/Disable menu items relevant to the current situation
+		If SelectedItems.Count > 0 Then
+			' Select All is offered only when the list holds more than one item.
+			Items(CType(MenuItemEntry.ITEM_SELECTAllItems, Integer)).Visible = (CType(SourceControl, ListView).Items.Count > 1)
+			Items(CType(MenuItemEntry.ITEM_DISPLAYBucket, Integer)).Visible = True
+			' Update, Delete and XML Update need an administrator. A selection holding any system
+			' object also needs a system user.
+			Items(CType(MenuItemEntry.ITEM_UPDATEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+			Items(CType(MenuItemEntry.ITEM_CLONEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(CType(MenuItemEntry.ITEM_DELETEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+			Items(CType(MenuItemEntry.ITEM_DISPLAYHISTORY, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(CType(MenuItemEntry.ITEM_FINDITEMS, Integer)).Visible = True
+			Items(CType(MenuItemEntry.ITEM_NEWBucket_SEP, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(CType(MenuItemEntry.ITEM_VALIDATE, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+
+			Items(CType(MenuItemEntry.ITEM_XML_SEP, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(CType(MenuItemEntry.ITEM_XMLDISPLAYBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(CType(MenuItemEntry.ITEM_XMLUPDATEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+			Items(CType(MenuItemEntry.ITEM_XMLCLONEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+		End If
+
+		' Add custom items at the end (at the bottom)
+		Items(CType(MenuItemEntry.ITEM_CUSTOM_SEP, Integer)).Visible = AddCustomItemsToMenu()
+	End Sub
+End Class

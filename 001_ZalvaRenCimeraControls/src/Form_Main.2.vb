@@ -1,0 +1,27 @@
+Partial Public Class Form_Main
+    Inherits ZalvaRen.Cimera.Controls.CimeraForm
+    Implements IUpdateHandler
+
+    Public Sub New()
+        ' InitializeComponent must run before anything else in the constructor; until it does,
+        ' every WithEvents field here is Nothing.
+        Me.InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' disposing is True only on an explicit Dispose call, not during finalization, so managed
+        ' objects are released only on that path.
+        If disposing Then
+            ' components stays Nothing when the form needs no component container, so it is
+            ' checked before use.
+            If Not (Me.components Is Nothing) Then
+                Me.components.Dispose()
+            End If
+        End If
+        ' The base call runs on both paths so the base form always releases its own resources and
+        ' child controls.
+        MyBase.Dispose(disposing)
+    End Sub
+
+End Class

@@ -1,0 +1,69 @@
+Imports Infragistics.Win.UltraWinEditors
+Imports Infragistics.Win
+Partial Class Form_SystemInfo
+    Inherits CimeraForm
+
+    Friend WithEvents UltraLabel39 As Misc.UltraLabel
+    Friend WithEvents UltraLabel40 As Misc.UltraLabel
+    Friend WithEvents UltraLabel41 As Misc.UltraLabel
+    Friend WithEvents UltraLabel43 As Misc.UltraLabel
+    Friend WithEvents cmdIndexingRecentLogHistory As Misc.UltraButton
+    Friend WithEvents cmdIndexingRecentEmailLogHistory As Misc.UltraButton
+    Friend WithEvents UltraLabel45 As Misc.UltraLabel
+    Friend WithEvents txtIndexingTextExtensions As UltraTextEditor
+    Friend WithEvents txtIndexingStopWordList As UltraTextEditor
+    Friend WithEvents txtIndexingItemBatchCount As UltraTextEditor
+    Friend WithEvents txtIndexingSMTPServer As UltraTextEditor
+    Friend WithEvents txtIndexingEmailFrom As UltraTextEditor
+    Friend WithEvents txtIndexingEmailErrors As UltraTextEditor
+    Friend WithEvents txtIndexingEmailWarnings As UltraTextEditor
+    Friend WithEvents txtIndexingEmailInfo As UltraTextEditor
+    Friend WithEvents txtIndexingLogActions As UltraTextEditor
+    Friend WithEvents txtIndexingEmailLogFilePath As UltraTextEditor
+    Friend WithEvents txtIndexingLogFilePath As UltraTextEditor
+    Friend WithEvents txtIndexingServerStatus As UltraTextEditor
+    Friend WithEvents txtIndexingManagerStatus As UltraTextEditor
+    Friend WithEvents UltraLabel46 As Misc.UltraLabel
+    Friend WithEvents txtIndexingUpdateServerAddress As UltraTextEditor
+    Friend WithEvents UltraLabel48 As Misc.UltraLabel
+    Friend WithEvents UltraLabel49 As Misc.UltraLabel
+    Friend WithEvents txtIndexingUpdateServerPort As UltraTextEditor
+    Friend WithEvents UltraLabel50 As Misc.UltraLabel
+    Friend WithEvents UltraLabel51 As Misc.UltraLabel
+    Friend WithEvents cmdSchedRecentLogHistory As Misc.UltraButton
+    Friend WithEvents UltraLabel42 As Misc.UltraLabel
+    Friend WithEvents UltraLabel52 As Misc.UltraLabel
+    Friend WithEvents txtIndexingIndexServer As UltraTextEditor
+    Friend WithEvents UltraLabel53 As Misc.UltraLabel
+    Friend WithEvents UltraLabel54 As Misc.UltraLabel
+    Friend WithEvents txtIndexingUpdateServerPollSec As UltraTextEditor
+    Friend WithEvents txtIndexingOptimisePeriodMins As UltraTextEditor
+    Friend WithEvents txtIndexingSleepPeriodMins As UltraTextEditor
+    Friend WithEvents txtMsgRetryPeriodSecs As UltraTextEditor
+    Friend WithEvents txtMsgSleepSecs As UltraTextEditor
+    Friend WithEvents txtSchedPollSecs As UltraTextEditor
+    Friend WithEvents grpScheduler As System.Windows.Forms.GroupBox
+    Friend WithEvents grpMessagingManager As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlIndexing As System.Windows.Forms.Panel
+    Friend WithEvents pnlScheduler As System.Windows.Forms.Panel
+    Friend WithEvents pnlMessagingManager As System.Windows.Forms.Panel
+    Friend WithEvents grpDBInformation As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlDBInformation As System.Windows.Forms.Panel
+    Friend WithEvents UltraLabel55 As Misc.UltraLabel
+    Friend WithEvents txtDBInfo_IndexDir As UltraTextEditor
+    Friend WithEvents txtIndexingError As UltraTextEditor
+    Friend WithEvents cmdIndexingError As Misc.UltraButton
+    Friend WithEvents UltraLabel47 As Misc.UltraLabel
+    Friend WithEvents txtDBConfigPath As UltraTextEditor
+    Friend WithEvents cmdStartStopScheduler As Misc.UltraButton
+    Friend WithEvents cmdCollectGarbage As Misc.UltraButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraLabel59 As Misc.UltraLabel
+    Friend WithEvents txtWorkingHolidays As UltraTextEditor
+    Friend WithEvents UltraLabel58 As Misc.UltraLabel
+    Friend WithEvents txtWorkingHoursEnd As UltraTextEditor
+    Friend WithEvents UltraLabel57 As Misc.UltraLabel
+    Friend WithEvents txtWorkingHoursStart As UltraTextEditor
+    Friend WithEvents UltraLabel56 As Misc.UltraLabel
+    Friend WithEvents txtWorkingDays As UltraTextEditor
+End Class

@@ -1,0 +1,23 @@
+Partial Class ListView_Admin_Statuses
+
+    '=========================================================================
+    ' dispose
+    '=========================================================================
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    '=========================================================================
+    ' InitializeComponent
+    '=========================================================================
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+    End Sub
+
+End Class

@@ -1,0 +1,51 @@
+Public MustInherit Class MenuItem_CreateValidLinkBase
+    Inherits CimeraMenuItem
+
+    ''' <summary>
+    ''' This must be set before a click, because every subclass passes it to
+    ''' GetValidLinkPartItemType.
+    ''' </summary>
+    Public SourceItemTypeKey As Common.ItemTypeKey
+
+    Public Sub New(ByVal rText As String)
+        MyBase.New(rText)
+    End Sub
+
+    ''' <summary>
+    ''' Builds a part with general access, min and max of 0 and all flags False, holding one
+    ''' criterion. A version key gives eItemTypeVersion. Otherwise the cached item type decides:
+    ''' eItemType if it is versionable, eItemTypeBase if not.
+    ''' </summary>
+    Protected Function GetValidLinkPartItemType(ByVal rItemTypeKey As Common.ItemTypeKey) As Common.ValidLinkPart
+        Dim zItemTypePart As New Common.ValidLinkPart(Common.ge_AccessLevel.eGeneralAccess, _
+                                            0, _
+                                            0, _
+                                            False, _
+                                            False, _
+                                            False)
+        If rItemTypeKey.IsVersion Then
+            'this is a version
+            zItemTypePart.ValidLinkTypes.Add(New Cimera.Common.ValidTypeCriteria( _
+                                             Common.CIObject.CIObjectType.eItemTypeVersion, _
+                                             rItemTypeKey.ItemTypeId, _
+                                             New Common.KeyList))
+        Else
+            'this an ItemType
+            If gzSession.Cache.CITypes.RawItemTypes(rItemTypeKey.ItemTypeId).IsVersionable Then
+                'this is a versionable item, include all versions
+                zItemTypePart.ValidLinkTypes.Add(New Cimera.Common.ValidTypeCriteria( _
+                                                 Common.CIObject.CIObjectType.eItemType, _
+                                                 rItemTypeKey.ItemTypeId, _
+                                                 New Common.KeyList))
+            Else
+                'this is a non-versionable item, all versions have same attributes
+                zItemTypePart.ValidLinkTypes.Add(New Cimera.Common.ValidTypeCriteria( _
+                                                 Common.CIObject.CIObjectType.eItemTypeBase, _
+                                                 rItemTypeKey.ItemTypeId, _
+                                                 New Common.KeyList))
+            End If
+        End If
+        Return zItemTypePart
+    End Function
+
+End Class

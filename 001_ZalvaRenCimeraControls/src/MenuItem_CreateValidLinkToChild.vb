@@ -1,0 +1,55 @@
+Public Class MenuItem_CreateValidLinkToChild
+    Inherits MenuItem_CreateValidLinkBase
+
+    Public Sub New()
+        MyBase.New("New Valid Link to Child")
+    End Sub
+
+    Public Sub New(ByVal rstrText As String)
+        MyBase.New(rstrText)
+    End Sub
+
+    Protected Overrides Sub Click_Handler(ByRef rzContextMenu As CimeraContextMenu)
+        ' Cancelling either dialog ends the handler with nothing created.
+        Dim zLinkSelectedCollection As Common.LinkCollection = Nothing
+        Dim zResult As DialogResult = Form_Admin_SelectLNK.DisplayModal(Nothing, False, _
+            "Select Link for new Valid Link", _
+            "Select a Link for this Valid Link or create a new one", _
+            Common.Link.LinkType.eParentChild, _
+            zLinkSelectedCollection)
+
+        If zResult = DialogResult.OK Then
+            ' Only the first link of the returned collection is used; the collection index
+            ' starts at 1.
+            Dim zLinkSelected As Common.Link = zLinkSelectedCollection.Item(1)
+            ' This part has min and max of 0 and all flags False. The selector below fills its
+            ' ValidLinkTypes with the chosen child types.
+            Dim zParentItemTypePart As New Common.ValidLinkPart( _
+                                Common.ge_AccessLevel.eGeneralAccess, _
+                                0, _
+                                0, _
+                                False, _
+                                False, _
+                                False)
+            Dim zDialogResult As DialogResult = Form_ValidLinkTypesSelector.DisplayModal( _
+                Form_ValidLinkTypesSelector.DisplayMode.Edit, _
+                "Select child Item Type(s) including states if required", _
+                zParentItemTypePart.ValidLinkTypes)
+
+            If zDialogResult = DialogResult.OK Then
+                ' The source item type's part goes first and the selected child types' part
+                ' goes second, with link type eNormal.
+                Dim zChildItemTypePart As Common.ValidLinkPart = GetValidLinkPartItemType(Me.SourceItemTypeKey)
+                Form_ValidLinkEditor.Display(New Common.ValidLink("", "New Valid Link", "", _
+                                                                  zLinkSelected.ObjectID, _
+                                                                  Common.ValidLink.LinkType.eNormal, _
+                                                                  False, _
+                                                                  Common.CIObject.CIObjectType.eNone, _
+                                                                  "", zChildItemTypePart, _
+                                                                  zParentItemTypePart, _
+                                                                  0), _
+                                              DisplayMode.Create)
+            End If
+        End If
+    End Sub
+End Class

@@ -1,0 +1,31 @@
+''' --- Development Statement ---
+''' <summary>This is the MenuItem Class which will execute logic to create an 
+''' External Data Source.
+''' </summary>
+Public Class MenuItem_CreateXDS
+	Inherits CimeraMenuItem
+
+#Region " Constructors "
+	''' --- Development Statement ---
+	''' <summary>Standard constructor for the Class.
+	''' </summary>
+	Public Sub New()
+		MyBase.New("Create External Data Source")
+	End Sub
+	Public Sub New(ByVal rstrText As String)
+		MyBase.New(rstrText)
+	End Sub
+#End Region
+
+	''' --- Development Statement ---
+	''' <summary>Click_Handler() is an Overridable routine from the Base Class.
+	''' Any routines required to be executed when the MenuItem is Clicked can 
+	''' be executed by Overriding this method.
+	''' </summary>  
+	''' <param name="rzContextMenu">ContextMenu in which the Control is contained.</param>
+	Protected Overrides Sub Click_Handler(ByRef rzContextMenu As CimeraContextMenu)
+		' An empty ID with eAdd opens the form for a new external data source; the selection
+		' is ignored.
+		Form_ExternalDataSource.Display("", Form_ExternalDataSource.Mode.eAdd)
+	End Sub
+End Class

@@ -1,0 +1,8 @@
+Option Explicit On 
+
+#Region " Imports "
+
+Imports Infragistics.Win.UltraWinTabControl
+Imports Infragistics.Win
+
+#End Region

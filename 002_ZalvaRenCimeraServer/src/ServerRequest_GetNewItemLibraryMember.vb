@@ -1,0 +1,19 @@
+<Serializable()> Public Class ServerRequest_GetNewItemLibraryMember
+    Inherits ZalvaRen.Cimera.Server.ServerRequest
+
+    Public Filename As String
+    Public ILMID As String
+    Public NewItemLibraryMember As ZalvaRen.Cimera.Common.INewRemoteFile
+
+    ''' <summary>
+    ''' Only Filename is set; ILMID and NewItemLibraryMember stay Nothing until assigned.
+    ''' </summary>
+    Public Sub New(ByVal rstrFilename As String)
+        Filename = rstrFilename
+    End Sub
+
+    Public Overrides Function DBAccessRequired() As DBAccessLevel
+        DBAccessRequired = DBAccessLevel.Read
+    End Function
+
+End Class

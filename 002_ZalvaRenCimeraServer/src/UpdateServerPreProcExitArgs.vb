@@ -1,0 +1,130 @@
+Imports ZalvaRen.Cimera.Common
+
+''' <summary>
+''' The Args passed into the Pre Processing Exit Routine. 
+''' </summary>
+''' <remarks></remarks>
+Public Class UpdateServerPreProcExitArgs
+	Inherits ExitArgs
+	''' <summary>
+	''' Holds the context for an update-server pre-processing exit. Exit_ProcessRequest passes
+	''' every one of these values to RequestProcessor.ProcessRequests. A Nothing
+	''' RequestProcessor therefore makes each helper request end in level 12.
+	''' </summary>
+	Private miRequestProcessor As IProcessUpdateServerRequests
+	Private mzUserCreds As UserCredentials
+	Private mstrSessionID As String
+	Private miCimeraDataManager As ICimeraDataManager
+	Private mzServerRequests As ServerRequests
+	Private mzNotifications As NotificationList
+	Private mzReason As ReasonInfo
+	Private mzObjectBucket As LiveObjects
+	
+	Public Sub New( _
+	  ByVal riRequestProcessor As IProcessUpdateServerRequests, _
+	  ByVal rzUserCreds As UserCredentials, _
+	  ByVal rstrSessionID As String, _
+	  ByVal riCimeraDataManager As ICimeraDataManager, _
+	  ByVal rzServerRequests As ServerRequests, _
+	  ByVal rzNotifications As NotificationList, _
+	  ByVal rzReason As ReasonInfo, _
+	  ByVal rzObjectBucket As LiveObjects, _
+	  ByVal rzExitData As ExitData)
+		' The base keeps ExitData by reference, so values an exit stores there are visible to
+		' later exits that share it.
+		MyBase.New(rzExitData)
+		miRequestProcessor = riRequestProcessor
+		mzUserCreds = rzUserCreds
+		mstrSessionID = rstrSessionID
+		miCimeraDataManager = riCimeraDataManager
+		mzServerRequests = rzServerRequests
+		mzNotifications = rzNotifications
+		mzReason = rzReason
+		mzObjectBucket = rzObjectBucket
+	End Sub
+	''' <summary>
+	''' a reference to the object that is handling the current request. 
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property RequestProcessor() As IProcessUpdateServerRequests
+		Get
+			Return miRequestProcessor
+		End Get
+	End Property
+	''' <summary>
+	''' the current UserCredentials.
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property UserCreds() As UserCredentials
+		Get
+			Return mzUserCreds
+		End Get
+	End Property
+	''' <summary>
+	''' the current SessionID.
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks>Added to support remote Cimera Servers.</remarks>
+	Public ReadOnly Property SessionID() As String
+		Get
+			Return mstrSessionID
+		End Get
+	End Property
+	''' <summary>
+	''' A reference to the CimeraDataManager object.
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property CimeraDataManager() As ICimeraDataManager
+		Get
+			Return miCimeraDataManager
+		End Get
+	End Property
+	''' <summary>
+	''' the current list of ServerRequests
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property ServerRequests() As ServerRequests
+		Get
+			Return mzServerRequests
+		End Get
+	End Property
+	''' <summary>
+	''' the current list of Notifications.
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property Notifications() As NotificationList
+		Get
+			Return mzNotifications
+		End Get
+	End Property
+	''' <summary>
+	''' the current Reason.
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property Reason() As ReasonInfo
+		Get
+			' Each helper request merges this Reason with its own per-call reason through
+			' ReasonInfo.Merge. The stored value is never replaced.
+			Return mzReason
+		End Get
+	End Property
+	''' <summary>
+	''' the current ObjectBucket.
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property ObjectBucket() As LiveObjects
+		Get
+			' The reference returned here is the one handed to ProcessRequests, so objects an
+			' exit adds are seen by the request processor.
+			Return mzObjectBucket
+		End Get
+	End Property
+	
+End Class

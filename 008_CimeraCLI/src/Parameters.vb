@@ -1,0 +1,39 @@
+Imports ZalvaRen.Cimera.Common
+''' <summary>
+''' Keyed collection of Parameter objects, keyed by each parameter's Name.
+''' </summary>
+Public Class Parameters
+    Inherits KeyedCollectionBase
+
+    Public Sub Add(ByVal rzParm As Parameter)
+        Call MyBase.AddItem(rzParm, rzParm.Name)
+    End Sub
+
+    ''' <summary>
+    ''' An existing entry with the same name is kept, and the new one is dropped.
+    ''' </summary>
+    Public Sub AddIfNotPresent(ByVal rzParm As Parameter)
+        If MyBase.Exists(rzParm.Name) Then Return
+
+        MyBase.AddItem(rzParm, rzParm.Name)
+    End Sub
+
+    Public Sub AddOrUpdate(ByVal rzParm As Parameter)
+        Dim strParmName As String = rzParm.Name
+        ' Removing first lets the new parameter replace the old one under the same key.
+        If MyBase.Exists(strParmName) Then MyBase.Remove(strParmName)
+        MyBase.AddItem(rzParm, strParmName)
+    End Sub
+
+    Default Public ReadOnly Property Item(ByVal strParmName As String) As Parameter
+        Get
+            Return DirectCast(MyBase.GetItem(strParmName), Parameter)
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As Parameter
+        Get
+            Return DirectCast(MyBase.GetItem(rintIndex), Parameter)
+        End Get
+    End Property
+End Class
