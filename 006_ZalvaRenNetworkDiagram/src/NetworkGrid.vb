@@ -146,14 +146,6 @@ Public Class NetworkGrid
 		Next
 	End Sub
 
-	Public Class CircularReferenceException
-		Inherits Exception
-
-		Public Sub New(ByVal rstrMsg As String)
-			MyBase.New(rstrMsg)
-		End Sub
-	End Class
-
 	Public Class PredecessorNotFoundException
 		Inherits Exception
 
