@@ -216,15 +216,6 @@ Namespace Win
             mzFontData.Reset()
         End Sub
 
-        ''' <summary>The Windows Forms alignment of the text, or the given one when none is set.</summary>
-        Public Function GetContentAlignment(ByVal reDefault As ContentAlignment) As ContentAlignment
-            Dim liCol As Integer = Array.IndexOf({HAlign.Left, HAlign.Center, HAlign.Right}, meTextHAlign)
-            Dim liRow As Integer = Array.IndexOf({VAlign.Top, VAlign.Middle, VAlign.Bottom}, meTextVAlign)
-            Dim liDefault As Integer = CInt(Math.Log(CInt(reDefault), 2))
-            If liCol < 0 Then liCol = liDefault Mod 4
-            If liRow < 0 Then liRow = liDefault \ 4
-            Return CType(1 << (liRow * 4 + liCol), ContentAlignment)
-        End Function
     End Class
 
     <TypeConverter(GetType(ExpandableObjectConverter))>
