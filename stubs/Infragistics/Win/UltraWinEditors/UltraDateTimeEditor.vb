@@ -1,0 +1,131 @@
+' Stands in for Infragistics.Win.UltraWinEditors.UltraDateTimeEditor: a date (and time) picker whose
+' Value is Nothing while no date is set.
+Imports System.ComponentModel
+Imports System.Globalization
+Imports Infragistics.Win
+
+Namespace Win.UltraWinEditors
+
+    Public Class UltraDateTimeEditor
+        Inherits TextEditorControlBase
+
+        Private WithEvents mzPicker As New DateTimePicker
+        Private mstrMaskInput As String = ""
+        Private mstrFormatString As String = ""
+        Private meDropDownButtonDisplayStyle As ButtonDisplayStyle
+        Private mblnReadOnly As Boolean
+
+        Public Event AfterDropDown As EventHandler
+        Public Event AfterCloseUp As EventHandler
+
+        Public Sub New()
+            mzPicker.ShowCheckBox = True
+            mzPicker.Format = DateTimePickerFormat.Short
+            AttachInner()
+            Size = New Size(144, 21)
+        End Sub
+
+        Protected Overrides ReadOnly Property InnerControl As Control
+            Get
+                Return mzPicker
+            End Get
+        End Property
+
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+        Public Property Value As Object
+            Get
+                If Not mzPicker.Checked Then Return Nothing
+                Return mzPicker.Value
+            End Get
+            Set(ByVal value As Object)
+                If value Is Nothing OrElse IsDBNull(value) OrElse (TypeOf value Is String AndAlso CStr(value) = "") Then
+                    mzPicker.Checked = False
+                Else
+                    Dim ldValue As Date = CDate(value)
+                    If ldValue < mzPicker.MinDate Then ldValue = mzPicker.MinDate
+                    If ldValue > mzPicker.MaxDate Then ldValue = mzPicker.MaxDate
+                    mzPicker.Value = ldValue
+                    mzPicker.Checked = True
+                End If
+            End Set
+        End Property
+
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+        Public Property DateTime As Date
+            Get
+                Return mzPicker.Value
+            End Get
+            Set(ByVal value As Date)
+                Me.Value = value
+            End Set
+        End Property
+
+        Public Property MaskInput As String
+            Get
+                Return mstrMaskInput
+            End Get
+            Set(ByVal value As String)
+                mstrMaskInput = If(value, "")
+                ApplyFormat()
+            End Set
+        End Property
+
+        Public Property FormatString As String
+            Get
+                Return mstrFormatString
+            End Get
+            Set(ByVal value As String)
+                mstrFormatString = If(value, "")
+                ApplyFormat()
+            End Set
+        End Property
+
+        Private Sub ApplyFormat()
+            Dim lzFormat As DateTimeFormatInfo = CultureInfo.CurrentCulture.DateTimeFormat
+            If mstrFormatString <> "" Then
+                mzPicker.Format = DateTimePickerFormat.Custom
+                mzPicker.CustomFormat = mstrFormatString
+            ElseIf mstrMaskInput.Contains("{time}") OrElse mstrMaskInput.Contains("{longtime}") Then
+                mzPicker.Format = DateTimePickerFormat.Custom
+                mzPicker.CustomFormat = lzFormat.ShortDatePattern & " " & If(mstrMaskInput.Contains("{longtime}"), lzFormat.LongTimePattern, lzFormat.ShortTimePattern)
+            Else
+                mzPicker.Format = DateTimePickerFormat.Short
+            End If
+        End Sub
+
+        Public Property DropDownButtonDisplayStyle As ButtonDisplayStyle
+            Get
+                Return meDropDownButtonDisplayStyle
+            End Get
+            Set(ByVal value As ButtonDisplayStyle)
+                meDropDownButtonDisplayStyle = value
+                mzPicker.ShowUpDown = (value = ButtonDisplayStyle.Never)
+            End Set
+        End Property
+
+        Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
+
+        Public Property [ReadOnly] As Boolean
+            Get
+                Return mblnReadOnly
+            End Get
+            Set(ByVal value As Boolean)
+                mblnReadOnly = value
+                mzPicker.Enabled = Not value
+            End Set
+        End Property
+
+        Private Sub mzPicker_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mzPicker.ValueChanged
+            OnValueChanged(e)
+        End Sub
+
+        Private Sub mzPicker_DropDown(ByVal sender As Object, ByVal e As EventArgs) Handles mzPicker.DropDown
+            RaiseEvent AfterDropDown(Me, e)
+        End Sub
+
+        Private Sub mzPicker_CloseUp(ByVal sender As Object, ByVal e As EventArgs) Handles mzPicker.CloseUp
+            RaiseEvent AfterCloseUp(Me, e)
+        End Sub
+    End Class
+
+End Namespace
