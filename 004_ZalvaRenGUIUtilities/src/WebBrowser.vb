@@ -49,8 +49,9 @@ Public Class WebBrowser
     End Sub
     Private Sub UserControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        ' The flag applies the setting to the whole process, not just this control.
-        CoInternetSetFeatureEnabled(DISABLE_SOUNDS, SET_FEATURE_ON_PROCESS, True)
+        ' The flag applies the setting to the whole process, not just this control. urlmon exists
+        ' only on Windows.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then CoInternetSetFeatureEnabled(DISABLE_SOUNDS, SET_FEATURE_ON_PROCESS, True)
 
     End Sub
     Public Sub DisplayHTML(ByVal rstrHTML As String, Optional ByVal rstrTitle As String = "", Optional ByVal rblnWaitForLoadToComplete As Boolean = False)
