@@ -3,8 +3,7 @@
 ''' </summary>
 <Serializable()>
 Public Class KeyList
-    Inherits List(Of String)
-    Implements ICimeraSerializable
+    Inherits Strings
 
 #Region " Constructors "
     Public Sub New()
@@ -14,33 +13,19 @@ Public Class KeyList
     ''' Takes a comma-separated list of keys; an empty string gives an empty list.
     ''' </summary>
     Public Sub New(ByVal rstrKeys As String)
-        If String.IsNullOrEmpty(rstrKeys) Then Exit Sub
-        MyBase.AddRange(rstrKeys.Split(","c))
+        MyBase.New(rstrKeys)
     End Sub
 
     Public Sub New(ByVal rzKeys As IEnumerable)
-        If rzKeys Is Nothing Then Exit Sub
-        For Each lzKey As Object In rzKeys
-            MyBase.Add(CStr(lzKey))
-        Next
+        MyBase.New(rzKeys)
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        For i As Integer = 0 To rzSO.Count - 1
-            MyBase.Add(rzSO.GetString(i))
-        Next
+        MyBase.New(rzSO)
     End Sub
 #End Region
 
 #Region " Methods "
-    Public Overloads Function Exists(ByVal rstrKey As String) As Boolean
-        Return Contains(rstrKey)
-    End Function
-
-    Public Sub AddIfNotPresent(ByVal rstrKey As String)
-        If Not Contains(rstrKey) Then Add(rstrKey)
-    End Sub
-
     Public Sub RemoveIfPresent(ByVal rstrKey As String)
         Remove(rstrKey)
     End Sub
@@ -64,8 +49,11 @@ Public Class KeyList
         Return lzSubset
     End Function
 
-    Public Function ToStringDelim(ByVal rstrDelimiter As String) As String
-        Return String.Join(rstrDelimiter, Me)
+    ''' <summary>
+    ''' What rzNew adds to and drops from this list.
+    ''' </summary>
+    Public Overloads Function Compare(ByVal rzNew As IEnumerable(Of String)) As StringsListComparisonResults
+        Return Strings.Compare(Me, rzNew)
     End Function
 
     ''' <summary>
@@ -79,14 +67,6 @@ Public Class KeyList
         Next
         Return lzSB.ToString
     End Function
-
-    Public Overrides Function ToString() As String
-        Return ToStringDelim(",")
-    End Function
 #End Region
-
-    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Return New SerializedObject(GetType(KeyList).Name, Nothing, ToArray)
-    End Function
 
 End Class
