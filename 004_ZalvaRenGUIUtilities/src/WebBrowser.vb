@@ -67,6 +67,8 @@ Public Class WebBrowser
     End Sub
     Public Shadows Function Focus() As Boolean
         'https://msdn.microsoft.com/en-us/library/system.windows.forms.webbrowser.document(v=vs.110).aspx
+        ' With no browser engine (Mono) there is no document, so the control itself takes the focus.
+        If BrowserControl.Document Is Nothing Then Return BrowserControl.Focus()
         BrowserControl.Document.Focus()
 
     End Function

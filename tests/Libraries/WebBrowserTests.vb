@@ -11,6 +11,7 @@ Public Class WebBrowserTests
             lzBrowser.ShowHeader = True
             lzBrowser.DisplayHTML("<html><body><p>Help</p></body></html>", "Field help", True)
             Assert.Equal("Field help", lzBrowser.Title)
+            lzBrowser.Focus()
             Assert.True(lzBrowser.GetRequiredHeight() >= lzBrowser.pnlHeader.Height)
         End Using
     End Sub
