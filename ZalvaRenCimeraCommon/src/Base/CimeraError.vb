@@ -178,6 +178,18 @@ Public Class CimeraError
     Public Shared Function CIM001(ByVal rzEx As Exception) As CimeraError
         Return New CimeraError("CIM001C", "Unhandled exception occurred", "Exception: " & rzEx.ToString, Enums.rceErrSeverity.cerr_Critical)
     End Function
+
+    Public Shared Function CIM002(ByVal rstrFilePath As String) As CimeraError
+        Return New CimeraError("CIM002W", "Settings file not found", "File path: " & rstrFilePath, Enums.rceErrSeverity.cerr_Warning)
+    End Function
+
+    Public Shared Function CIM003(ByVal rstrFilePath As String, ByVal rzEx As Exception) As CimeraError
+        Return New CimeraError("CIM003E", "Settings file could not be read", "File path: " & rstrFilePath & vbCrLf & "Exception: " & rzEx.ToString, Enums.rceErrSeverity.cerr_Error)
+    End Function
+
+    Public Shared Function CIM004(ByVal rstrFilePath As String, ByVal rzEx As Exception) As CimeraError
+        Return New CimeraError("CIM004E", "Settings file could not be saved", "File path: " & rstrFilePath & vbCrLf & "Exception: " & rzEx.ToString, Enums.rceErrSeverity.cerr_Error)
+    End Function
 #End Region
 
     Public Overrides Function ToString() As String
