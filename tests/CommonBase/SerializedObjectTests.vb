@@ -50,6 +50,13 @@ Public Class SerializedObjectTests
     End Sub
 
     <Fact>
+    Public Sub XmlFormReadsBackAsTheSameSlots()
+        Dim lzSO As New SerializedObject("T", New SerializedObject("B", Nothing, " x "), "a" & vbCrLf & "b", Nothing, New KeyList("K:1"), "<&>")
+        Dim lstrXML As String = CimeraXMLSerializer.GetXMLFormattedString(New CimeraXMLSerializer().Serialize(lzSO).OuterXml)
+        Assert.Equal(lzSO.ToString, New XMLSerializedObject(lstrXML).ToString)
+    End Sub
+
+    <Fact>
     Public Sub BrokenTextIsRejected()
         Dim lstrText As String = New SerializedObject("X", Nothing, "abc").ToString
         Assert.Throws(Of FormatException)(Function() New SerializedObject(lstrText.Substring(0, lstrText.Length - 1)))

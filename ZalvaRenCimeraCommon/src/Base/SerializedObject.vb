@@ -42,6 +42,13 @@ Public Class SerializedObject
 
     Private Sub New()
     End Sub
+
+    ''' <summary>
+    ''' The slot as stored: Nothing, a String or a SerializedObject.
+    ''' </summary>
+    Friend Function GetSlot(ByVal rintIndex As Integer) As Object
+        Return mzSlots(rintIndex)
+    End Function
 #End Region
 
 #Region " Accessors "
