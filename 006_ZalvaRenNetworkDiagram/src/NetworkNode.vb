@@ -97,7 +97,7 @@ Public Class NetworkNodePredecessorList
 	''' Each ID becomes a new predecessor with the default line colour and width.
 	''' </summary>
 	Public Overloads Sub Add(ByVal rzPredecessorNodeIdList As Strings)
-		For Each lstrNode As String In CType(rzPredecessorNodeIdList, ArrayList)
+		For Each lstrNode As String In rzPredecessorNodeIdList
 			MyBase.Add(New NetworkNodePredecessor(lstrNode))
 		Next
 	End Sub
