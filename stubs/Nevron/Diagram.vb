@@ -1,8 +1,8 @@
-Imports Nevron.Dom
-Imports Nevron.GraphicsCore
-
 ' Stand-in for Nevron.Diagram: the drawing document with its layer, style sheets, background and
 ' event sink, the 2D shape and the routable connector that joins two shapes.
+
+Imports Nevron.Dom
+Imports Nevron.GraphicsCore
 
 Namespace Diagram
 

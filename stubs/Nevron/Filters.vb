@@ -1,7 +1,7 @@
-Imports Nevron.Dom
-
 ' Stand-in for Nevron.Diagram.Filters: the filter that picks the 2D shapes (not connectors)
 ' out of a layer.
+
+Imports Nevron.Dom
 
 Namespace Diagram.Filters
 

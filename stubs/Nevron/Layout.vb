@@ -1,9 +1,9 @@
-Imports Nevron.Dom
-
 ' Stand-in for Nevron.Diagram.Layout: the layered graph layout. Each shape goes into a layer one
 ' past its furthest predecessor (cycles are broken at the edge that closes them), the shapes of a
 ' layer are ordered by the mean position of their neighbours, and connectors that span several
 ' layers get bend points between the layers.
+
+Imports Nevron.Dom
 
 Namespace Diagram.Layout
 

@@ -1,6 +1,6 @@
-Imports Nevron.GraphicsCore
-
 ' Stand-in for Nevron.Diagram.Shapes: the basic shapes factory.
+
+Imports Nevron.GraphicsCore
 
 Namespace Diagram.Shapes
 

@@ -1,10 +1,10 @@
-Imports Nevron.Diagram
-Imports Nevron.Dom
-Imports Nevron.GraphicsCore
-
 ' Stand-in for Nevron.Diagram.WinForm: the Windows Forms view that draws a drawing document's
 ' shapes and connectors and reports mouse presses, releases and double clicks on them through
 ' the document's event sink.
+
+Imports Nevron.Diagram
+Imports Nevron.Dom
+Imports Nevron.GraphicsCore
 
 Namespace Diagram.WinForm
 
