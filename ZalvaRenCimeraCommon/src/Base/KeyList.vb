@@ -1,0 +1,72 @@
+''' <summary>
+''' An ordered list of object keys (IDs). Its text form is the keys joined by commas.
+''' </summary>
+<Serializable()>
+Public Class KeyList
+    Inherits Strings
+
+#Region " Constructors "
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Takes a comma-separated list of keys; an empty string gives an empty list.
+    ''' </summary>
+    Public Sub New(ByVal rstrKeys As String)
+        MyBase.New(rstrKeys)
+    End Sub
+
+    Public Sub New(ByVal rzKeys As IEnumerable)
+        MyBase.New(rzKeys)
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        MyBase.New(rzSO)
+    End Sub
+#End Region
+
+#Region " Methods "
+    Public Sub RemoveIfPresent(ByVal rstrKey As String)
+        Remove(rstrKey)
+    End Sub
+
+    Public Function Clone() As KeyList
+        Return New KeyList(CType(Me, IEnumerable))
+    End Function
+
+    Public Shadows Function GetRange(ByVal rintIndex As Integer, ByVal rintCount As Integer) As KeyList
+        Return New KeyList(CType(MyBase.GetRange(rintIndex, rintCount), IEnumerable))
+    End Function
+
+    ''' <summary>
+    ''' The keys that start with the given prefix, in list order.
+    ''' </summary>
+    Public Function GetSubset_StartsWith(ByVal rstrPrefix As String) As KeyList
+        Dim lzSubset As New KeyList
+        For Each lstrKey As String In Me
+            If lstrKey.StartsWith(rstrPrefix, StringComparison.Ordinal) Then lzSubset.Add(lstrKey)
+        Next
+        Return lzSubset
+    End Function
+
+    ''' <summary>
+    ''' What rzNew adds to and drops from this list.
+    ''' </summary>
+    Public Overloads Function Compare(ByVal rzNew As IEnumerable(Of String)) As StringsListComparisonResults
+        Return Strings.Compare(Me, rzNew)
+    End Function
+
+    ''' <summary>
+    ''' Each key wrapped in rstrQuote and joined by rstrDelimiter, as in 'A','B'.
+    ''' </summary>
+    Public Overloads Function ToString(ByVal rstrQuote As String, ByVal rstrDelimiter As String) As String
+        Dim lzSB As New Text.StringBuilder
+        For Each lstrKey As String In Me
+            If lzSB.Length > 0 Then lzSB.Append(rstrDelimiter)
+            lzSB.Append(rstrQuote).Append(lstrKey).Append(rstrQuote)
+        Next
+        Return lzSB.ToString
+    End Function
+#End Region
+
+End Class
