@@ -19,14 +19,16 @@ Public MustInherit Class CimeraObject
     End Property
 
     ''' <summary>
-    ''' A well-formed ID: a known 2-4 letter prefix, a colon, then at least one character with no
-    ''' white space or comma, and no longer than MaxObjectIdLength.
+    ''' A well-formed ID: a prefix of 2 to 4 capital letters, a colon, then at least one
+    ''' character with no white space or comma, and no longer than MaxObjectIdLength.
     ''' </summary>
     Public Shared Function IsValidCimeraObjectId(ByVal rstrObjectID As String) As Boolean
         If String.IsNullOrEmpty(rstrObjectID) OrElse rstrObjectID.Length > MaxObjectIdLength Then Return False
         Dim lintColon As Integer = rstrObjectID.IndexOf(":"c)
         If lintColon < 2 OrElse lintColon > 4 OrElse lintColon = rstrObjectID.Length - 1 Then Return False
-        If StringExtensions.GetCimeraObjectTypeFromObjectId(rstrObjectID) = CimeraObjectType.Unknown Then Return False
+        For i As Integer = 0 To lintColon - 1
+            If rstrObjectID(i) < "A"c OrElse rstrObjectID(i) > "Z"c Then Return False
+        Next
         For Each lchr As Char In rstrObjectID
             If Char.IsWhiteSpace(lchr) OrElse lchr = ","c Then Return False
         Next
@@ -34,12 +36,15 @@ Public MustInherit Class CimeraObject
     End Function
 
     ''' <summary>
-    ''' System objects carry a $ in position 6 (just after a 4-character prefix, or as the second
-    ''' character after a 3-character prefix and colon), as in FLD:$NAME or STA:$EXISTS.
+    ''' System objects carry a $ as the first or second character after the prefix, as in
+    ''' STA:$EXISTS or FLD:A$CIOBJID ($ in position 6).
     ''' </summary>
     Public Shared Function IsCimeraSystemObjectId(ByVal rstrObjectID As String) As Boolean
-        If rstrObjectID Is Nothing OrElse rstrObjectID.Length < 5 Then Return False
-        Return rstrObjectID.IndexOf("$"c) = rstrObjectID.IndexOf(":"c) + 1
+        If rstrObjectID Is Nothing Then Return False
+        Dim lintColon As Integer = rstrObjectID.IndexOf(":"c)
+        If lintColon < 0 Then Return False
+        Dim lintDollar As Integer = rstrObjectID.IndexOf("$"c, lintColon + 1)
+        Return lintDollar = lintColon + 1 OrElse lintDollar = lintColon + 2
     End Function
 
 End Class

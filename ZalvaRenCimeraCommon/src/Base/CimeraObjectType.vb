@@ -1,5 +1,6 @@
 ''' <summary>
 ''' The kind of object an object ID names, from its prefix (see StringExtensions).
+''' PublishableItem stands for both Query and Dashboard.
 ''' </summary>
 Public Enum CimeraObjectType
     Unknown = 0
@@ -18,6 +19,8 @@ Public Enum CimeraObjectType
     ValidLink
     CILink
     SecurityProfile
+    Query
+    Dashboard
     PublishableItem
     ExternalDataSource
     ScheduledJob

@@ -1,7 +1,9 @@
 Imports System.Runtime.CompilerServices
 
 ''' <summary>
-''' Object ID helpers called on strings: the type prefix before the colon names the type.
+''' Object ID helpers called on strings: the type prefix before the colon names the type
+''' (CI: CIS: CIV: TYP: FLD: USR: GRP: ROL: BKT: STA: LCY: LNK: VLK: OLK: PRO: QRY: DSH: EXT:
+''' JOB: FIL:).
 ''' </summary>
 Public Module StringExtensions
 
@@ -11,7 +13,7 @@ Public Module StringExtensions
         {"GRP", CimeraObjectType.Group}, {"ROL", CimeraObjectType.Role}, {"BKT", CimeraObjectType.Bucket},
         {"STA", CimeraObjectType.Status}, {"LCY", CimeraObjectType.LifeCycle}, {"LNK", CimeraObjectType.Link},
         {"VLK", CimeraObjectType.ValidLink}, {"OLK", CimeraObjectType.CILink}, {"PRO", CimeraObjectType.SecurityProfile},
-        {"QRY", CimeraObjectType.PublishableItem}, {"EXT", CimeraObjectType.ExternalDataSource},
+        {"QRY", CimeraObjectType.Query}, {"DSH", CimeraObjectType.Dashboard}, {"EXT", CimeraObjectType.ExternalDataSource},
         {"JOB", CimeraObjectType.ScheduledJob}, {"FIL", CimeraObjectType.FileAttachment}}
 
     <Extension()>
@@ -24,9 +26,14 @@ Public Module StringExtensions
         Return CimeraObjectType.Unknown
     End Function
 
+    ''' <summary>
+    ''' True when the ID is of that type; PublishableItem takes queries and dashboards.
+    ''' </summary>
     <Extension()>
     Public Function IsCimeraObjectType(ByVal rstrObjectID As String, ByVal reType As CimeraObjectType) As Boolean
-        Return GetCimeraObjectTypeFromObjectId(rstrObjectID) = reType
+        Dim leType As CimeraObjectType = GetCimeraObjectTypeFromObjectId(rstrObjectID)
+        If reType = CimeraObjectType.PublishableItem Then Return leType = CimeraObjectType.Query OrElse leType = CimeraObjectType.Dashboard
+        Return leType = reType
     End Function
 
 End Module
