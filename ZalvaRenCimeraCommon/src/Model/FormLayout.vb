@@ -1,0 +1,713 @@
+''' <summary>Where a section or display item would like to stand. -1 (Inherit) marks an override record.</summary>
+Public Enum PreferredPositionEnum
+    Inherit = -1
+    NotSet = 0
+    isFirst = 1
+    Top = 2
+    Middle = 3
+    Bottom = 4
+End Enum
+
+''' <summary>How a position is agreed with the parent's layout. -1 (Inherit) marks an override record.</summary>
+Public Enum PositionNegotiationEnum
+    Inherit = -1
+    doNotMind = 0
+    Auto = 1
+    SaveAsPreferred = 2
+    UsingParentPreferred = 3
+End Enum
+
+''' <summary>
+''' One tab/section of an item form. In an override record (a child type changing an inherited
+''' section) "#I" and -1 stand for "inherit this setting from the parent".
+''' </summary>
+<Serializable()>
+Public Class FormSection
+    Implements ICimeraSerializable
+
+#Region " Declarations "
+    Private mstrID As String
+    Private mstrName As String
+    Private mstrDescription As String
+    Private meShowExpanded As FormDisplayItem.InheritableBoolean
+    Private mePreferredPosition As PreferredPositionEnum
+    Private mePositionNegotiation As PositionNegotiationEnum
+    Private mstrReadOnlyExpressionString As String
+    Private mstrMandatoryExpressionString As String
+    Private meHideFromLists As FormDisplayItem.InheritableBoolean
+    Private mstrHideFromDisplayItemExpressionString As String
+    Private mstrComments As String
+#End Region
+
+#Region " Constructors "
+    Public Sub New(ByVal rstrID As String, ByVal rstrName As String, ByVal rstrDescription As String,
+                   ByVal reShowExpanded As FormDisplayItem.InheritableBoolean, ByVal rePreferredPosition As PreferredPositionEnum,
+                   ByVal rePositionNegotiation As PositionNegotiationEnum, ByVal rstrReadOnlyExpression As String,
+                   ByVal rstrMandatoryExpression As String, ByVal reHideFromLists As FormDisplayItem.InheritableBoolean,
+                   ByVal rstrHideFromDisplayItemExpression As String, ByVal rstrComments As String)
+        mstrID = If(rstrID, "")
+        mstrName = If(rstrName, "")
+        mstrDescription = If(rstrDescription, "")
+        meShowExpanded = reShowExpanded
+        mePreferredPosition = rePreferredPosition
+        mePositionNegotiation = rePositionNegotiation
+        mstrReadOnlyExpressionString = If(rstrReadOnlyExpression, "")
+        mstrMandatoryExpressionString = If(rstrMandatoryExpression, "")
+        meHideFromLists = reHideFromLists
+        mstrHideFromDisplayItemExpressionString = If(rstrHideFromDisplayItemExpression, "")
+        mstrComments = If(rstrComments, "")
+    End Sub
+
+    ''' <summary>A new local section, shown expanded, with no conditions.</summary>
+    Public Sub New(ByVal rstrID As String, ByVal rstrName As String)
+        Me.New(rstrID, rstrName, "", FormDisplayItem.InheritableBoolean.Yes, PreferredPositionEnum.NotSet,
+               PositionNegotiationEnum.doNotMind, "", "", FormDisplayItem.InheritableBoolean.No, "", "")
+    End Sub
+
+    ''' <summary>
+    ''' The section a child sees: each setting of the child override, or the parent's where the
+    ''' child inherits. Position comes from the parent when the child record is an override.
+    ''' </summary>
+    Public Sub New(ByVal rzParent As FormSection, ByVal rzChild As FormSection)
+        Me.New(rzParent.mstrID, PickS(rzParent.mstrName, rzChild.mstrName), PickS(rzParent.mstrDescription, rzChild.mstrDescription),
+               PickB(rzParent.meShowExpanded, rzChild.meShowExpanded),
+               If(rzChild.mePreferredPosition = PreferredPositionEnum.Inherit, rzParent.mePreferredPosition, rzChild.mePreferredPosition),
+               If(rzChild.mePositionNegotiation = PositionNegotiationEnum.Inherit, rzParent.mePositionNegotiation, rzChild.mePositionNegotiation),
+               PickS(rzParent.mstrReadOnlyExpressionString, rzChild.mstrReadOnlyExpressionString),
+               PickS(rzParent.mstrMandatoryExpressionString, rzChild.mstrMandatoryExpressionString),
+               PickB(rzParent.meHideFromLists, rzChild.meHideFromLists),
+               PickS(rzParent.mstrHideFromDisplayItemExpressionString, rzChild.mstrHideFromDisplayItemExpressionString),
+               rzChild.mstrComments)
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        Me.New(rzSO.GetString(0), rzSO.GetString(1), rzSO.GetString(2), CType(rzSO.GetInt(3), FormDisplayItem.InheritableBoolean),
+               CType(rzSO.GetInt(4), PreferredPositionEnum), CType(rzSO.GetInt(5), PositionNegotiationEnum),
+               rzSO.GetString(6), rzSO.GetString(7), CType(rzSO.GetInt(8), FormDisplayItem.InheritableBoolean),
+               rzSO.GetString(9), rzSO.GetString(10))
+    End Sub
+
+    Friend Shared Function PickS(ByVal rstrParent As String, ByVal rstrChild As String) As String
+        Return If(rstrChild = FieldRule.INHERIT, rstrParent, rstrChild)
+    End Function
+
+    Friend Shared Function PickB(ByVal reParent As FormDisplayItem.InheritableBoolean, ByVal reChild As FormDisplayItem.InheritableBoolean) As FormDisplayItem.InheritableBoolean
+        Return If(reChild = FormDisplayItem.InheritableBoolean.Inherit, reParent, reChild)
+    End Function
+
+    ''' <summary>An override that inherits every setting.</summary>
+    Public Shared Function NewOverrideSkeleton(ByVal rstrID As String) As FormSection
+        Return New FormSection(rstrID, FieldRule.INHERIT, FieldRule.INHERIT, FormDisplayItem.InheritableBoolean.Inherit,
+                               PreferredPositionEnum.Inherit, PositionNegotiationEnum.Inherit, FieldRule.INHERIT, FieldRule.INHERIT,
+                               FormDisplayItem.InheritableBoolean.Inherit, FieldRule.INHERIT, "")
+    End Function
+#End Region
+
+#Region " Accessors "
+    Public Property ID() As String
+        Get
+            Return mstrID
+        End Get
+        Set(ByVal value As String)
+            mstrID = value
+        End Set
+    End Property
+
+    Public Property Name() As String
+        Get
+            Return mstrName
+        End Get
+        Set(ByVal value As String)
+            mstrName = value
+        End Set
+    End Property
+
+    Public Property Description() As String
+        Get
+            Return mstrDescription
+        End Get
+        Set(ByVal value As String)
+            mstrDescription = value
+        End Set
+    End Property
+
+    Public Property ShowExpanded() As FormDisplayItem.InheritableBoolean
+        Get
+            Return meShowExpanded
+        End Get
+        Set(ByVal value As FormDisplayItem.InheritableBoolean)
+            meShowExpanded = value
+        End Set
+    End Property
+
+    Public Property PreferredPosition() As PreferredPositionEnum
+        Get
+            Return mePreferredPosition
+        End Get
+        Set(ByVal value As PreferredPositionEnum)
+            mePreferredPosition = value
+        End Set
+    End Property
+
+    Public Property PositionNegotiation() As PositionNegotiationEnum
+        Get
+            Return mePositionNegotiation
+        End Get
+        Set(ByVal value As PositionNegotiationEnum)
+            mePositionNegotiation = value
+        End Set
+    End Property
+
+    Public Property ReadOnlyExpressionString() As String
+        Get
+            Return mstrReadOnlyExpressionString
+        End Get
+        Set(ByVal value As String)
+            mstrReadOnlyExpressionString = value
+        End Set
+    End Property
+
+    Public Property MandatoryExpressionString() As String
+        Get
+            Return mstrMandatoryExpressionString
+        End Get
+        Set(ByVal value As String)
+            mstrMandatoryExpressionString = value
+        End Set
+    End Property
+
+    Public Property HideFromLists() As FormDisplayItem.InheritableBoolean
+        Get
+            Return meHideFromLists
+        End Get
+        Set(ByVal value As FormDisplayItem.InheritableBoolean)
+            meHideFromLists = value
+        End Set
+    End Property
+
+    Public Property HideFromDisplayItemExpressionString() As String
+        Get
+            Return mstrHideFromDisplayItemExpressionString
+        End Get
+        Set(ByVal value As String)
+            mstrHideFromDisplayItemExpressionString = value
+        End Set
+    End Property
+
+    Public Property Comments() As String
+        Get
+            Return mstrComments
+        End Get
+        Set(ByVal value As String)
+            mstrComments = value
+        End Set
+    End Property
+#End Region
+
+#Region " Validation (empty string = valid) "
+    Public Shared Function ValidateId(ByVal rstrID As String) As String
+        If rstrID Is Nothing OrElse Not rstrID.StartsWith("TAB:", StringComparison.OrdinalIgnoreCase) OrElse rstrID.Length < 5 Then Return "A section ID must start with 'TAB:' and hold at least one more character."
+        Return ""
+    End Function
+
+    Public Shared Function ValidateName(ByVal rstrName As String) As String
+        Return FieldDef.ValidateName(rstrName)
+    End Function
+
+    Public Shared Function ValidateDescription(ByVal rstrDescription As String) As String
+        Return FieldDef.ValidateDescription(rstrDescription)
+    End Function
+#End Region
+
+    Public Overrides Function Equals(ByVal obj As Object) As Boolean
+        Dim lzOther As FormSection = TryCast(obj, FormSection)
+        Return lzOther IsNot Nothing AndAlso lzOther.SerializeObject.ToString = Me.SerializeObject.ToString
+    End Function
+
+    Public Overrides Function GetHashCode() As Integer
+        Return mstrID.GetHashCode
+    End Function
+
+    Public Function Clone() As FormSection
+        Return New FormSection(Me.SerializeObject)
+    End Function
+
+    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+        Return New SerializedObject(Me.GetType.Name, Nothing, mstrID, mstrName, mstrDescription, meShowExpanded,
+                                    mePreferredPosition, mePositionNegotiation, mstrReadOnlyExpressionString,
+                                    mstrMandatoryExpressionString, meHideFromLists, mstrHideFromDisplayItemExpressionString, mstrComments)
+    End Function
+
+End Class
+
+<Serializable()>
+Public Class FormSectionCollection
+    Inherits ModelCollection(Of FormSection)
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        ReadMembers(rzSO)
+    End Sub
+
+    Protected Overrides Function KeyOf(ByVal rzItem As FormSection) As String
+        Return rzItem.ID
+    End Function
+
+    Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As FormSection
+        Return New FormSection(rzSO)
+    End Function
+
+    Public Function GetFormSection(ByVal rstrID As String) As FormSection
+        Return Me.Item(rstrID)
+    End Function
+
+    Public Function FindByName(ByVal rstrName As String) As FormSection
+        For Each lzSection As FormSection In mzList
+            If String.Equals(lzSection.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzSection
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The sections whose IDs are listed, in this collection's order.</summary>
+    Public Function GetSubset(ByVal rzIDs As KeyList) As FormSectionCollection
+        Dim lzSubset As New FormSectionCollection
+        For Each lzSection As FormSection In mzList
+            If rzIDs.Contains(lzSection.ID) Then lzSubset.Add(lzSection)
+        Next
+        Return lzSubset
+    End Function
+
+    Public Function Clone() As FormSectionCollection
+        Dim lzClone As New FormSectionCollection
+        For Each lzSection As FormSection In mzList
+            lzClone.Add(lzSection.Clone)
+        Next
+        Return lzClone
+    End Function
+
+End Class
+
+''' <summary>
+''' One entry on an item form: a field (FLD:), a valid link (VLK:), a custom action (CA:) or a list
+''' of related items (RI:), placed in a section. In an override record "#I" and -1 stand for
+''' "inherit this setting from the parent".
+''' </summary>
+<Serializable()>
+Public Class FormDisplayItem
+    Implements ICimeraSerializable
+
+    Public Enum InheritableBoolean
+        Inherit = -1
+        No = 0
+        Yes = 1
+    End Enum
+
+    Public Enum InheritableHorizontalAlignment
+        Inherit = -1
+        None = 0
+        Left = 1
+        Centre = 2
+        Right = 3
+    End Enum
+
+    Public Enum eFormDisplayItemType
+        Field
+        ValidLink
+        CustomAction
+        RelatedItems
+    End Enum
+
+#Region " Declarations "
+    Private mstrSectionID As String
+    Private mstrObjectID As String
+    Private mintControlHeight As Int32
+    Private mintControlWidth As Int32
+    Private mstrLabelText As String
+    Private mstrDisplayItemLabelText As String
+    Private mstrHelpText As String
+    Private mePreferredPosition As PreferredPositionEnum
+    Private mePositionNegotiation As PositionNegotiationEnum
+    Private meDisplayOnNewLine As InheritableBoolean
+    Private meLabelAlignment As InheritableHorizontalAlignment
+    Private mintPixelsBeforeLabel As Int32
+    Private mintPixelsBeforeControl As Int32
+    Private mintLabelWidth As Int32
+    Private mintLabelHeightLines As Int32
+    Private meHideFromLists As InheritableBoolean
+    Private mstrHideFromDisplayItemExpressionString As String
+    Private mstrControlFormat As String
+    Private mstrComments As String
+#End Region
+
+#Region " Constructors "
+    Public Sub New(ByVal rstrSectionID As String, ByVal rstrObjectID As String, ByVal rintControlHeight As Int32,
+                   ByVal rintControlWidth As Int32, ByVal rstrLabelText As String, ByVal rstrDisplayItemLabelText As String,
+                   ByVal rstrHelpText As String, ByVal rePreferredPosition As PreferredPositionEnum,
+                   ByVal rePositionNegotiation As PositionNegotiationEnum, ByVal reDisplayOnNewLine As InheritableBoolean,
+                   ByVal reLabelAlignment As InheritableHorizontalAlignment, ByVal rintPixelsBeforeLabel As Int32,
+                   ByVal rintPixelsBeforeControl As Int32, ByVal rintLabelWidth As Int32, ByVal rintLabelHeightLines As Int32,
+                   ByVal reHideFromLists As InheritableBoolean, ByVal rstrHideFromDisplayItemExpression As String,
+                   ByVal rstrControlFormat As String, ByVal rstrComments As String)
+        mstrSectionID = If(rstrSectionID, "")
+        mstrObjectID = If(rstrObjectID, "")
+        mintControlHeight = rintControlHeight
+        mintControlWidth = rintControlWidth
+        mstrLabelText = If(rstrLabelText, "")
+        mstrDisplayItemLabelText = If(rstrDisplayItemLabelText, "")
+        mstrHelpText = If(rstrHelpText, "")
+        mePreferredPosition = rePreferredPosition
+        mePositionNegotiation = rePositionNegotiation
+        meDisplayOnNewLine = reDisplayOnNewLine
+        meLabelAlignment = reLabelAlignment
+        mintPixelsBeforeLabel = rintPixelsBeforeLabel
+        mintPixelsBeforeControl = rintPixelsBeforeControl
+        mintLabelWidth = rintLabelWidth
+        mintLabelHeightLines = rintLabelHeightLines
+        meHideFromLists = reHideFromLists
+        mstrHideFromDisplayItemExpressionString = If(rstrHideFromDisplayItemExpression, "")
+        mstrControlFormat = If(rstrControlFormat, "")
+        mstrComments = If(rstrComments, "")
+    End Sub
+
+    ''' <summary>
+    ''' The display item a child sees: each setting of the child override, or the parent's where
+    ''' the child inherits (-1, "#I").
+    ''' </summary>
+    Public Sub New(ByVal rzParent As FormDisplayItem, ByVal rzChild As FormDisplayItem)
+        Me.New(FormSection.PickS(rzParent.mstrSectionID, rzChild.mstrSectionID), rzParent.mstrObjectID,
+               PickI(rzParent.mintControlHeight, rzChild.mintControlHeight), PickI(rzParent.mintControlWidth, rzChild.mintControlWidth),
+               FormSection.PickS(rzParent.mstrLabelText, rzChild.mstrLabelText),
+               FormSection.PickS(rzParent.mstrDisplayItemLabelText, rzChild.mstrDisplayItemLabelText),
+               FormSection.PickS(rzParent.mstrHelpText, rzChild.mstrHelpText),
+               If(rzChild.mePreferredPosition = PreferredPositionEnum.Inherit, rzParent.mePreferredPosition, rzChild.mePreferredPosition),
+               If(rzChild.mePositionNegotiation = PositionNegotiationEnum.Inherit, rzParent.mePositionNegotiation, rzChild.mePositionNegotiation),
+               FormSection.PickB(rzParent.meDisplayOnNewLine, rzChild.meDisplayOnNewLine),
+               If(rzChild.meLabelAlignment = InheritableHorizontalAlignment.Inherit, rzParent.meLabelAlignment, rzChild.meLabelAlignment),
+               PickI(rzParent.mintPixelsBeforeLabel, rzChild.mintPixelsBeforeLabel),
+               PickI(rzParent.mintPixelsBeforeControl, rzChild.mintPixelsBeforeControl),
+               PickI(rzParent.mintLabelWidth, rzChild.mintLabelWidth), PickI(rzParent.mintLabelHeightLines, rzChild.mintLabelHeightLines),
+               FormSection.PickB(rzParent.meHideFromLists, rzChild.meHideFromLists),
+               If(rzChild.mstrHideFromDisplayItemExpressionString = "", rzParent.mstrHideFromDisplayItemExpressionString, rzChild.mstrHideFromDisplayItemExpressionString),
+               FormSection.PickS(rzParent.mstrControlFormat, rzChild.mstrControlFormat),
+               If(rzChild.mstrComments = "", rzParent.mstrComments, rzChild.mstrComments))
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        Me.New(rzSO.GetString(0), rzSO.GetString(1), rzSO.GetInt(2), rzSO.GetInt(3), rzSO.GetString(4), rzSO.GetString(5),
+               rzSO.GetString(6), CType(rzSO.GetInt(7), PreferredPositionEnum), CType(rzSO.GetInt(8), PositionNegotiationEnum),
+               CType(rzSO.GetInt(9), InheritableBoolean), CType(rzSO.GetInt(10), InheritableHorizontalAlignment),
+               rzSO.GetInt(11), rzSO.GetInt(12), rzSO.GetInt(13), rzSO.GetInt(14), CType(rzSO.GetInt(15), InheritableBoolean),
+               rzSO.GetString(16), rzSO.GetString(17), rzSO.GetString(18))
+    End Sub
+
+    Private Shared Function PickI(ByVal rintParent As Int32, ByVal rintChild As Int32) As Int32
+        Return If(rintChild = -1, rintParent, rintChild)
+    End Function
+
+    ''' <summary>A new local display item with default layout, placed in no section yet.</summary>
+    Public Shared Function NewSkeleton(ByVal rstrObjectID As String) As FormDisplayItem
+        Return New FormDisplayItem("", rstrObjectID, 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
+                                   InheritableBoolean.No, InheritableHorizontalAlignment.Left, 0, 0, 0, 1, InheritableBoolean.No, "", "", "")
+    End Function
+
+    ''' <summary>An override that inherits every setting, and keeps the inherited section ("#I").</summary>
+    Public Shared Function NewOverrideSkeleton(ByVal rstrObjectID As String) As FormDisplayItem
+        Return New FormDisplayItem(FieldRule.INHERIT, rstrObjectID, -1, -1, FieldRule.INHERIT, FieldRule.INHERIT, FieldRule.INHERIT,
+                                   PreferredPositionEnum.Inherit, PositionNegotiationEnum.Inherit, InheritableBoolean.Inherit,
+                                   InheritableHorizontalAlignment.Inherit, -1, -1, -1, -1, InheritableBoolean.Inherit, "", FieldRule.INHERIT, "")
+    End Function
+#End Region
+
+#Region " Accessors "
+    Public Property SectionID() As String
+        Get
+            Return mstrSectionID
+        End Get
+        Set(ByVal value As String)
+            mstrSectionID = value
+        End Set
+    End Property
+
+    Public Property ObjectID() As String
+        Get
+            Return mstrObjectID
+        End Get
+        Set(ByVal value As String)
+            mstrObjectID = value
+        End Set
+    End Property
+
+    Public Property ControlHeight() As Int32
+        Get
+            Return mintControlHeight
+        End Get
+        Set(ByVal value As Int32)
+            mintControlHeight = value
+        End Set
+    End Property
+
+    Public Property ControlWidth() As Int32
+        Get
+            Return mintControlWidth
+        End Get
+        Set(ByVal value As Int32)
+            mintControlWidth = value
+        End Set
+    End Property
+
+    Public Property LabelText() As String
+        Get
+            Return mstrLabelText
+        End Get
+        Set(ByVal value As String)
+            mstrLabelText = value
+        End Set
+    End Property
+
+    Public Property DisplayItemLabelText() As String
+        Get
+            Return mstrDisplayItemLabelText
+        End Get
+        Set(ByVal value As String)
+            mstrDisplayItemLabelText = value
+        End Set
+    End Property
+
+    ''' <summary>The label for the item form: its own label when set, else the list label.</summary>
+    Public ReadOnly Property DisplayItemLabelTextOrLabelText() As String
+        Get
+            Return If(mstrDisplayItemLabelText <> "" AndAlso mstrDisplayItemLabelText <> FieldRule.INHERIT, mstrDisplayItemLabelText, mstrLabelText)
+        End Get
+    End Property
+
+    Public Property HelpText() As String
+        Get
+            Return mstrHelpText
+        End Get
+        Set(ByVal value As String)
+            mstrHelpText = value
+        End Set
+    End Property
+
+    Public Property PreferredPosition() As PreferredPositionEnum
+        Get
+            Return mePreferredPosition
+        End Get
+        Set(ByVal value As PreferredPositionEnum)
+            mePreferredPosition = value
+        End Set
+    End Property
+
+    Public Property PositionNegotiation() As PositionNegotiationEnum
+        Get
+            Return mePositionNegotiation
+        End Get
+        Set(ByVal value As PositionNegotiationEnum)
+            mePositionNegotiation = value
+        End Set
+    End Property
+
+    Public Property DisplayOnNewLine() As InheritableBoolean
+        Get
+            Return meDisplayOnNewLine
+        End Get
+        Set(ByVal value As InheritableBoolean)
+            meDisplayOnNewLine = value
+        End Set
+    End Property
+
+    Public Property LabelAlignment() As InheritableHorizontalAlignment
+        Get
+            Return meLabelAlignment
+        End Get
+        Set(ByVal value As InheritableHorizontalAlignment)
+            meLabelAlignment = value
+        End Set
+    End Property
+
+    Public Property PixelsBeforeLabel() As Int32
+        Get
+            Return mintPixelsBeforeLabel
+        End Get
+        Set(ByVal value As Int32)
+            mintPixelsBeforeLabel = value
+        End Set
+    End Property
+
+    Public Property PixelsBeforeControl() As Int32
+        Get
+            Return mintPixelsBeforeControl
+        End Get
+        Set(ByVal value As Int32)
+            mintPixelsBeforeControl = value
+        End Set
+    End Property
+
+    Public Property LabelWidth() As Int32
+        Get
+            Return mintLabelWidth
+        End Get
+        Set(ByVal value As Int32)
+            mintLabelWidth = value
+        End Set
+    End Property
+
+    Public Property LabelHeightLines() As Int32
+        Get
+            Return mintLabelHeightLines
+        End Get
+        Set(ByVal value As Int32)
+            mintLabelHeightLines = value
+        End Set
+    End Property
+
+    Public Property HideFromLists() As InheritableBoolean
+        Get
+            Return meHideFromLists
+        End Get
+        Set(ByVal value As InheritableBoolean)
+            meHideFromLists = value
+        End Set
+    End Property
+
+    Public Property HideFromDisplayItemExpressionString() As String
+        Get
+            Return mstrHideFromDisplayItemExpressionString
+        End Get
+        Set(ByVal value As String)
+            mstrHideFromDisplayItemExpressionString = value
+        End Set
+    End Property
+
+    Public ReadOnly Property HideFromDisplayItem() As Boolean
+        Get
+            Return mstrHideFromDisplayItemExpressionString <> ""
+        End Get
+    End Property
+
+    Public Property ControlFormat() As String
+        Get
+            Return mstrControlFormat
+        End Get
+        Set(ByVal value As String)
+            mstrControlFormat = value
+        End Set
+    End Property
+
+    Public Property Comments() As String
+        Get
+            Return mstrComments
+        End Get
+        Set(ByVal value As String)
+            mstrComments = value
+        End Set
+    End Property
+#End Region
+
+#Region " Display item type "
+    Public Shared Function GetDisplayItemType(ByVal rstrObjectID As String) As eFormDisplayItemType
+        Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
+        If lstrID.StartsWith("VLK:") Then Return eFormDisplayItemType.ValidLink
+        If lstrID.StartsWith("CA:") Then Return eFormDisplayItemType.CustomAction
+        If lstrID.StartsWith("RI:") Then Return eFormDisplayItemType.RelatedItems
+        Return eFormDisplayItemType.Field
+    End Function
+
+    Public ReadOnly Property DisplayItemType() As eFormDisplayItemType
+        Get
+            Return GetDisplayItemType(mstrObjectID)
+        End Get
+    End Property
+
+    Public ReadOnly Property DisplaysAField() As Boolean
+        Get
+            Return DisplayItemType = eFormDisplayItemType.Field
+        End Get
+    End Property
+
+    Public ReadOnly Property DisplaysAValidLink() As Boolean
+        Get
+            Return DisplayItemType = eFormDisplayItemType.ValidLink
+        End Get
+    End Property
+
+    Public ReadOnly Property DisplaysACustomAction() As Boolean
+        Get
+            Return DisplayItemType = eFormDisplayItemType.CustomAction
+        End Get
+    End Property
+#End Region
+
+    Public Function Clone() As FormDisplayItem
+        Return New FormDisplayItem(Me.SerializeObject)
+    End Function
+
+    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+        Return New SerializedObject(Me.GetType.Name, Nothing, mstrSectionID, mstrObjectID, mintControlHeight, mintControlWidth,
+                                    mstrLabelText, mstrDisplayItemLabelText, mstrHelpText, mePreferredPosition, mePositionNegotiation,
+                                    meDisplayOnNewLine, meLabelAlignment, mintPixelsBeforeLabel, mintPixelsBeforeControl,
+                                    mintLabelWidth, mintLabelHeightLines, meHideFromLists, mstrHideFromDisplayItemExpressionString,
+                                    mstrControlFormat, mstrComments)
+    End Function
+
+End Class
+
+<Serializable()>
+Public Class FormDisplayItemCollection
+    Inherits ModelCollection(Of FormDisplayItem)
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        ReadMembers(rzSO)
+    End Sub
+
+    Protected Overrides Function KeyOf(ByVal rzItem As FormDisplayItem) As String
+        Return rzItem.ObjectID
+    End Function
+
+    Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As FormDisplayItem
+        Return New FormDisplayItem(rzSO)
+    End Function
+
+    Public Function Find(ByVal rstrObjectID As String) As FormDisplayItem
+        Return Me.Item(rstrObjectID)
+    End Function
+
+    ''' <summary>The display items placed in one section, in order.</summary>
+    Public Function GetSubset_InSection(ByVal rstrSectionID As String) As FormDisplayItemCollection
+        Dim lzSubset As New FormDisplayItemCollection
+        For Each lzItem As FormDisplayItem In mzList
+            If String.Equals(lzItem.SectionID, rstrSectionID, StringComparison.OrdinalIgnoreCase) Then lzSubset.Add(lzItem)
+        Next
+        Return lzSubset
+    End Function
+
+    ''' <summary>The valid link keys shown by the valid-link display items.</summary>
+    Public Function GetValidLinkKeys() As KeyList
+        Dim lzKeys As New KeyList
+        For Each lzItem As FormDisplayItem In mzList
+            If lzItem.DisplaysAValidLink Then lzKeys.Add(lzItem.ObjectID)
+        Next
+        Return lzKeys
+    End Function
+
+    ''' <summary>The label of a field's display item, or the given name when the field is not shown.</summary>
+    Public Function GetFieldLabelText(ByVal rstrFieldID As String, ByVal rstrDefault As String) As String
+        Dim lzItem As FormDisplayItem = Me.Item(rstrFieldID)
+        If lzItem Is Nothing OrElse lzItem.LabelText = "" Then Return rstrDefault
+        Return lzItem.LabelText
+    End Function
+
+    Public Function Clone() As FormDisplayItemCollection
+        Dim lzClone As New FormDisplayItemCollection
+        For Each lzItem As FormDisplayItem In mzList
+            lzClone.Add(lzItem.Clone)
+        Next
+        Return lzClone
+    End Function
+
+End Class
