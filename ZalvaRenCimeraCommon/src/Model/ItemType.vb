@@ -1,0 +1,625 @@
+Imports System.Runtime.Serialization
+
+''' <summary>Back and fore colour a threshold gives a field; Color.Empty leaves the control's own.</summary>
+Public Class ThresholdColours
+
+    Private mzBackColour As Color
+    Private mzForeColour As Color
+
+    Public Sub New(ByVal rzBackColour As Color, ByVal rzForeColour As Color)
+        mzBackColour = rzBackColour
+        mzForeColour = rzForeColour
+    End Sub
+
+    Public ReadOnly Property BackColour() As Color
+        Get
+            Return mzBackColour
+        End Get
+    End Property
+
+    Public ReadOnly Property ForeColour() As Color
+        Get
+            Return mzForeColour
+        End Get
+    End Property
+
+End Class
+
+''' <summary>
+''' The colour thresholds of an item type, field or section: each entry is a condition with the
+''' back and fore colour (ARGB) shown while it holds, written "condition|back|fore" and the entries
+''' separated by a delimiter character.
+''' </summary>
+<Serializable()>
+Public Class ItemThresholds
+
+    Public Class Threshold
+        Public Condition As String
+        Public BackColour As Color
+        Public ForeColour As Color
+    End Class
+
+    Private mzEntries As New List(Of Threshold)
+    Private mstrDelimiter As String
+
+    Public Sub New(ByVal rstrThresholds As String, ByVal rstrDelimiter As String)
+        mstrDelimiter = rstrDelimiter
+        If String.IsNullOrEmpty(rstrThresholds) Then Return
+        For Each lstrEntry As String In rstrThresholds.Split(New String() {rstrDelimiter}, StringSplitOptions.RemoveEmptyEntries)
+            Dim lastrParts() As String = lstrEntry.Split("|"c)
+            If lastrParts.Length = 3 Then Add(lastrParts(0), Color.FromArgb(CInt(lastrParts(1))), Color.FromArgb(CInt(lastrParts(2))))
+        Next
+    End Sub
+
+    Public Sub Add(ByVal rstrCondition As String, ByVal rzBackColour As Color, ByVal rzForeColour As Color)
+        mzEntries.Add(New Threshold With {.Condition = rstrCondition, .BackColour = rzBackColour, .ForeColour = rzForeColour})
+    End Sub
+
+    Public ReadOnly Property Count() As Int32
+        Get
+            Return mzEntries.Count
+        End Get
+    End Property
+
+    ''' <summary>Empty when every entry has a condition, else the reason.</summary>
+    Public Function ValidateThresholds() As String
+        For Each lzEntry As Threshold In mzEntries
+            If lzEntry.Condition Is Nothing OrElse lzEntry.Condition.Trim = "" Then Return "Every threshold needs a condition."
+        Next
+        Return ""
+    End Function
+
+    Public Overrides Function ToString() As String
+        Dim lzParts As New List(Of String)
+        For Each lzEntry As Threshold In mzEntries
+            lzParts.Add(lzEntry.Condition & "|" & lzEntry.BackColour.ToArgb & "|" & lzEntry.ForeColour.ToArgb)
+        Next
+        Return String.Join(mstrDelimiter, lzParts)
+    End Function
+
+End Class
+
+''' <summary>An item type as a valid-link end sees it: the type and whether its versions are meant.</summary>
+<Serializable()>
+Public Class ItemTypeKey
+
+    Private mstrItemTypeId As String
+    Private mblnIsVersion As Boolean
+
+    Public Sub New(ByVal rstrItemTypeId As String, ByVal rblnIsVersion As Boolean)
+        mstrItemTypeId = If(rstrItemTypeId, "")
+        mblnIsVersion = rblnIsVersion
+    End Sub
+
+    Public Sub New(ByVal rstrItemTypeId As String, ByVal reObjType As CIObject.CIObjectType)
+        Me.New(rstrItemTypeId, reObjType = CIObject.CIObjectType.Version)
+    End Sub
+
+    ''' <summary>Reads the "TYP:x" or "TYP:x/V" form that ToString writes.</summary>
+    Public Sub New(ByVal rstrKey As String)
+        Me.New(If(rstrKey, "").Replace("/V", ""), If(rstrKey, "").EndsWith("/V"))
+    End Sub
+
+    Public ReadOnly Property ItemTypeId() As String
+        Get
+            Return mstrItemTypeId
+        End Get
+    End Property
+
+    Public ReadOnly Property IsVersion() As Boolean
+        Get
+            Return mblnIsVersion
+        End Get
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return mstrItemTypeId & If(mblnIsVersion, "/V", "")
+    End Function
+
+End Class
+
+''' <summary>
+''' An item type (TYP:...). The raw type holds only what is defined on it; the built type (see
+''' ItemTypes) holds, beside that, everything inherited from its container and supplemental types,
+''' with local overrides applied. Item (CI) and version (CIV) fields, rules, sections and display
+''' items are kept apart.
+''' </summary>
+<Serializable()>
+Public Class ItemType
+    Inherits CacheObject
+
+    Public Const ROOT As String = "TYP:$ROOT"
+    Public Const ROOT_VERSIONED As String = "TYP:$VER"
+    Public Const ROOT_UNVERSIONED As String = "TYP:$NONVER"
+
+    Public Enum CategoryType
+        Root = 0
+        Container = 1
+        Supplemental = 2
+        Creatable = 3
+    End Enum
+
+    ''' <summary>Within what an item's name must be unique.</summary>
+    Public Enum UniquenessLevel
+        None = 0
+        Container = 1
+        Database = 2
+    End Enum
+
+#Region " Declarations "
+    Private meCategory As CategoryType
+    Private mstrContainerTypeObjId As String
+    Private mzSupplementalTypesObjIds As New KeyList
+    Private mblnIsVersionable As Boolean
+    Private mblnIsListAllowed As Boolean
+    Private mblnIsChangeAgent As Boolean
+    Private mblnIsFile As Boolean
+    Private mstrLifeCycleObjectId As String = ""
+    Private mstrAutoGeneratedIDPrefix As String = ""
+    Private mstrCIObjectSpecFormat As String = ""
+    Private mstrCIVObjectSpecFormat As String = ""
+    Private mstrCISortFields As String = ""
+    Private mstrCIVSortFields As String = ""
+    Private mstrThresholds As String = ""
+    Private meUniqueness As UniquenessLevel = UniquenessLevel.Container
+    Private mzReasonTypeObjectIDs As New KeyList
+    Private mzCIFields As New FieldDefCollection
+    Private mzCIFieldRules As New FieldRuleCollection
+    Private mzCISections As New FormSectionCollection
+    Private mzCIDisplayItems As New FormDisplayItemCollection
+    Private mzCIVFields As New FieldDefCollection
+    Private mzCIVFieldRules As New FieldRuleCollection
+    Private mzCIVSections As New FormSectionCollection
+    Private mzCIVDisplayItems As New FormDisplayItemCollection
+#End Region
+
+#Region " Constructors "
+    Public Sub New(ByVal rstrObjectID As String, ByVal rstrName As String, ByVal rstrDescription As String,
+                   ByVal reCategory As CategoryType, ByVal rstrContainerTypeObjId As String, ByVal rzSupplementalTypesObjIds As KeyList,
+                   ByVal rblnIsVersionable As Boolean, ByVal rstrLifeCycleObjectId As String, ByVal rintCacheUpdateLevel As Int32)
+        MyBase.New(rstrObjectID, rstrName, rstrDescription, rintCacheUpdateLevel)
+        meCategory = reCategory
+        mstrContainerTypeObjId = If(rstrContainerTypeObjId, "")
+        If rzSupplementalTypesObjIds IsNot Nothing Then mzSupplementalTypesObjIds = rzSupplementalTypesObjIds.Clone
+        mblnIsVersionable = rblnIsVersionable
+        mblnIsListAllowed = True
+        mstrLifeCycleObjectId = If(rstrLifeCycleObjectId, "")
+    End Sub
+
+    ''' <summary>A new, unsaved type of the given category under a container (the admin "create" menus).</summary>
+    Public Sub New(ByVal rblnIsVersionable As Boolean, ByVal reCategory As CategoryType, ByVal rstrContainerTypeObjId As String)
+        Me.New("", "", "", reCategory, rstrContainerTypeObjId, Nothing, rblnIsVersionable, "", 0)
+    End Sub
+
+    ''' <summary>A new, unsaved supplemental type.</summary>
+    Public Sub New(ByVal rblnIsVersionable As Boolean)
+        Me.New(rblnIsVersionable, CategoryType.Supplemental, "")
+    End Sub
+
+    ''' <summary>
+    ''' The child as it is seen with the parent's definitions inherited: the parent's fields first
+    ''' and then the child's own; rules, sections and display items merged with the child's
+    ''' overrides; settings the child leaves empty taken from the parent.
+    ''' </summary>
+    Public Sub New(ByVal rzParent As ItemType, ByVal rzChild As ItemType)
+        Me.New(rzChild.SerializeObject)
+        If rzParent Is Nothing Then Return
+        If mstrLifeCycleObjectId = "" Then mstrLifeCycleObjectId = rzParent.mstrLifeCycleObjectId
+        If mstrAutoGeneratedIDPrefix = "" Then mstrAutoGeneratedIDPrefix = rzParent.mstrAutoGeneratedIDPrefix
+        If mstrCIObjectSpecFormat = "" Then mstrCIObjectSpecFormat = rzParent.mstrCIObjectSpecFormat
+        If mstrCIVObjectSpecFormat = "" Then mstrCIVObjectSpecFormat = rzParent.mstrCIVObjectSpecFormat
+        If mstrCISortFields = "" Then mstrCISortFields = rzParent.mstrCISortFields
+        If mstrCIVSortFields = "" Then mstrCIVSortFields = rzParent.mstrCIVSortFields
+        If mstrThresholds = "" Then mstrThresholds = rzParent.mstrThresholds
+        For Each lstrID As String In rzParent.mzReasonTypeObjectIDs
+            mzReasonTypeObjectIDs.AddIfNotPresent(lstrID)
+        Next
+        mzCIFields = ItemTypes.MergeFields(rzParent.mzCIFields, rzChild.mzCIFields)
+        mzCIFieldRules = ItemTypes.MergeRules(rzParent.mzCIFieldRules, rzChild.mzCIFieldRules)
+        mzCISections = ItemTypes.MergeSections(rzParent.mzCISections, rzChild.mzCISections)
+        mzCIDisplayItems = ItemTypes.MergeDisplayItems(rzParent.mzCIDisplayItems, rzChild.mzCIDisplayItems)
+        mzCIVFields = ItemTypes.MergeFields(rzParent.mzCIVFields, rzChild.mzCIVFields)
+        mzCIVFieldRules = ItemTypes.MergeRules(rzParent.mzCIVFieldRules, rzChild.mzCIVFieldRules)
+        mzCIVSections = ItemTypes.MergeSections(rzParent.mzCIVSections, rzChild.mzCIVSections)
+        mzCIVDisplayItems = ItemTypes.MergeDisplayItems(rzParent.mzCIVDisplayItems, rzChild.mzCIVDisplayItems)
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        MyBase.New(rzSO.SerializedBaseClass)
+        meCategory = CType(rzSO.GetInt(0), CategoryType)
+        mstrContainerTypeObjId = rzSO.GetString(1)
+        mzSupplementalTypesObjIds = New KeyList(rzSO.GetSO(2))
+        mblnIsVersionable = rzSO.GetBoolean(3)
+        mblnIsListAllowed = rzSO.GetBoolean(4)
+        mblnIsChangeAgent = rzSO.GetBoolean(5)
+        mblnIsFile = rzSO.GetBoolean(6)
+        mstrLifeCycleObjectId = rzSO.GetString(7)
+        mstrAutoGeneratedIDPrefix = rzSO.GetString(8)
+        mstrCIObjectSpecFormat = rzSO.GetString(9)
+        mstrCIVObjectSpecFormat = rzSO.GetString(10)
+        mstrCISortFields = rzSO.GetString(11)
+        mstrCIVSortFields = rzSO.GetString(12)
+        mstrThresholds = rzSO.GetString(13)
+        meUniqueness = CType(rzSO.GetInt(14), UniquenessLevel)
+        mzReasonTypeObjectIDs = New KeyList(rzSO.GetSO(15))
+        mzCIFields = New FieldDefCollection(rzSO.GetSO(16))
+        mzCIFieldRules = New FieldRuleCollection(rzSO.GetSO(17))
+        mzCISections = New FormSectionCollection(rzSO.GetSO(18))
+        mzCIDisplayItems = New FormDisplayItemCollection(rzSO.GetSO(19))
+        mzCIVFields = New FieldDefCollection(rzSO.GetSO(20))
+        mzCIVFieldRules = New FieldRuleCollection(rzSO.GetSO(21))
+        mzCIVSections = New FormSectionCollection(rzSO.GetSO(22))
+        mzCIVDisplayItems = New FormDisplayItemCollection(rzSO.GetSO(23))
+    End Sub
+
+    Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
+        Me.New(New SerializedObject(info.GetString("BASE")))
+    End Sub
+#End Region
+
+#Region " Accessors "
+    Public Property Category() As CategoryType
+        Get
+            Return meCategory
+        End Get
+        Set(ByVal value As CategoryType)
+            meCategory = value
+        End Set
+    End Property
+
+    Public ReadOnly Property IsRoot() As Boolean
+        Get
+            Return meCategory = CategoryType.Root
+        End Get
+    End Property
+
+    ''' <summary>Only creatable types have items of their own.</summary>
+    Public ReadOnly Property IsCreatable() As Boolean
+        Get
+            Return meCategory = CategoryType.Creatable
+        End Get
+    End Property
+
+    Public Property ContainerTypeObjId() As String
+        Get
+            Return mstrContainerTypeObjId
+        End Get
+        Set(ByVal value As String)
+            mstrContainerTypeObjId = value
+        End Set
+    End Property
+
+    Public Property SupplementalTypesObjIds() As KeyList
+        Get
+            Return mzSupplementalTypesObjIds
+        End Get
+        Set(ByVal value As KeyList)
+            mzSupplementalTypesObjIds = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The types this one inherits from, in merge order: the container (or, for a top-level type,
+    ''' the versioned or unversioned root) and then the supplemental types.
+    ''' </summary>
+    Public ReadOnly Property ParentTypeObjectIDs() As KeyList
+        Get
+            Dim lzParents As New KeyList
+            If mstrContainerTypeObjId <> "" Then
+                lzParents.Add(mstrContainerTypeObjId)
+            ElseIf mstrObjectID = ROOT_VERSIONED OrElse mstrObjectID = ROOT_UNVERSIONED Then
+                lzParents.Add(ROOT)
+            ElseIf mstrObjectID <> ROOT Then
+                lzParents.Add(If(mblnIsVersionable, ROOT_VERSIONED, ROOT_UNVERSIONED))
+            End If
+            For Each lstrID As String In mzSupplementalTypesObjIds
+                lzParents.AddIfNotPresent(lstrID)
+            Next
+            Return lzParents
+        End Get
+    End Property
+
+    Public Property IsVersionable() As Boolean
+        Get
+            Return mblnIsVersionable
+        End Get
+        Set(ByVal value As Boolean)
+            mblnIsVersionable = value
+        End Set
+    End Property
+
+    Public Property IsListAllowed() As Boolean
+        Get
+            Return mblnIsListAllowed
+        End Get
+        Set(ByVal value As Boolean)
+            mblnIsListAllowed = value
+        End Set
+    End Property
+
+    Public Property IsChangeAgent() As Boolean
+        Get
+            Return mblnIsChangeAgent
+        End Get
+        Set(ByVal value As Boolean)
+            mblnIsChangeAgent = value
+        End Set
+    End Property
+
+    Public Property IsFile() As Boolean
+        Get
+            Return mblnIsFile
+        End Get
+        Set(ByVal value As Boolean)
+            mblnIsFile = value
+        End Set
+    End Property
+
+    Public Property LifeCycleObjectId() As String
+        Get
+            Return mstrLifeCycleObjectId
+        End Get
+        Set(ByVal value As String)
+            mstrLifeCycleObjectId = value
+        End Set
+    End Property
+
+    Public Property AutoGeneratedIDPrefix() As String
+        Get
+            Return mstrAutoGeneratedIDPrefix
+        End Get
+        Set(ByVal value As String)
+            mstrAutoGeneratedIDPrefix = value
+        End Set
+    End Property
+
+    Public Property CIObjectSpecFormat() As String
+        Get
+            Return mstrCIObjectSpecFormat
+        End Get
+        Set(ByVal value As String)
+            mstrCIObjectSpecFormat = value
+        End Set
+    End Property
+
+    Public Property CIVObjectSpecFormat() As String
+        Get
+            Return mstrCIVObjectSpecFormat
+        End Get
+        Set(ByVal value As String)
+            mstrCIVObjectSpecFormat = value
+        End Set
+    End Property
+
+    Public Property CISortFields() As String
+        Get
+            Return mstrCISortFields
+        End Get
+        Set(ByVal value As String)
+            mstrCISortFields = value
+        End Set
+    End Property
+
+    Public Property CIVSortFields() As String
+        Get
+            Return mstrCIVSortFields
+        End Get
+        Set(ByVal value As String)
+            mstrCIVSortFields = value
+        End Set
+    End Property
+
+    Public Property Thresholds() As String
+        Get
+            Return mstrThresholds
+        End Get
+        Set(ByVal value As String)
+            mstrThresholds = value
+        End Set
+    End Property
+
+    Public Property Uniqueness() As UniquenessLevel
+        Get
+            Return meUniqueness
+        End Get
+        Set(ByVal value As UniquenessLevel)
+            meUniqueness = value
+        End Set
+    End Property
+
+    ''' <summary>The item types whose items may be given as the reason for a change to this type's items.</summary>
+    Public Property ReasonTypeObjectIDs() As KeyList
+        Get
+            Return mzReasonTypeObjectIDs
+        End Get
+        Set(ByVal value As KeyList)
+            mzReasonTypeObjectIDs = value
+        End Set
+    End Property
+
+    Public ReadOnly Property CIFields() As FieldDefCollection
+        Get
+            Return mzCIFields
+        End Get
+    End Property
+
+    Public ReadOnly Property CIFieldRules() As FieldRuleCollection
+        Get
+            Return mzCIFieldRules
+        End Get
+    End Property
+
+    Public ReadOnly Property CISections() As FormSectionCollection
+        Get
+            Return mzCISections
+        End Get
+    End Property
+
+    Public ReadOnly Property CIDisplayItems() As FormDisplayItemCollection
+        Get
+            Return mzCIDisplayItems
+        End Get
+    End Property
+
+    Public ReadOnly Property CIVFields() As FieldDefCollection
+        Get
+            Return mzCIVFields
+        End Get
+    End Property
+
+    Public ReadOnly Property CIVFieldRules() As FieldRuleCollection
+        Get
+            Return mzCIVFieldRules
+        End Get
+    End Property
+
+    Public ReadOnly Property CIVSections() As FormSectionCollection
+        Get
+            Return mzCIVSections
+        End Get
+    End Property
+
+    Public ReadOnly Property CIVDisplayItems() As FormDisplayItemCollection
+        Get
+            Return mzCIVDisplayItems
+        End Get
+    End Property
+
+    ''' <summary>The name of the reporting-database table for this type's items (or versions).</summary>
+    Public ReadOnly Property ReportingDbTableName() As String
+        Get
+            Return "T_" & ReportingDbName()
+        End Get
+    End Property
+
+    Public ReadOnly Property ReportingDbTableNameVersionable() As String
+        Get
+            Return "T_" & ReportingDbName() & "_V"
+        End Get
+    End Property
+
+    Public ReadOnly Property ReportingDbViewName() As String
+        Get
+            Return "V_" & ReportingDbName()
+        End Get
+    End Property
+
+    Public ReadOnly Property ReportingDbViewNameVersionable() As String
+        Get
+            Return "V_" & ReportingDbName() & "_V"
+        End Get
+    End Property
+
+    ''' <summary>The part of the ID after "TYP:", with anything but letters and digits turned to "_".</summary>
+    Private Function ReportingDbName() As String
+        Dim lzSB As New Text.StringBuilder
+        For Each lchr As Char In mstrObjectID.Substring(mstrObjectID.IndexOf(":"c) + 1)
+            lzSB.Append(If(Char.IsLetterOrDigit(lchr), lchr, "_"c))
+        Next
+        Return lzSB.ToString
+    End Function
+#End Region
+
+#Region " Rules "
+    ''' <summary>The statuses of the type's lifecycle, or none when it has no lifecycle.</summary>
+    Public Function GetStatusesInLifecycle(ByVal rzCache As CacheBase) As StatusCollection
+        If mstrLifeCycleObjectId = "" OrElse Not rzCache.IsLifeCycle(mstrLifeCycleObjectId) Then Return New StatusCollection
+        Return rzCache.LifeCycles(mstrLifeCycleObjectId).GetAllStatuses(rzCache)
+    End Function
+
+    Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
+        For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
+            If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
+        Next
+        Return True
+    End Function
+
+    Public Overloads Shared Function ValidateObjectId(ByVal rstrObjectID As String) As String
+        Return CacheObject.ValidateObjectId(rstrObjectID, "TYP:")
+    End Function
+
+    Public Shared Function ValidateAutoGenPrefix(ByVal rstrPrefix As String) As String
+        If rstrPrefix Is Nothing OrElse rstrPrefix = "" Then Return ""
+        If rstrPrefix.Length > 10 Then Return "The prefix may be at most 10 characters long."
+        For Each lchr As Char In rstrPrefix
+            If Not (Char.IsLetterOrDigit(lchr) OrElse lchr = "-"c OrElse lchr = "_"c) Then Return "The prefix may only hold letters, digits, '-' and '_'."
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Checks that a new set of parents keeps the hierarchy sound: each parent exists and is not
+    ''' the type itself or one of its descendants (which would make a loop).
+    ''' </summary>
+    Public Shared Sub CacheValidation_Inheritance(ByVal rzCache As CacheBase, ByVal rzParentIDs As KeyList, ByVal rstrItemTypeID As String,
+                                                  ByVal rstrName As String, ByRef rzErr As ErrorInfo)
+        Dim lzDescendents As KeyList = If(rstrItemTypeID = "", New KeyList, rzCache.CITypes.GetDescendents(rstrItemTypeID))
+        For Each lstrParentID As String In rzParentIDs
+            If Not rzCache.CITypes.Exists(lstrParentID) Then
+                rzErr.AddError(ValidationError("Item type '" & rstrName & "': parent " & lstrParentID & " does not exist."))
+            ElseIf lzDescendents.Contains(lstrParentID) Then
+                rzErr.AddError(ValidationError("Item type '" & rstrName & "' cannot inherit from " & lstrParentID & ", which inherits from it."))
+            End If
+        Next
+    End Sub
+
+    Public Overrides Function CacheValidation(ByVal rzCache As CacheBase, ByVal rzUser As User, ByRef rzErr As ErrorInfo) As Int32
+        Dim lintRC As Int32 = MyBase.CacheValidation(rzCache, rzUser, rzErr)
+        If rzCache IsNot Nothing Then
+            Dim lzErr As New ErrorInfo
+            CacheValidation_Inheritance(rzCache, ParentTypeObjectIDs, mstrObjectID, mstrName, lzErr)
+            If lzErr.RC > 0 Then lintRC = Math.Max(lintRC, rzErr.AddError(lzErr))
+            If mstrLifeCycleObjectId <> "" AndAlso Not rzCache.IsLifeCycle(mstrLifeCycleObjectId) Then
+                lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Item type '" & mstrName & "' uses lifecycle " & mstrLifeCycleObjectId & ", which does not exist.")))
+            End If
+        End If
+        Return lintRC
+    End Function
+#End Region
+
+    Public Overrides Function SerializeObject() As SerializedObject
+        Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, meCategory, mstrContainerTypeObjId, mzSupplementalTypesObjIds,
+                                    mblnIsVersionable, mblnIsListAllowed, mblnIsChangeAgent, mblnIsFile, mstrLifeCycleObjectId,
+                                    mstrAutoGeneratedIDPrefix, mstrCIObjectSpecFormat, mstrCIVObjectSpecFormat, mstrCISortFields,
+                                    mstrCIVSortFields, mstrThresholds, meUniqueness, mzReasonTypeObjectIDs,
+                                    mzCIFields, mzCIFieldRules, mzCISections, mzCIDisplayItems,
+                                    mzCIVFields, mzCIVFieldRules, mzCIVSections, mzCIVDisplayItems)
+    End Function
+
+End Class
+
+<Serializable()>
+Public Class ItemTypeCollection
+    Inherits ModelCollection(Of ItemType)
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        ReadMembers(rzSO)
+    End Sub
+
+    Protected Overrides Function KeyOf(ByVal rzItem As ItemType) As String
+        Return rzItem.ObjectID
+    End Function
+
+    Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As ItemType
+        Return New ItemType(rzSO)
+    End Function
+
+    Public Function FindByName(ByVal rstrName As String) As ItemType
+        For Each lzType As ItemType In mzList
+            If String.Equals(lzType.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzType
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetNames() As KeyList
+        Dim lzNames As New KeyList
+        For Each lzType As ItemType In mzList
+            lzNames.Add(lzType.Name)
+        Next
+        Return lzNames
+    End Function
+
+End Class

@@ -1,0 +1,120 @@
+Imports ZalvaRen.Cimera.Common
+
+Public Class CommonModelTests
+
+    Private Shared Function NewType(ByVal rstrID As String, ByVal rstrContainer As String) As ItemType
+        Return New ItemType(rstrID, rstrID.Substring(4), "", ItemType.CategoryType.Container, rstrContainer, Nothing, False, "", 0)
+    End Function
+
+    Private Shared Function Criteria(ByVal rstrTypeID As String, ByVal ParamArray rastrStatuses() As String) As ValidTypeCriteria
+        Return New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, rstrTypeID, New KeyList(CType(rastrStatuses, IEnumerable)))
+    End Function
+
+    ''' <summary>A cache with TYP:A &lt;- TYP:B &lt;- TYP:C, lifecycle NEW -> LIVE -> DEAD and a valid link A..X.</summary>
+    Private Shared Function NewCache() As CacheBase
+        Dim lzCache As New CacheBase(Nothing)
+        Dim lzA As ItemType = NewType("TYP:A", "")
+        lzA.LifeCycleObjectId = "LCY:L"
+        lzA.CIFields.Add(New FieldDef("FLD:SNAME", "Name", "", FieldDef.FieldType.AlphaNumeric, 50, "", "", False, False, False, True, ""))
+        lzA.CISections.Add(New FormSection("TAB:MAIN", "Main"))
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:SNAME")
+        lzFdi.SectionID = "TAB:MAIN"
+        lzFdi.LabelText = "Name"
+        lzFdi.ControlWidth = 100
+        lzA.CIDisplayItems.Add(lzFdi)
+        Dim lzB As ItemType = NewType("TYP:B", "TYP:A")
+        lzB.CIFields.Add(New FieldDef("FLD:SSERIAL", "Serial", "", FieldDef.FieldType.AlphaNumeric, 20, "", "", False, False, False, True, ""))
+        lzB.CIDisplayItems.Add(FormDisplayItem.NewOverrideSkeleton("FLD:SNAME"))
+        Dim lzC As ItemType = NewType("TYP:C", "TYP:B")
+        Dim lzOverride As FormDisplayItem = FormDisplayItem.NewOverrideSkeleton("FLD:SNAME")
+        lzOverride.LabelText = "Title"
+        lzC.CIDisplayItems.Add(lzOverride)
+        lzCache.AddCacheObject(lzC)
+        lzCache.AddCacheObject(lzB)
+        lzCache.AddCacheObject(lzA)
+        lzCache.AddCacheObject(NewType("TYP:X", ""))
+        For Each lstrStatus As String In {"STA:NEW", "STA:LIVE", "STA:DEAD"}
+            lzCache.AddCacheObject(New Status(lstrStatus, lstrStatus.Substring(4), "", False, False, False, lstrStatus = "STA:DEAD", 0))
+        Next
+        Dim lzLifeCycle As New LifeCycle("LCY:L", "Standard", "STA:NEW", "", 0)
+        lzLifeCycle.TransitionSets.Add(New LifeCycleTransition("STA:NEW", "STA:LIVE", True))
+        lzLifeCycle.TransitionSets.Add(New LifeCycleTransition("STA:LIVE", "STA:DEAD", True))
+        lzCache.AddCacheObject(lzLifeCycle)
+        Dim lzPart1 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 1, False, False)
+        lzPart1.ValidLinkTypes.Add(Criteria("TYP:A"))
+        Dim lzPart2 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 0, False, False)
+        lzPart2.ValidLinkTypes.Add(Criteria("TYP:X", "STA:LIVE"))
+        lzCache.AddCacheObject(New ValidLink("VLK:1", "Runs on", "", "LNK:1", ValidLink.LinkType.Normal, False,
+                                             CIObject.CIObjectType.None, "", lzPart1, lzPart2, 0))
+        lzCache.CITypes.BuildAllPending()
+        Return lzCache
+    End Function
+
+    <Fact>
+    Public Sub FieldAndDisplayItemInheritThroughTwoLevelsWithLocalOverride()
+        Dim lzCache As CacheBase = NewCache()
+        Dim lzC As ItemType = lzCache.CITypes("TYP:C")
+        Assert.True(lzC.CIFields.Exists("FLD:SNAME"))
+        Assert.True(lzC.CIFields.Exists("FLD:SSERIAL"))
+        Assert.Equal("Title", lzC.CIDisplayItems("FLD:SNAME").LabelText)
+        Assert.Equal(100, lzC.CIDisplayItems("FLD:SNAME").ControlWidth)
+        Assert.Equal("TAB:MAIN", lzC.CIDisplayItems("FLD:SNAME").SectionID)
+        Assert.Equal("Name", lzCache.CITypes("TYP:B").CIDisplayItems("FLD:SNAME").LabelText)
+        Assert.False(lzCache.CITypes.RawItemTypes("TYP:C").CIFields.Exists("FLD:SNAME"))
+        Assert.Equal("LCY:L", lzC.LifeCycleObjectId)
+    End Sub
+
+    <Fact>
+    Public Sub LifeCycleAllowsDefinedTransitionAndRefusesOther()
+        Dim lzCache As CacheBase = NewCache()
+        Dim lzFromNew As LifeCycleTransitionCollection = lzCache.GetValidTransitions("TYP:C", "STA:NEW", False)
+        Assert.Equal(1, lzFromNew.Count)
+        Assert.Equal("STA:LIVE", lzFromNew(1).ToStatusObjectID)
+        Dim lzLifeCycle As LifeCycle = lzCache.LifeCycles("LCY:L")
+        Assert.False(lzLifeCycle.IsTransitionAllowed("STA:NEW", "STA:DEAD", False))
+        Assert.True(lzLifeCycle.IsTransitionAllowed("STA:NEW", "STA:DEAD", True))
+        Assert.True(lzLifeCycle.IsTransitionAllowed("", "STA:NEW", False))
+    End Sub
+
+    <Fact>
+    Public Sub ValidLinkCheckPassesAndFails()
+        Dim lzCache As CacheBase = NewCache()
+        Dim lzVlk As ValidLink = lzCache.ValidLinks("VLK:1")
+        Dim leNV As CIObject.CIObjectType = CIObject.CIObjectType.NonVersionable
+        Assert.Equal("", lzVlk.ValidateLink("TYP:C", leNV, "STA:NEW", "TYP:X", leNV, "STA:LIVE", 1, ValidLink.Direction.Forward, lzCache.CITypes))
+        Assert.NotEqual("", lzVlk.ValidateLink("TYP:C", leNV, "STA:NEW", "TYP:X", leNV, "STA:NEW", 1, ValidLink.Direction.Forward, lzCache.CITypes))
+        Assert.NotEqual("", lzVlk.ValidateLink("TYP:X", leNV, "STA:LIVE", "TYP:C", leNV, "STA:NEW", 1, ValidLink.Direction.Forward, lzCache.CITypes))
+        Assert.NotEqual("", lzVlk.ValidateLink("TYP:C", leNV, "STA:NEW", "TYP:X", leNV, "STA:LIVE", 2, ValidLink.Direction.Forward, lzCache.CITypes))
+        Assert.Equal("VLK:1:B", New ValidLinkKey("VLK:1:F").ToReverseKey.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub CacheObjectWrittenAndReadBackEqual()
+        Dim lzCache As CacheBase = NewCache()
+        For Each lstrID As String In {"TYP:A", "LCY:L", "VLK:1"}
+            Dim lzObject As CacheObject = lzCache.GetCachedObject(lstrID)
+            Dim lstrText As String = lzObject.SerializeObject.ToString
+            Dim lzRead As CacheObject = CacheObject.GetCacheObject(New SerializedObject(lstrText))
+            Assert.Equal(lzObject.GetType, lzRead.GetType)
+            Assert.Equal(lstrText, lzRead.SerializeObject.ToString)
+            Assert.False(lzRead.IsChanged(lzObject))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ProfileGrantsRoleHoldersMoreThanOthers()
+        Dim lzACL As New ResourceACL
+        lzACL.Add(New ResourceACLEntry("GRP:OPS", "ROL:EDITOR", ge_AccessLevel.eUpdate))
+        Dim lzProfiles As New List(Of ResourceAccessProfile) From {
+            New ResourceAccessProfile("PRO:1", "TYP", "TYP:*", ge_AccessLevel.eRead, lzACL, 0),
+            New ResourceAccessProfile("PRO:2", "TYP", "TYP:SECRET", ge_AccessLevel.eNone, Nothing, 0)}
+        Dim lzEditor As New MemberPrivileges
+        lzEditor.GroupMemberships.Add("GRP:OPS", "ROL:EDITOR")
+        Dim lzProfile As ResourceAccessProfile = Nothing
+        Assert.Equal(ge_AccessLevel.eUpdate, SecurityRules.AccessGranted(lzProfiles, "TYP", "TYP:SERVER", "USR:1", lzEditor, lzProfile))
+        Assert.Equal(ge_AccessLevel.eRead, SecurityRules.AccessGranted(lzProfiles, "TYP", "TYP:SERVER", "USR:2", New MemberPrivileges, lzProfile))
+        Assert.Equal(ge_AccessLevel.eNone, SecurityRules.AccessGranted(lzProfiles, "TYP", "TYP:SECRET", "USR:1", lzEditor, lzProfile))
+        Assert.Equal("PRO:2", lzProfile.ObjectID)
+    End Sub
+
+End Class
