@@ -1,0 +1,286 @@
+''' <summary>
+''' An object the query server returns live (an item, a version, a link), with its field values.
+''' Slots: 0 ObjectID, 1 Fields.
+''' </summary>
+<Serializable()>
+Public MustInherit Class LiveObject
+    Inherits CimeraObject
+    Implements ICimeraSerializable, IQueryTarget
+
+    Public Enum Format
+        Raw = 0
+        Display = 1
+    End Enum
+
+    Private mstrObjectID As String
+    Public Property Fields As FieldDataCollection
+
+    Protected Sub New(ByVal rstrObjectID As String, ByVal rzFields As FieldDataCollection)
+        mstrObjectID = If(rstrObjectID, "")
+        Fields = If(rzFields, New FieldDataCollection)
+    End Sub
+
+    Protected Sub New(ByVal rzSO As SerializedObject)
+        mstrObjectID = If(rzSO.GetString(0), "")
+        Fields = If(rzSO.IsNull(1), New FieldDataCollection, New FieldDataCollection(rzSO.GetSO(1)))
+    End Sub
+
+    Public Overrides ReadOnly Property ObjectID As String
+        Get
+            Return mstrObjectID
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Gives an object that was created unsaved the ID the server stored it under.
+    ''' </summary>
+    Public Overridable Sub SetObjectID(ByVal rstrObjectID As String)
+        mstrObjectID = rstrObjectID
+    End Sub
+
+    Public Overridable Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+        Return New SerializedObject(Me.GetType.Name, Nothing, mstrObjectID, Fields)
+    End Function
+
+    Public ReadOnly Property QueryObjectID As String Implements IQueryTarget.QueryObjectID
+        Get
+            Return ObjectID
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The field's value; the object-ID field of the object's kind gives its ObjectID.
+    ''' </summary>
+    Public Overridable Function GetQueryValues(ByVal rstrFieldID As String) As IList(Of String) Implements IQueryTarget.GetQueryValues
+        If Fields.Exists(rstrFieldID) Then Return New List(Of String) From {Fields(rstrFieldID).Value}
+        Return New List(Of String)
+    End Function
+
+    ''' <summary>
+    ''' A deep copy, made by writing the object out and reading it back.
+    ''' </summary>
+    Public Function Clone() As LiveObject
+        Return FromSO(SerializeObject)
+    End Function
+
+    ''' <summary>
+    ''' Rebuilds the concrete live object that a SerializedObject holds, picked by its class name.
+    ''' </summary>
+    Public Shared Function FromSO(ByVal rzSO As SerializedObject) As LiveObject
+        Select Case rzSO.ClassName
+            Case GetType(CIStem).Name : Return New CIStem(rzSO)
+            Case GetType(CIVersion).Name : Return New CIVersion(rzSO)
+            Case GetType(NonVersionableCI).Name : Return New NonVersionableCI(rzSO)
+            Case GetType(CILink).Name : Return New CILink(rzSO)
+        End Select
+        Throw New FormatException("Unknown live object " & rzSO.ClassName)
+    End Function
+
+End Class
+
+''' <summary>
+''' An item: a non-versionable CI, the stem of a versionable CI, or one of its versions. Its
+''' standard fields hold its ID, item type, name, status and bucket.
+''' </summary>
+<Serializable()>
+Public MustInherit Class CIObject
+    Inherits LiveObject
+
+    <Flags()>
+    Public Enum CIObjectType
+        None = 0
+        NonVersionable = 1
+        Stem = 2
+        Version = 4
+        StemAndVersion = Stem Or Version
+        All = NonVersionable Or Stem Or Version
+    End Enum
+
+    Public Const FLD_OBJID As String = "FLD:A$CIOBJID"
+    Public Const FLD_TYPE As String = "FLD:O$CITYPE"
+    Public Const FLD_NAME As String = "FLD:A$CINAME"
+    Public Const FLD_STATUS As String = "FLD:O$CISTATUS"
+    Public Const FLD_BUCKET As String = "FLD:O$CIBUCKET"
+    Public Const FLD_VERSIONNAME As String = "FLD:A$CIVERSIONNAME"
+    Public Const FLD_STEMID As String = "FLD:A$CIVCIID"
+
+    Protected Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, ByVal rzFields As FieldDataCollection)
+        MyBase.New(rstrObjectID, rzFields)
+        If rstrCIType IsNot Nothing Then Fields.SetValue(FLD_TYPE, rstrCIType)
+    End Sub
+
+    Protected Sub New(ByVal rzSO As SerializedObject)
+        MyBase.New(rzSO)
+    End Sub
+
+    Public MustOverride ReadOnly Property ObjType As CIObjectType
+
+    ''' <summary>
+    ''' The item type's object ID (TYP:...).
+    ''' </summary>
+    Public ReadOnly Property CIType As String
+        Get
+            Return Fields.GetValue(FLD_TYPE)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The stored object ID; "" until the item is saved.
+    ''' </summary>
+    Public ReadOnly Property CIObjID As String
+        Get
+            Return Fields.GetValue(FLD_OBJID)
+        End Get
+    End Property
+
+    Public ReadOnly Property CIBucket As String
+        Get
+            Return Fields.GetValue(FLD_BUCKET)
+        End Get
+    End Property
+
+    Public ReadOnly Property CIStatus As String
+        Get
+            Return Fields.GetValue(FLD_STATUS)
+        End Get
+    End Property
+
+    Public Overrides Sub SetObjectID(ByVal rstrObjectID As String)
+        MyBase.SetObjectID(rstrObjectID)
+        Fields.SetValue(FLD_OBJID, rstrObjectID)
+    End Sub
+
+    Public Overrides Function GetQueryValues(ByVal rstrFieldID As String) As IList(Of String)
+        If String.Equals(rstrFieldID, FLD_OBJID, StringComparison.OrdinalIgnoreCase) Then Return New List(Of String) From {ObjectID}
+        Return MyBase.GetQueryValues(rstrFieldID)
+    End Function
+
+    ''' <summary>
+    ''' True for the ID of an item, stem or version (CI:, CIS:, CIV:).
+    ''' </summary>
+    Public Shared Function IsCI(ByVal rstrObjectID As String) As Boolean
+        Select Case rstrObjectID.GetCimeraObjectTypeFromObjectId
+            Case Common.CimeraObjectType.CI, Common.CimeraObjectType.CIStem, Common.CimeraObjectType.CIVersion
+                Return True
+        End Select
+        Return False
+    End Function
+
+    Public Shared Function IsVersion(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(Common.CimeraObjectType.CIVersion)
+    End Function
+
+    Public Shadows Function Clone() As CIObject
+        Return CType(MyBase.Clone, CIObject)
+    End Function
+
+End Class
+
+''' <summary>
+''' An item whose type is not versionable (CI:...).
+''' </summary>
+<Serializable()>
+Public Class NonVersionableCI
+    Inherits CIObject
+
+    Public Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, Optional ByVal rzFields As FieldDataCollection = Nothing)
+        MyBase.New(rstrObjectID, rstrCIType, rzFields)
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        MyBase.New(rzSO)
+    End Sub
+
+    Public Overrides ReadOnly Property ObjType As CIObjectType
+        Get
+            Return CIObjectType.NonVersionable
+        End Get
+    End Property
+
+    Public ReadOnly Property CIName As String
+        Get
+            Return Fields.GetValue(FLD_NAME)
+        End Get
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return CIName
+    End Function
+
+End Class
+
+''' <summary>
+''' The stem of a versionable item (CIS:...): the name and fields its versions share.
+''' </summary>
+<Serializable()>
+Public Class CIStem
+    Inherits CIObject
+
+    Public Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, Optional ByVal rzFields As FieldDataCollection = Nothing)
+        MyBase.New(rstrObjectID, rstrCIType, rzFields)
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        MyBase.New(rzSO)
+    End Sub
+
+    Public Overrides ReadOnly Property ObjType As CIObjectType
+        Get
+            Return CIObjectType.Stem
+        End Get
+    End Property
+
+    Public ReadOnly Property CIName As String
+        Get
+            Return Fields.GetValue(FLD_NAME)
+        End Get
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return CIName
+    End Function
+
+End Class
+
+''' <summary>
+''' One version of a versionable item (CIV:...). CIStem is the stem's object ID.
+''' </summary>
+<Serializable()>
+Public Class CIVersion
+    Inherits CIObject
+
+    Public Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, ByVal rstrCIStem As String, Optional ByVal rzFields As FieldDataCollection = Nothing)
+        MyBase.New(rstrObjectID, rstrCIType, rzFields)
+        Fields.SetValue(FLD_STEMID, rstrCIStem)
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        MyBase.New(rzSO)
+    End Sub
+
+    Public Overrides ReadOnly Property ObjType As CIObjectType
+        Get
+            Return CIObjectType.Version
+        End Get
+    End Property
+
+    Public ReadOnly Property CIStem As String
+        Get
+            Return Fields.GetValue(FLD_STEMID)
+        End Get
+    End Property
+
+    Public Property CIVersionName As String
+        Get
+            Return Fields.GetValue(FLD_VERSIONNAME)
+        End Get
+        Set(ByVal value As String)
+            Fields.SetValue(FLD_VERSIONNAME, value)
+        End Set
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return CIVersionName
+    End Function
+
+End Class
