@@ -611,26 +611,33 @@ Public Class ValidLink
 #End Region
 
 #Region " Rules "
-    Public Function GetAllTypeIDsPart1() As KeyList
-        Return GetTypeIDs(mzPart1)
+    ''' <summary>The item types Part1 accepts on the item side (CIObject) or the version side (CIVersion).</summary>
+    Public Function GetAllTypeIDsPart1(ByVal reSide As ge_BasicObjectType) As KeyList
+        Return GetTypeIDs(mzPart1, reSide)
     End Function
 
-    Public Function GetAllTypeIDsPart2() As KeyList
-        Return GetTypeIDs(mzPart2)
+    Public Function GetAllTypeIDsPart2(ByVal reSide As ge_BasicObjectType) As KeyList
+        Return GetTypeIDs(mzPart2, reSide)
     End Function
 
+    ''' <summary>Every item type either part names, whichever side.</summary>
     Public Function GetAllTypeIDsParts1and2() As KeyList
-        Dim lzIDs As KeyList = GetTypeIDs(mzPart1)
-        For Each lstrID As String In GetTypeIDs(mzPart2)
+        Dim lzIDs As KeyList = GetTypeIDs(mzPart1, Nothing)
+        For Each lstrID As String In GetTypeIDs(mzPart2, Nothing)
             lzIDs.AddIfNotPresent(lstrID)
         Next
         Return lzIDs
     End Function
 
-    Private Shared Function GetTypeIDs(ByVal rzPart As ValidLinkPart) As KeyList
+    ''' <summary>Criteria of kind None accept both sides; Nothing as side takes every criteria.</summary>
+    Friend Shared Function GetTypeIDs(ByVal rzPart As ValidLinkPart, ByVal reSide As ge_BasicObjectType?) As KeyList
         Dim lzIDs As New KeyList
         For Each lzCriteria As ValidTypeCriteria In rzPart.ValidLinkTypes
-            lzIDs.AddIfNotPresent(lzCriteria.CITypeID)
+            Dim lblnVersion As Boolean = (lzCriteria.CIObjType And CIObject.CIObjectType.Version) <> 0
+            Dim lblnItem As Boolean = (lzCriteria.CIObjType And (CIObject.CIObjectType.NonVersionable Or CIObject.CIObjectType.Stem)) <> 0
+            Dim lblnTake As Boolean = Not reSide.HasValue OrElse lzCriteria.CIObjType = CIObject.CIObjectType.None OrElse
+                                      If(reSide.Value = ge_BasicObjectType.CIVersion, lblnVersion, lblnItem)
+            If lblnTake Then lzIDs.AddIfNotPresent(lzCriteria.CITypeID)
         Next
         Return lzIDs
     End Function
@@ -703,10 +710,10 @@ Public Class ValidLinkCollection
     Public Function GetAllValidLinksKeysReferencingItemTypes(ByVal rzItemTypeIDs As KeyList) As KeyList
         Dim lzKeys As New KeyList
         For Each lzValidLink As ValidLink In mzList
-            For Each lstrID As String In lzValidLink.GetAllTypeIDsPart1
+            For Each lstrID As String In ValidLink.GetTypeIDs(lzValidLink.Part1, Nothing)
                 If rzItemTypeIDs.Contains(lstrID) Then lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Forward))
             Next
-            For Each lstrID As String In lzValidLink.GetAllTypeIDsPart2
+            For Each lstrID As String In ValidLink.GetTypeIDs(lzValidLink.Part2, Nothing)
                 If rzItemTypeIDs.Contains(lstrID) Then lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Backward))
             Next
         Next

@@ -60,7 +60,7 @@ Partial Public Class CQLParser
                (String.Equals(lzValidLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) OrElse (lzLink IsNot Nothing AndAlso String.Equals(lzLink.ForwardText, rstrName, StringComparison.OrdinalIgnoreCase))) Then
                 Return lzValidLink.ObjectID & ":F"
             End If
-            If lzValidLink.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzValidLink.GetAllTypeIDsPart2(leSide).Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
+            If lzValidLink.Type <> ValidLink.LinkType.SelfField AndAlso lzValidLink.GetAllTypeIDsPart2(leSide).Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
                (String.Equals(lzValidLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) OrElse (lzLink IsNot Nothing AndAlso String.Equals(lzLink.BackwardText, rstrName, StringComparison.OrdinalIgnoreCase))) Then
                 Return lzValidLink.ObjectID & ":R"
             End If
