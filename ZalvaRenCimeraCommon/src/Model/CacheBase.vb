@@ -229,6 +229,21 @@ Public Class CacheBase
     End Function
 #End Region
 
+#Region " General objects "
+    ''' <summary>The object spec held in the given general cache for the ID, or Nothing.</summary>
+    Public Function GetObjectSpec(ByVal rstrObjectID As String, ByVal rzGeneralObjectCache As ObjectSpecs) As ObjectSpec
+        If rzGeneralObjectCache Is Nothing Then Return Nothing
+        Return rzGeneralObjectCache(rstrObjectID)
+    End Function
+
+    ''' <summary>The cache object for the ID, or else the object spec from the general cache, or Nothing.</summary>
+    Public Function GetCimeraObject(ByVal rstrObjectID As String, ByVal rzGeneralObjectCache As ObjectSpecs) As CimeraObject
+        Dim lzObject As CimeraObject = GetCachedObject(rstrObjectID)
+        If lzObject Is Nothing Then lzObject = GetObjectSpec(rstrObjectID, rzGeneralObjectCache)
+        Return lzObject
+    End Function
+#End Region
+
 #Region " Lifecycle "
     ''' <summary>
     ''' The moves open to an item of the type in the given status, by the lifecycle of the (built)

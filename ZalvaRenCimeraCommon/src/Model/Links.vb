@@ -410,6 +410,11 @@ Public Class ValidLinkPart
         Return False
     End Function
 
+    ''' <summary>True when the item the spec describes may stand at this end.</summary>
+    Public Function MatchesItem(ByVal rzObjectSpec As ObjectSpec, ByVal rzItemTypes As ItemTypes) As Boolean
+        Return MatchesItem(rzObjectSpec.CIType, rzObjectSpec.ObjType, rzObjectSpec.Status, rzItemTypes)
+    End Function
+
     ''' <summary>Empty when an item at this end may have this many links, else the reason it may not.</summary>
     Public Function ValidateLinkCount(ByVal rintLinkCount As Int32) As String
         If rintLinkCount < mintMinLinks Then Return "At least " & mintMinLinks & " link(s) are required; there are " & rintLinkCount & "."
