@@ -1,6 +1,6 @@
 ''' <summary>
 ''' A link between two items (OLK:...) made under a valid link. ValidLinkKey is the valid link's
-''' ID with the direction the link is seen from (VLK:n:F or VLK:n:R); the link's own fields hold
+''' ID with the direction the link is seen from (VLK:n:F or VLK:n:B); the link's own fields hold
 ''' its ID and its created and updated times.
 ''' Slots: 0 ObjectID, 1 Fields, 2 CILinkDetail, 3 ValidLinkKey, 4 SourceObjectID, 5 TargetObjectID.
 ''' </summary>
@@ -53,9 +53,13 @@ Public Class CILink
     ''' </summary>
     Public ReadOnly Property ValidLinkObjectID As String
         Get
-            Dim lintColon As Integer = ValidLinkKey.LastIndexOf(":"c)
-            If lintColon <= ValidLinkKey.IndexOf(":"c) Then Return ValidLinkKey
-            Return ValidLinkKey.Substring(0, lintColon)
+            Return ValidLink.ExtractIDfromValidLinkKey(ValidLinkKey)
+        End Get
+    End Property
+
+    Public ReadOnly Property Direction As ValidLink.Direction
+        Get
+            Return ValidLink.ExtractDirectionfromValidLinkKey(ValidLinkKey)
         End Get
     End Property
 
@@ -98,8 +102,15 @@ Public Class LiveObjectsQueryResolver
     End Sub
 
     ''' <summary>
+    ''' Objects named as the cache names them (CacheBase.ToString); final statuses from the cache.
+    ''' </summary>
+    Public Sub New(ByVal rzItems As IEnumerable, ByVal rzLinks As IEnumerable(Of CILink), ByVal rzCache As CacheBase)
+        Me.New(rzItems, rzLinks, Function(lstrID As String) rzCache.ToString(lstrID), rzCache.Statuses.GetAllStatuses_FinalState(True))
+    End Sub
+
+    ''' <summary>
     ''' A link stored as VLK:n:F from A to B is followed from A with VLK:n:F and from B with
-    ''' VLK:n:R.
+    ''' VLK:n:B.
     ''' </summary>
     Public Function GetLinkedObjectIDs(ByVal rstrObjectID As String, ByVal rstrValidLinkKey As String) As IList(Of String) Implements IQueryResolver.GetLinkedObjectIDs
         Dim lzIDs As New List(Of String)
@@ -115,9 +126,7 @@ Public Class LiveObjectsQueryResolver
     End Function
 
     Public Shared Function ReverseKey(ByVal rstrValidLinkKey As String) As String
-        If rstrValidLinkKey.EndsWith(":F", StringComparison.OrdinalIgnoreCase) Then Return rstrValidLinkKey.Substring(0, rstrValidLinkKey.Length - 1) & "R"
-        If rstrValidLinkKey.EndsWith(":R", StringComparison.OrdinalIgnoreCase) Then Return rstrValidLinkKey.Substring(0, rstrValidLinkKey.Length - 1) & "F"
-        Return rstrValidLinkKey
+        Return New ValidLinkKey(rstrValidLinkKey).ToReverseKey.ToString
     End Function
 
     Public Function GetItem(ByVal rstrObjectID As String) As IQueryTarget Implements IQueryResolver.GetItem

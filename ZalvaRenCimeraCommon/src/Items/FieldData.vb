@@ -103,6 +103,15 @@ Public Class FieldDataCollection
         End If
     End Sub
 
+    ''' <summary>
+    ''' Takes the current values as the loaded ones, as after a load or a save: nothing is then changed.
+    ''' </summary>
+    Public Sub AcceptChanges()
+        For Each lzField As FieldData In mzList
+            lzField.OriginalValue = lzField.Value
+        Next
+    End Sub
+
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return mzList.GetEnumerator
     End Function

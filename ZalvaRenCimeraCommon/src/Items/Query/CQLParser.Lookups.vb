@@ -39,13 +39,17 @@ Partial Public Class CQLParser
     End Function
 
     ''' <summary>
-    ''' The valid link key (VLK:n:F or VLK:n:R) a link name stands for, from the item's side;
+    ''' The valid link key (VLK:n:F or VLK:n:B) a link name stands for, from the item's side;
     ''' Nothing when no link of the item type has the name.
     ''' </summary>
     Private Function FindValidLinkKey(ByVal rzItemType As ItemType, ByVal rblnVersion As Boolean, ByVal rstrName As String) As String
         If rstrName.StartsWith("VLK:", StringComparison.OrdinalIgnoreCase) Then
             Dim lzParts As String() = rstrName.Split(":"c)
-            If lzParts.Length = 3 AndAlso mzCache.ValidLinks.Exists(lzParts(0) & ":" & lzParts(1)) AndAlso (lzParts(2).ToUpperInvariant = "F" OrElse lzParts(2).ToUpperInvariant = "R") Then Return rstrName.ToUpperInvariant
+            If lzParts.Length <> 3 OrElse Not mzCache.ValidLinks.Exists(lzParts(0) & ":" & lzParts(1)) Then Return Nothing
+            Select Case lzParts(2).ToUpperInvariant
+                Case "F" : Return ValidLink.BuildKeyFromIDandDirection(lzParts(0).ToUpperInvariant & ":" & lzParts(1), ValidLink.Direction.Forward)
+                Case "R", "B" : Return ValidLink.BuildKeyFromIDandDirection(lzParts(0).ToUpperInvariant & ":" & lzParts(1), ValidLink.Direction.Backward)
+            End Select
             Return Nothing
         End If
         For Each lzItem As FormDisplayItem In If(rblnVersion, rzItemType.CIVDisplayItems, rzItemType.CIDisplayItems)
@@ -53,16 +57,15 @@ Partial Public Class CQLParser
         Next
         Dim lzOwnTypes As KeyList = mzCache.CITypes.GetAncestors(rzItemType.ObjectID)
         lzOwnTypes.AddIfNotPresent(rzItemType.ObjectID)
-        Dim leSide As ge_BasicObjectType = If(rblnVersion, ge_BasicObjectType.CIVersion, ge_BasicObjectType.CIObject)
         For Each lzValidLink As ValidLink In mzCache.ValidLinks
             Dim lzLink As Link = mzCache.Links(lzValidLink.LinkObjectID)
-            If lzValidLink.GetAllTypeIDsPart1(leSide).Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
+            If lzValidLink.GetAllTypeIDsPart1.Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
                (String.Equals(lzValidLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) OrElse (lzLink IsNot Nothing AndAlso String.Equals(lzLink.ForwardText, rstrName, StringComparison.OrdinalIgnoreCase))) Then
-                Return lzValidLink.ObjectID & ":F"
+                Return ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Forward)
             End If
-            If lzValidLink.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzValidLink.GetAllTypeIDsPart2(leSide).Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
+            If lzValidLink.GetAllTypeIDsPart2.Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
                (String.Equals(lzValidLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) OrElse (lzLink IsNot Nothing AndAlso String.Equals(lzLink.BackwardText, rstrName, StringComparison.OrdinalIgnoreCase))) Then
-                Return lzValidLink.ObjectID & ":R"
+                Return ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Backward)
             End If
         Next
         Return Nothing

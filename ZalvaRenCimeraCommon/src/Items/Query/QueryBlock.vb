@@ -230,7 +230,7 @@ End Class
 
 ''' <summary>
 ''' A link condition of CQL, linkname(FIND ...): true when the item links through the valid link
-''' key (VLK:n:F or VLK:n:R) to at least one item the sub-query selects.
+''' key (VLK:n:F or VLK:n:B) to at least one item the sub-query selects.
 ''' Slots: 0 NOT, 1 ValidLinkKey, 2 SubQuery.
 ''' </summary>
 <Serializable()>

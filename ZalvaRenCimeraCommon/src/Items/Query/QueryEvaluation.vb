@@ -9,7 +9,7 @@ End Interface
 
 ''' <summary>
 ''' What a query needs beyond the item it tests: the items linked through a valid link key
-''' (VLK:n:F or VLK:n:R), an item by its ID, the display name of a referenced object (so that
+''' (VLK:n:F or VLK:n:B), an item by its ID, the display name of a referenced object (so that
 ''' cistatus='In Use' matches an item whose status field holds the status ID) and whether a
 ''' status is a final state. Both the server and the LOCAL mode supply one, so they answer alike.
 ''' </summary>
@@ -22,7 +22,8 @@ End Interface
 
 ''' <summary>
 ''' The comparisons every QueryCondition makes. Values compare as numbers when both sides are
-''' numbers, as dates when both sides are dates, otherwise as text without regard to case.
+''' numbers, as dates when both sides are dates (a stored UTC time, ending Z, is read as local
+''' time), otherwise as text without regard to case.
 ''' </summary>
 Public NotInheritable Class QueryValueComparer
 
@@ -35,6 +36,10 @@ Public NotInheritable Class QueryValueComparer
         If rstrValue Is Nothing Then Return False
         Dim lstrValue As String = rstrValue.Trim
         If lstrValue.Length < 6 OrElse Not Char.IsDigit(lstrValue(0)) Then Return False
+        If lstrValue.EndsWith("Z", StringComparison.Ordinal) AndAlso DateTime.TryParseExact(lstrValue.TrimEnd("Z"c), mzDateFormats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, rdtmValue) Then
+            rdtmValue = DateTime.SpecifyKind(rdtmValue, DateTimeKind.Utc).ToLocalTime
+            Return True
+        End If
         If DateTime.TryParseExact(lstrValue, mzDateFormats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, rdtmValue) Then Return True
         Return DateTime.TryParse(lstrValue, Globalization.CultureInfo.CurrentCulture, Globalization.DateTimeStyles.None, rdtmValue)
     End Function
