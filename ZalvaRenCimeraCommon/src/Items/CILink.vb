@@ -81,8 +81,9 @@ End Class
 
 ''' <summary>
 ''' A query resolver over items and links held in memory (LOCAL mode, or a server that has
-''' loaded them): links are followed by valid link key in either direction, referenced objects
-''' are named by the function given, final statuses are the IDs listed.
+''' loaded them): the links given and those in the items' link sets are followed by valid link
+''' key in either direction, referenced objects are named by the function given, final statuses
+''' are the IDs listed.
 ''' </summary>
 Public Class LiveObjectsQueryResolver
     Implements IQueryResolver
@@ -97,6 +98,16 @@ Public Class LiveObjectsQueryResolver
             If TypeOf lzItem Is IQueryTarget Then mzItems(CType(lzItem, IQueryTarget).QueryObjectID) = CType(lzItem, IQueryTarget)
         Next
         If rzLinks IsNot Nothing Then mzLinks.AddRange(rzLinks)
+        Dim lzKnown As New HashSet(Of String)(mzLinks.Select(Function(lzLink) lzLink.ObjectID))
+        For Each lzItem As Object In rzItems
+            Dim lzCI As CIObject = TryCast(lzItem, CIObject)
+            If lzCI Is Nothing OrElse lzCI.LinkSets Is Nothing Then Continue For
+            For Each lzSet As LinkSet In lzCI.LinkSets
+                For Each lzData As CILinkData In lzSet.CILinks
+                    If lzData.ChangeType <> CILinkData.LinkChange.Deleted AndAlso lzKnown.Add(lzData.ObjectID) Then mzLinks.Add(lzData.CILink)
+                Next
+            Next
+        Next
         mzNameOf = rzNameOf
         mzFinalStatuses = New HashSet(Of String)(If(rzFinalStatusIDs, New String() {}), StringComparer.OrdinalIgnoreCase)
     End Sub

@@ -14,6 +14,10 @@ Public MustInherit Class LiveObject
 
     Private mstrObjectID As String
     Public Property Fields As FieldDataCollection
+    ''' <summary>
+    ''' An item's links by valid link key; Nothing for a link.
+    ''' </summary>
+    Public Property LinkSets As LinkSetCollection
 
     Protected Sub New(ByVal rstrObjectID As String, ByVal rzFields As FieldDataCollection)
         mstrObjectID = If(rstrObjectID, "")
@@ -81,6 +85,7 @@ End Class
 ''' <summary>
 ''' An item: a non-versionable CI, the stem of a versionable CI, or one of its versions. Its
 ''' standard fields hold its ID, item type, name, status and bucket.
+''' Slots: 0 ObjectID, 1 Fields, 2 LinkSets.
 ''' </summary>
 <Serializable()>
 Public MustInherit Class CIObject
@@ -107,11 +112,17 @@ Public MustInherit Class CIObject
     Protected Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, ByVal rzFields As FieldDataCollection)
         MyBase.New(rstrObjectID, rzFields)
         If rstrCIType IsNot Nothing Then Fields.SetValue(FLD_TYPE, rstrCIType)
+        LinkSets = New LinkSetCollection
     End Sub
 
     Protected Sub New(ByVal rzSO As SerializedObject)
         MyBase.New(rzSO)
+        LinkSets = If(rzSO.IsNull(2), New LinkSetCollection, New LinkSetCollection(rzSO.GetSO(2)))
     End Sub
+
+    Public Overrides Function SerializeObject() As SerializedObject
+        Return New SerializedObject(Me.GetType.Name, Nothing, ObjectID, Fields, LinkSets)
+    End Function
 
     Public MustOverride ReadOnly Property ObjType As CIObjectType
 
