@@ -57,13 +57,14 @@ Partial Public Class CQLParser
         Next
         Dim lzOwnTypes As KeyList = mzCache.CITypes.GetAncestors(rzItemType.ObjectID)
         lzOwnTypes.AddIfNotPresent(rzItemType.ObjectID)
+        Dim leSide As ge_BasicObjectType = If(rblnVersion, ge_BasicObjectType.CIVersion, ge_BasicObjectType.CIObject)
         For Each lzValidLink As ValidLink In mzCache.ValidLinks
             Dim lzLink As Link = mzCache.Links(lzValidLink.LinkObjectID)
-            If lzValidLink.GetAllTypeIDsPart1.Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
+            If lzValidLink.GetAllTypeIDsPart1(leSide).Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
                (String.Equals(lzValidLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) OrElse (lzLink IsNot Nothing AndAlso String.Equals(lzLink.ForwardText, rstrName, StringComparison.OrdinalIgnoreCase))) Then
                 Return ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Forward)
             End If
-            If lzValidLink.GetAllTypeIDsPart2.Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
+            If lzValidLink.Type <> ValidLink.LinkType.SelfField AndAlso lzValidLink.GetAllTypeIDsPart2(leSide).Intersect(lzOwnTypes, StringComparer.OrdinalIgnoreCase).Any AndAlso
                (String.Equals(lzValidLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) OrElse (lzLink IsNot Nothing AndAlso String.Equals(lzLink.BackwardText, rstrName, StringComparison.OrdinalIgnoreCase))) Then
                 Return ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Backward)
             End If
