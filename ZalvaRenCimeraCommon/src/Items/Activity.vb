@@ -3,7 +3,7 @@
 ''' actions it was made of. A query of the log (TransactionLogQuery) tests the activity fields
 ''' FLD:A$ACV... and, over its actions, FLD:A$ACT....
 ''' Slots: 0 ID, 1 DateTime, 2 SessionID, 3 UserObjectID, 4 Type, 5 PrimaryObjectID,
-''' 6 PrimaryObjectSpec, 7 actions.
+''' 6 PrimaryObjectSpec, 7 actions, 8 ReasonInfo.
 ''' </summary>
 <Serializable()>
 Public Class Activity
@@ -34,6 +34,7 @@ Public Class Activity
     Public Property Type As ActivityType
     Public Property PrimaryObjectID As String
     Public Property PrimaryObjectSpec As String
+    Public Property ReasonInfo As New ReasonInfo
     Public ReadOnly Actions As New List(Of Action)
 
     Public Sub New(ByVal rstrID As String, ByVal rdtmDateTime As DateTime, ByVal rstrSessionID As String, ByVal rstrUserObjectID As String,
@@ -53,6 +54,7 @@ Public Class Activity
         For lintSlot As Integer = 0 To lzActions.Count - 1
             Actions.Add(New Action(lzActions.GetSO(lintSlot)))
         Next
+        If Not rzSO.IsNull(8) Then ReasonInfo = New ReasonInfo(rzSO.GetSO(8))
     End Sub
 
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
@@ -60,7 +62,7 @@ Public Class Activity
         For Each lzAction As Action In Actions
             lzActions.Add(lzAction)
         Next
-        Return New SerializedObject(Me.GetType.Name, Nothing, ID, DateTime, SessionID, UserObjectID, Type, PrimaryObjectID, PrimaryObjectSpec, lzActions)
+        Return New SerializedObject(Me.GetType.Name, Nothing, ID, DateTime, SessionID, UserObjectID, Type, PrimaryObjectID, PrimaryObjectSpec, lzActions, ReasonInfo)
     End Function
 
     ''' <summary>
@@ -86,7 +88,7 @@ Public Class Activity
     ''' The same activity without its actions, as a log query that does not ask for them returns.
     ''' </summary>
     Public Function WithoutActions() As Activity
-        Return New Activity(ID, DateTime, SessionID, UserObjectID, Type, PrimaryObjectID, PrimaryObjectSpec)
+        Return New Activity(ID, DateTime, SessionID, UserObjectID, Type, PrimaryObjectID, PrimaryObjectSpec) With {.ReasonInfo = ReasonInfo}
     End Function
 
     Public Overloads Shared Function ToString(ByVal reType As ActivityType) As String
