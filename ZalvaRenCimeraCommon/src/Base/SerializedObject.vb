@@ -89,9 +89,9 @@ Public Class SerializedObject
         If TypeOf rzValue Is [Enum] Then Return Convert.ToInt64(rzValue, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
         If TypeOf rzValue Is Date Then Return CDate(rzValue).ToString(mcstrDateFormat, CultureInfo.InvariantCulture)
         If TypeOf rzValue Is Boolean Then Return If(CBool(rzValue), "True", "False")
-        If TypeOf rzValue Is Byte() Then Return Convert.ToBase64String(CType(rzValue, Byte()))
         If TypeOf rzValue Is IFormattable Then Return CType(rzValue, IFormattable).ToString(Nothing, CultureInfo.InvariantCulture)
-        Return rzValue.ToString
+        If TypeOf rzValue Is Char Then Return rzValue.ToString
+        Throw New ArgumentException("A " & rzValue.GetType.Name & " cannot be stored in a SerializedObject; it must implement ICimeraSerializable", "rzValue")
     End Function
 #End Region
 

@@ -46,6 +46,17 @@ Public Class Strings
         If Not Contains(rstrValue) Then Add(rstrValue)
     End Sub
 
+    ''' <summary>
+    ''' Splits rstrValues at rchrDelimiter and adds each part not yet in the list; empty parts
+    ''' are skipped when rblnSkipEmpty.
+    ''' </summary>
+    Public Sub AddIfNotPresent(ByVal rstrValues As String, ByVal rchrDelimiter As Char, ByVal rblnSkipEmpty As Boolean)
+        For Each lstrValue As String In If(rstrValues, "").Split(rchrDelimiter)
+            If rblnSkipEmpty AndAlso lstrValue = "" Then Continue For
+            AddIfNotPresent(lstrValue)
+        Next
+    End Sub
+
     Public Function ToKeylist() As KeyList
         Return New KeyList(CType(Me, IEnumerable))
     End Function
