@@ -79,16 +79,19 @@ Public Class CimeraDateTime
     End Property
 
     ''' <summary>
-    ''' The value as a Date read in the given mode; Nothing when empty. A wall-clock value is
-    ''' handed out as it is in every mode.
+    ''' The stored date and time: UTC when IsUtc, otherwise a wall-clock value.
     ''' </summary>
-    Public Function ToDateAndTime(ByVal reMode As TimeZoneMode) As Date
-        If mblnIsNull Then Return Nothing
-        If mblnIsUtc AndAlso reMode = TimeZoneMode.Local Then
-            Return Date.SpecifyKind(mdtmValue, DateTimeKind.Utc).ToLocalTime
-        End If
-        Return mdtmValue
-    End Function
+    Friend ReadOnly Property StoredValue() As Date
+        Get
+            Return mdtmValue
+        End Get
+    End Property
+
+    Friend ReadOnly Property IsUtc() As Boolean
+        Get
+            Return mblnIsUtc
+        End Get
+    End Property
 
     Public Function GetDate(ByVal reMode As TimeZoneMode) As CimeraDate
         If mblnIsNull Then Return New CimeraDate
