@@ -3,7 +3,7 @@
 
     Public Filename As String
     Public ILMID As String
-    Public NewItemLibraryMember As ZalvaRen.Cimera.Common.INewRemoteFile
+    Public NewItemLibraryMember As ZalvaRen.Cimera.Server.INewRemoteFile
 
     ''' <summary>
     ''' Only Filename is set; ILMID and NewItemLibraryMember stay Nothing until assigned.
@@ -14,6 +14,10 @@
 
     Public Overrides Function DBAccessRequired() As DBAccessLevel
         DBAccessRequired = DBAccessLevel.Read
+    End Function
+
+    Public Overrides Function SerializeObject() As ZalvaRen.Cimera.Common.SerializedObject
+        Return New ZalvaRen.Cimera.Common.SerializedObject(Me.GetType.Name, Nothing, Filename, ILMID)
     End Function
 
 End Class

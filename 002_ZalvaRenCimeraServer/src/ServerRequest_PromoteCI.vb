@@ -28,4 +28,8 @@ Public Class ServerRequest_PromoteCI
         End Get
     End Property
 
+    Public Overrides Function SerializeObject() As Common.SerializedObject
+        Return New Common.SerializedObject(Me.GetType.Name, Nothing, CIObjectID, FromState, ToState, PromotedCI)
+    End Function
+
 End Class
