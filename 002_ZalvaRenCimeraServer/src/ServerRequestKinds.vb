@@ -54,20 +54,3 @@ Public Interface ICimeraDataManager
     Sub CommitTransaction()
     Sub RollbackTransaction()
 End Interface
-
-''' <summary>
-''' Asks the download server for one file, by its path on the server.
-''' </summary>
-<System.ServiceModel.MessageContract()>
-Public Class DownloadRequest
-
-    <System.ServiceModel.MessageBodyMember(Order:=1)> Public FilePath As String
-
-    Public Sub New()
-    End Sub
-
-    Public Sub New(ByVal rstrFilePath As String)
-        FilePath = rstrFilePath
-    End Sub
-
-End Class

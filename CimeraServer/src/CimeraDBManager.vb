@@ -18,6 +18,8 @@ Public Class CimeraDBManager
     Private mzTransaction As SqliteTransaction
     Private meStatus As CimeraServiceStatus = CimeraServiceStatus.Stopped
     Public ReadOnly SyncRoot As New Object
+    ''' <summary>The state of this database's job scheduler, which the scheduler keeps.</summary>
+    Public SchedulerStatus As CimeraServiceStatus = CimeraServiceStatus.Stopped
     Private Const mcintSchemaLevel As Integer = 1
 #End Region
 
