@@ -73,6 +73,17 @@ Public Class UpdateServer
         End If
         Return lzSession
     End Function
+
+    ''' <summary>
+    ''' True while a session is logged on (an item it holds stays held until then).
+    ''' </summary>
+    Friend Shared Function IsSessionOpen(ByVal rstrSessionID As String) As Boolean
+        Dim lzSession As ServerSession = Nothing
+        SyncLock mzLock
+            mzSessions.TryGetValue(If(rstrSessionID, ""), lzSession)
+        End SyncLock
+        Return lzSession IsNot Nothing AndAlso lzSession.Authenticated
+    End Function
 #End Region
 
 #Region " Start and stop "

@@ -1,0 +1,116 @@
+Imports System.IO
+Imports ZalvaRen.Cimera.Common
+
+''' <summary>
+''' Number sequences, object-spec refresh, integrity checks, item library members and plug-in
+''' files.
+''' </summary>
+Partial Public Class RequestProcessor
+
+    Private Function ProcessOtherRequest(ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Boolean
+        Select Case True
+            Case TypeOf rzRequest Is ServerRequest_GetNextAvailableNumber
+                Dim lzRequest As ServerRequest_GetNextAvailableNumber = CType(rzRequest, ServerRequest_GetNextAvailableNumber)
+                lzRequest.NextAvailableNumber = mzManager.NextNumber("NUM:" & lzRequest.KeyName)
+            Case TypeOf rzRequest Is ServerRequest_UpdateObjectSpecForItemsOfItemType
+                RefreshItemsOfType(CType(rzRequest, ServerRequest_UpdateObjectSpecForItemsOfItemType), rzErr)
+            Case TypeOf rzRequest Is ServerRequest_CheckItemIntegrity
+                CheckItemIntegrity(CType(rzRequest, ServerRequest_CheckItemIntegrity))
+            Case TypeOf rzRequest Is ServerRequest_GetItemLibraryMember
+                Dim lzRequest As ServerRequest_GetItemLibraryMember = CType(rzRequest, ServerRequest_GetItemLibraryMember)
+                Dim lstrPath As String = FindFile(mzManager.Entry.ItemLibrary, lzRequest.MemberID)
+                If lstrPath Is Nothing Then rzErr.AddError(CimeraServerError.CIS090(lzRequest.MemberID)) Else lzRequest.ItemLibraryMember = New ReadOnlyRemoteFile(lstrPath)
+            Case TypeOf rzRequest Is ServerRequest_GetNewItemLibraryMember
+                Dim lzRequest As ServerRequest_GetNewItemLibraryMember = CType(rzRequest, ServerRequest_GetNewItemLibraryMember)
+                lzRequest.ILMID = Guid.NewGuid.ToString & " " & Path.GetFileName(lzRequest.Filename)
+                lzRequest.NewItemLibraryMember = New NewRemoteFileWriter(Path.Combine(mzManager.Entry.ItemLibrary, lzRequest.ILMID))
+            Case TypeOf rzRequest Is ServerRequest_GetPlugInFile
+                Dim lzRequest As ServerRequest_GetPlugInFile = CType(rzRequest, ServerRequest_GetPlugInFile)
+                Dim lstrPath As String = FindFile(mzManager.Entry.PluginsMasterDir, lzRequest.RelativeFilePath)
+                If lstrPath Is Nothing Then rzErr.AddError(CimeraServerError.CIS090(lzRequest.RelativeFilePath)) Else lzRequest.PlugInFile = New ReadOnlyRemoteFile(lstrPath)
+            Case TypeOf rzRequest Is ServerRequest_GetPlugInFileList
+                CType(rzRequest, ServerRequest_GetPlugInFileList).PlugInFiles = PlugInFiles()
+            Case TypeOf rzRequest Is ServerRequest_BandWidthTest
+                CType(rzRequest, ServerRequest_BandWidthTest).BuildReturnString()
+            Case Else
+                Return False
+        End Select
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Stores again each item of the type (stems and non-versionable items, versions, or both)
+    ''' so that what the server keeps of it follows the type's current definition, and returns
+    ''' them so that the client's copies follow too.
+    ''' </summary>
+    Private Sub RefreshItemsOfType(ByVal rzRequest As ServerRequest_UpdateObjectSpecForItemsOfItemType, ByVal rzErr As ErrorInfo)
+        If Not CheckAdministrator("refresh the items of a type", rzRequest.ItemTypeObjId, rzErr) Then Return
+        For Each lzCI As CIObject In ServerStore.GetItems(mzManager, New KeyList(rzRequest.ItemTypeObjId))
+            If If(TypeOf lzCI Is CIVersion, rzRequest.UpdateCIV, rzRequest.UpdateCIorStem) Then
+                ServerStore.SaveItem(mzManager, lzCI)
+                mzObjectBucket.AddIfNotPresent(lzCI)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Finds links whose items no longer exist, and items holding more links of a valid link
+    ''' than it allows.
+    ''' </summary>
+    Private Sub CheckItemIntegrity(ByVal rzRequest As ServerRequest_CheckItemIntegrity)
+        rzRequest.Errors = New ItemIntegrityErrorsCollection
+        Dim lzLinkCounts As New Dictionary(Of String, Integer)
+        For Each lzLink As CILink In ServerStore.GetLinks(mzManager, Nothing)
+            If rzRequest.ValidLinkKeys.Count = 0 OrElse rzRequest.ValidLinkKeys.Contains(lzLink.ValidLinkKey) Then
+                For Each lstrEnd As String In New String() {lzLink.SourceObjectID, lzLink.TargetObjectID}
+                    If rzRequest.ItemIds.Count = 0 OrElse rzRequest.ItemIds.Contains(lstrEnd) Then
+                        If ServerStore.GetItem(mzManager, lstrEnd) Is Nothing Then
+                            rzRequest.Errors.Add(lzLink.ObjectID, "Link " & lzLink.ObjectID & " leads to " & lstrEnd & ", which does not exist")
+                        End If
+                    End If
+                Next
+                Dim lstrKey As String = lzLink.SourceObjectID & "|" & lzLink.ValidLinkObjectID
+                lzLinkCounts(lstrKey) = If(lzLinkCounts.ContainsKey(lstrKey), lzLinkCounts(lstrKey), 0) + 1
+            End If
+        Next
+        If (rzRequest.CheckRequired And ItemIntegrityCheckFlags.eCheckLinkItemLimits) <> 0 Then
+            For Each lzCount As KeyValuePair(Of String, Integer) In lzLinkCounts
+                Dim lstrParts() As String = lzCount.Key.Split("|"c)
+                Dim lzValidLink As ValidLink = TryCast(ServerStore.GetCacheObject(mzManager, lstrParts(1)), ValidLink)
+                If lzValidLink IsNot Nothing AndAlso lzValidLink.MaxLinks > 0 AndAlso lzCount.Value > lzValidLink.MaxLinks Then
+                    rzRequest.Errors.Add(lstrParts(0), "Item " & lstrParts(0) & " has " & lzCount.Value & " links of " & lzValidLink.Name & "; at most " & lzValidLink.MaxLinks & " are allowed")
+                End If
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A file of the folder, named relative to it, found without regard to case; Nothing when
+    ''' there is none or the name leads outside the folder.
+    ''' </summary>
+    Private Shared Function FindFile(ByVal rstrFolder As String, ByVal rstrName As String) As String
+        If String.IsNullOrEmpty(rstrFolder) OrElse String.IsNullOrEmpty(rstrName) OrElse Not Directory.Exists(rstrFolder) Then Return Nothing
+        Dim lstrRoot As String = Path.GetFullPath(rstrFolder).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
+        Dim lstrWanted As String = Path.GetFullPath(Path.Combine(rstrFolder, rstrName.Replace("\"c, Path.DirectorySeparatorChar)))
+        If Not lstrWanted.StartsWith(lstrRoot, StringComparison.Ordinal) Then Return Nothing
+        For Each lstrFile As String In Directory.GetFiles(rstrFolder, "*", SearchOption.AllDirectories)
+            If String.Equals(Path.GetFullPath(lstrFile), lstrWanted, StringComparison.OrdinalIgnoreCase) Then Return lstrFile
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The files of the database's plug-ins folder, with their paths relative to it.
+    ''' </summary>
+    Private Function PlugInFiles() As SerializableFileInfoCollection
+        Dim lzFiles As New SerializableFileInfoCollection
+        Dim lstrFolder As String = mzManager.Entry.PluginsMasterDir
+        If String.IsNullOrEmpty(lstrFolder) OrElse Not Directory.Exists(lstrFolder) Then Return lzFiles
+        Dim lstrRoot As String = Path.GetFullPath(lstrFolder).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
+        For Each lstrFile As String In Directory.GetFiles(lstrFolder, "*", SearchOption.AllDirectories)
+            lzFiles.Add(New SerializableFileInfo(New FileInfo(lstrFile), Path.GetFullPath(lstrFile).Substring(lstrRoot.Length)))
+        Next
+        Return lzFiles
+    End Function
+
+End Class
