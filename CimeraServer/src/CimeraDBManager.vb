@@ -12,7 +12,6 @@ Public Class CimeraDBManager
     Implements ICimeraDataManager
 
 #Region " Declarations "
-    Private mzEntry As CimeraDBConfigEntry
     Private mzCimeraDb As CimeraDb
     Private mzConnection As SqliteConnection
     Private mzTransaction As SqliteTransaction
@@ -20,18 +19,29 @@ Public Class CimeraDBManager
     Public ReadOnly SyncRoot As New Object
     ''' <summary>The state of this database's job scheduler, which the scheduler keeps.</summary>
     Public SchedulerStatus As CimeraServiceStatus = CimeraServiceStatus.Stopped
-    Private Const mcintSchemaLevel As Integer = 1
 #End Region
 
-    Public Sub New(ByVal rzEntry As CimeraDBConfigEntry)
-        mzEntry = rzEntry
-        mzCimeraDb = CimeraServerConversions.ToCimeraDb(rzEntry)
+    Public Sub New(ByVal rzCimeraDb As CimeraDb)
+        mzCimeraDb = rzCimeraDb
     End Sub
 
 #Region " Accessors "
-    Public ReadOnly Property Entry() As CimeraDBConfigEntry
+    ''' <summary>The SQLite file of the database.</summary>
+    Public ReadOnly Property DataSource() As String
         Get
-            Return mzEntry
+            Return CimeraServerSettings.ResolvePath(CimeraDBConfig.DataSourceOf(mzCimeraDb.MainDb.ConnectionString))
+        End Get
+    End Property
+
+    Public ReadOnly Property ItemLibraryDir() As String
+        Get
+            Return CimeraServerSettings.ResolvePath(mzCimeraDb.GetItemLibrary())
+        End Get
+    End Property
+
+    Public ReadOnly Property PlugInsDir() As String
+        Get
+            Return CimeraServerSettings.ResolvePath(mzCimeraDb.GetPluginsMasterDir)
         End Get
     End Property
 
@@ -70,19 +80,20 @@ Public Class CimeraDBManager
                     meStatus = CimeraServiceStatus.RUNNING
                     Return RC_OK
                 End If
-                Dim lstrFile As String = mzEntry.DataSource
+                If mzCimeraDb.MainDb.DBType <> DbInfo.DBSystemType.SQLite Then Throw New NotSupportedException("Only SQLite databases are served here; " & mzCimeraDb.DBID & " is " & mzCimeraDb.MainDb.DBType.ToString)
+                Dim lstrFile As String = DataSource
                 Dim lblnCreate As Boolean = Not File.Exists(lstrFile)
                 If lblnCreate Then Directory.CreateDirectory(Path.GetDirectoryName(lstrFile))
                 mzConnection = New SqliteConnection("Data Source=" & lstrFile)
                 mzConnection.Open()
                 If lblnCreate Then CreateDatabase()
-                If Not String.IsNullOrEmpty(mzEntry.ItemLibrary) Then Directory.CreateDirectory(mzEntry.ItemLibrary)
+                If Not String.IsNullOrEmpty(ItemLibraryDir) Then Directory.CreateDirectory(ItemLibraryDir)
                 meStatus = CimeraServiceStatus.RUNNING
             End SyncLock
             Return RC_OK
         Catch ex As Exception
             [Stop]()
-            Return rzErr.AddError(CimeraServerError.CIS010(mzEntry.ID, ex))
+            Return rzErr.AddError(CimeraServerError.CIS010(mzCimeraDb.DBID, ex))
         End Try
     End Function
 
@@ -102,17 +113,20 @@ Public Class CimeraDBManager
         If meStatus = CimeraServiceStatus.RUNNING Then meStatus = CimeraServiceStatus.Paused
     End Sub
 
+    ''' <summary>
+    ''' Runs the schema and seed scripts, then gives each user the seed lists its User object.
+    ''' </summary>
     Private Sub CreateDatabase()
         BeginTransaction()
         Try
             For Each lstrScript As String In New String() {"CimeraSchema.sql", "CimeraSeed.sql"}
-                Using lzCmd As IDbCommand = NewCommand(File.ReadAllText(Path.Combine(CimeraServerSettings.ShippedDatabaseDir, lstrScript)))
-                    lzCmd.ExecuteNonQuery()
-                End Using
+                Execute(File.ReadAllText(Path.Combine(CimeraServerSettings.ShippedDatabaseDir, lstrScript)))
             Next
-            Using lzCmd As IDbCommand = NewCommand("INSERT INTO DBInfo (SchemaLevel, CacheLevel) VALUES (@p0, @p1)", mcintSchemaLevel, 1)
-                lzCmd.ExecuteNonQuery()
-            End Using
+            For Each lzRow As Object() In ReadRows("SELECT UserObjectID, Userid, IsAdministrator, IsEnabled FROM UserSecurity WHERE UserObjectID NOT IN (SELECT ObjectID FROM CacheObjects)")
+                Dim lblnAdministrator As Boolean = CLng(lzRow(2)) <> 0
+                ServerStore.SaveCacheObject(Me, New User(CStr(lzRow(0)), CStr(lzRow(1)), CStr(lzRow(1)), "", "", "", "", "", "", "", "", "", "",
+                                                         lblnAdministrator, CLng(lzRow(3)) <> 0, If(lblnAdministrator, User.eAccessLevel.FullAccess, User.eAccessLevel.Normal), 0))
+            Next
             CommitTransaction()
         Catch
             RollbackTransaction()

@@ -30,7 +30,7 @@ Public Class FileUploadServer
     Friend Shared Function ServerFilePath(ByVal rstrPath As String) As String
         Dim lstrPath As String = Path.GetFullPath(CimeraServerSettings.ResolvePath(rstrPath))
         For Each lzManager As CimeraDBManager In UpdateServer.DBManagers
-            For Each lstrRoot As String In New String() {lzManager.Entry.ItemLibrary, lzManager.Entry.PluginsMasterDir}
+            For Each lstrRoot As String In New String() {lzManager.ItemLibraryDir, lzManager.PlugInsDir}
                 If Not String.IsNullOrEmpty(lstrRoot) Then
                     Dim lstrFullRoot As String = Path.GetFullPath(lstrRoot).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
                     If lstrPath.StartsWith(lstrFullRoot, StringComparison.Ordinal) Then Return lstrPath

@@ -27,7 +27,7 @@ Public Class QueryServer
             SyncLock lzManager.SyncRoot
                 ' The permissions are worked out here from the session's user; the ones the
                 ' caller sends are only its own copy of them.
-                Dim lzReadPermitted As ReadPermittedBucketsAndItemTypes = ServerStore.GetReadPermitted(lzManager, lzSession.IsAdministrator, ServerStore.GetMemberPrivileges(lzManager, lzSession.UserObjectID))
+                Dim lzReadPermitted As ReadPermittedBucketsAndItemTypes = ServerStore.GetReadPermitted(lzManager, lzSession.UserObjectID, lzSession.IsAdministrator, ServerStore.GetMemberPrivileges(lzManager, lzSession.UserObjectID))
                 Dim lzArgs As New QueryServerPreProcExitArgs(lzProcessor, lzManager, rzServerRequests, rzObjectBucket, lzExitData)
                 If CustomerExits.QueryServerPreProc(lzArgs, rzErr) <= RC_WARNING Then
                     lzProcessor.ProcessRequests(lzManager, rzServerRequests, lzReadPermitted, rzObjectBucket, lzExitData, rzErr)

@@ -18,15 +18,15 @@ Partial Public Class RequestProcessor
                 CheckItemIntegrity(CType(rzRequest, ServerRequest_CheckItemIntegrity))
             Case TypeOf rzRequest Is ServerRequest_GetItemLibraryMember
                 Dim lzRequest As ServerRequest_GetItemLibraryMember = CType(rzRequest, ServerRequest_GetItemLibraryMember)
-                Dim lstrPath As String = FindFile(mzManager.Entry.ItemLibrary, lzRequest.MemberID)
+                Dim lstrPath As String = FindFile(mzManager.ItemLibraryDir, lzRequest.MemberID)
                 If lstrPath Is Nothing Then rzErr.AddError(CimeraServerError.CIS090(lzRequest.MemberID)) Else lzRequest.ItemLibraryMember = New ReadOnlyRemoteFile(lstrPath)
             Case TypeOf rzRequest Is ServerRequest_GetNewItemLibraryMember
                 Dim lzRequest As ServerRequest_GetNewItemLibraryMember = CType(rzRequest, ServerRequest_GetNewItemLibraryMember)
                 lzRequest.ILMID = Guid.NewGuid.ToString & " " & Path.GetFileName(lzRequest.Filename)
-                lzRequest.NewItemLibraryMember = New NewRemoteFileWriter(Path.Combine(mzManager.Entry.ItemLibrary, lzRequest.ILMID))
+                lzRequest.NewItemLibraryMember = New NewRemoteFileWriter(Path.Combine(mzManager.ItemLibraryDir, lzRequest.ILMID))
             Case TypeOf rzRequest Is ServerRequest_GetPlugInFile
                 Dim lzRequest As ServerRequest_GetPlugInFile = CType(rzRequest, ServerRequest_GetPlugInFile)
-                Dim lstrPath As String = FindFile(mzManager.Entry.PluginsMasterDir, lzRequest.RelativeFilePath)
+                Dim lstrPath As String = FindFile(mzManager.PlugInsDir, lzRequest.RelativeFilePath)
                 If lstrPath Is Nothing Then rzErr.AddError(CimeraServerError.CIS090(lzRequest.RelativeFilePath)) Else lzRequest.PlugInFile = New ReadOnlyRemoteFile(lstrPath)
             Case TypeOf rzRequest Is ServerRequest_GetPlugInFileList
                 CType(rzRequest, ServerRequest_GetPlugInFileList).PlugInFiles = PlugInFiles()
@@ -104,7 +104,7 @@ Partial Public Class RequestProcessor
     ''' </summary>
     Private Function PlugInFiles() As SerializableFileInfoCollection
         Dim lzFiles As New SerializableFileInfoCollection
-        Dim lstrFolder As String = mzManager.Entry.PluginsMasterDir
+        Dim lstrFolder As String = mzManager.PlugInsDir
         If String.IsNullOrEmpty(lstrFolder) OrElse Not Directory.Exists(lstrFolder) Then Return lzFiles
         Dim lstrRoot As String = Path.GetFullPath(lstrFolder).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
         For Each lstrFile As String In Directory.GetFiles(lstrFolder, "*", SearchOption.AllDirectories)

@@ -145,8 +145,11 @@ Partial Public Class RequestProcessor
 
     Private Sub SaveProfile(ByVal rzProfile As ResourceAccessProfile, ByVal rblnNew As Boolean, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator("change security profiles", rzProfile.ObjectID, rzErr) Then Return
+        If String.IsNullOrEmpty(rzProfile.ObjectID) Then
+            rzErr.AddError(CimeraServerError.CIS060(""))
+            Return
+        End If
         If rblnNew Then
-            If String.IsNullOrEmpty(rzProfile.ObjectID) Then rzProfile.SetObjectID(ServerStore.NewObjectID(mzManager, "PRO"))
             If ServerStore.GetStoredObject(mzManager, ServerStore.KIND_SECPROFILE, rzProfile.ObjectID) IsNot Nothing Then
                 rzErr.AddError(CimeraServerError.CIS047(rzProfile.ObjectID))
                 Return

@@ -65,7 +65,7 @@ Partial Public Class RequestProcessor
     Private Function Run(ByVal riDataManager As ICimeraDataManager, ByVal rzServerRequests As ServerRequests, ByVal rzReadPermitted As ReadPermittedBucketsAndItemTypes, ByVal rzObjectBucket As LiveObjects, ByVal rzErr As ErrorInfo) As Integer
         mzManager = CType(riDataManager, CimeraDBManager)
         mzObjectBucket = If(rzObjectBucket, New LiveObjects)
-        mzReadPermitted = If(rzReadPermitted, ServerStore.GetReadPermitted(mzManager, mzSession.IsAdministrator, ServerStore.GetMemberPrivileges(mzManager, mzSession.UserObjectID)))
+        mzReadPermitted = If(rzReadPermitted, ServerStore.GetReadPermitted(mzManager, mzSession.UserObjectID, mzSession.IsAdministrator, ServerStore.GetMemberPrivileges(mzManager, mzSession.UserObjectID)))
         If rzServerRequests Is Nothing Then Return rzErr.RC
         For Each lzRequest As ServerRequest In rzServerRequests.List
             Try

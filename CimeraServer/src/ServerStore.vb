@@ -101,10 +101,9 @@ Public NotInheritable Class ServerStore
 
     ''' <summary>
     ''' The buckets and item types the user may read: all of them for an administrator; for
-    ''' others those of the groups the user belongs to (a group lists them as its buckets and item
-    ''' types), or all of them when no group of the user restricts them.
+    ''' others those the security profiles (classes BKT and TYP) let the user read.
     ''' </summary>
-    Public Shared Function GetReadPermitted(ByVal rzManager As CimeraDBManager, ByVal rblnIsAdministrator As Boolean, ByVal rzPrivileges As MemberPrivileges) As ReadPermittedBucketsAndItemTypes
+    Public Shared Function GetReadPermitted(ByVal rzManager As CimeraDBManager, ByVal rstrUserObjectID As String, ByVal rblnIsAdministrator As Boolean, ByVal rzPrivileges As MemberPrivileges) As ReadPermittedBucketsAndItemTypes
         Dim lzBuckets As New KeyList
         Dim lzTypes As New KeyList
         For Each lzRow As Object() In rzManager.ReadRows("SELECT ObjectID FROM CacheObjects WHERE IsDeleted = 0 AND ClassName IN ('Bucket', 'ItemType') ORDER BY ObjectID")
@@ -113,8 +112,8 @@ Public NotInheritable Class ServerStore
         Next
         If Not rblnIsAdministrator Then
             Dim lzProfiles As List(Of ResourceAccessProfile) = GetProfiles(rzManager)
-            lzBuckets = SecurityRules.Readable(lzBuckets, "BKT", lzProfiles, rzPrivileges)
-            lzTypes = SecurityRules.Readable(lzTypes, "TYP", lzProfiles, rzPrivileges)
+            lzBuckets = SecurityRules.Readable(lzBuckets, "BKT", lzProfiles, rzPrivileges, rstrUserObjectID)
+            lzTypes = SecurityRules.Readable(lzTypes, "TYP", lzProfiles, rzPrivileges, rstrUserObjectID)
         End If
         Return New ReadPermittedBucketsAndItemTypes(lzBuckets, lzTypes)
     End Function

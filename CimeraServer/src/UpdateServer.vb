@@ -96,12 +96,12 @@ Public Class UpdateServer
         Try
             SyncLock mzLock
                 If mblnStarted Then Return RC_OK
-                Dim lzEntries As List(Of CimeraDBConfigEntry) = CimeraDBConfig.Load()
-                If lzEntries.Count = 0 Then Return rzErr.AddError(CimeraServerError.CIS012())
-                For Each lzEntry As CimeraDBConfigEntry In lzEntries
-                    If lzEntry.Enabled AndAlso Not mzManagers.ContainsKey(lzEntry.ID) Then
-                        Dim lzManager As New CimeraDBManager(lzEntry)
-                        If lzManager.Start(rzErr) <= RC_WARNING Then mzManagers(lzEntry.ID) = lzManager
+                Dim lzDbs As CimeraDbCollection = CimeraDBConfig.Load()
+                If lzDbs.Count = 0 Then Return rzErr.AddError(CimeraServerError.CIS012())
+                For Each lzDb As CimeraDb In lzDbs
+                    If lzDb.Enabled AndAlso Not mzManagers.ContainsKey(lzDb.DBID) Then
+                        Dim lzManager As New CimeraDBManager(lzDb)
+                        If lzManager.Start(rzErr) <= RC_WARNING Then mzManagers(lzDb.DBID) = lzManager
                     End If
                 Next
                 mblnStarted = True
@@ -166,7 +166,7 @@ Public Class UpdateServer
         For Each lzManager As CimeraDBManager In DBManagers
             If lzManager.Status = CimeraServiceStatus.RUNNING Then Return CimeraStatus.DBStatus.OK
         Next
-        Return CimeraStatus.DBStatus.NotAvailable
+        Return CimeraStatus.DBStatus.Stopped
     End Function
 
     Public Function UseWindowsAuthentication() As Boolean Implements IUpdateServer.UseWindowsAuthentication
@@ -344,7 +344,7 @@ Public Class UpdateServer
         SyncLock rzManager.SyncRoot
             rzUser = ServerStore.GetUser(rzManager, rzSession.UserObjectID)
             rzPrivileges = ServerStore.GetMemberPrivileges(rzManager, rzSession.UserObjectID)
-            rzReadPermitted = ServerStore.GetReadPermitted(rzManager, rzSession.IsAdministrator, rzPrivileges)
+            rzReadPermitted = ServerStore.GetReadPermitted(rzManager, rzSession.UserObjectID, rzSession.IsAdministrator, rzPrivileges)
             rzManager.BeginTransaction()
             Try
                 ServerStore.LogActivity(rzManager, rzSession, Activity.ActivityType.LoggedOn, rzSession.UserObjectID, Nothing, Nothing)
