@@ -1,0 +1,114 @@
+Imports System.IO
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Server
+
+''' <summary>
+''' The in-process servers on a fresh starter database in a folder of their own: logon by
+''' challenge and response, the life of an item through the update and query servers, and the
+''' checks that refuse what a user may not do.
+''' </summary>
+<Collection("CimeraServer")>
+Public Class ServerTests
+    Implements IDisposable
+
+    Private ReadOnly mzServer As UpdateServer
+    Private ReadOnly mstrDir As String
+
+    Public Sub New()
+        mstrDir = Path.Combine(Path.GetTempPath, "CimeraServerTests", Guid.NewGuid.ToString("N"))
+        CimeraServerSettings.ServerDir = mstrDir
+        mzServer = New UpdateServer(True, False)
+        Dim lzErr As New ErrorInfo
+        Assert.True(mzServer.Start(lzErr) <= RC_WARNING, lzErr.ToString)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mzServer.Stop(New ErrorInfo)
+        Directory.Delete(mstrDir, True)
+    End Sub
+
+    ''' <summary>
+    ''' Logs on as Session.Logon does; returns the security token, or Nothing with rzErr filled.
+    ''' </summary>
+    Private Function Logon(ByVal rstrUserid As String, ByVal rstrPassword As String, ByVal rzErr As ErrorInfo) As SecurityToken
+        Dim lstrChallenge As String = "", lstrAuthentication As String = ""
+        If mzServer.Security_RequestLogon("CIMERA", rstrUserid, lstrChallenge, lstrAuthentication, rzErr) > RC_WARNING Then Return Nothing
+        Dim lstrDecrypted() As String
+        Try
+            lstrDecrypted = SecurityServices.Decrypt(lstrAuthentication, SecurityServices.GetKeyFromPassword(rstrPassword)).Split("|"c)
+        Catch ex As Security.Cryptography.CryptographicException
+            rzErr.AddError(New CimeraError("CIU041E", "Invalid password specified", "", RC_ERROR, 0))
+            Return Nothing
+        End Try
+        Dim lzDb As CimeraDb = Nothing, lzUser As User = Nothing, lzPrivs As MemberPrivileges = Nothing
+        Dim lzRead As ReadPermittedBucketsAndItemTypes = Nothing, lzStatus As CimeraStatus = Nothing
+        Dim lstrAnswer As String = SecurityServices.Encrypt(lstrDecrypted(0), lstrDecrypted(1))
+        If mzServer.Security_AuthenticateLogon("CIMERA", lstrChallenge, lstrAnswer, lzDb, lzUser, lzPrivs, lzRead, lzStatus, rzErr) > RC_WARNING Then Return Nothing
+        Return New SecurityToken(lstrChallenge, lstrDecrypted(1))
+    End Function
+
+    Private Function Update(ByVal rzToken As SecurityToken, ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Integer
+        Dim lzBucket As LiveObjects = Nothing, lzStatus As CimeraStatus = Nothing
+        Return mzServer.ProcessRequests(rzToken, "CIMERA", New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
+    End Function
+
+    Private Function Query(ByVal rzToken As SecurityToken, ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Integer
+        Dim lzBucket As LiveObjects = Nothing, lzStatus As CimeraStatus = Nothing
+        Dim lzDbs As CimeraDbCollection = Nothing
+        mzServer.GetDBList(lzDbs, "", rzErr)
+        Return New QueryServer().ProcessRequests(rzToken, lzDbs.Find("CIMERA"), New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
+    End Function
+
+    <Fact>
+    Public Sub StarterAdministratorLogsOnAndWrongPasswordIsRefused()
+        Dim lzErr As New ErrorInfo
+        Assert.NotNull(Logon("admin", "admin", lzErr))
+        Assert.Equal(RC_OK, lzErr.RC)
+
+        Dim lzWrong As New ErrorInfo
+        Assert.Null(Logon("ADMIN", "nimda", lzWrong))
+        Assert.Equal("CIU041E", lzWrong.Errors(lzWrong.Errors.Count - 1).MessageID)
+
+        Dim lzUnknown As New ErrorInfo
+        Assert.Null(Logon("NOBODY", "admin", lzUnknown))
+        Assert.Equal("CIS041E", lzUnknown.Errors(0).MessageID)
+    End Sub
+
+    <Fact>
+    Public Sub ItemIsCreatedUpdatedFoundLoggedAndDeleted()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("TYP:SERVER", "Server", "", ItemType.CategoryType.CI, "", Nothing, False, "", 0))
+        Assert.Equal(RC_OK, Update(lzToken, lzType, lzErr))
+
+        Dim lzNew As New ServerRequest_GetNewCI("", "TYP:SERVER")
+        Assert.Equal(RC_OK, Update(lzToken, lzNew, lzErr))
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "alpha")
+        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+        Assert.Equal(RC_OK, Update(lzToken, lzCreate, lzErr))
+        Dim lstrID As String = lzCreate.CICreated.ObjectID
+
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(lstrID, ge_CIDetail.Updateable)
+        Assert.Equal(RC_OK, Update(lzToken, lzForUpdate, lzErr))
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
+
+        Dim lzQuery As New ServerRequest_Query(New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
+                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.EqualTo, "beta"), False, False, Nothing, False), Nothing)
+        Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
+        Assert.Equal(lstrID, lzQuery.Results.GetCIObject(1).ObjectID)
+
+        Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_PRIMARYOBJID, QueryCondition.QueryOperator.EqualTo, lstrID)))
+        Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
+        Assert.Equal(2, lzHistory.Results.Count)
+        Dim lzChange As FieldAction = lzHistory.Results(2).Actions(0).FieldActions(0)
+        Assert.Equal("alpha", lzChange.OldValue)
+        Assert.Equal("beta", lzChange.NewValue)
+
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCI(lstrID), lzErr))
+        Dim lzGone As New ErrorInfo
+        Assert.True(Query(lzToken, New ServerRequest_GetReadOnlyCI(lstrID, ge_CIDetail.Summary), lzGone) > RC_WARNING)
+        Assert.Equal("CIS060E", lzGone.Errors(0).MessageID)
+    End Sub
+
+End Class
