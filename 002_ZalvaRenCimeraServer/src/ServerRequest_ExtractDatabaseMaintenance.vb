@@ -57,4 +57,8 @@ Imports System
         DBAccessRequired = DBAccessLevel.None
     End Function
 
+    Public Overrides Function SerializeObject() As SerializedObject
+        Return New SerializedObject(Me.GetType.Name, Nothing, TablePrefix, LogData, eExtractDBAction, ExtractDBSchema)
+    End Function
+
 End Class
