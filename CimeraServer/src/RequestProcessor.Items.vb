@@ -21,6 +21,7 @@ Partial Public Class RequestProcessor
             Case TypeOf rzRequest Is ServerRequest_PromoteCI : PromoteCI(CType(rzRequest, ServerRequest_PromoteCI), rzErr)
             Case TypeOf rzRequest Is ServerRequest_GetCIForUpdate : GetCIForUpdate(CType(rzRequest, ServerRequest_GetCIForUpdate), rzErr)
             Case TypeOf rzRequest Is ServerRequest_GetReadOnlyCI : GetReadOnlyCI(CType(rzRequest, ServerRequest_GetReadOnlyCI), rzErr)
+            Case TypeOf rzRequest Is ServerRequest_GetObjectSpec : GetObjectSpec(CType(rzRequest, ServerRequest_GetObjectSpec), rzErr)
             Case TypeOf rzRequest Is ServerRequest_GetCILink : GetCILink(CType(rzRequest, ServerRequest_GetCILink), rzErr)
             Case TypeOf rzRequest Is ServerRequest_GetCILinkValidLinkKeys : GetCILinkValidLinkKeys(CType(rzRequest, ServerRequest_GetCILinkValidLinkKeys), rzErr)
             Case TypeOf rzRequest Is ServerRequest_Query : RunQuery(CType(rzRequest, ServerRequest_Query), rzErr)
@@ -337,6 +338,15 @@ Partial Public Class RequestProcessor
         Next
         Return lzLinked
     End Function
+
+    ''' <summary>
+    ''' What a client keeps of an item in its cache: ID, type, kind, status and name.
+    ''' </summary>
+    Private Sub GetObjectSpec(ByVal rzRequest As ServerRequest_GetObjectSpec, ByVal rzErr As ErrorInfo)
+        Dim lzCI As CIObject = ReadableItem(rzRequest.ObjectID, rzErr)
+        If lzCI Is Nothing Then Return
+        rzRequest.ObjectSpec = New ObjectSpec(lzCI.ObjectID, lzCI.CIType, lzCI.ObjType, lzCI.CIStatus, lzCI.ToString)
+    End Sub
 
     Private Sub GetCILink(ByVal rzRequest As ServerRequest_GetCILink, ByVal rzErr As ErrorInfo)
         Dim lzLink As CILink = ServerStore.GetLink(mzManager, rzRequest.CILinkObjID)

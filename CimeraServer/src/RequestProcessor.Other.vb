@@ -54,34 +54,38 @@ Partial Public Class RequestProcessor
     End Sub
 
     ''' <summary>
-    ''' Finds links whose items no longer exist, and items holding more links of a valid link
-    ''' than it allows.
+    ''' With the Links check: links whose items no longer exist, and items holding more links of
+    ''' a valid link than the valid link allows at their end. Only the given valid links and
+    ''' items are looked at when some are given.
     ''' </summary>
     Private Sub CheckItemIntegrity(ByVal rzRequest As ServerRequest_CheckItemIntegrity)
         rzRequest.Errors = New ItemIntegrityErrorsCollection
-        Dim lzLinkCounts As New Dictionary(Of String, Integer)
+        If (rzRequest.CheckRequired And ItemIntegrityCheckFlags.Links) = 0 Then Return
+        Dim lzCounts As New Dictionary(Of String, Integer)
         For Each lzLink As CILink In ServerStore.GetLinks(mzManager, Nothing)
             If rzRequest.ValidLinkKeys.Count = 0 OrElse rzRequest.ValidLinkKeys.Contains(lzLink.ValidLinkKey) Then
-                For Each lstrEnd As String In New String() {lzLink.SourceObjectID, lzLink.TargetObjectID}
-                    If rzRequest.ItemIds.Count = 0 OrElse rzRequest.ItemIds.Contains(lstrEnd) Then
-                        If ServerStore.GetItem(mzManager, lstrEnd) Is Nothing Then
-                            rzRequest.Errors.Add(lzLink.ObjectID, "Link " & lzLink.ObjectID & " leads to " & lstrEnd & ", which does not exist")
+                Dim lzEnds() As String = {lzLink.SourceObjectID, lzLink.TargetObjectID}
+                For lintEnd As Integer = 0 To 1
+                    If rzRequest.ItemIds.Count = 0 OrElse rzRequest.ItemIds.Contains(lzEnds(lintEnd)) Then
+                        If ServerStore.GetItem(mzManager, lzEnds(lintEnd)) Is Nothing Then
+                            rzRequest.Errors.AddError(lzLink.ObjectID, lzLink.ValidLinkKey, "The link leads to " & lzEnds(lintEnd) & ", which does not exist")
                         End If
+                        Dim lstrKey As String = lzEnds(lintEnd) & "|" & lzLink.ValidLinkObjectID & "|" & lintEnd
+                        lzCounts(lstrKey) = If(lzCounts.ContainsKey(lstrKey), lzCounts(lstrKey), 0) + 1
                     End If
                 Next
-                Dim lstrKey As String = lzLink.SourceObjectID & "|" & lzLink.ValidLinkObjectID
-                lzLinkCounts(lstrKey) = If(lzLinkCounts.ContainsKey(lstrKey), lzLinkCounts(lstrKey), 0) + 1
             End If
         Next
-        If (rzRequest.CheckRequired And ItemIntegrityCheckFlags.eCheckLinkItemLimits) <> 0 Then
-            For Each lzCount As KeyValuePair(Of String, Integer) In lzLinkCounts
-                Dim lstrParts() As String = lzCount.Key.Split("|"c)
-                Dim lzValidLink As ValidLink = TryCast(ServerStore.GetCacheObject(mzManager, lstrParts(1)), ValidLink)
-                If lzValidLink IsNot Nothing AndAlso lzValidLink.MaxLinks > 0 AndAlso lzCount.Value > lzValidLink.MaxLinks Then
-                    rzRequest.Errors.Add(lstrParts(0), "Item " & lstrParts(0) & " has " & lzCount.Value & " links of " & lzValidLink.Name & "; at most " & lzValidLink.MaxLinks & " are allowed")
+        For Each lzCount As KeyValuePair(Of String, Integer) In lzCounts
+            Dim lstrParts() As String = lzCount.Key.Split("|"c)
+            Dim lzValidLink As ValidLink = TryCast(ServerStore.GetCacheObject(mzManager, lstrParts(1)), ValidLink)
+            If lzValidLink IsNot Nothing Then
+                Dim lintMax As Integer = If(lstrParts(2) = "0", lzValidLink.Part1, lzValidLink.Part2).MaxLinks
+                If lintMax > 0 AndAlso lzCount.Value > lintMax Then
+                    rzRequest.Errors.AddError(lstrParts(0), NameOf(lstrParts(0)), "The item has " & lzCount.Value & " links of " & lzValidLink.Name & "; at most " & lintMax & " are allowed")
                 End If
-            Next
-        End If
+            End If
+        Next
     End Sub
 
     ''' <summary>
@@ -103,14 +107,8 @@ Partial Public Class RequestProcessor
     ''' The files of the database's plug-ins folder, with their paths relative to it.
     ''' </summary>
     Private Function PlugInFiles() As SerializableFileInfoCollection
-        Dim lzFiles As New SerializableFileInfoCollection
-        Dim lstrFolder As String = mzManager.PlugInsDir
-        If String.IsNullOrEmpty(lstrFolder) OrElse Not Directory.Exists(lstrFolder) Then Return lzFiles
-        Dim lstrRoot As String = Path.GetFullPath(lstrFolder).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
-        For Each lstrFile As String In Directory.GetFiles(lstrFolder, "*", SearchOption.AllDirectories)
-            lzFiles.Add(New SerializableFileInfo(New FileInfo(lstrFile), Path.GetFullPath(lstrFile).Substring(lstrRoot.Length)))
-        Next
-        Return lzFiles
+        If Not Directory.Exists(mzManager.PlugInsDir) Then Return New SerializableFileInfoCollection
+        Return New SerializableFileInfoCollection(mzManager.PlugInsDir)
     End Function
 
 End Class

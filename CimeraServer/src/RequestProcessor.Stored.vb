@@ -81,7 +81,7 @@ Partial Public Class RequestProcessor
         Dim lzItems As New List(Of PublishableItem)
         For Each lzSO As SerializedObject In ServerStore.GetStoredObjects(mzManager, ServerStore.KIND_PUBLISHABLEITEM)
             Dim lzItem As PublishableItem = PublishableItem.GetPublishableItem(lzSO)
-            If (lzItem.ItemTypeFlag And reTypes) <> 0 Then lzItems.Add(lzItem)
+            If (lzItem.ItemType And reTypes) <> 0 Then lzItems.Add(lzItem)
         Next
         Return lzItems
     End Function
@@ -95,15 +95,17 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' Saves a publishable item. A new one belongs to the user who saves it; only its owner or an
-    ''' administrator may change it, others must save it as a new item (CIS003).
+    ''' Saves a publishable item. A new one belongs to the user who saves it (or, saved by an
+    ''' administrator, to the owner it names); only its owner or an administrator may change it,
+    ''' others must save it as a new item (CIS003).
     ''' </summary>
     Private Sub SavePublishableItem(ByVal rzItem As PublishableItem, ByVal rblnNew As Boolean, ByVal rzErr As ErrorInfo)
+        Dim lstrOwner As String = rzItem.PublishingOptions.Owner
         If rblnNew Then
+            If lstrOwner <> mzSession.UserObjectID AndAlso Not CheckAdministrator("save an item for another user", lstrOwner, rzErr) Then Return
             rzItem.SetObjectID(ServerStore.NewObjectID(mzManager, "QRY"))
-            rzItem.PublishingOptions.Owner = mzSession.UserObjectID
         Else
-            Dim lstrOwner As String = ServerStore.GetStoredObjectOwner(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rzItem.ObjectID)
+            lstrOwner = ServerStore.GetStoredObjectOwner(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rzItem.ObjectID)
             If lstrOwner Is Nothing Then
                 rzErr.AddError(CimeraServerError.CIS060(rzItem.ObjectID))
                 Return
@@ -112,9 +114,8 @@ Partial Public Class RequestProcessor
                 rzErr.AddError(CimeraServerError.CIS003(rzItem.ObjectID))
                 Return
             End If
-            rzItem.PublishingOptions.Owner = lstrOwner
         End If
-        ServerStore.SaveStoredObject(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rzItem.ObjectID, rzItem.PublishingOptions.Owner, rzItem)
+        ServerStore.SaveStoredObject(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rzItem.ObjectID, lstrOwner, rzItem)
         ServerStore.LogActivity(mzManager, mzSession, If(rblnNew, Activity.ActivityType.Create, Activity.ActivityType.Update), rzItem.ObjectID, rzItem.PublishingOptions.Name, mzReason)
     End Sub
 
