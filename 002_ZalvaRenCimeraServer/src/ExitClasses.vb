@@ -72,11 +72,11 @@ Public Class ExitClasses
 			End If
 
 			Dim lzQueryCondition As New QueryCondition("FLD:A$CIOBJID", _
-			  QueryCondition.QueryOperator.tvIN, rzObjIDs)
+			  QueryCondition.QueryOperator.IsAnyOf, rzObjIDs)
 			' The object type is fixed to tvCI; only the three detail levels come from the
 			' caller.
 			Dim lzQuery As New CIQuery(
-				CIObject.CIObjectType.tvCI,
+				CIObject.CIObjectType.All,
 				reRequiredCIDetail,
 				reRequiredCIVDetail,
 				reRequiredCIVersionStemDetail,
@@ -173,7 +173,7 @@ Public Class ExitClasses
 	Public Shared Function Exit_ProcessRequest_GetCIForUpdate(ByRef rzArgs As ExitArgs, ByVal rstrObjID As String, ByRef rzCI As CIObject) As Integer
 		Try
 			'*** create the GetCIForUpdate request
-			Dim lzGetCIforUpdateRequest As New ServerRequest_GetCIForUpdate(rstrObjID, ge_CIDetail.ExpandedCI, False, True)
+			Dim lzGetCIforUpdateRequest As New ServerRequest_GetCIForUpdate(rstrObjID, ge_CIDetail.Full, False, True)
 			Dim lzServerRequests As New ServerRequests(lzGetCIforUpdateRequest)
 			'*** process the request
 			Dim llngRC As Integer = Exit_ProcessRequest(rzArgs, lzServerRequests, Nothing)
@@ -355,7 +355,7 @@ Public Class ExitClasses
 			Dim lzAdditionalObjects As LiveObjects = Nothing
 			' Uses shallow CI detail with all version fields, and discards CI stems by passing
 			' Nothing. An empty ID list gives level 0 and an empty set.
-			Dim llngErrorLevel As Integer = Exit_ProcessRequest_GetItems(rzArgs, rzObjectIDsToAdd, ge_CIDetail.ShallowCI, ge_CIDetail.AllFields, ge_CIDetail.AllFields, Nothing, lzAdditionalObjects, Nothing)
+			Dim llngErrorLevel As Integer = Exit_ProcessRequest_GetItems(rzArgs, rzObjectIDsToAdd, ge_CIDetail.Summary, ge_CIDetail.AllFields, ge_CIDetail.AllFields, Nothing, lzAdditionalObjects, Nothing)
 			' On failure nothing fetched is added, but objects from rzObjectsToAdd are already
 			' in the bucket.
 			If llngErrorLevel > 4 Then

@@ -30,7 +30,7 @@ Public Class ServerRequest_ControlScheduler
     Public Sub New(ByVal reActionRequired As Action)
         ActionRequired = reActionRequired
         ' A new request carries no status until one is assigned.
-        Status = Common.CimeraServiceStatus.Undefined
+        Status = Common.CimeraServiceStatus.Unknown
     End Sub
 
 #End Region

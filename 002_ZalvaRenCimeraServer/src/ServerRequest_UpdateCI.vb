@@ -67,7 +67,7 @@ Public Class ServerRequest_UpdateCI
                 ' Only LinkSets is checked for Nothing, so every LinkSet must have its CILinks
                 ' set.
                 For Each rzCILink As CILinkData In rzLinkSet.CILinks
-                    If rzCILink.ChangeType = CILinkData.LinkChange.Add Then
+                    If rzCILink.ChangeType = CILinkData.LinkChange.Added Then
                         ' Returns at the first Add found, so the remaining links are not scanned.
                         Return DBAccessLevel.SharedUpdatePlusNAK
 
