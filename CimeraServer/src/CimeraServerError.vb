@@ -16,7 +16,7 @@ Public Class CimeraServerError
 
     ''' <summary>An unexpected exception on the server.</summary>
     Public Shared Function CIS001(ByVal rzEx As Exception) As CimeraError
-        Return Make("CIS001S", "Unexpected error on the Cimera server", rzEx.ToString, RC_SEVERE)
+        Return Make("CIS001S", "Unexpected error on the Cimera server", rzEx.ToString, CInt(Enums.rceErrSeverity.cerr_Server))
     End Function
 
     ''' <summary>The publishable item belongs to another user, so it can only be saved as a new one.</summary>
@@ -25,7 +25,7 @@ Public Class CimeraServerError
     End Function
 
     Public Shared Function CIS010(ByVal rstrDBID As String, ByVal rzEx As Exception) As CimeraError
-        Return Make("CIS010S", "Database '" & rstrDBID & "' could not be started", rzEx.ToString, RC_SEVERE)
+        Return Make("CIS010S", "Database '" & rstrDBID & "' could not be started", rzEx.ToString, CInt(Enums.rceErrSeverity.cerr_Server))
     End Function
 
     Public Shared Function CIS011(ByVal rstrDBID As String) As CimeraError
@@ -33,7 +33,7 @@ Public Class CimeraServerError
     End Function
 
     Public Shared Function CIS012() As CimeraError
-        Return Make("CIS012S", "CimeraDB.config lists no databases", CimeraServerSettings.ConfigFilePath, RC_SEVERE)
+        Return Make("CIS012S", "CimeraDB.config lists no databases", CimeraServerSettings.ConfigFilePath, CInt(Enums.rceErrSeverity.cerr_Server))
     End Function
 
     ''' <summary>The item is held for update by another session.</summary>

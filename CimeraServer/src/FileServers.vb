@@ -1,4 +1,5 @@
 Imports System.IO
+Imports ZalvaRen.Cimera.Common
 Imports System.ServiceModel
 
 ''' <summary>

@@ -381,7 +381,7 @@ Partial Public Class RequestProcessor
             If CanRead(lzCI) Then lzItems.Add(lzCI)
         Next
         Dim lzLinks As List(Of CILink) = ServerStore.GetLinks(mzManager, Nothing)
-        Dim lzResolver As New LiveObjectsQueryResolver(lzItems, lzLinks, AddressOf NameOf, FinalStatusIDs())
+        Dim lzResolver As New LiveObjectsQueryResolver(lzItems, lzLinks, AddressOf ObjectNameOf, FinalStatusIDs())
 
         Select Case True
             Case TypeOf rzRequest.Query Is CIQuery
@@ -416,7 +416,7 @@ Partial Public Class RequestProcessor
         rzRequest.Results = rzRequest.Query.Run(ServerStore.GetActivities(mzManager))
     End Sub
 
-    Private Function NameOf(ByVal rstrObjectID As String) As String
+    Private Function ObjectNameOf(ByVal rstrObjectID As String) As String
         Dim lzObject As CacheObject = ServerStore.GetCacheObject(mzManager, rstrObjectID)
         If lzObject IsNot Nothing Then Return lzObject.Name
         Dim lzCI As CIObject = ServerStore.GetItem(mzManager, rstrObjectID)

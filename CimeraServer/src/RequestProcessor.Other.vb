@@ -82,7 +82,7 @@ Partial Public Class RequestProcessor
             If lzValidLink IsNot Nothing Then
                 Dim lintMax As Integer = If(lstrParts(2) = "0", lzValidLink.Part1, lzValidLink.Part2).MaxLinks
                 If lintMax > 0 AndAlso lzCount.Value > lintMax Then
-                    rzRequest.Errors.AddError(lstrParts(0), NameOf(lstrParts(0)), "The item has " & lzCount.Value & " links of " & lzValidLink.Name & "; at most " & lintMax & " are allowed")
+                    rzRequest.Errors.AddError(lstrParts(0), ObjectNameOf(lstrParts(0)), "The item has " & lzCount.Value & " links of " & lzValidLink.Name & "; at most " & lintMax & " are allowed")
                 End If
             End If
         Next

@@ -78,7 +78,7 @@ Public Class ServerTests
     Public Sub ItemIsCreatedUpdatedFoundLoggedAndDeleted()
         Dim lzErr As New ErrorInfo
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
-        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("TYP:SERVER", "Server", "", ItemType.CategoryType.CI, "", Nothing, False, "", 0))
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("TYP:SERVER", "Server", "", ItemType.CategoryType.Creatable, "", Nothing, False, "", 0))
         Assert.Equal(RC_OK, Update(lzToken, lzType, lzErr))
 
         Dim lzNew As New ServerRequest_GetNewCI("", "TYP:SERVER")
@@ -88,17 +88,17 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Update(lzToken, lzCreate, lzErr))
         Dim lstrID As String = lzCreate.CICreated.ObjectID
 
-        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(lstrID, ge_CIDetail.Updateable)
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(lstrID, ge_CIDetail.FullForUpdate)
         Assert.Equal(RC_OK, Update(lzToken, lzForUpdate, lzErr))
         lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
 
         Dim lzQuery As New ServerRequest_Query(New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
-                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.EqualTo, "beta"), False, False, Nothing, False), Nothing)
+                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "beta"), False, False, Nothing, False), Nothing)
         Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
         Assert.Equal(lstrID, lzQuery.Results.GetCIObject(1).ObjectID)
 
-        Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_PRIMARYOBJID, QueryCondition.QueryOperator.EqualTo, lstrID)))
+        Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_PRIMARYOBJID, QueryCondition.QueryOperator.Equals, lstrID)))
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
         Assert.Equal(2, lzHistory.Results.Count)
         Dim lzChange As FieldAction = lzHistory.Results(2).Actions(0).FieldActions(0)
