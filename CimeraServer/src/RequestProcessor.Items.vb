@@ -141,10 +141,12 @@ Partial Public Class RequestProcessor
             If Not String.IsNullOrEmpty(lzField.Value) Then lzAction.FieldActions.Add(New FieldAction(lzField.FieldObjectID, lzField.FieldObjectID, "", lzField.Value))
         Next
         lzActivity.Actions.Add(lzAction)
+        If Not SaveLinkChanges(lzNew, lzActivity, rzErr) Then Return
 
         Settle(lzNew)
         ServerStore.SaveItem(mzManager, lzNew)
         ServerStore.WriteActivity(mzManager, lzActivity)
+        AttachLinkSets(lzNew)
         rzRequest.CICreated = lzNew
         mzObjectBucket.AddIfNotPresent(lzNew)
     End Sub
@@ -179,10 +181,12 @@ Partial Public Class RequestProcessor
         If Not rblnSilent Then lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
 
         Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Nothing)
+        If Not SaveLinkChanges(lzChanged, lzActivity, rzErr) Then Return
         Settle(lzStored)
         ServerStore.SaveItem(mzManager, lzStored)
         ServerStore.UnlockItem(mzManager, lzStored.ObjectID)
         ServerStore.WriteActivity(mzManager, lzActivity)
+        AttachLinkSets(lzStored)
         rzRequest.UpdatedCI = lzStored
         mzObjectBucket.AddIfNotPresent(lzStored)
     End Sub
@@ -284,6 +288,7 @@ Partial Public Class RequestProcessor
         If IsLockedByOther(lzCI.ObjectID, rzErr) Then Return
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
         ServerStore.LockItem(mzManager, lzCI.ObjectID, mzSession)
+        AttachLinkSets(lzCI)
         rzRequest.CI = lzCI
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzCI.ObjectID, Nothing, rzRequest.IgnoreLinkedItemsInFinalState)
     End Sub
@@ -291,6 +296,7 @@ Partial Public Class RequestProcessor
     Private Sub GetReadOnlyCI(ByVal rzRequest As ServerRequest_GetReadOnlyCI, ByVal rzErr As ErrorInfo)
         Dim lzCI As CIObject = ReadableItem(rzRequest.ID, rzErr)
         If lzCI Is Nothing Then Return
+        AttachLinkSets(lzCI)
         rzRequest.CI = lzCI
         If rzRequest.LinkedItemsRequired Then
             rzRequest.LinkedItems = LinkedItemsOf(lzCI.ObjectID, rzRequest.TYP_VLK_DisplayLinkedItemsTrue, rzRequest.IgnoreLinkedItemsInFinalState)

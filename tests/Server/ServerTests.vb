@@ -59,6 +59,24 @@ Public Class ServerTests
         Return New QueryServer().ProcessRequests(rzToken, lzDbs.Find("CIMERA"), New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
     End Function
 
+    Private mblnTypeExists As Boolean
+
+    ''' <summary>
+    ''' Creates an item of the type TYP:SERVER (made on first use) under the given name.
+    ''' </summary>
+    Private Function NewItem(ByVal rzToken As SecurityToken, ByVal rstrName As String, ByVal rzErr As ErrorInfo) As CIObject
+        If Not mblnTypeExists Then
+            Update(rzToken, New ServerRequest_CreateCacheObject(New ItemType("TYP:SERVER", "Server", "", ItemType.CategoryType.Creatable, "", Nothing, False, "", 0)), rzErr)
+            mblnTypeExists = True
+        End If
+        Dim lzNew As New ServerRequest_GetNewCI("", "TYP:SERVER")
+        Update(rzToken, lzNew, rzErr)
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
+        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+        Update(rzToken, lzCreate, rzErr)
+        Return lzCreate.CICreated
+    End Function
+
     <Fact>
     Public Sub StarterAdministratorLogsOnAndWrongPasswordIsRefused()
         Dim lzErr As New ErrorInfo
@@ -110,5 +128,97 @@ Public Class ServerTests
         Assert.True(Query(lzToken, New ServerRequest_GetReadOnlyCI(lstrID, ge_CIDetail.Summary), lzGone) > RC_WARNING)
         Assert.Equal("CIS060E", lzGone.Errors(0).MessageID)
     End Sub
+
+    <Fact>
+    Public Sub UserWithoutAdministrationIsRefusedMetadataAndLockedItemIsRefused()
+        Dim lzErr As New ErrorInfo
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzItem As CIObject = NewItem(lzAdmin, "gamma", lzErr)
+        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Assert.Equal(RC_OK, Update(lzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", lzAdmin.SessionKey), lzErr))
+        Dim lzJoe As SecurityToken = Logon("joe", "pw", lzErr)
+        Assert.Equal(RC_OK, lzErr.RC)
+
+        Dim lzRefused As New ErrorInfo
+        Update(lzJoe, New ServerRequest_CreateCacheObject(New Bucket("", "Joe's", "", Nothing, 0)), lzRefused)
+        Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(lzItem.ObjectID, ge_CIDetail.FullForUpdate)
+        Assert.Equal(RC_OK, Update(lzAdmin, lzForUpdate, lzErr))
+        Dim lzLocked As New ErrorInfo
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "delta")
+        Update(lzJoe, New ServerRequest_UpdateCI(lzForUpdate.CI), lzLocked)
+        Assert.Equal("CIS020E", lzLocked.Errors(0).MessageID)
+    End Sub
+
+    <Fact>
+    Public Sub LinkAddedByAnUpdateIsStoredAndInTheHistoryOfItsTarget()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzHost As CIObject = NewItem(lzToken, "host", lzErr)
+        Dim lzDisk As CIObject = NewItem(lzToken, "disk", lzErr)
+        Dim lzKey As New ValidLinkKey("VLK:1", ValidLink.Direction.Forward)
+        lzHost.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))
+        lzHost.LinkSets(lzKey).CILinks.Add(New CILink("", ge_CILinkDetail.Standard, lzKey, lzHost.ObjectID, lzDisk.ObjectID, "", ""))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzHost), lzErr))
+
+        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full)
+        Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr))
+        Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
+
+        Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_SECONDARYOBJID2, QueryCondition.QueryOperator.Equals, lzDisk.ObjectID)))
+        Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
+        Assert.Equal(lzHost.ObjectID, lzHistory.Results(1).PrimaryObjectID)
+    End Sub
+
+    ''' <summary>
+    ''' A post-processing exit that finds, through ExitClasses, an item named "veto" refuses the
+    ''' batch, so nothing of it is stored.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomerExitRefusalRollsTheBatchBack()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        NewItem(lzToken, "first", lzErr)
+        CustomerExits.Exits = New VetoExits
+        Dim lzRefused As New ErrorInfo
+        Try
+            NewItem(lzToken, "veto", lzRefused)
+        Finally
+            CustomerExits.Exits = Nothing
+        End Try
+        Assert.Equal("CIS075E", lzRefused.Errors(lzRefused.Errors.Count - 1).MessageID)
+        Dim lzQuery As New ServerRequest_Query(VetoExits.NamedVeto, Nothing)
+        Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
+        Assert.Equal(0, lzQuery.Results.Count)
+    End Sub
+
+    Private Class VetoExits
+        Implements ICustomerExits
+
+        Public Shared Function NamedVeto() As CIQuery
+            Return New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
+                               New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "veto"), False, False, Nothing, False)
+        End Function
+
+        Public Function UpdateServerPostProcExit(ByVal rzArgs As UpdateServerPostProcExitArgs) As Integer Implements ICustomerExits.UpdateServerPostProcExit
+            Dim lzFound As LiveObjects = Nothing
+            If ExitClasses.Exit_ProcessRequest_Query(rzArgs, NamedVeto(), lzFound) > 4 OrElse lzFound.Count = 0 Then Return 0
+            rzArgs.ExitMessage.Text = "veto"
+            Return 8
+        End Function
+
+        Public Function UpdateServerPreProcExit(ByVal rzArgs As UpdateServerPreProcExitArgs) As Integer Implements ICustomerExits.UpdateServerPreProcExit
+            Return 0
+        End Function
+
+        Public Function UpdateServerPostCommitExit(ByVal rzArgs As UpdateServerPostCommitExitArgs) As Integer Implements ICustomerExits.UpdateServerPostCommitExit
+            Return 0
+        End Function
+
+        Public Function QueryServerPreProcExit(ByVal rzArgs As QueryServerPreProcExitArgs) As Integer Implements ICustomerExits.QueryServerPreProcExit
+            Return 0
+        End Function
+    End Class
 
 End Class
