@@ -114,7 +114,9 @@ Public Class CimeraDBManager
     End Sub
 
     ''' <summary>
-    ''' Runs the schema and seed scripts, then gives each user the seed lists its User object.
+    ''' Runs the schema and seed scripts, then stores the starter objects (the system's own item
+    ''' types, lifecycle, status, link, role and users, an example item type and bucket) that
+    ''' CimeraStarterObjects.xml holds in the XML form of CimeraXMLSerializer.
     ''' </summary>
     Private Sub CreateDatabase()
         BeginTransaction()
@@ -122,10 +124,12 @@ Public Class CimeraDBManager
             For Each lstrScript As String In New String() {"CimeraSchema.sql", "CimeraSeed.sql"}
                 Execute(File.ReadAllText(Path.Combine(CimeraServerSettings.ShippedDatabaseDir, lstrScript)))
             Next
-            For Each lzRow As Object() In ReadRows("SELECT UserObjectID, Userid, IsAdministrator, IsEnabled FROM UserSecurity WHERE UserObjectID NOT IN (SELECT ObjectID FROM CacheObjects)")
-                Dim lblnAdministrator As Boolean = CLng(lzRow(2)) <> 0
-                ServerStore.SaveCacheObject(Me, New User(CStr(lzRow(0)), CStr(lzRow(1)), CStr(lzRow(1)), "", "", "", "", "", "", "", "", "", "",
-                                                         lblnAdministrator, CLng(lzRow(3)) <> 0, If(lblnAdministrator, User.eAccessLevel.FullAccess, User.eAccessLevel.Normal), 0))
+            Dim ldomObjects As New Xml.XmlDocument With {.XmlResolver = Nothing, .PreserveWhitespace = True}
+            ldomObjects.Load(Path.Combine(CimeraServerSettings.ShippedDatabaseDir, "CimeraStarterObjects.xml"))
+            For Each lxelObject As Xml.XmlElement In ldomObjects.DocumentElement.SelectNodes("Object")
+                Dim lzObject As CacheObject = CacheObject.GetCacheObject(New XMLSerializedObject(lxelObject))
+                If TypeOf lzObject Is User Then ServerStore.SaveUserSecurity(Me, CType(lzObject, User), Nothing)
+                ServerStore.SaveCacheObject(Me, lzObject)
             Next
             CommitTransaction()
         Catch

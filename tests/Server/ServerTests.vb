@@ -59,17 +59,11 @@ Public Class ServerTests
         Return New QueryServer().ProcessRequests(rzToken, lzDbs.Find("CIMERA"), New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
     End Function
 
-    Private mblnTypeExists As Boolean
-
     ''' <summary>
-    ''' Creates an item of the type TYP:SERVER (made on first use) under the given name.
+    ''' Creates an item of the starter type Server in the starter bucket under the given name.
     ''' </summary>
     Private Function NewItem(ByVal rzToken As SecurityToken, ByVal rstrName As String, ByVal rzErr As ErrorInfo) As CIObject
-        If Not mblnTypeExists Then
-            Update(rzToken, New ServerRequest_CreateCacheObject(New ItemType("TYP:SERVER", "Server", "", ItemType.CategoryType.Creatable, "", Nothing, False, "", 0)), rzErr)
-            mblnTypeExists = True
-        End If
-        Dim lzNew As New ServerRequest_GetNewCI("", "TYP:SERVER")
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
         Update(rzToken, lzNew, rzErr)
         lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
         Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
@@ -96,11 +90,16 @@ Public Class ServerTests
     Public Sub ItemIsCreatedUpdatedFoundLoggedAndDeleted()
         Dim lzErr As New ErrorInfo
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
-        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("TYP:SERVER", "Server", "", ItemType.CategoryType.Creatable, "", Nothing, False, "", 0))
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Disk", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0))
         Assert.Equal(RC_OK, Update(lzToken, lzType, lzErr))
+        Dim lzCache As CacheObjects = Nothing
+        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.Name = "Disk")
+        Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.ObjectID = ItemType.ROOT)
 
-        Dim lzNew As New ServerRequest_GetNewCI("", "TYP:SERVER")
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
         Assert.Equal(RC_OK, Update(lzToken, lzNew, lzErr))
+        Assert.Equal("STA:$EXISTS", lzNew.NewCI.CIStatus)
         lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "alpha")
         Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
         Assert.Equal(RC_OK, Update(lzToken, lzCreate, lzErr))

@@ -1,7 +1,7 @@
--- Schema of a Cimera database (SQLite). The server runs this script, then CimeraSeed.sql, when
--- a database listed in CimeraDB.config has no file yet. Objects are kept in their serialized
--- text form (SerializedObject.ToString) in the Data columns; the other columns are what the
--- server looks objects up by.
+-- Schema of a Cimera database (SQLite). The server runs this script and CimeraSeed.sql, and
+-- stores the objects of CimeraStarterObjects.xml, when a database listed in CimeraDB.config has
+-- no file yet. Objects are kept in their serialized text form (SerializedObject.ToString) in the
+-- Data columns; the other columns are what the server looks objects up by.
 
 CREATE TABLE DBInfo (
     SchemaLevel   INTEGER NOT NULL,
