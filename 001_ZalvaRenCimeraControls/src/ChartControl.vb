@@ -368,7 +368,7 @@ Public Class ChartControl
         ' mode or for one specific user id.
         If Not mblnMenuItemAdded Then
             mblnMenuItemAdded = True
-            If gzSession.IsAdminMode Or gzSession.User.Userid.ToUpper = "SAMPLEUSER" Then
+            If gzSession.IsElevatedAdminMode Or gzSession.User.Userid.ToUpper = "SAMPLEUSER" Then
                 Dim MenuItem3 As System.Windows.Forms.MenuItem
                 MenuItem3 = New System.Windows.Forms.MenuItem("Show DataTables")
                 ContextMenu1.MenuItems.Add(MenuItem3)

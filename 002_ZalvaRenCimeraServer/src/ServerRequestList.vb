@@ -58,6 +58,7 @@ Public Class ServerRequestList
             Case GetType(ServerRequest_DeleteCI).Name : Add(New ServerRequest_DeleteCI(rzSO))
             Case GetType(ServerRequest_DeleteExternalDataSource).Name : Add(New ServerRequest_DeleteExternalDataSource(rzSO))
             Case GetType(ServerRequest_DeleteScheduledJob).Name : Add(New ServerRequest_DeleteScheduledJob(rzSO))
+            Case GetType(ServerRequest_RunScheduledJob).Name : Add(New ServerRequest_RunScheduledJob(rzSO))
             Case GetType(ServerRequest_DeleteSecProfile).Name : Add(New ServerRequest_DeleteSecProfile(rzSO))
             Case GetType(ServerRequest_DeleteSecurityCacheObject).Name : Add(New ServerRequest_DeleteSecurityCacheObject(rzSO))
             Case GetType(ServerRequest_DisableUser).Name : Add(New ServerRequest_DisableUser(rzSO))

@@ -425,6 +425,8 @@ Public Class ServerRequest_GetScheduledJobs
     Inherits QueryServerRequest
 
     Public ScheduledJobs As ScheduledJobCollection 'Note that this collection will contain local-only objects that are subclasses of ScheduledJobs that represent a previously executed job instance.
+    Public QueuedJobs As KeyList   ' IDs of the jobs waiting in the scheduler's queue
+    Public RunningJobs As KeyList  ' IDs of the jobs the scheduler is running now
     Public Sub New()
 
     End Sub
@@ -442,12 +444,13 @@ Public Class ServerRequest_GetScheduledJobs
         If rzSO.IsNull(0) = False Then
             ScheduledJobs = New ScheduledJobCollection(rzSO.GetSO(0))
         End If
-
+        If Not rzSO.IsNull(1) Then QueuedJobs = New KeyList(rzSO.GetSO(1))
+        If Not rzSO.IsNull(2) Then RunningJobs = New KeyList(rzSO.GetSO(2))
 
     End Sub
 
     Public Overrides Function SerializeObject() As SerializedObject
-        Return New SerializedObject(Me.GetType().Name, Nothing, ScheduledJobs)
+        Return New SerializedObject(Me.GetType().Name, Nothing, ScheduledJobs, QueuedJobs, RunningJobs)
     End Function
 #End Region
 

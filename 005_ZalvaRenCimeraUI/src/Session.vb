@@ -3467,6 +3467,109 @@ Public Class Session
 
     End Function
 
+    ''' <summary>
+    ''' The job list plus the scheduler's queued and running job IDs and its status. Callers pass
+    ''' Nothing for what they do not need; the status comes from the update server.
+    ''' </summary>
+    Public Function GetScheduledJobs(ByRef rzScheduledJobs As ScheduledJobCollection, ByRef rzQueuedJobs As KeyList, ByRef rzRunningJobs As KeyList,
+                                     ByRef reSchedulerStatus As CimeraServiceStatus, ByRef rzErr As ErrorInfo) As Integer
+
+        Try
+            Dim eRC As Integer
+
+            Dim zServerRequest As New ServerRequest_GetScheduledJobs
+            Dim zServerRequests As New ServerRequests(zServerRequest)
+
+            eRC = ProcessQueryServerRequests(zServerRequests, Me.ReadPermittedBucketsAndItemTypes, rzErr)
+            If eRC > RC_WARNING Then
+                Return eRC
+            End If
+
+            zServerRequest = CType(zServerRequests(0), ServerRequest_GetScheduledJobs)
+            rzScheduledJobs = zServerRequest.ScheduledJobs
+            rzQueuedJobs = zServerRequest.QueuedJobs
+            rzRunningJobs = zServerRequest.RunningJobs
+
+            Return Math.Max(eRC, GetSchedulerStatus(reSchedulerStatus, rzErr))
+
+        Catch ex As Exception
+            Return rzErr.AddError(CimeraUiError.CIU001(ex))
+        End Try
+
+    End Function
+
+    Public Function RunScheduledJob(rstrObjID As String, ByRef rzErr As ErrorInfo) As Integer
+
+        Try
+            Dim zServerRequests As New ServerRequests(New ServerRequest_RunScheduledJob(rstrObjID))
+            Return ProcessUpdateServerRequests(zServerRequests, Nothing, rzErr)
+
+        Catch ex As Exception
+            Return rzErr.AddError(CimeraUiError.CIU001(ex))
+        End Try
+
+    End Function
+
+    ' EXTRACT DATABASE ----------------------------------------------------------------------------
+
+    Public Function ExtractDatabase_Create(rstrTablePrefix As String, ByRef rstrLog As String, ByRef rzErr As ErrorInfo) As Integer
+        Return ExtractDatabase_Log(rstrTablePrefix, ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.CreateExtractDB, rstrLog, rzErr)
+    End Function
+
+    Public Function ExtractDatabase_ApplyUpdates(rstrTablePrefix As String, ByRef rstrLog As String, ByRef rzErr As ErrorInfo) As Integer
+        Return ExtractDatabase_Log(rstrTablePrefix, ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.ApplyUpdates, rstrLog, rzErr)
+    End Function
+
+    Public Function ExtractDatabase_DropAllExtractDBTables(rstrTablePrefix As String, ByRef rstrLog As String, ByRef rzErr As ErrorInfo) As Integer
+        Return ExtractDatabase_Log(rstrTablePrefix, ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.DropAllExtractTables, rstrLog, rzErr)
+    End Function
+
+    Public Function ExtractDatabase_GetLogData(rstrTablePrefix As String, ByRef rstrLog As String, ByRef rzErr As ErrorInfo) As Integer
+        Return ExtractDatabase_Log(rstrTablePrefix, ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.GetLogData, rstrLog, rzErr)
+    End Function
+
+    Public Function ExtractDatabase_GetDBSchemaFromExtractDB(rstrTablePrefix As String, ByRef rzDBSchema As DBSchema, ByRef rzErr As ErrorInfo) As Integer
+        Return ExtractDatabase_Schema(rstrTablePrefix, ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.GetSchemaFromExtractDatabase, rzDBSchema, rzErr)
+    End Function
+
+    Public Function ExtractDatabase_GetDBSchemaFromMetadata(rstrTablePrefix As String, ByRef rzDBSchema As DBSchema, ByRef rzErr As ErrorInfo) As Integer
+        Return ExtractDatabase_Schema(rstrTablePrefix, ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.GetSchemaFromMetaData, rzDBSchema, rzErr)
+    End Function
+
+    ''' <summary>
+    ''' Runs one extract database action on the update server. The callers pass an ErrorInfo that
+    ''' may still be Nothing, so one is created for them.
+    ''' </summary>
+    Private Function ExtractDatabase_Request(rstrTablePrefix As String, reAction As ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction,
+                                             ByRef rzRequest As ServerRequest_ExtractDatabaseMaintenance, ByRef rzErr As ErrorInfo) As Integer
+        If rzErr Is Nothing Then rzErr = New ErrorInfo
+        Try
+            Dim zServerRequests As New ServerRequests(New ServerRequest_ExtractDatabaseMaintenance(rstrTablePrefix, reAction))
+            Dim eRC As Integer = ProcessUpdateServerRequests(zServerRequests, Nothing, rzErr)
+            rzRequest = CType(zServerRequests(0), ServerRequest_ExtractDatabaseMaintenance)
+            Return eRC
+
+        Catch ex As Exception
+            Return rzErr.AddError(CimeraUiError.CIU001(ex))
+        End Try
+    End Function
+
+    Private Function ExtractDatabase_Log(rstrTablePrefix As String, reAction As ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction, ByRef rstrLog As String, ByRef rzErr As ErrorInfo) As Integer
+        Dim zRequest As ServerRequest_ExtractDatabaseMaintenance = Nothing
+        Dim eRC As Integer = ExtractDatabase_Request(rstrTablePrefix, reAction, zRequest, rzErr)
+        ' The log of a failed run is still handed back so that it can be read.
+        rstrLog = If(zRequest Is Nothing OrElse zRequest.LogData Is Nothing, "", zRequest.LogData)
+        Return eRC
+    End Function
+
+    Private Function ExtractDatabase_Schema(rstrTablePrefix As String, reAction As ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction, ByRef rzDBSchema As DBSchema, ByRef rzErr As ErrorInfo) As Integer
+        Dim zRequest As ServerRequest_ExtractDatabaseMaintenance = Nothing
+        Dim eRC As Integer = ExtractDatabase_Request(rstrTablePrefix, reAction, zRequest, rzErr)
+        If eRC > RC_WARNING Then Return eRC
+        rzDBSchema = New DBSchema(zRequest.ExtractDBSchema)
+        Return eRC
+    End Function
+
 
 #End Region
 

@@ -163,7 +163,7 @@ Module CimeraCLI
                 Console.WriteLine("Connecting to " & parms.Item("Server").Value & "...")
                 intRtnCode = gzSession.Connect(parms.Item("Server").Value, CInt(parms.Item("ServerPort").Value),
                                   parms.Item("QueryServer").Value, CInt(parms.Item("QueryServerPort").Value),
-                                  parms.Item("IndexServer").Value, CInt(parms.Item("IndexServerPort").Value), rtnErr)
+                                  parms.Item("IndexServer").Value, CInt(parms.Item("IndexServerPort").Value), "", 0, rtnErr)
 
             End If
             ' Return codes 1 to 4 are warnings that are printed before continuing. Anything above
