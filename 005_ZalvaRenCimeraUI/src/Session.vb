@@ -76,7 +76,7 @@ Public Class Session
         meSupportedModes = eSupportedModes.Server
         ' Server mode is always offered. Local mode is offered only when the local server DLL sits
         ' in the application's base directory. Only the file's presence is checked here.
-        If IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "Cimera Server.DLL") Then
+        If IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "Cimera Server.DLL") OrElse IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "Cimera Server.dll") Then
             meSupportedModes = meSupportedModes Or eSupportedModes.Local
         End If
 
@@ -1515,11 +1515,11 @@ Public Class Session
                 End If
             End Try
 
-            Dim zNewRemoteFile As NewRemoteFile
+            Dim zNewRemoteFile As Server.NewRemoteFile
             Dim zFileInfo As IO.FileInfo = New IO.FileInfo(rstrLocalFilePath)
             Dim dtLocalFileTimeUTC As Date = zFileInfo.LastWriteTimeUtc
 
-            zNewRemoteFile = New NewRemoteFile(rstrServerFilePath, zFileStream, dtLocalFileTimeUTC)
+            zNewRemoteFile = New Server.NewRemoteFile(rstrServerFilePath, zFileStream, dtLocalFileTimeUTC)
 
             Dim zUploadServer As IUploadFiles = Nothing
             Dim eRC As Integer = GetFileUploadServer(zUploadServer, rzErr)

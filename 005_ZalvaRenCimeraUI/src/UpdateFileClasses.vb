@@ -28,7 +28,7 @@ Public Class ReadOnlyRemoteFile : Implements IDisposable
   Public Sub Save(ByVal rstrLocalPath As String, ByVal rstrFileTransferMsg As String)
     Dim zChunk() As Byte
     Dim zLocalFile As IO.FileStream = IO.File.Create(rstrLocalPath)
-    Dim lngTotalSize As Integer = miReadOnlyRemoteFile.TotalSize
+    Dim lngTotalSize As Integer = miReadOnlyRemoteFile.GetTotalSize()
     Dim lngChunkSize As Integer = 65500
     Dim lngDataRemaining As Integer = lngTotalSize
     RaiseEvent FileTransferProgress(rstrFileTransferMsg, 0)
@@ -47,8 +47,8 @@ Public Class ReadOnlyRemoteFile : Implements IDisposable
     zLocalFile = Nothing
     ' The stream is closed first because flushing writes would otherwise change the last write
     ' time set here.
-    IO.File.SetLastWriteTimeUtc(rstrLocalPath, miReadOnlyRemoteFile.LastUpdatedTimeUTC)
-    IO.File.SetAttributes(rstrLocalPath, miReadOnlyRemoteFile.Attributes)
+    IO.File.SetLastWriteTimeUtc(rstrLocalPath, miReadOnlyRemoteFile.GetLastUpdatedTimeUTC())
+    IO.File.SetAttributes(rstrLocalPath, miReadOnlyRemoteFile.GetAttributes())
     ' Integer.MaxValue follows the 100% report and marks that everything is finished, including
     ' the timestamp and attributes.
     RaiseEvent FileTransferProgress(rstrFileTransferMsg, Integer.MaxValue)
@@ -58,7 +58,7 @@ Public Class ReadOnlyRemoteFile : Implements IDisposable
 
 #Region " IDisposable Members "
   Sub Dispose() Implements IDisposable.Dispose
-    miReadOnlyRemoteFile.Dispose()
+    TryCast(miReadOnlyRemoteFile, IDisposable)?.Dispose()
     miReadOnlyRemoteFile = Nothing
   End Sub
 #End Region
@@ -108,7 +108,7 @@ Public Class NewRemoteFile : Implements IDisposable
     RaiseEvent FileTransferProgress(strMsg, 100)
     miNewRemoteFile.Save()
     ' Clearing the field makes a later Dispose call do nothing.
-    miNewRemoteFile.Dispose()
+    TryCast(miNewRemoteFile, IDisposable)?.Dispose()
     miNewRemoteFile = Nothing
     RaiseEvent FileTransferProgress(strMsg, Integer.MaxValue)
   End Sub
@@ -117,7 +117,7 @@ Public Class NewRemoteFile : Implements IDisposable
 #Region " IDisposable Members "
   Public Sub Dispose() Implements IDisposable.Dispose
     If (miNewRemoteFile IsNot Nothing) Then
-      miNewRemoteFile.Dispose()
+      TryCast(miNewRemoteFile, IDisposable)?.Dispose()
       miNewRemoteFile = Nothing
     End If
   End Sub
