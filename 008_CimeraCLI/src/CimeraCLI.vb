@@ -258,9 +258,11 @@ Module CimeraCLI
                     Console.Error.WriteLine(rtnErr.ToString)
                     If intRtnCode > 4 Then
                         ' Only the last error in the list is checked. Logon is retried with a
-                        ' newly prompted password only for this message and only in interactive
-                        ' mode. Any other error above 4 ends the run.
-                        If rtnErr.Errors(rtnErr.Errors.Count - 1).MessageID = "CIS041E" Then
+                        ' newly prompted password only for an invalid password (the server's
+                        ' CIS041E, or the session's CIU041E when the password does not open the
+                        ' server's reply) and only in interactive mode. Any other error above 4
+                        ' ends the run.
+                        If rtnErr.Errors(rtnErr.Errors.Count - 1).MessageID = "CIS041E" OrElse rtnErr.Errors(rtnErr.Errors.Count - 1).MessageID = "CIU041E" Then
                             If Not blnUseInteractiveMode Then Return 8
                             strPassword = GetParmFromUser(parms.Item("Password"))
                             blnNeedsParms = False
