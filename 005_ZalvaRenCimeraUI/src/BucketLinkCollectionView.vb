@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Backs the session cache with an Access file in the given directory. LCA rows hold serialized
+''' Backs the session cache with a SQLite file in the given directory. LCA rows hold serialized
 ''' objects and LCC holds the cache level, both keyed by DBID.
 ''' </summary>
 Public Class LocalCachePersistent
@@ -11,7 +11,7 @@ Public Class LocalCachePersistent
 	Private mzCacheDBAccessor As ZalvaRen.Cimera.Common.DBAccessor
 
 	Private mstrLocalCacheDir As String
-	Private Const mcstrLocalCache As String = "LocalCache.mdb"
+	Private Const mcstrLocalCache As String = "LocalCache.db"
 #End Region
 
 	Public Sub New(ByVal rzSession As Session, ByVal rzCimeraDb As ZalvaRen.Cimera.Common.CimeraDb, ByVal rstrLocalCacheDir As String)
@@ -64,10 +64,10 @@ Public Class LocalCachePersistent
 			End If
 
 			Dim lzDbInfo As New ZalvaRen.Cimera.Common.DbInfo("Cache",
-				  ZalvaRen.Cimera.Common.DbInfo.DBSystemType.Access,
-				  ZalvaRen.Cimera.Common.DbInfo.DBConnectionType.DSN,
+				  ZalvaRen.Cimera.Common.DbInfo.DBSystemType.SQLite,
+				  ZalvaRen.Cimera.Common.DbInfo.DBConnectionType.Native,
 				  False,
-				  "provider=microsoft.jet.oledb.4.0;data source=" & mstrLocalCacheDir & "\" & mcstrLocalCache & ";",
+				  "Data Source=" & mstrLocalCacheDir & "\" & mcstrLocalCache & ";",
 				  "", "", "", "", "", "", "")
 
 			'Create and Connect to the Local Cache db
@@ -122,12 +122,12 @@ Public Class LocalCachePersistent
 				' Create does nothing when the directory already exists.
 				lzTargetDir.Create()
 				'Copy a fresh local cache from the Cimera directory to the cache location
-				File.Copy(Environment.CurrentDirectory & "\" & mcstrLocalCache, mstrLocalCacheDir & "\" & mcstrLocalCache)
+				File.Copy(AppDomain.CurrentDomain.BaseDirectory & "\" & mcstrLocalCache, mstrLocalCacheDir & "\" & mcstrLocalCache)
 				'The file just copied to the new location inherits all properties of the original file including Read-Only so turn off Read-Only here
 				ZalvaRen.Utilities.FileOperations.TurnOffReadOnly(mstrLocalCacheDir & "\" & mcstrLocalCache)
 				Return 0
 			Catch lzEx As Exception
-				Return rzErr.AddError(CimeraUiError.CIU251(lzEx, Environment.CurrentDirectory & "\" & mcstrLocalCache, mstrLocalCacheDir & "\" & mcstrLocalCache))
+				Return rzErr.AddError(CimeraUiError.CIU251(lzEx, AppDomain.CurrentDomain.BaseDirectory & "\" & mcstrLocalCache, mstrLocalCacheDir & "\" & mcstrLocalCache))
 			End Try
 		End If
 	End Function
@@ -154,15 +154,15 @@ Public Class LocalCachePersistent
 
 		Try
 			'If Local Cache Db does not exist, return
-			If Not File.Exists(rstrLocalCacheDir & "\LocalCache.mdb") Then
+			If Not File.Exists(rstrLocalCacheDir & "\LocalCache.db") Then
 				Return 0
 			End If
 
 			Dim lzDbInfo As New ZalvaRen.Cimera.Common.DbInfo("Cache",
-				  ZalvaRen.Cimera.Common.DbInfo.DBSystemType.Access,
-				  ZalvaRen.Cimera.Common.DbInfo.DBConnectionType.DSN,
+				  ZalvaRen.Cimera.Common.DbInfo.DBSystemType.SQLite,
+				  ZalvaRen.Cimera.Common.DbInfo.DBConnectionType.Native,
 				  False,
-				  "provider=microsoft.jet.oledb.4.0;data source=" & rstrLocalCacheDir & "\LocalCache.mdb;",
+				  "Data Source=" & rstrLocalCacheDir & "\LocalCache.db;",
 				  "", "", "", "", "", "", "")
 
 			'Create and Connect to the Local Cache db
@@ -204,9 +204,9 @@ Public Class LocalCachePersistent
 			Return 0
 		Finally
 			If lintRC > 4 Then
-				rzErr.AddError(CimeraUiError.CIU252(rstrLocalCacheDir & "\LocalCache.mdb", rstrDBID))
+				rzErr.AddError(CimeraUiError.CIU252(rstrLocalCacheDir & "\LocalCache.db", rstrDBID))
 			Else
-				rzErr.AddError(CimeraUiError.CIU249(rstrLocalCacheDir & "\LocalCache.mdb", rstrDBID))
+				rzErr.AddError(CimeraUiError.CIU249(rstrLocalCacheDir & "\LocalCache.db", rstrDBID))
 			End If
 		End Try
 	End Function
