@@ -1,0 +1,150 @@
+Imports System.Configuration
+Imports System.ServiceModel
+Imports System.ServiceModel.Description
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Server
+
+''' <summary>
+''' Serves the Cimera servers over WCF net.tcp at the paths the client session builds. One update
+''' server is started for the databases of CimeraDB.config; the query and file servers reach the
+''' same databases through it. Each service is one AddService line in Start.
+''' </summary>
+Public Class ServerHost
+
+#Region " Declarations "
+    Private mstrAddress As String
+    Private mintUpdateServerPort As Integer
+    Private mintQueryServerPort As Integer
+    Private mintIndexingServerPort As Integer
+    Private mintReportingServerPort As Integer
+    Private mblnUseWindowsAuthentication As Boolean
+    Private mzUpdateServer As UpdateServer
+    Private ReadOnly mzHosts As New List(Of ServiceHost)
+    Private ReadOnly mzSharedPorts As New Dictionary(Of Integer, PortSharing)
+    Private ReadOnly mzLog As IO.TextWriter
+#End Region
+
+    Public Sub New(ByVal rstrAddress As String, ByVal rintUpdateServerPort As Integer, ByVal rintQueryServerPort As Integer,
+                   ByVal rintIndexingServerPort As Integer, ByVal rintReportingServerPort As Integer,
+                   ByVal rblnUseWindowsAuthentication As Boolean, ByVal rzLog As IO.TextWriter)
+        mstrAddress = rstrAddress
+        mintUpdateServerPort = rintUpdateServerPort
+        mintQueryServerPort = rintQueryServerPort
+        mintIndexingServerPort = rintIndexingServerPort
+        mintReportingServerPort = rintReportingServerPort
+        mblnUseWindowsAuthentication = rblnUseWindowsAuthentication
+        mzLog = rzLog
+    End Sub
+
+    ''' <summary>
+    ''' A host with the settings of the application config file (see App.config).
+    ''' </summary>
+    Public Shared Function FromConfig(ByVal rzLog As IO.TextWriter) As ServerHost
+        Return New ServerHost(GetSetting("Address", "127.0.0.1"), CInt(GetSetting("UpdateServerPort", "8123")), CInt(GetSetting("QueryServerPort", "8124")),
+                              CInt(GetSetting("IndexingServerPort", "8125")), CInt(GetSetting("ReportingServerPort", "8126")),
+                              CBool(GetSetting("UseWindowsAuthentication", "False")), rzLog)
+    End Function
+
+    Private Shared Function GetSetting(ByVal rstrKey As String, ByVal rstrDefault As String) As String
+        Dim lstrValue As String = ConfigurationManager.AppSettings(rstrKey)
+        If String.IsNullOrEmpty(lstrValue) OrElse lstrValue.Trim = "" Then Return rstrDefault
+        Return lstrValue.Trim
+    End Function
+
+    ''' <summary>
+    ''' Starts the databases and opens every service. On a failure everything opened is closed again.
+    ''' </summary>
+    Public Function Start(ByRef rzErr As ErrorInfo) As Integer
+        If rzErr Is Nothing Then rzErr = New ErrorInfo
+        mzUpdateServer = New UpdateServer(False, mblnUseWindowsAuthentication)
+        Dim eRC As Integer = mzUpdateServer.Start(rzErr)
+        If eRC > RC_WARNING Then
+            mzUpdateServer = Nothing
+            Return eRC
+        End If
+        Log("Databases from " & CimeraServerSettings.ConfigFilePath)
+        Try
+            AddService(GetType(IUpdateServer), mzUpdateServer, mintUpdateServerPort, "/CimeraServer", False)
+            AddService(GetType(IUploadFiles), New FileUploadServer, mintUpdateServerPort, "/CimeraServerStream", True)
+            AddService(GetType(IQueryServer), New QueryServer, mintQueryServerPort, "/CimeraQueryServer", False)
+            AddService(GetType(IDownloadFiles), New FileDownloadServer, mintQueryServerPort, "/CimeraQueryServerStream", True)
+            ' Not written yet; once a server class exists its line replaces its entry here, e.g.
+            ' AddService(GetType(IIndexingServer), New IndexingServer(mzUpdateServer), mintIndexingServerPort, "/CimeraIndexingServer", False)
+            NotServed("Indexing Server", mintIndexingServerPort, "/CimeraIndexingServer")
+            NotServed("Index Query Server", mintIndexingServerPort, "/CimeraIndexQueryServer")
+            NotServed("Reporting Server", mintReportingServerPort, "/CimeraReportingServer")
+            For Each lzSharing As PortSharing In mzSharedPorts.Values
+                lzSharing.Start()
+            Next
+        Catch ex As Exception
+            [Stop]()
+            Return rzErr.AddError(CimeraServerError.CIS001(ex))
+        End Try
+        Return eRC
+    End Function
+
+    ''' <summary>
+    ''' Closes every service and stops the databases.
+    ''' </summary>
+    Public Sub [Stop]()
+        For Each lzSharing As PortSharing In mzSharedPorts.Values
+            lzSharing.Stop()
+        Next
+        mzSharedPorts.Clear()
+        For Each lzHost As ServiceHost In mzHosts
+            If lzHost.State = CommunicationState.Opened Then
+                lzHost.Close()
+            Else
+                lzHost.Abort()
+            End If
+        Next
+        mzHosts.Clear()
+        If mzUpdateServer IsNot Nothing Then
+            mzUpdateServer.Stop(New ErrorInfo)
+            mzUpdateServer = Nothing
+        End If
+    End Sub
+
+    Private Sub AddService(ByVal rzContract As Type, ByVal rzServer As Object, ByVal rintPort As Integer, ByVal rstrPath As String, ByVal rblnStreamed As Boolean)
+        Dim lstrUri As String = "net.tcp://" & mstrAddress & ":" & rintPort & rstrPath
+        ' The service listens on a loopback port of its own; the shared public port passes it its connections.
+        Dim lzListenUri As New Uri("net.tcp://127.0.0.1:" & PortSharing.FreePort() & rstrPath)
+        If Not mzSharedPorts.ContainsKey(rintPort) Then mzSharedPorts(rintPort) = New PortSharing(Net.IPAddress.Parse(mstrAddress), rintPort)
+        mzSharedPorts(rintPort).AddService(rstrPath, lzListenUri)
+        Dim lzHost As New ServiceHost(rzServer)
+        ' One server object answers every call; the servers keep their shared state under locks.
+        Dim lzBehavior As ServiceBehaviorAttribute = lzHost.Description.Behaviors.Find(Of ServiceBehaviorAttribute)()
+        lzBehavior.InstanceContextMode = InstanceContextMode.Single
+        lzBehavior.ConcurrencyMode = ConcurrencyMode.Multiple
+        lzBehavior.IncludeExceptionDetailInFaults = True
+        lzHost.AddServiceEndpoint(rzContract, GetBinding(mblnUseWindowsAuthentication, rblnStreamed), New Uri(lstrUri), lzListenUri)
+        mzHosts.Add(lzHost)
+        lzHost.Open()
+        Log("Serving " & rzContract.Name & " at " & lstrUri)
+    End Sub
+
+    Private Sub NotServed(ByVal rstrServer As String, ByVal rintPort As Integer, ByVal rstrPath As String)
+        Log("Not serving " & rstrPath & " on port " & rintPort & ": the " & rstrServer & " is not written yet")
+    End Sub
+
+    ''' <summary>
+    ''' The binding the client proxies use: no transport security unless Windows authentication is
+    ''' on; the file services stream their content.
+    ''' </summary>
+    Public Shared Function GetBinding(ByVal rblnUseWindowsAuthentication As Boolean, ByVal rblnStreamed As Boolean) As NetTcpBinding
+        Dim lzBinding As New NetTcpBinding(If(rblnUseWindowsAuthentication, SecurityMode.Transport, SecurityMode.None))
+        If rblnUseWindowsAuthentication Then lzBinding.Security.Transport.ClientCredentialType = TcpClientCredentialType.Windows
+        lzBinding.MaxReceivedMessageSize = Integer.MaxValue
+        lzBinding.MaxBufferSize = Integer.MaxValue
+        lzBinding.ReaderQuotas = Xml.XmlDictionaryReaderQuotas.Max
+        lzBinding.SendTimeout = TimeSpan.FromMinutes(10)
+        lzBinding.ReceiveTimeout = TimeSpan.FromMinutes(10)
+        If rblnStreamed Then lzBinding.TransferMode = TransferMode.Streamed
+        Return lzBinding
+    End Function
+
+    Private Sub Log(ByVal rstrText As String)
+        If mzLog IsNot Nothing Then mzLog.WriteLine(Now.ToString("HH:mm:ss") & " " & rstrText)
+    End Sub
+
+End Class
