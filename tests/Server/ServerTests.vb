@@ -192,6 +192,20 @@ Public Class ServerTests
         Assert.Equal(0, lzQuery.Results.Count)
     End Sub
 
+    <Fact>
+    Public Sub FileUploadedToTheItemLibraryDownloadsAndOtherPathsAreRefused()
+        Dim lzDbs As CimeraDbCollection = Nothing
+        mzServer.GetDBList(lzDbs, "", New ErrorInfo)
+        Dim lstrPath As String = Path.Combine(lzDbs.Find("CIMERA").GetItemLibrary(), "note.txt")
+        Using lzContent As New MemoryStream(Text.Encoding.UTF8.GetBytes("hello"))
+            Call New FileUploadServer().UploadFile(New NewRemoteFile(lstrPath, lzContent, Date.UtcNow))
+        End Using
+        Using lzFile As RemoteFile = New FileDownloadServer().DownloadFile(New DownloadRequest(lstrPath))
+            Assert.Equal("hello", New StreamReader(lzFile.FileByteStream).ReadToEnd)
+        End Using
+        Assert.Throws(Of UnauthorizedAccessException)(Function() New FileDownloadServer().DownloadFile(New DownloadRequest(Path.Combine(mstrDir, "CimeraDB.config"))))
+    End Sub
+
     Private Class VetoExits
         Implements ICustomerExits
 
