@@ -179,6 +179,21 @@ Public MustInherit Class CacheObject
     End Function
 #End Region
 
+#Region " XML "
+    ''' <summary>Rebuilds a cache object from the XML form (import of metadata).</summary>
+    Public Shared Function DeXMLSerializeCacheObject(ByVal rzXSO As XMLSerializedObject) As CacheObject
+        Return GetCacheObject(rzXSO)
+    End Function
+
+    Public Function XMLSerializeObject(ByVal rzSerializer As CimeraXMLSerializer) As Xml.XmlElement
+        Return rzSerializer.Serialize(Me.SerializeObject)
+    End Function
+
+    Public Function GetXMLFormattedString() As String
+        Return CimeraXMLSerializer.GetXMLFormattedString(XMLSerializeObject(New CimeraXMLSerializer).OuterXml)
+    End Function
+#End Region
+
 #Region " ICimeraSerializable / ISerializable "
     Public Overridable Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
         Return New SerializedObject("CacheObject", Nothing, mstrObjectID, mstrName, mstrDescription, mintCacheUpdateLevel)

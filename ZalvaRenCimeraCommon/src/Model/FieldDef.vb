@@ -408,6 +408,14 @@ Public Class FieldDef
         Return New FieldDef(Me.SerializeObject)
     End Function
 
+    Public Function XMLSerializeObject(ByVal rzSerializer As CimeraXMLSerializer) As Xml.XmlElement
+        Return rzSerializer.Serialize(Me.SerializeObject)
+    End Function
+
+    Public Function GetXMLFormattedString() As String
+        Return CimeraXMLSerializer.GetXMLFormattedString(XMLSerializeObject(New CimeraXMLSerializer).OuterXml)
+    End Function
+
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrID, mstrName, mstrDescription, meType, mintTextLength,
                                     mstrRangeLow, mstrRangeHigh, mblnIsAudited, mblnIsAggregate, mblnStoreInReportingDb,

@@ -216,6 +216,14 @@ Public Class FieldRule
         Return New FieldRule(Me.SerializeObject)
     End Function
 
+    Public Function XMLSerializeObject(ByVal rzSerializer As CimeraXMLSerializer) As Xml.XmlElement
+        Return rzSerializer.Serialize(Me.SerializeObject)
+    End Function
+
+    Public Function GetXMLFormattedString() As String
+        Return CimeraXMLSerializer.GetXMLFormattedString(XMLSerializeObject(New CimeraXMLSerializer).OuterXml)
+    End Function
+
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrFieldID, mstrDefaultValue, mstrReadOnlyExpressionString,
                                     mstrMandatoryExpressionString, mstrCalculationFormula, mstrSimpleValidation,
