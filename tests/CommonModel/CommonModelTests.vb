@@ -76,14 +76,22 @@ Public Class CommonModelTests
         Assert.True(lzLifeCycle.IsTransitionAllowed("", "STA:NEW", False))
     End Sub
 
+    Private Shared Function NewCI(ByVal rstrID As String, ByVal rstrType As String, ByVal rstrStatus As String) As CIObject
+        Dim lzCI As New NonVersionableCI(rstrID, rstrType)
+        lzCI.Fields.SetValue(CIObject.FLD_STATUS, rstrStatus)
+        Return lzCI
+    End Function
+
     <Fact>
     Public Sub ValidLinkCheckPassesAndFails()
         Dim lzCache As CacheBase = NewCache()
         Dim lzVlk As ValidLink = lzCache.ValidLinks("VLK:1")
+        Dim lzSource As CIObject = NewCI("CI:1", "TYP:C", "STA:NEW")
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, ValidLink.ValidateTargetCI_ValidTypeCriteria(lzCache, lzSource, NewCI("CI:2", "TYP:X", "STA:LIVE"), lzVlk, ValidLink.Direction.Forward, lzErr))
+        Assert.True(ValidLink.ValidateTargetCI_ValidTypeCriteria(lzCache, lzSource, NewCI("CI:3", "TYP:X", "STA:NEW"), lzVlk, ValidLink.Direction.Forward, lzErr) > RC_WARNING)
+        Assert.True(ValidLink.ValidateTargetCI_ValidTypeCriteria(lzCache, NewCI("CI:4", "TYP:X", "STA:LIVE"), lzSource, lzVlk, ValidLink.Direction.Forward, lzErr) > RC_WARNING)
         Dim leNV As CIObject.CIObjectType = CIObject.CIObjectType.NonVersionable
-        Assert.Equal("", lzVlk.ValidateLink("TYP:C", leNV, "STA:NEW", "TYP:X", leNV, "STA:LIVE", 1, ValidLink.Direction.Forward, lzCache.CITypes))
-        Assert.NotEqual("", lzVlk.ValidateLink("TYP:C", leNV, "STA:NEW", "TYP:X", leNV, "STA:NEW", 1, ValidLink.Direction.Forward, lzCache.CITypes))
-        Assert.NotEqual("", lzVlk.ValidateLink("TYP:X", leNV, "STA:LIVE", "TYP:C", leNV, "STA:NEW", 1, ValidLink.Direction.Forward, lzCache.CITypes))
         Assert.NotEqual("", lzVlk.ValidateLink("TYP:C", leNV, "STA:NEW", "TYP:X", leNV, "STA:LIVE", 2, ValidLink.Direction.Forward, lzCache.CITypes))
         Assert.Equal("VLK:1:B", New ValidLinkKey("VLK:1:F").ToReverseKey.ToString)
     End Sub

@@ -214,6 +214,15 @@ Public Class FormSection
         Return FieldDef.ValidateName(rstrName)
     End Function
 
+    ''' <summary>A name no other section of the form uses.</summary>
+    Public Shared Function ValidateName(ByVal rstrName As String, ByVal rstrSectionID As String, ByVal rzSections As FormSectionCollection) As String
+        Dim lstrMsg As String = ValidateName(rstrName)
+        If lstrMsg <> "" Then Return lstrMsg
+        Dim lzOther As FormSection = rzSections.FindByName(rstrName.Trim)
+        If lzOther IsNot Nothing AndAlso lzOther.ID <> rstrSectionID Then Return "Section '" & lzOther.ID & "' already has the name '" & rstrName.Trim & "'."
+        Return ""
+    End Function
+
     Public Shared Function ValidateDescription(ByVal rstrDescription As String) As String
         Return FieldDef.ValidateDescription(rstrDescription)
     End Function
@@ -604,6 +613,145 @@ Public Class FormDisplayItem
             mstrComments = value
         End Set
     End Property
+#End Region
+
+#Region " Control format "
+    ''' <summary>The options a valid-link display item's control format may hold.</summary>
+    Public Enum ControlFormatSettings_ValidLink
+        Sticky
+        ExcludeInFinalState
+        LinksCIObjectID
+        Ascending_Order
+        DoNot_Add
+        DoNot_Add_New
+        DoNot_Paste_Target
+        DoNot_Add_Or_Paste_Target
+        DoNot_Add_Remove_Or_Paste
+        OVERRIDE_ItemsInFinalsDisplay_Show
+        OVERRIDE_ItemsInFinalsDisplay_Hide
+        Do_Not_List_All_Items
+        List_All_Available_Items
+        ReportOther
+    End Enum
+
+    ''' <summary>The "name=value" settings a control format may hold (mostly plug-in class names).</summary>
+    Public Enum eControlFormatSettings_GetValue
+        PlugInClassName
+        EventPlugIn
+        PlugInRelatedItems
+        PlugInValidLink
+        Add_Items_List_Allowed
+        ValidLinksAllowed
+        PropertyGridClick
+    End Enum
+
+    ''' <summary>The control format split at commas, spaces, line breaks and bars.</summary>
+    Private Shared Function ControlFormatTokens(ByVal rstrControlFormat As String) As String()
+        Return If(rstrControlFormat, "").Split(New Char() {","c, " "c, ControlChars.Cr, ControlChars.Lf, "|"c}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+    Public Function ControlFormatSettings_IsOptionSet(ByVal reOption As ControlFormatSettings_ValidLink) As Boolean
+        For Each lstrToken As String In ControlFormatTokens(mstrControlFormat)
+            If String.Equals(lstrToken, reOption.ToString, StringComparison.OrdinalIgnoreCase) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>The value of a "name=value" setting, or "" when the format does not hold it.</summary>
+    Public Function ControlFormatSettings_GetValue(ByVal reSetting As eControlFormatSettings_GetValue) As String
+        For Each lstrToken As String In ControlFormatTokens(mstrControlFormat)
+            Dim lintEquals As Int32 = lstrToken.IndexOf("="c)
+            If lintEquals > 0 AndAlso String.Equals(lstrToken.Substring(0, lintEquals), reSetting.ToString, StringComparison.OrdinalIgnoreCase) Then
+                Return lstrToken.Substring(lintEquals + 1)
+            End If
+        Next
+        Return ""
+    End Function
+
+    Public Shared Function ControlFormatSettings_ValidateOption(ByVal rstrToken As String) As Boolean
+        Dim leOption As ControlFormatSettings_ValidLink
+        Return Not rstrToken.Contains("=") AndAlso [Enum].TryParse(rstrToken.Trim, True, leOption) AndAlso [Enum].IsDefined(GetType(ControlFormatSettings_ValidLink), leOption)
+    End Function
+
+    Public Shared Function ControlFormatSettings_ValidateGetValueSetting(ByVal rstrToken As String) As Boolean
+        Dim lintEquals As Int32 = rstrToken.IndexOf("="c)
+        If lintEquals <= 0 OrElse lintEquals = rstrToken.Length - 1 Then Return False
+        Dim leSetting As eControlFormatSettings_GetValue
+        Return [Enum].TryParse(rstrToken.Substring(0, lintEquals).Trim, True, leSetting) AndAlso [Enum].IsDefined(GetType(eControlFormatSettings_GetValue), leSetting)
+    End Function
+
+    ''' <summary>Empty when every part of a valid-link format is an option or setting and the valid link exists.</summary>
+    Public Shared Function ValidateControlFormat_ValidLink(ByVal rstrControlFormat As String, ByVal rzValidLinkKey As ValidLinkKey, ByVal rzCache As CacheBase) As String
+        If rzCache IsNot Nothing AndAlso Not rzCache.IsValidLink(rzValidLinkKey.Id) Then Return "Valid link " & rzValidLinkKey.Id & " does not exist."
+        For Each lstrToken As String In ControlFormatTokens(rstrControlFormat)
+            If Not ControlFormatSettings_ValidateOption(lstrToken) AndAlso Not ControlFormatSettings_ValidateGetValueSetting(lstrToken) Then
+                Return "Control Format value '" & lstrToken & "' is not a valid option or setting."
+            End If
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>Boolean fields take "[TrueText],[FalseText]"; other fields take any text.</summary>
+    Public Shared Function ValidateControlFormat_Field(ByVal rstrControlFormat As String, ByVal reType As FieldDef.FieldType) As String
+        If reType = FieldDef.FieldType.Boolean AndAlso If(rstrControlFormat, "").Split(","c).Length > 2 Then
+            Return "The control format of a Boolean field is ""TrueText,FalseText""."
+        End If
+        Return ""
+    End Function
+
+    ''' <summary>A custom action's format is "Button Text|Expression", with button text.</summary>
+    Public Shared Function ValidateControlFormat_CustomAction(ByVal rstrControlFormat As String) As String
+        Dim lastrParts() As String = If(rstrControlFormat, "").Split(New Char() {"|"c}, 2)
+        If lastrParts.Length <> 2 OrElse lastrParts(0).Trim = "" Then Return "Control Format for a custom action must be in the format ""Button Text|Expression""."
+        Return ""
+    End Function
+#End Region
+
+#Region " Validation (empty string = valid) "
+    Public Shared Function ValidateLabelText(ByVal rstrValue As String) As String
+        Return ValidateText(rstrValue, 100, "label")
+    End Function
+
+    Public Shared Function ValidateDisplayItemLabelText(ByVal rstrValue As String) As String
+        Return ValidateText(rstrValue, 100, "display label")
+    End Function
+
+    Public Shared Function ValidateHelpText(ByVal rstrValue As String) As String
+        Return ValidateText(rstrValue, 1000, "help text")
+    End Function
+
+    Private Shared Function ValidateText(ByVal rstrValue As String, ByVal rintMax As Int32, ByVal rstrWhat As String) As String
+        If rstrValue IsNot Nothing AndAlso rstrValue.Length > rintMax Then Return "The " & rstrWhat & " may be at most " & rintMax & " characters long."
+        Return ""
+    End Function
+
+    Public Shared Function ValidateControlHeight(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 1, 50, "control height (lines)")
+    End Function
+
+    Public Shared Function ValidateControlWidth(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 2000, "control width")
+    End Function
+
+    Public Shared Function ValidateLabelWidth(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 1000, "label width")
+    End Function
+
+    Public Shared Function ValidatePixelsBeforeLabel(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 1000, "space before the label")
+    End Function
+
+    Public Shared Function ValidatePixelsBeforeControl(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 1000, "space before the control")
+    End Function
+
+    Private Shared Function ValidateNumber(ByVal rzValue As Object, ByVal rintMin As Int32, ByVal rintMax As Int32, ByVal rstrWhat As String) As String
+        Dim lintValue As Int32
+        If Not Int32.TryParse(CStr(rzValue), lintValue) OrElse lintValue < rintMin OrElse lintValue > rintMax Then
+            Return "The " & rstrWhat & " must be a whole number from " & rintMin & " to " & rintMax & "."
+        End If
+        Return ""
+    End Function
 #End Region
 
 #Region " Display item type "

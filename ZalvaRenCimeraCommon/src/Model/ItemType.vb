@@ -160,7 +160,7 @@ Public Class ItemType
     Private mstrCIVObjectSpecFormat As String = ""
     Private mstrCISortFields As String = ""
     Private mstrCIVSortFields As String = ""
-    Private mstrThresholds As String = ""
+    Private mzThresholds As New ItemThresholds("", ChrW(3))
     Private meUniqueness As UniquenessLevel = UniquenessLevel.Container
     Private mzReasonTypeObjectIDs As New KeyList
     Private mzReasonRules As New ReasonRules
@@ -211,7 +211,7 @@ Public Class ItemType
         If mstrCIVObjectSpecFormat = "" Then mstrCIVObjectSpecFormat = rzParent.mstrCIVObjectSpecFormat
         If mstrCISortFields = "" Then mstrCISortFields = rzParent.mstrCISortFields
         If mstrCIVSortFields = "" Then mstrCIVSortFields = rzParent.mstrCIVSortFields
-        If mstrThresholds = "" Then mstrThresholds = rzParent.mstrThresholds
+        If mzThresholds.Count = 0 Then mzThresholds = New ItemThresholds(rzParent.mzThresholds.ToString, ChrW(3))
         For Each lstrID As String In rzParent.mzReasonTypeObjectIDs
             mzReasonTypeObjectIDs.AddIfNotPresent(lstrID)
         Next
@@ -241,7 +241,7 @@ Public Class ItemType
         mstrCIVObjectSpecFormat = rzSO.GetString(10)
         mstrCISortFields = rzSO.GetString(11)
         mstrCIVSortFields = rzSO.GetString(12)
-        mstrThresholds = rzSO.GetString(13)
+        mzThresholds = New ItemThresholds(rzSO.GetString(13), ChrW(3))
         meUniqueness = CType(rzSO.GetInt(14), UniquenessLevel)
         mzReasonTypeObjectIDs = New KeyList(rzSO.GetSO(15))
         mzCIFields = New FieldDefCollection(rzSO.GetSO(16))
@@ -412,12 +412,12 @@ Public Class ItemType
         End Set
     End Property
 
-    Public Property Thresholds() As String
+    Public Property Thresholds() As ItemThresholds
         Get
-            Return mstrThresholds
+            Return mzThresholds
         End Get
-        Set(ByVal value As String)
-            mstrThresholds = value
+        Set(ByVal value As ItemThresholds)
+            mzThresholds = value
         End Set
     End Property
 
@@ -536,6 +536,57 @@ Public Class ItemType
         Return rzCache.LifeCycles(mstrLifeCycleObjectId).GetAllStatuses(rzCache)
     End Function
 
+    ''' <summary>
+    ''' "TYP:x/VLK:n:F" for each valid-link display item of this (built) type, on the item side
+    ''' (CIObject) or version side (CIVersion), whose control format sets the option.
+    ''' </summary>
+    Public Function GetTYP_VLK_Pairs_WithControlFormatSetting(ByVal reSide As ge_BasicObjectType, ByVal reOption As FormDisplayItem.ControlFormatSettings_ValidLink) As KeyList
+        Dim lzPairs As New KeyList
+        For Each lzItem As FormDisplayItem In If(reSide = ge_BasicObjectType.CIVersion, mzCIVDisplayItems, mzCIDisplayItems)
+            If lzItem.DisplaysAValidLink AndAlso lzItem.ControlFormatSettings_IsOptionSet(reOption) Then lzPairs.Add(mstrObjectID & "/" & lzItem.ObjectID)
+        Next
+        Return lzPairs
+    End Function
+
+    ''' <summary>The thresholds with the object IDs in their conditions replaced by names.</summary>
+    Public Function ThresholdsUserReadable(ByVal rzCache As CacheBase) As String
+        Return rzCache.ResolveObjectReferences(mzThresholds.ToString.Replace(ChrW(3), "; "))
+    End Function
+
+    Public Shared Function ValidateItemObjectSpec(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateObjectSpecFormat(rstrFormat, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateVersionObjectSpec(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateObjectSpecFormat(rstrFormat, rzFieldDefs)
+    End Function
+
+    ''' <summary>Every "[name]" in a spec format must name one of the fields (by name or ID).</summary>
+    Private Shared Function ValidateObjectSpecFormat(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        For Each lzMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(If(rstrFormat, ""), "\[([^\[\]]*)\]")
+            Dim lstrRef As String = lzMatch.Groups(1).Value.Trim
+            If rzFieldDefs.FindByName(lstrRef) Is Nothing AndAlso Not rzFieldDefs.Exists(lstrRef) Then Return "'" & lstrRef & "' is not a field of this item type."
+        Next
+        Return ""
+    End Function
+
+    Public Shared Function ValidateItemSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateSortFields(rstrFormat, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateVersionSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateSortFields(rstrFormat, rzFieldDefs)
+    End Function
+
+    ''' <summary>Sort fields are stored "field ID,A" or "field ID,D".</summary>
+    Private Shared Function ValidateSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        If String.IsNullOrEmpty(rstrFormat) Then Return ""
+        Dim lastrParts() As String = rstrFormat.Split(","c)
+        If lastrParts.Length <> 2 OrElse (lastrParts(1) <> "A" AndAlso lastrParts(1) <> "D") Then Return "The sort order must be 'field ID,A' or 'field ID,D'."
+        If Not rzFieldDefs.Exists(lastrParts(0)) Then Return "'" & lastrParts(0) & "' is not a field of this item type."
+        Return ""
+    End Function
+
     Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
         For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
             If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
@@ -590,7 +641,7 @@ Public Class ItemType
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, meCategory, mstrContainerTypeObjId, mzSupplementalTypesObjIds,
                                     mblnIsVersionable, mblnIsListAllowed, mblnIsChangeAgent, mblnIsFile, mstrLifeCycleObjectId,
                                     mstrAutoGeneratedIDPrefix, mstrCIObjectSpecFormat, mstrCIVObjectSpecFormat, mstrCISortFields,
-                                    mstrCIVSortFields, mstrThresholds, meUniqueness, mzReasonTypeObjectIDs,
+                                    mstrCIVSortFields, mzThresholds.ToString, meUniqueness, mzReasonTypeObjectIDs,
                                     mzCIFields, mzCIFieldRules, mzCISections, mzCIDisplayItems,
                                     mzCIVFields, mzCIVFieldRules, mzCIVSections, mzCIVDisplayItems, mzReasonRules)
     End Function

@@ -232,6 +232,15 @@ Public Class ItemTypes
         Return mzRaw.Item(rstrObjectID).Category
     End Function
 
+    ''' <summary>The type/valid-link pairs of every built type whose display item sets the option.</summary>
+    Public Function GetTYP_VLK_Pairs_WithControlFormatSetting(ByVal reSide As ge_BasicObjectType, ByVal reOption As FormDisplayItem.ControlFormatSettings_ValidLink) As KeyList
+        Dim lzPairs As New KeyList
+        For Each lzType As ItemType In BuiltItemTypes
+            lzPairs.AddRange(lzType.GetTYP_VLK_Pairs_WithControlFormatSetting(reSide, reOption))
+        Next
+        Return lzPairs
+    End Function
+
     Public Function GetItemTypesUsingLifeCycle(ByVal rstrLifeCycleObjectID As String) As ItemTypeCollection
         Dim lzResult As New ItemTypeCollection
         For Each lzType As ItemType In BuiltItemTypes

@@ -666,6 +666,26 @@ Public Class ValidLink
         Return ""
     End Function
 
+    ''' <summary>
+    ''' Checks that the target item may be linked to the source item by the valid link in the
+    ''' given direction; a refusal is added to rzErr as an error and its return code returned.
+    ''' </summary>
+    Public Shared Function ValidateTargetCI_ValidTypeCriteria(ByVal rzCache As CacheBase, ByVal rzSourceCI As CIObject, ByVal rzTarget As LiveObject,
+                                                              ByVal rzValidLink As ValidLink, ByVal reDirection As Direction, ByRef rzErr As ErrorInfo) As Int32
+        Dim lstrMsg As String
+        Dim lzTargetCI As CIObject = TryCast(rzTarget, CIObject)
+        Dim lzTargetSpec As ObjectSpec = TryCast(rzTarget, ObjectSpec)
+        If lzTargetCI IsNot Nothing Then
+            lstrMsg = rzValidLink.ValidateLink(rzSourceCI.CIType, rzSourceCI.ObjType, rzSourceCI.CIStatus, lzTargetCI.CIType, lzTargetCI.ObjType, lzTargetCI.CIStatus, 0, reDirection, rzCache.CITypes)
+        ElseIf lzTargetSpec IsNot Nothing Then
+            lstrMsg = rzValidLink.ValidateLink(rzSourceCI.CIType, rzSourceCI.ObjType, rzSourceCI.CIStatus, lzTargetSpec.CIType, lzTargetSpec.ObjType, lzTargetSpec.Status, 0, reDirection, rzCache.CITypes)
+        Else
+            lstrMsg = rzTarget.ObjectID & " is not an item and cannot be linked by " & rzValidLink.ToString_NameAndObjectID() & "."
+        End If
+        If lstrMsg = "" Then Return RC_OK
+        Return rzErr.AddError(New CimeraError("CIM201E", rzCache.ResolveObjectReferences(lstrMsg), rzTarget.ObjectID, RC_ERROR, 0))
+    End Function
+
     ''' <summary>Adds to the base checks: the link and every item type named must exist.</summary>
     Public Overrides Function CacheValidation(ByVal rzCache As CacheBase, ByVal rzUser As User, ByRef rzErr As ErrorInfo) As Int32
         Dim lintRC As Int32 = MyBase.CacheValidation(rzCache, rzUser, rzErr)
