@@ -304,7 +304,7 @@ Partial Public Class CQLParser
             Case TokenKind.Word, TokenKind.Bracketed
                 If lzToken.Kind = TokenKind.Word AndAlso (IsKeyword(lzToken, "AND") OrElse IsKeyword(lzToken, "OR")) Then Exit Select
                 TakeToken()
-                Return If(CQLDates.Resolve(lzToken.Text, mdtmNow), lzToken.Text)
+                Return If(CQLDates.Resolve(lzToken.Text, mdtmNow, If(mzCache.CimeraDb Is Nothing, Nothing, mzCache.CimeraDb.WorkingCalendar)), lzToken.Text)
         End Select
         Throw Fail("Expected a value for '" & rstrFieldName & "' but found " & lzToken.ToString)
     End Function
