@@ -8,6 +8,13 @@ Public Enum PreferredPositionEnum
     Bottom = 4
 End Enum
 
+''' <summary>Which sections and display items a subset takes.</summary>
+Public Enum eFDIFilterCriteria
+    All = 0
+    ''' <summary>Only those not hidden from lists.</summary>
+    ShownInLists = 1
+End Enum
+
 ''' <summary>How a position is agreed with the parent's layout. -1 (Inherit) marks an override record.</summary>
 Public Enum PositionNegotiationEnum
     Inherit = -1
@@ -279,11 +286,11 @@ Public Class FormSectionCollection
         Return Nothing
     End Function
 
-    ''' <summary>The sections whose IDs are listed, in this collection's order.</summary>
-    Public Function GetSubset(ByVal rzIDs As KeyList) As FormSectionCollection
+    ''' <summary>The sections that meet the criteria, in order.</summary>
+    Public Function GetSubset(ByVal reCriteria As eFDIFilterCriteria) As FormSectionCollection
         Dim lzSubset As New FormSectionCollection
         For Each lzSection As FormSection In mzList
-            If rzIDs.Contains(lzSection.ID) Then lzSubset.Add(lzSection)
+            If reCriteria = eFDIFilterCriteria.All OrElse lzSection.HideFromLists <> FormDisplayItem.InheritableBoolean.Yes Then lzSubset.Add(lzSection)
         Next
         Return lzSubset
     End Function
@@ -833,11 +840,12 @@ Public Class FormDisplayItemCollection
         Return Me.Item(rstrObjectID)
     End Function
 
-    ''' <summary>The display items placed in one section, in order.</summary>
-    Public Function GetSubset_InSection(ByVal rstrSectionID As String) As FormDisplayItemCollection
+    ''' <summary>The display items placed in one section that meet the criteria, in order.</summary>
+    Public Function GetSubset_InSection(ByVal rstrSectionID As String, ByVal reCriteria As eFDIFilterCriteria) As FormDisplayItemCollection
         Dim lzSubset As New FormDisplayItemCollection
         For Each lzItem As FormDisplayItem In mzList
-            If String.Equals(lzItem.SectionID, rstrSectionID, StringComparison.OrdinalIgnoreCase) Then lzSubset.Add(lzItem)
+            If Not String.Equals(lzItem.SectionID, rstrSectionID, StringComparison.OrdinalIgnoreCase) Then Continue For
+            If reCriteria = eFDIFilterCriteria.All OrElse lzItem.HideFromLists <> FormDisplayItem.InheritableBoolean.Yes Then lzSubset.Add(lzItem)
         Next
         Return lzSubset
     End Function
