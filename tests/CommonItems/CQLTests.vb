@@ -25,6 +25,10 @@ Public Class CQLTests
         Assert.Equal("server", lzParsed.ItemType.Name)
         Assert.Equal(CIObject.CIObjectType.NonVersionable, lzParsed.Query.CIObjType)
         Assert.Equal("CI:1,CI:2,CI:3,CI:4", Run("FIND server"))
+        ' The CLI prints each item found by its object spec, named through the cache.
+        Dim lzCI As CIObject = CommonItemsFixture.Items.GetCIObject("CI:1")
+        lzCI.SetObjectSpec(lzParsed.ItemType)
+        Assert.Equal("[server] SVR01 (In Use)", mzCache.ResolveObjectReferences(lzCI.ToString))
     End Sub
 
     <Fact>

@@ -76,6 +76,7 @@ Public MustInherit Class LiveObject
             Case GetType(CIVersion).Name : Return New CIVersion(rzSO)
             Case GetType(NonVersionableCI).Name : Return New NonVersionableCI(rzSO)
             Case GetType(CILink).Name : Return New CILink(rzSO)
+            Case GetType(ObjectSpec).Name : Return New ObjectSpec(rzSO)
         End Select
         Throw New FormatException("Unknown live object " & rzSO.ClassName)
     End Function
@@ -84,8 +85,9 @@ End Class
 
 ''' <summary>
 ''' An item: a non-versionable CI, the stem of a versionable CI, or one of its versions. Its
-''' standard fields hold its ID, item type, name, status and bucket.
-''' Slots: 0 ObjectID, 1 Fields, 2 LinkSets.
+''' standard fields hold its ID, item type, name, status and bucket. Its object spec is the text
+''' that names it in lists, built from its item type's object spec format.
+''' Slots: 0 ObjectID, 1 Fields, 2 LinkSets, 3 object spec text.
 ''' </summary>
 <Serializable()>
 Public MustInherit Class CIObject
@@ -109,6 +111,13 @@ Public MustInherit Class CIObject
     Public Const FLD_VERSIONNAME As String = "FLD:A$CIVERSIONNAME"
     Public Const FLD_STEMID As String = "FLD:A$CIVCIID"
 
+    Public Const DefaultItemObjectSpecFormat As String = "[^[FLD:O$CITYPE]^] [FLD:A$CINAME] (^[FLD:O$CISTATUS]^)"
+    Public Const DefaultStemObjectSpecFormat As String = "[^[FLD:O$CITYPE]^] [FLD:A$CINAME]"
+    Public Const DefaultVersionObjectSpecFormat As String = "[FLD:A$CIVERSIONNAME] (^[FLD:O$CISTATUS]^)"
+
+    Private Shared ReadOnly mzSpecField As New System.Text.RegularExpressions.Regex("\^?\[(FLD:[^\[\]]+)\]\^?")
+    Private mstrObjectSpecText As String = ""
+
     Protected Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, ByVal rzFields As FieldDataCollection)
         MyBase.New(rstrObjectID, rzFields)
         If rstrCIType IsNot Nothing Then Fields.SetValue(FLD_TYPE, rstrCIType)
@@ -118,10 +127,48 @@ Public MustInherit Class CIObject
     Protected Sub New(ByVal rzSO As SerializedObject)
         MyBase.New(rzSO)
         LinkSets = If(rzSO.IsNull(2), New LinkSetCollection, New LinkSetCollection(rzSO.GetSO(2)))
+        mstrObjectSpecText = If(rzSO.GetString(3), "")
     End Sub
 
     Public Overrides Function SerializeObject() As SerializedObject
-        Return New SerializedObject(Me.GetType.Name, Nothing, ObjectID, Fields, LinkSets)
+        Return New SerializedObject(Me.GetType.Name, Nothing, ObjectID, Fields, LinkSets, mstrObjectSpecText)
+    End Function
+
+    ''' <summary>
+    ''' The format with each [FLD:x] (or ^[FLD:x]^, a field holding an object ID that is named when
+    ''' the text is shown) replaced by the field's value.
+    ''' </summary>
+    Public Function FormatObjectSpec(ByVal rstrFormat As String) As String
+        Return mzSpecField.Replace(If(rstrFormat, ""), Function(lzMatch) Fields.GetValue(lzMatch.Groups(1).Value))
+    End Function
+
+    ''' <summary>
+    ''' Builds the object spec from the item type's format, or the default one. A version's spec
+    ''' follows its stem's, joined by "-".
+    ''' </summary>
+    Public Sub SetObjectSpec(ByVal rzItemType As ItemType, Optional ByVal rstrStemObjectSpec As String = "")
+        Select Case ObjType
+            Case CIObjectType.Version
+                Dim lstrFormat As String = If(rzItemType.CIVObjectSpecFormat = "", DefaultVersionObjectSpecFormat, rzItemType.CIVObjectSpecFormat)
+                mstrObjectSpecText = If(rstrStemObjectSpec = "", "", rstrStemObjectSpec & "-") & FormatObjectSpec(lstrFormat)
+            Case CIObjectType.Stem
+                mstrObjectSpecText = FormatObjectSpec(If(rzItemType.CIObjectSpecFormat = "", DefaultStemObjectSpecFormat, rzItemType.CIObjectSpecFormat))
+            Case Else
+                mstrObjectSpecText = FormatObjectSpec(If(rzItemType.CIObjectSpecFormat = "", DefaultItemObjectSpecFormat, rzItemType.CIObjectSpecFormat))
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' The object spec (object IDs in it are named through the cache's ResolveObjectReferences);
+    ''' before one is built, the item's name.
+    ''' </summary>
+    Public Overrides Function ToString() As String
+        If mstrObjectSpecText <> "" Then Return mstrObjectSpecText
+        Return Fields.GetValue(If(ObjType = CIObjectType.Version, FLD_VERSIONNAME, FLD_NAME))
+    End Function
+
+    Public Function ToObjectSpec() As ObjectSpec
+        Return New ObjectSpec(ObjectID, CIType, ObjType, CIStatus, ToString)
     End Function
 
     Public MustOverride ReadOnly Property ObjType As CIObjectType
@@ -214,9 +261,6 @@ Public Class NonVersionableCI
         End Get
     End Property
 
-    Public Overrides Function ToString() As String
-        Return CIName
-    End Function
 
 End Class
 
@@ -247,9 +291,6 @@ Public Class CIStem
         End Get
     End Property
 
-    Public Overrides Function ToString() As String
-        Return CIName
-    End Function
 
 End Class
 
@@ -290,8 +331,5 @@ Public Class CIVersion
         End Set
     End Property
 
-    Public Overrides Function ToString() As String
-        Return CIVersionName
-    End Function
 
 End Class

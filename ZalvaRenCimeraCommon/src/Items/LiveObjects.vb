@@ -76,6 +76,15 @@ Public Class LiveObjects
         Return CType(GetLiveObject(rstrObjectID), CIObject)
     End Function
 
+    ''' <summary>
+    ''' The short form of the object at a 1-based position.
+    ''' </summary>
+    Public Function GetObjectSpec(ByVal rintIndex As Integer) As ObjectSpec
+        Dim lzLO As LiveObject = GetLiveObject(rintIndex)
+        If TypeOf lzLO Is ObjectSpec Then Return CType(lzLO, ObjectSpec)
+        Return CType(lzLO, CIObject).ToObjectSpec
+    End Function
+
     Public Function GetCIStem(ByVal rstrObjectID As String) As CIStem
         Return CType(GetLiveObject(rstrObjectID), CIStem)
     End Function
