@@ -30,6 +30,12 @@ Public Class LinkSetTests
         Dim lzResolver As New LiveObjectsQueryResolver(lzItems, Nothing, lzCache)
         Dim lzQuery As CIQuery = CQLParser.Parse("FIND server WHERE hosts(FIND application VERSION WHERE cistatus <> 'Released')", lzCache).Query
         Assert.Equal("CI:4", String.Join(",", lzQuery.Run(lzItems, lzResolver).KeyList))
+
+        ' The columns the console client writes for the item: its status by name, its links.
+        Dim lzSpecs As New ObjectSpecs
+        lzSpecs.AddOrUpdate(New ObjectSpec("CIV:10", "TYP:APP", CIObject.CIObjectType.Version, "STA:DEV", "TYP:APP 1.0"))
+        Assert.Equal("In Use", GeneralCimeraFunctions.GetValueFormattedFromLiveObject_(lzSent, lzCache, lzSpecs, CIObject.FLD_STATUS))
+        Assert.Equal("application 1.0", GeneralCimeraFunctions.GetValueFormattedFromLiveObject_(lzSent, lzCache, lzSpecs, "VLK:3:F"))
     End Sub
 
 End Class

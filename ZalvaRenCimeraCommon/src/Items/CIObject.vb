@@ -60,6 +60,57 @@ Public MustInherit Class LiveObject
         Return New List(Of String)
     End Function
 
+    Private Shared ReadOnly mzStoredDate As New System.Text.RegularExpressions.Regex("^\d{4}-\d{2}-\d{2}( \d{2}:\d{2}:\d{2}Z?)?$")
+
+    ''' <summary>
+    ''' A field's value, raw or for display. rstrFieldID may also be "ObjectSpec" (the object's spec)
+    ''' or a valid link key (the specs of the items linked through it, joined by ", "). For display,
+    ''' a stored date is shown in local time with rstrFormat (default yyyy-MM-dd HH:mm, or
+    ''' yyyy-MM-dd for a date alone), object IDs by their names, an item by its spec; line breaks
+    ''' become spaces unless rblnMultiLine, and text longer than rintMaxLength (when above 0) is cut
+    ''' with "...".
+    ''' </summary>
+    Public Function GetValue(ByVal reFormat As Format, ByVal rzCache As CacheBase, ByVal rzObjectSpecs As ObjectSpecs, ByVal rstrFieldID As String,
+                             Optional ByVal rstrFormat As String = "", Optional ByVal rintMaxLength As Integer = 0, Optional ByVal rblnMultiLine As Boolean = False) As String
+        Dim lstrValue As String
+        If String.Equals(rstrFieldID, "ObjectSpec", StringComparison.OrdinalIgnoreCase) Then
+            lstrValue = ToString()
+        ElseIf rstrFieldID.StartsWith("VLK:", StringComparison.OrdinalIgnoreCase) Then
+            Dim lzNames As New List(Of String)
+            If LinkSets IsNot Nothing AndAlso LinkSets.Exists(rstrFieldID) Then
+                For Each lstrID As String In LinkSets(rstrFieldID).GetTargetIds
+                    lzNames.Add(If(reFormat = Format.Raw, lstrID, DisplayName(lstrID, rzCache, rzObjectSpecs)))
+                Next
+            End If
+            Return String.Join(", ", lzNames)
+        Else
+            lstrValue = If(GetQueryValues(rstrFieldID).FirstOrDefault, "")
+        End If
+        If reFormat = Format.Raw Then Return lstrValue
+
+        If mzStoredDate.IsMatch(lstrValue) Then
+            Dim lzDate As New CimeraDateTime(If(lstrValue.Length = 10, lstrValue & " 00:00:00", lstrValue))
+            Dim lstrDefault As String = If(lstrValue.Length = 10, "yyyy-MM-dd", "yyyy-MM-dd HH:mm")
+            lstrValue = lzDate.ToDateAndTime(CimeraDateTime.TimeZoneMode.Local).ToString(If(String.IsNullOrEmpty(rstrFormat), lstrDefault, rstrFormat))
+        ElseIf CimeraObject.IsValidCimeraObjectId(lstrValue) Then
+            lstrValue = DisplayName(lstrValue, rzCache, rzObjectSpecs)
+        ElseIf rzCache IsNot Nothing Then
+            lstrValue = rzCache.ResolveObjectReferences(lstrValue)
+        End If
+        If Not rblnMultiLine Then lstrValue = lstrValue.Replace(vbCrLf, " ").Replace(vbLf, " ").Replace(vbCr, " ")
+        If rintMaxLength > 0 AndAlso lstrValue.Length > rintMaxLength Then lstrValue = lstrValue.Substring(0, Math.Max(rintMaxLength - 3, 0)) & "..."
+        Return lstrValue
+    End Function
+
+    ''' <summary>
+    ''' An item by the spec in the general object cache, anything else by its name in the cache.
+    ''' </summary>
+    Private Shared Function DisplayName(ByVal rstrObjectID As String, ByVal rzCache As CacheBase, ByVal rzObjectSpecs As ObjectSpecs) As String
+        If rzCache Is Nothing Then Return rstrObjectID
+        Dim lzSpec As ObjectSpec = rzCache.GetObjectSpec(rstrObjectID, rzObjectSpecs)
+        Return rzCache.ResolveObjectReferences(If(lzSpec Is Nothing, rstrObjectID, lzSpec.ToString))
+    End Function
+
     ''' <summary>
     ''' A deep copy, made by writing the object out and reading it back.
     ''' </summary>
