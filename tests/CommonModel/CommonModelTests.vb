@@ -29,6 +29,10 @@ Public Class CommonModelTests
         Dim lzOverride As FormDisplayItem = FormDisplayItem.NewOverrideSkeleton("FLD:SNAME")
         lzOverride.LabelText = "Title"
         lzC.CIDisplayItems.Add(lzOverride)
+        Dim lzRule As FieldRule = FieldRule.NewOverrideSkeleton("FLD:SNAME")
+        lzRule.ReadOnlyExpressionString = "[FLD:SNAME] = 'locked'"
+        lzC.CIFieldRules.Add(lzRule)
+        lzA.CIFieldRules.Add(New FieldRule("FLD:SNAME", "unnamed", "", "", "", "", "", "", "", "", "", ""))
         lzCache.AddCacheObject(lzC)
         lzCache.AddCacheObject(lzB)
         lzCache.AddCacheObject(lzA)
@@ -62,6 +66,20 @@ Public Class CommonModelTests
         Assert.Equal("Name", lzCache.CITypes("TYP:B").CIDisplayItems("FLD:SNAME").LabelText)
         Assert.False(lzCache.CITypes.RawItemTypes("TYP:C").CIFields.Exists("FLD:SNAME"))
         Assert.Equal("LCY:L", lzC.LifeCycleObjectId)
+    End Sub
+
+    <Fact>
+    Public Sub InheritedRuleWithLocalReadOnlyOverrideIsEvaluated()
+        Dim lzC As ItemType = NewCache().CITypes("TYP:C")
+        Dim lzRule As FieldRule = lzC.CIFieldRules("FLD:SNAME")
+        Assert.Equal("unnamed", lzRule.DefaultValue)
+        Dim lzFields As New FieldDataCollection
+        lzFields.SetValue("FLD:SNAME", "locked")
+        Using lzEvaluator As New ExpressionEvaluator(Nothing)
+            Assert.True(FieldRule.IsReadOnly(lzEvaluator, lzRule, "FLD:SNAME", lzC.CIFields, lzFields, Nothing))
+            lzFields.SetValue("FLD:SNAME", "open")
+            Assert.False(FieldRule.IsReadOnly(lzEvaluator, lzRule, "FLD:SNAME", lzC.CIFields, lzFields, Nothing))
+        End Using
     End Sub
 
     <Fact>

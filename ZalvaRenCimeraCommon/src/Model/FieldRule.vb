@@ -20,7 +20,8 @@ Public Class FieldRule
     Private mstrCrossFieldValidation As String
     Private mstrCrossFieldValidationMessageString As String
     Private mstrConditionalValues As String
-    Private mstrThresholds As String
+    Private mzThresholds As ItemThresholds
+    Private mblnThresholdsInherited As Boolean
     Private mstrComments As String
 #End Region
 
@@ -40,7 +41,8 @@ Public Class FieldRule
         mstrCrossFieldValidation = If(rstrCrossFieldValidation, "")
         mstrCrossFieldValidationMessageString = If(rstrCrossFieldValidationMessage, "")
         mstrConditionalValues = If(rstrConditionalValues, "")
-        mstrThresholds = If(rstrThresholds, "")
+        mblnThresholdsInherited = (rstrThresholds = INHERIT)
+        mzThresholds = New ItemThresholds(If(mblnThresholdsInherited, "", rstrThresholds), ChrW(3))
         mstrComments = If(rstrComments, "")
     End Sub
 
@@ -58,7 +60,7 @@ Public Class FieldRule
                Pick(rzParent.mstrCrossFieldValidation, rzChild.mstrCrossFieldValidation),
                Pick(rzParent.mstrCrossFieldValidationMessageString, rzChild.mstrCrossFieldValidationMessageString),
                Pick(rzParent.mstrConditionalValues, rzChild.mstrConditionalValues),
-               Pick(rzParent.mstrThresholds, rzChild.mstrThresholds),
+               Pick(rzParent.ThresholdsText, rzChild.ThresholdsText),
                Pick(rzParent.mstrComments, rzChild.mstrComments))
     End Sub
 
@@ -174,13 +176,21 @@ Public Class FieldRule
         End Set
     End Property
 
-    Public Property Thresholds() As String
+    ''' <summary>The colour thresholds of the field (none in an override that inherits them).</summary>
+    Public Property Thresholds() As ItemThresholds
         Get
-            Return mstrThresholds
+            Return mzThresholds
         End Get
-        Set(ByVal value As String)
-            mstrThresholds = value
+        Set(ByVal value As ItemThresholds)
+            mzThresholds = value
+            mblnThresholdsInherited = False
         End Set
+    End Property
+
+    Private ReadOnly Property ThresholdsText() As String
+        Get
+            Return If(mblnThresholdsInherited, INHERIT, mzThresholds.ToString)
+        End Get
     End Property
 
     Public Property Comments() As String
@@ -191,6 +201,79 @@ Public Class FieldRule
             mstrComments = value
         End Set
     End Property
+#End Region
+
+#Region " Expressions "
+    ''' <summary>An override's "#I" counts as no expression.</summary>
+    Private Shared Function Expr(ByVal rstrExpression As String) As String
+        Return If(rstrExpression = INHERIT, "", rstrExpression)
+    End Function
+
+    ''' <summary>Read-only when the rule's or the section's read-only expression holds for the item.</summary>
+    Public Shared Function IsReadOnly(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzRule As FieldRule, ByVal rstrFieldID As String,
+                                      ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection, ByVal rzSection As FormSection) As Boolean
+        If rzRule IsNot Nothing AndAlso rzEvaluator.EvaluateBoolean(Expr(rzRule.ReadOnlyExpressionString), rzFields) Then Return True
+        Return rzSection IsNot Nothing AndAlso rzEvaluator.EvaluateBoolean(Expr(rzSection.ReadOnlyExpressionString), rzFields)
+    End Function
+
+    ''' <summary>Mandatory when the rule's or the section's mandatory expression holds for the item.</summary>
+    Public Shared Function IsMandatory(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzRule As FieldRule, ByVal rstrFieldID As String,
+                                       ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection, ByVal rzSection As FormSection) As Boolean
+        If rzRule IsNot Nothing AndAlso rzEvaluator.EvaluateBoolean(Expr(rzRule.MandatoryExpressionString), rzFields) Then Return True
+        Return rzSection IsNot Nothing AndAlso rzEvaluator.EvaluateBoolean(Expr(rzSection.MandatoryExpressionString), rzFields)
+    End Function
+
+    ''' <summary>The field's value worked out from its calculation formula and the item's other fields.</summary>
+    Public Function CalculateFieldValue(ByVal rzFieldDef As FieldDef, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection,
+                                        ByVal rzFields As FieldDataCollection, ByVal rzCache As CacheBase) As String
+        Return rzEvaluator.Evaluate(Expr(mstrCalculationFormula), rzFields)
+    End Function
+
+    ''' <summary>Checks the field's value against the simple validation, which may refer to the field alone.</summary>
+    Public Function ValidateInIsolation(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldData As FieldData) As String
+        If Expr(mstrSimpleValidation) = "" Then Return ""
+        Dim lzFields As New FieldDataCollection
+        lzFields.Add(rzFieldData)
+        If rzEvaluator.EvaluateBoolean(mstrSimpleValidation, lzFields) Then Return ""
+        Return If(Expr(mstrSimpleValidationMessageString) = "", "The value '" & rzFieldData.Value & "' is not valid.", mstrSimpleValidationMessageString)
+    End Function
+
+    ''' <summary>Checks the field against the item's other fields with the cross-field validation.</summary>
+    Public Function ValidateCrossField(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection,
+                                       ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        If Expr(mstrCrossFieldValidation) = "" OrElse rzEvaluator.EvaluateBoolean(mstrCrossFieldValidation, rzFields) Then Return ""
+        If Expr(mstrCrossFieldValidationMessageString) <> "" Then Return mstrCrossFieldValidationMessageString
+        Dim lzField As FieldDef = If(rzFieldDefs Is Nothing, Nothing, rzFieldDefs(mstrFieldID))
+        Return "'" & If(lzField Is Nothing, mstrFieldID, lzField.Name) & "' does not agree with the other fields (" & New ReferenceResolver(rzFieldDefs, rzCache).ConvertToUserReadable(mstrCrossFieldValidation) & ")."
+    End Function
+
+    Private Shared Function Readable(ByVal rstrText As String, ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(rzItemType.CIFields, rzItemType.CIVFields), rzCache).ConvertToUserReadable(rstrText)
+    End Function
+
+    Public Function ReadOnlyExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return Readable(mstrReadOnlyExpressionString, rzItemType, rzCache)
+    End Function
+
+    Public Function ReadOnlyExpressionStringUserReadable(ByVal rzItemType As ItemType) As String
+        Return Readable(mstrReadOnlyExpressionString, rzItemType, Nothing)
+    End Function
+
+    Public Function MandatoryExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return Readable(mstrMandatoryExpressionString, rzItemType, rzCache)
+    End Function
+
+    Public Function MandatoryExpressionStringUserReadable(ByVal rzItemType As ItemType) As String
+        Return Readable(mstrMandatoryExpressionString, rzItemType, Nothing)
+    End Function
+
+    Public Function CrossFieldValidationUserReadable(ByVal rzItemType As ItemType, Optional ByVal rzCache As CacheBase = Nothing) As String
+        Return Readable(mstrCrossFieldValidation, rzItemType, rzCache)
+    End Function
+
+    Public Function ThresholdsUserReadable(ByVal rzItemType As ItemType, Optional ByVal rzCache As CacheBase = Nothing) As ItemThresholds
+        Return New ItemThresholds(Readable(mzThresholds.ToString, rzItemType, rzCache), ChrW(3))
+    End Function
 #End Region
 
     ''' <summary>Only text and numeric fields can hold a calculated value.</summary>
@@ -228,7 +311,7 @@ Public Class FieldRule
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrFieldID, mstrDefaultValue, mstrReadOnlyExpressionString,
                                     mstrMandatoryExpressionString, mstrCalculationFormula, mstrSimpleValidation,
                                     mstrSimpleValidationMessageString, mstrCrossFieldValidation,
-                                    mstrCrossFieldValidationMessageString, mstrConditionalValues, mstrThresholds, mstrComments)
+                                    mstrCrossFieldValidationMessageString, mstrConditionalValues, ThresholdsText, mstrComments)
     End Function
 
 End Class

@@ -211,6 +211,33 @@ Public Class FormSection
     End Property
 #End Region
 
+#Region " Expressions "
+    ''' <summary>Hidden on the item form when the hide expression holds for the item.</summary>
+    Public Function IsHideFromForm(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection) As Boolean
+        Return mstrHideFromDisplayItemExpressionString <> FieldRule.INHERIT AndAlso rzEvaluator.EvaluateBoolean(mstrHideFromDisplayItemExpressionString, rzFields)
+    End Function
+
+    Public Shared Function ValidateReadOnlyExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateMandatoryExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateHideFromDisplayItemExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Function ReadOnlyExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(rzItemType.CIFields, rzItemType.CIVFields), rzCache).ConvertToUserReadable(mstrReadOnlyExpressionString)
+    End Function
+
+    Public Function MandatoryExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(rzItemType.CIFields, rzItemType.CIVFields), rzCache).ConvertToUserReadable(mstrMandatoryExpressionString)
+    End Function
+#End Region
+
 #Region " Validation (empty string = valid) "
     Public Shared Function ValidateId(ByVal rstrID As String) As String
         If rstrID Is Nothing OrElse Not rstrID.StartsWith("TAB:", StringComparison.OrdinalIgnoreCase) OrElse rstrID.Length < 5 Then Return "A section ID must start with 'TAB:' and hold at least one more character."
@@ -758,6 +785,19 @@ Public Class FormDisplayItem
             Return "The " & rstrWhat & " must be a whole number from " & rintMin & " to " & rintMax & "."
         End If
         Return ""
+    End Function
+#End Region
+
+#Region " Expressions "
+    ''' <summary>Hidden on the item form when the hide expression holds for the item.</summary>
+    Public Function IsHideFromForm(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection) As Boolean
+        Return mstrHideFromDisplayItemExpressionString <> FieldRule.INHERIT AndAlso rzEvaluator.EvaluateBoolean(mstrHideFromDisplayItemExpressionString, rzFields)
+    End Function
+
+    ''' <summary>The expression must be well formed, name only known fields and not refer to the item it hides.</summary>
+    Public Shared Function ValidateHideFromDisplayItemExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        If rstrSelfID <> "" AndAlso If(rstrExpression, "").IndexOf("[" & rstrSelfID & "]", StringComparison.OrdinalIgnoreCase) >= 0 Then Return "The expression may not refer to the display item it hides."
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
     End Function
 #End Region
 

@@ -69,6 +69,31 @@ Public Class ItemThresholds
         Return ""
     End Function
 
+    ''' <summary>
+    ''' The colours of the first threshold whose condition holds for the item, or none. A condition
+    ''' may use [$READONLY$] and [$MANDATORY$] for the state of the field.
+    ''' </summary>
+    Public Function GetColours(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDef As FieldDef, ByVal rzFieldDefs As FieldDefCollection,
+                               ByVal rzFields As FieldDataCollection, ByVal rblnReadOnlyConditional As Boolean, ByVal rblnReadOnlySecurity As Boolean,
+                               ByVal rblnReadOnlyDisplay As Boolean, ByVal rblnMandatory As Boolean) As ThresholdColours
+        Dim lstrReadOnly As String = If(rblnReadOnlyConditional OrElse rblnReadOnlySecurity OrElse rblnReadOnlyDisplay, "TRUE", "FALSE")
+        For Each lzEntry As Threshold In mzEntries
+            Dim lstrCondition As String = Text.RegularExpressions.Regex.Replace(lzEntry.Condition, "\[\$READONLY\$\]", lstrReadOnly, Text.RegularExpressions.RegexOptions.IgnoreCase)
+            lstrCondition = Text.RegularExpressions.Regex.Replace(lstrCondition, "\[\$MANDATORY\$\]", If(rblnMandatory, "TRUE", "FALSE"), Text.RegularExpressions.RegexOptions.IgnoreCase)
+            If rzEvaluator.EvaluateBoolean(lstrCondition, rzFields) Then Return New ThresholdColours(lzEntry.BackColour, lzEntry.ForeColour)
+        Next
+        Return New ThresholdColours(Color.Empty, Color.Empty)
+    End Function
+
+    ''' <summary>One threshold a line: "condition: back colour / fore colour".</summary>
+    Public Function ToStringCRLF() As String
+        Dim lzLines As New List(Of String)
+        For Each lzEntry As Threshold In mzEntries
+            lzLines.Add(lzEntry.Condition & ": " & lzEntry.BackColour.Name & " / " & lzEntry.ForeColour.Name)
+        Next
+        Return String.Join(vbCrLf, lzLines)
+    End Function
+
     Public Overrides Function ToString() As String
         Dim lzParts As New List(Of String)
         For Each lzEntry As Threshold In mzEntries
