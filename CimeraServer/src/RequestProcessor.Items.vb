@@ -145,6 +145,7 @@ Partial Public Class RequestProcessor
 
         Settle(lzNew)
         ServerStore.SaveItem(mzManager, lzNew)
+        If mzReason IsNot Nothing Then lzActivity.ReasonInfo = mzReason
         ServerStore.WriteActivity(mzManager, lzActivity)
         AttachLinkSets(lzNew)
         rzRequest.CICreated = lzNew
@@ -185,6 +186,7 @@ Partial Public Class RequestProcessor
         Settle(lzStored)
         ServerStore.SaveItem(mzManager, lzStored)
         ServerStore.UnlockItem(mzManager, lzStored.ObjectID)
+        If mzReason IsNot Nothing Then lzActivity.ReasonInfo = mzReason
         ServerStore.WriteActivity(mzManager, lzActivity)
         AttachLinkSets(lzStored)
         rzRequest.UpdatedCI = lzStored
@@ -242,6 +244,7 @@ Partial Public Class RequestProcessor
         lzActivity.Type = Activity.ActivityType.PromoteCI
         Settle(lzStored)
         ServerStore.SaveItem(mzManager, lzStored)
+        If mzReason IsNot Nothing Then lzActivity.ReasonInfo = mzReason
         ServerStore.WriteActivity(mzManager, lzActivity)
         rzRequest.PromotedCI = lzStored
         mzObjectBucket.AddIfNotPresent(lzStored)

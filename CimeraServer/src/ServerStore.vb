@@ -321,6 +321,7 @@ Public NotInheritable Class ServerStore
     Public Shared Function LogActivity(ByVal rzManager As CimeraDBManager, ByVal rzSession As ServerSession, ByVal reType As Activity.ActivityType, ByVal rstrObjectID As String, ByVal rstrObjectSpec As String, ByVal rzReason As ReasonInfo) As Activity
         Dim lzActivity As New Activity(NewActivityID(rzManager), Date.Now, rzSession.SessionID, rzSession.UserObjectID, reType, rstrObjectID, rstrObjectSpec)
         lzActivity.Actions.Add(New Action(lzActivity.ID, lzActivity.DateTime, ActionTypeOf(reType), rstrObjectID, rstrObjectSpec, "", "", "", ""))
+        If rzReason IsNot Nothing Then lzActivity.ReasonInfo = rzReason
         WriteActivity(rzManager, lzActivity)
         Return lzActivity
     End Function
