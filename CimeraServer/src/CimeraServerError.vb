@@ -24,8 +24,9 @@ Public Class CimeraServerError
         Return Make("CIS003E", "You are not the owner of this item. Save it under a new name instead", "Object: " & rstrObjID, RC_ERROR)
     End Function
 
+    ''' <summary>One database could not be started; the others are served.</summary>
     Public Shared Function CIS010(ByVal rstrDBID As String, ByVal rzEx As Exception) As CimeraError
-        Return Make("CIS010S", "Database '" & rstrDBID & "' could not be started", rzEx.ToString, CInt(Enums.rceErrSeverity.cerr_Server))
+        Return Make("CIS010W", "Database '" & rstrDBID & "' could not be started", rzEx.ToString, RC_WARNING)
     End Function
 
     Public Shared Function CIS011(ByVal rstrDBID As String) As CimeraError
@@ -33,7 +34,7 @@ Public Class CimeraServerError
     End Function
 
     Public Shared Function CIS012() As CimeraError
-        Return Make("CIS012S", "CimeraDB.config lists no databases", CimeraServerSettings.ConfigFilePath, CInt(Enums.rceErrSeverity.cerr_Server))
+        Return Make("CIS012S", "No database of CimeraDB.config could be started", CimeraServerSettings.ConfigFilePath, CInt(Enums.rceErrSeverity.cerr_Server))
     End Function
 
     ''' <summary>The item is held for update by another session.</summary>

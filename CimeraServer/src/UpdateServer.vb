@@ -88,22 +88,22 @@ Public Class UpdateServer
 
 #Region " Start and stop "
     ''' <summary>
-    ''' Starts every enabled database of CimeraDB.config. Databases are started once however many
-    ''' servers share the process, and stopped when the last of them stops.
+    ''' Starts every enabled database of CimeraDB.config; one that cannot be started is a warning,
+    ''' none started an error. Databases are started once however many servers share the
+    ''' process, and stopped when the last of them stops.
     ''' </summary>
     Public Function Start(ByRef rzErr As ErrorInfo) As Integer
         If rzErr Is Nothing Then rzErr = New ErrorInfo
         Try
             SyncLock mzLock
                 If mblnStarted Then Return RC_OK
-                Dim lzDbs As CimeraDbCollection = CimeraDBConfig.Load()
-                If lzDbs.Count = 0 Then Return rzErr.AddError(CimeraServerError.CIS012())
-                For Each lzDb As CimeraDb In lzDbs
+                For Each lzDb As CimeraDb In CimeraDBConfig.Load()
                     If lzDb.Enabled AndAlso Not mzManagers.ContainsKey(lzDb.DBID) Then
                         Dim lzManager As New CimeraDBManager(lzDb)
-                        If lzManager.Start(rzErr) <= RC_WARNING Then mzManagers(lzDb.DBID) = lzManager
+                        If lzManager.Start(rzErr) = RC_OK Then mzManagers(lzDb.DBID) = lzManager
                     End If
                 Next
+                If mzManagers.Count = 0 Then Return rzErr.AddError(CimeraServerError.CIS012())
                 mblnStarted = True
                 mintStartedServers += 1
             End SyncLock
