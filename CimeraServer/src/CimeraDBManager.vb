@@ -86,7 +86,7 @@ Public Class CimeraDBManager
                 If lblnCreate Then Directory.CreateDirectory(Path.GetDirectoryName(lstrFile))
                 mzConnection = New SqliteConnection("Data Source=" & lstrFile)
                 mzConnection.Open()
-                If lblnCreate Then CreateDatabase()
+                If lblnCreate Then CreateDatabase(rzErr)
                 If Not String.IsNullOrEmpty(ItemLibraryDir) Then Directory.CreateDirectory(ItemLibraryDir)
                 meStatus = CimeraServiceStatus.RUNNING
             End SyncLock
@@ -114,11 +114,12 @@ Public Class CimeraDBManager
     End Sub
 
     ''' <summary>
-    ''' Runs the schema and seed scripts, then stores the starter objects (the system's own item
-    ''' types, lifecycle, status, link, role and users, an example item type and bucket) that
-    ''' CimeraStarterObjects.xml holds in the XML form of CimeraXMLSerializer.
+    ''' Runs the schema and seed scripts and stores the starter objects (the system's own item
+    ''' types, lifecycle, status, link, role and user, an example item type and bucket) that
+    ''' CimeraStarterObjects.xml holds in the XML form of CimeraXMLSerializer; one that cannot be
+    ''' read is left out with a warning. Each user of the seed without a User object gets one.
     ''' </summary>
-    Private Sub CreateDatabase()
+    Private Sub CreateDatabase(ByVal rzErr As ErrorInfo)
         BeginTransaction()
         Try
             For Each lstrScript As String In New String() {"CimeraSchema.sql", "CimeraSeed.sql"}
@@ -127,9 +128,18 @@ Public Class CimeraDBManager
             Dim ldomObjects As New Xml.XmlDocument With {.XmlResolver = Nothing, .PreserveWhitespace = True}
             ldomObjects.Load(Path.Combine(CimeraServerSettings.ShippedDatabaseDir, "CimeraStarterObjects.xml"))
             For Each lxelObject As Xml.XmlElement In ldomObjects.DocumentElement.SelectNodes("Object")
-                Dim lzObject As CacheObject = CacheObject.GetCacheObject(New XMLSerializedObject(lxelObject))
-                If TypeOf lzObject Is User Then ServerStore.SaveUserSecurity(Me, CType(lzObject, User), Nothing)
-                ServerStore.SaveCacheObject(Me, lzObject)
+                Try
+                    Dim lzObject As CacheObject = CacheObject.GetCacheObject(New XMLSerializedObject(lxelObject))
+                    If TypeOf lzObject Is User Then ServerStore.SaveUserSecurity(Me, CType(lzObject, User), Nothing)
+                    ServerStore.SaveCacheObject(Me, lzObject)
+                Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidCastException
+                    rzErr.AddError(CimeraServerError.CIS013(lxelObject.GetAttribute("Class"), ex))
+                End Try
+            Next
+            For Each lzRow As Object() In ReadRows("SELECT UserObjectID, Userid, IsAdministrator, IsEnabled FROM UserSecurity WHERE UserObjectID NOT IN (SELECT ObjectID FROM CacheObjects)")
+                Dim lblnAdministrator As Boolean = CLng(lzRow(2)) <> 0
+                ServerStore.SaveCacheObject(Me, New User(CStr(lzRow(0)), CStr(lzRow(1)), CStr(lzRow(1)), "", "", "", "", "", "", "", "", "", "",
+                                                         lblnAdministrator, CLng(lzRow(3)) <> 0, If(lblnAdministrator, User.eAccessLevel.FullAccess, User.eAccessLevel.Normal), 0))
             Next
             CommitTransaction()
         Catch

@@ -29,6 +29,11 @@ Public Class CimeraServerError
         Return Make("CIS010W", "Database '" & rstrDBID & "' could not be started", rzEx.ToString, RC_WARNING)
     End Function
 
+    ''' <summary>A starter object of a new database could not be read and was left out.</summary>
+    Public Shared Function CIS013(ByVal rstrClass As String, ByVal rzEx As Exception) As CimeraError
+        Return Make("CIS013W", "A starter object (" & rstrClass & ") could not be read and was left out", rzEx.ToString, RC_WARNING)
+    End Function
+
     Public Shared Function CIS011(ByVal rstrDBID As String) As CimeraError
         Return Make("CIS011E", "Database '" & rstrDBID & "' is not available on this server", "", RC_ERROR)
     End Function

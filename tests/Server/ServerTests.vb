@@ -19,7 +19,7 @@ Public Class ServerTests
         CimeraServerSettings.ServerDir = mstrDir
         mzServer = New UpdateServer(True, False)
         Dim lzErr As New ErrorInfo
-        Assert.True(mzServer.Start(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(mzServer.Start(lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,8 +1,7 @@
 -- The starter content of a new Cimera database, run after CimeraSchema.sql: its schema and
 -- cache levels, and the logon of the administrator, userid ADMIN with password admin
--- (PasswordKey is SecurityServices.GetKeyFromPassword("admin")). The administrator's User
--- object comes with the other starter objects in CimeraStarterObjects.xml. Change the password
--- after the first logon.
+-- (PasswordKey is SecurityServices.GetKeyFromPassword("admin")). The server gives the
+-- administrator its User object. Change the password after the first logon.
 
 INSERT INTO DBInfo (SchemaLevel, CacheLevel) VALUES (1, 0);
 
