@@ -110,8 +110,11 @@ Public Class ServerTests
         lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
 
-        Dim lzQuery As New ServerRequest_Query(New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
-                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "beta"), False, False, Nothing, False), Nothing)
+        Dim lzClientCache As New CacheBase(Nothing)
+        For Each lzObject As CacheObject In lzCache
+            lzClientCache.AddCacheObject(lzObject)
+        Next
+        Dim lzQuery As New ServerRequest_Query(CQLParser.Parse("FIND Disk WHERE name = 'beta'", lzClientCache).Query, Nothing)
         Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
         Assert.Equal(lstrID, lzQuery.Results.GetCIObject(1).ObjectID)
 
