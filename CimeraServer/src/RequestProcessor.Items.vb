@@ -7,6 +7,7 @@ Partial Public Class RequestProcessor
 
     Public Const FLD_CREATED As String = "FLD:A$CICREATED"
     Public Const FLD_UPDATED As String = "FLD:A$CIUPDATED"
+    Public Const FLD_OWNER As String = "FLD:O$CIOWNER"
     Private Const mcstrDateFormat As String = "yyyy-MM-dd HH:mm:ss"
 
     Private Function ProcessItemRequest(ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Boolean
@@ -132,6 +133,7 @@ Partial Public Class RequestProcessor
         Dim lstrPrefix As String = If(TypeOf lzNew Is CIVersion, "CIV", If(TypeOf lzNew Is CIStem, "CIS", "CI"))
         lzNew.SetObjectID(ServerStore.NewObjectID(mzManager, lstrPrefix))
         Dim lstrNow As String = Date.Now.ToString(mcstrDateFormat)
+        If lzNew.Fields.GetValue(FLD_OWNER) = "" Then lzNew.Fields.SetValue(FLD_OWNER, mzSession.UserObjectID)
         lzNew.Fields.SetValue(FLD_CREATED, lstrNow)
         lzNew.Fields.SetValue(FLD_UPDATED, lstrNow)
 
@@ -171,6 +173,7 @@ Partial Public Class RequestProcessor
         If IsLockedByOther(lzStored.ObjectID, rzErr) Then Return
         If Not CheckItemAccess(lzStored, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
 
+        Dim lstrFromStatus As String = lzStored.CIStatus
         For Each lzField As FieldData In lzChanged.Fields
             Select Case lzField.FieldObjectID.ToUpperInvariant
                 Case CIObject.FLD_OBJID, CIObject.FLD_TYPE, FLD_CREATED, FLD_UPDATED
@@ -178,6 +181,7 @@ Partial Public Class RequestProcessor
                     If lzField.IsChanged Then lzStored.Fields.SetValue(lzField.FieldObjectID, lzField.Value)
             End Select
         Next
+        If lzStored.CIStatus <> lstrFromStatus AndAlso Not IsTransitionAllowed(lzStored, lstrFromStatus, lzStored.CIStatus, rzErr) Then Return
         If IsDuplicateName(lzStored, rzErr) Then Return
         If Not rblnSilent Then lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
 
@@ -232,12 +236,7 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS061(lzStored.ObjectID, "it is no longer in status " & rzRequest.FromState))
             Return
         End If
-        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, lzStored.CIType), ItemType)
-        Dim lzLifeCycle As LifeCycle = If(lzType Is Nothing, Nothing, TryCast(ServerStore.GetCacheObject(mzManager, If(lzType.LifeCycleObjectId, "")), LifeCycle))
-        If lzLifeCycle IsNot Nothing AndAlso Not lzLifeCycle.IsTransitionAllowed(rzRequest.FromState, rzRequest.ToState, mzSession.IsAdministrator) Then
-            rzErr.AddError(CimeraServerError.CIS061(lzStored.ObjectID, "its lifecycle does not lead from " & rzRequest.FromState & " to " & rzRequest.ToState))
-            Return
-        End If
+        If Not IsTransitionAllowed(lzStored, rzRequest.FromState, rzRequest.ToState, rzErr) Then Return
         lzStored.Fields.SetValue(CIObject.FLD_STATUS, rzRequest.ToState)
         lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
         Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Nothing)
@@ -249,6 +248,18 @@ Partial Public Class RequestProcessor
         rzRequest.PromotedCI = lzStored
         mzObjectBucket.AddIfNotPresent(lzStored)
     End Sub
+
+    ''' <summary>
+    ''' True when the lifecycle of the item's type leads from one status to the other (an
+    ''' administrator may take any transition the lifecycle knows); otherwise CIS061.
+    ''' </summary>
+    Private Function IsTransitionAllowed(ByVal rzCI As CIObject, ByVal rstrFrom As String, ByVal rstrTo As String, ByVal rzErr As ErrorInfo) As Boolean
+        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, rzCI.CIType), ItemType)
+        Dim lzLifeCycle As LifeCycle = If(lzType Is Nothing, Nothing, TryCast(ServerStore.GetCacheObject(mzManager, If(lzType.LifeCycleObjectId, "")), LifeCycle))
+        If lzLifeCycle Is Nothing OrElse lzLifeCycle.IsTransitionAllowed(rstrFrom, rstrTo, mzSession.IsAdministrator) Then Return True
+        rzErr.AddError(CimeraServerError.CIS061(rzCI.ObjectID, "its lifecycle does not lead from " & rstrFrom & " to " & rstrTo))
+        Return False
+    End Function
 
     ''' <summary>
     ''' Marks every field's value as the stored one.

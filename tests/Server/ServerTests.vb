@@ -109,6 +109,10 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Update(lzToken, lzForUpdate, lzErr))
         lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
+        Dim lzBadStatus As New ErrorInfo
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_STATUS, "STA:RETIRED")
+        Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzBadStatus)
+        Assert.Equal("CIS061E", lzBadStatus.Errors(0).MessageID)
 
         Dim lzClientCache As New CacheBase(Nothing)
         For Each lzObject As CacheObject In lzCache
