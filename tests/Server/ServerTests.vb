@@ -19,7 +19,7 @@ Public Class ServerTests
         CimeraServerSettings.ServerDir = mstrDir
         mzServer = New UpdateServer(True, False)
         Dim lzErr As New ErrorInfo
-        Assert.True(mzServer.Start(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(mzServer.Start(lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -109,9 +109,16 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Update(lzToken, lzForUpdate, lzErr))
         lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
+        Dim lzBadStatus As New ErrorInfo
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_STATUS, "STA:RETIRED")
+        Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzBadStatus)
+        Assert.Equal("CIS061E", lzBadStatus.Errors(0).MessageID)
 
-        Dim lzQuery As New ServerRequest_Query(New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
-                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "beta"), False, False, Nothing, False), Nothing)
+        Dim lzClientCache As New CacheBase(Nothing)
+        For Each lzObject As CacheObject In lzCache
+            lzClientCache.AddCacheObject(lzObject)
+        Next
+        Dim lzQuery As New ServerRequest_Query(CQLParser.Parse("FIND Disk WHERE name = 'beta'", lzClientCache).Query, Nothing)
         Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
         Assert.Equal(lstrID, lzQuery.Results.GetCIObject(1).ObjectID)
 
@@ -190,6 +197,20 @@ Public Class ServerTests
         Dim lzQuery As New ServerRequest_Query(VetoExits.NamedVeto, Nothing)
         Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
         Assert.Equal(0, lzQuery.Results.Count)
+    End Sub
+
+    <Fact>
+    Public Sub FileUploadedToTheItemLibraryDownloadsAndOtherPathsAreRefused()
+        Dim lzDbs As CimeraDbCollection = Nothing
+        mzServer.GetDBList(lzDbs, "", New ErrorInfo)
+        Dim lstrPath As String = Path.Combine(lzDbs.Find("CIMERA").GetItemLibrary(), "note.txt")
+        Using lzContent As New MemoryStream(Text.Encoding.UTF8.GetBytes("hello"))
+            Call New FileUploadServer().UploadFile(New NewRemoteFile(lstrPath, lzContent, Date.UtcNow))
+        End Using
+        Using lzFile As RemoteFile = New FileDownloadServer().DownloadFile(New DownloadRequest(lstrPath))
+            Assert.Equal("hello", New StreamReader(lzFile.FileByteStream).ReadToEnd)
+        End Using
+        Assert.Throws(Of UnauthorizedAccessException)(Function() New FileDownloadServer().DownloadFile(New DownloadRequest(Path.Combine(mstrDir, "CimeraDB.config"))))
     End Sub
 
     Private Class VetoExits
