@@ -3,8 +3,8 @@ Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Server
 
 ''' <summary>
-''' The net.tcp bindings of the Cimera services and the closing of the proxies Session uses. A
-''' proxy that is not a WCF channel (a local, in-process server) has nothing to close.
+''' The net.tcp bindings of the Cimera services and the making of the proxies Session uses
+''' (Common's CloseProxy/AbortProxy close them).
 ''' </summary>
 Public Module ServerProxy
 
@@ -36,22 +36,6 @@ Public Module ServerProxy
             Return rzErr.AddError(CimeraUiError.CIU001(ex))
         End Try
     End Function
-
-    Public Sub CloseProxy(ByVal rzProxy As Object)
-        Dim zChannel As ICommunicationObject = TryCast(rzProxy, ICommunicationObject)
-        If zChannel Is Nothing Then Return
-        ' A faulted channel cannot be closed, only aborted.
-        If zChannel.State = CommunicationState.Faulted Then
-            zChannel.Abort()
-        Else
-            zChannel.Close()
-        End If
-    End Sub
-
-    Public Sub AbortProxy(ByVal rzProxy As Object)
-        Dim zChannel As ICommunicationObject = TryCast(rzProxy, ICommunicationObject)
-        If zChannel IsNot Nothing Then zChannel.Abort()
-    End Sub
 
 End Module
 
