@@ -39,4 +39,32 @@ Public Class ExpressionTests
         Assert.Equal("notepad.exe|SVR01.txt", ReferenceResolver.ResolveRawValues("notepad.exe|[FLD:A$CINAME].txt", lzFieldDefs, "", False, Nothing, Nothing, lzFields))
     End Sub
 
+    Private Shared Function Rule(ByVal rstrFieldID As String, ByVal rstrDefault As String, ByVal rstrReadOnly As String) As FieldRule
+        Return New FieldRule(rstrFieldID, rstrDefault, rstrReadOnly, "", "", "", "", "", "", "", "", "")
+    End Function
+
+    ''' <summary>
+    ''' A new link's fields get their rules' defaults and unconditional read-only access.
+    ''' </summary>
+    <Fact>
+    Public Sub NewFieldsTakeTheirDefaults()
+        Dim lzLink As New CILink("", ge_CILinkDetail.Editable, "VLK:3:F", "CI:1", "", Nothing, Nothing)
+        lzLink.Fields.Add(New FieldData("FLD:AOWNER", "", ge_AccessLevel.eUpdate, Nothing))
+        lzLink.Fields.Add(New FieldData("FLD:DDUE", "", ge_AccessLevel.eUpdate, Nothing))
+        Dim lzRules As New FieldRuleCollection
+        lzRules.Add(Rule("FLD:AOWNER", "[$$MYUSERID$$] from [FLD:A$LKSOURCE]", "True"))
+        lzRules.Add(Rule("FLD:DDUE", "[TODAY+1]", ""))
+        Dim lzLinkFieldDefs As New FieldDefCollection
+        lzLinkFieldDefs.Add(New FieldDef(CILink.FLD_SOURCE, "Source", "", FieldDef.FieldType.AlphaNumeric, 50, "", "", False, False, False, False, ""))
+        lzLink.Fields.SetFieldDefaults(lzLinkFieldDefs, lzRules, Nothing, "USR:7", Nothing)
+        lzLink.Fields.SetUnconditionalReadOnlyFields(lzLinkFieldDefs, lzRules)
+        Assert.Equal("USR:7 from CI:1", lzLink.Fields("FLD:AOWNER").Value)
+        Assert.Equal(DateTime.Today.AddDays(1).ToString("yyyy-MM-dd"), lzLink.Fields(9).Value)
+        Assert.Equal(ge_AccessLevel.eRead, lzLink.Fields("FLD:AOWNER").Access)
+
+        lzRules.Add(Rule("FLD:DDUE", "[Tomorrow]", ""))
+        lzLink.Fields("FLD:DDUE").Value = ""
+        Assert.Throws(Of FieldDataDefaultValueException)(Sub() lzLink.Fields.SetFieldDefaults(lzLinkFieldDefs, lzRules, Nothing, "USR:7", Nothing))
+    End Sub
+
 End Class

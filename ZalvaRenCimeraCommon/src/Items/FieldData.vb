@@ -29,6 +29,15 @@ Public Class FieldData
         Return If(Value, "") <> If(OriginalValue, "")
     End Function
 
+    ''' <summary>
+    ''' The value when it was changed since loading, else "".
+    ''' </summary>
+    Public ReadOnly Property NewValue As String
+        Get
+            Return If(IsChanged(), Value, "")
+        End Get
+    End Property
+
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
         Return New SerializedObject(Me.GetType.Name, Nothing, FieldObjectID, Value, Access, OriginalValue)
     End Function
@@ -36,7 +45,7 @@ Public Class FieldData
 End Class
 
 ''' <summary>
-''' The fields of an item or link, by field ID (case ignored) or by 0-based position.
+''' The fields of an item or link, by field ID (case ignored) or by 1-based position.
 ''' </summary>
 <Serializable()>
 Public Class FieldDataCollection
@@ -64,7 +73,7 @@ Public Class FieldDataCollection
 
     Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As FieldData
         Get
-            Return mzList(rintIndex)
+            Return mzList(rintIndex - 1)
         End Get
     End Property
 
@@ -112,6 +121,50 @@ Public Class FieldDataCollection
         Next
     End Sub
 
+    ''' <summary>
+    ''' Gives each empty field that has a rule with a default value that default. References in it
+    ''' are filled in: [FLD:x] with another field's value, date symbolics ([NOW], [TODAY+5]),
+    ''' [$$MYUSERID$$] with rstrUserObjectID and attributes ([$MODE$]) from rzAttributes. A default
+    ''' with a reference to nothing known throws FieldDataDefaultValueException.
+    ''' </summary>
+    Public Sub SetFieldDefaults(ByVal rzFieldDefs As FieldDefCollection, ByVal rzFieldRules As FieldRuleCollection, ByVal rzAttributes As StringCollection,
+                                ByVal rstrUserObjectID As String, ByVal rzCalendar As WorkingCalendar)
+        Dim lzAttributes As New StringCollection
+        If rzAttributes IsNot Nothing Then
+            For Each lstrKey As String In rzAttributes.Keys
+                lzAttributes.Add(rzAttributes(lstrKey), lstrKey)
+            Next
+        End If
+        lzAttributes.Add(If(rstrUserObjectID, ""), "$$MYUSERID$$")
+        Using lzEvaluator As New ExpressionEvaluator(rzCalendar, Nothing, lzAttributes)
+            For Each lzRule As FieldRule In rzFieldRules
+                If lzRule.DefaultValue = "" OrElse lzRule.DefaultValue = FieldRule.INHERIT OrElse Not Exists(lzRule.FieldID) OrElse GetValue(lzRule.FieldID) <> "" Then Continue For
+                Dim lstrDefault As String = mzReference.Replace(lzRule.DefaultValue,
+                    Function(lzMatch As System.Text.RegularExpressions.Match)
+                        Dim lstrReference As String = lzMatch.Groups(1).Value.Trim
+                        If rzFieldDefs IsNot Nothing AndAlso rzFieldDefs(lstrReference) IsNot Nothing Then Return GetValue(lstrReference)
+                        If CQLDates.IsSymbolic(lstrReference) OrElse lzAttributes.Exists(lstrReference) Then Return lzEvaluator.Evaluate(lzMatch.Value, Me)
+                        Throw New FieldDataDefaultValueException(lzRule.FieldID, lzRule.DefaultValue, "Unknown reference " & lzMatch.Value)
+                    End Function)
+                Item(lzRule.FieldID).Value = lstrDefault
+            Next
+        End Using
+    End Sub
+
+    Private Shared ReadOnly mzReference As New System.Text.RegularExpressions.Regex("\[([^\[\]]+)\]")
+
+    ''' <summary>
+    ''' Makes view-only the fields whose rule makes them read-only whatever the item holds (a
+    ''' read-only expression of True).
+    ''' </summary>
+    Public Sub SetUnconditionalReadOnlyFields(ByVal rzFieldDefs As FieldDefCollection, ByVal rzFieldRules As FieldRuleCollection)
+        For Each lzRule As FieldRule In rzFieldRules
+            If Exists(lzRule.FieldID) AndAlso String.Equals(lzRule.ReadOnlyExpressionString.Trim, "True", StringComparison.OrdinalIgnoreCase) Then
+                Item(lzRule.FieldID).Access = ge_AccessLevel.eRead
+            End If
+        Next
+    End Sub
+
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return mzList.GetEnumerator
     End Function
@@ -123,5 +176,27 @@ Public Class FieldDataCollection
         Next
         Return lzSO
     End Function
+
+End Class
+
+''' <summary>
+''' A field's default value that cannot be worked out.
+''' </summary>
+<Serializable()>
+Public Class FieldDataDefaultValueException
+    Inherits Exception
+
+    Public ReadOnly Property FieldID As String
+    Public ReadOnly Property DefaultValue As String
+
+    Public Sub New(ByVal rstrFieldID As String, ByVal rstrDefaultValue As String, ByVal rstrMessage As String)
+        MyBase.New("Default value '" & rstrDefaultValue & "' of field " & rstrFieldID & ": " & rstrMessage)
+        FieldID = rstrFieldID
+        DefaultValue = rstrDefaultValue
+    End Sub
+
+    Protected Sub New(ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext)
+        MyBase.New(info, context)
+    End Sub
 
 End Class

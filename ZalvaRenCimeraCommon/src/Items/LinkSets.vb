@@ -149,7 +149,7 @@ Public Class CILinkDataCollection
 
     Private Shared Function SameFieldValues(ByVal rzLink1 As CILink, ByVal rzLink2 As CILink) As Boolean
         For Each lzField As FieldData In rzLink1.Fields
-            If lzField.FieldObjectID = CILink.FLD_OBJID OrElse lzField.FieldObjectID = CILink.FLD_CREATED OrElse lzField.FieldObjectID = CILink.FLD_UPDATED Then Continue For
+            If CILink.OwnFieldIDs.Contains(lzField.FieldObjectID) Then Continue For
             If rzLink2.Fields.GetValue(lzField.FieldObjectID) <> If(lzField.Value, "") Then Return False
         Next
         Return True
