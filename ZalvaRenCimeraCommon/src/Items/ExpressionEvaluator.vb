@@ -15,7 +15,7 @@ Public Class ExpressionEvaluator
     Private ReadOnly mzCalendar As WorkingCalendar
     Private ReadOnly mzUser As User
     Private ReadOnly mzAttributes As StringCollection
-    Private mzParsed As New Dictionary(Of String, Node)
+    Private ReadOnly mzParsed As New Dictionary(Of String, Node)
 
     Public Sub New(ByVal rzCalendar As WorkingCalendar, Optional ByVal rzUser As User = Nothing, Optional ByVal rzAttributes As StringCollection = Nothing)
         mzCalendar = rzCalendar
@@ -63,7 +63,6 @@ Public Class ExpressionEvaluator
     End Function
 
     Private Function GetParsed(ByVal rstrExpression As String) As Node
-        If mzParsed Is Nothing Then Throw New ObjectDisposedException(Me.GetType.Name)
         Dim lzNode As Node = Nothing
         If Not mzParsed.TryGetValue(rstrExpression, lzNode) Then
             lzNode = New Parser(rstrExpression).ParseAll
@@ -362,8 +361,12 @@ Public Class ExpressionEvaluator
     End Class
 #End Region
 
+    ''' <summary>
+    ''' Lets go of the parsed expressions. The evaluator stays usable (the display keeps it after its
+    ''' Using block ends) and parses again as needed.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        mzParsed = Nothing
+        mzParsed.Clear()
     End Sub
 
 End Class
