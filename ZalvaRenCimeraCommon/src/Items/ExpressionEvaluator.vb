@@ -42,7 +42,8 @@ Public Class ExpressionEvaluator
 
     ''' <summary>
     ''' "" when the expression is well formed and names only fields of rzFieldDefs, date
-    ''' symbolics and attributes; otherwise what is wrong.
+    ''' symbolics, attributes and the [OVERRIDES_...] markers of an override of the parent's
+    ''' expression (which the owner replaces before evaluating); otherwise what is wrong.
     ''' </summary>
     Public Function Validate(ByVal rstrExpression As String, ByVal rzFieldDefs As FieldDefCollection) As String
         If String.IsNullOrWhiteSpace(rstrExpression) Then Return ""
@@ -55,7 +56,8 @@ Public Class ExpressionEvaluator
         For Each lstrReference As String In lzNode.References
             If lstrReference.StartsWith("FLD:", StringComparison.OrdinalIgnoreCase) Then
                 If rzFieldDefs Is Nothing OrElse rzFieldDefs(lstrReference) Is Nothing Then Return "Unknown field [" & lstrReference & "] in expression"
-            ElseIf Not CQLDates.IsSymbolic(lstrReference) AndAlso Not (lstrReference.StartsWith("$") AndAlso lstrReference.EndsWith("$")) Then
+            ElseIf Not CQLDates.IsSymbolic(lstrReference) AndAlso Not (lstrReference.StartsWith("$") AndAlso lstrReference.EndsWith("$")) AndAlso
+                   Not lstrReference.StartsWith("OVERRIDES_", StringComparison.OrdinalIgnoreCase) Then
                 Return "Unknown reference [" & lstrReference & "] in expression"
             End If
         Next
