@@ -83,6 +83,21 @@ Public Class CommonModelTests
     End Sub
 
     <Fact>
+    Public Sub ItemTypeValidationFindsDisplayItemInMissingSection()
+        Dim lzCache As CacheBase = NewCache()
+        Dim lzErr As New ErrorInfo
+        ItemTypes.CacheValidation(lzCache, Nothing, lzCache.CITypes, lzCache.CITypes.KeyList, lzErr)
+        Assert.Equal(RC_OK, lzErr.RC)
+        Dim lzB As ItemType = lzCache.CITypes.RawItemTypes("TYP:B")
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:SSERIAL")
+        lzFdi.SectionID = "TAB:NONE"
+        lzB.CIDisplayItems.Add(lzFdi)
+        lzCache.AddCacheObject(lzB, True)
+        ItemTypes.CacheValidation(lzCache, Nothing, lzCache.CITypes, New KeyList("TYP:B"), lzErr)
+        Assert.True(lzErr.RC > RC_WARNING)
+    End Sub
+
+    <Fact>
     Public Sub LifeCycleAllowsDefinedTransitionAndRefusesOther()
         Dim lzCache As CacheBase = NewCache()
         Dim lzFromNew As LifeCycleTransitionCollection = lzCache.GetValidTransitions("TYP:C", "STA:NEW", False)

@@ -652,7 +652,9 @@ Public Class ItemType
         Dim lintRC As Int32 = MyBase.CacheValidation(rzCache, rzUser, rzErr)
         If rzCache IsNot Nothing Then
             Dim lzErr As New ErrorInfo
-            CacheValidation_Inheritance(rzCache, ParentTypeObjectIDs, mstrObjectID, mstrName, lzErr)
+            Dim lzParents As KeyList = mzSupplementalTypesObjIds.Clone
+            If mstrContainerTypeObjId <> "" Then lzParents.Insert(0, mstrContainerTypeObjId)
+            CacheValidation_Inheritance(rzCache, lzParents, mstrObjectID, mstrName, lzErr)
             If lzErr.RC > 0 Then lintRC = Math.Max(lintRC, rzErr.AddError(lzErr))
             If mstrLifeCycleObjectId <> "" AndAlso Not rzCache.IsLifeCycle(mstrLifeCycleObjectId) Then
                 lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Item type '" & mstrName & "' uses lifecycle " & mstrLifeCycleObjectId & ", which does not exist.")))

@@ -288,6 +288,48 @@ Public Class ItemTypes
     End Function
 #End Region
 
+#Region " Validation "
+    ''' <summary>
+    ''' Checks the listed item types against the cache: each type's own checks, then for item and
+    ''' version side that every display item shows a field or valid link the built type has and
+    ''' sits in one of its sections, and that every rule's expressions are sound.
+    ''' </summary>
+    Public Shared Sub CacheValidation(ByVal rzCache As CacheBase, ByVal rzUser As User, ByVal rzItemTypes As ItemTypes, ByVal rzItemTypeIDs As KeyList, ByRef rzErr As ErrorInfo)
+        Using lzEvaluator As New ExpressionEvaluator(Nothing, rzUser)
+            For Each lstrID As String In rzItemTypeIDs
+                Dim lzRaw As ItemType = rzItemTypes.RawItemTypes(lstrID)
+                If lzRaw Is Nothing Then Continue For
+                lzRaw.CacheValidation(rzCache, rzUser, rzErr)
+                Dim lzBuilt As ItemType = rzItemTypes(lstrID)
+                ValidateSide(rzCache, lzBuilt, "Item", lzBuilt.CIFields, lzBuilt.CIFieldRules, lzBuilt.CISections, lzBuilt.CIDisplayItems, lzEvaluator, rzErr)
+                ValidateSide(rzCache, lzBuilt, "Version", lzBuilt.CIVFields, lzBuilt.CIVFieldRules, lzBuilt.CIVSections, lzBuilt.CIVDisplayItems, lzEvaluator, rzErr)
+            Next
+        End Using
+    End Sub
+
+    Private Shared Sub ValidateSide(ByVal rzCache As CacheBase, ByVal rzType As ItemType, ByVal rstrSide As String, ByVal rzFields As FieldDefCollection,
+                                    ByVal rzRules As FieldRuleCollection, ByVal rzSections As FormSectionCollection, ByVal rzItems As FormDisplayItemCollection,
+                                    ByVal rzEvaluator As ExpressionEvaluator, ByRef rzErr As ErrorInfo)
+        Dim lstrWhere As String = "Item type '" & rzType.Name & "' (" & rstrSide & "): "
+        For Each lzItem As FormDisplayItem In rzItems
+            If lzItem.DisplaysAField AndAlso Not rzFields.Exists(lzItem.ObjectID) Then rzErr.AddError(ModelError(lstrWhere & "display item " & lzItem.ObjectID & " shows a field the type does not have."))
+            If lzItem.DisplaysAValidLink AndAlso rzCache IsNot Nothing AndAlso Not rzCache.IsValidLink(lzItem.ObjectID) Then rzErr.AddError(ModelError(lstrWhere & "display item " & lzItem.ObjectID & " shows a valid link that does not exist."))
+            If lzItem.SectionID <> FieldRule.INHERIT AndAlso Not rzSections.Exists(lzItem.SectionID) Then rzErr.AddError(ModelError(lstrWhere & "display item " & lzItem.ObjectID & " is in section " & lzItem.SectionID & ", which does not exist."))
+        Next
+        For Each lzRule As FieldRule In rzRules
+            For Each lstrExpression As String In {lzRule.ReadOnlyExpressionString, lzRule.MandatoryExpressionString, lzRule.CalculationFormula, lzRule.CrossFieldValidation}
+                If lstrExpression = FieldRule.INHERIT Then Continue For
+                Dim lstrMsg As String = rzEvaluator.Validate(lstrExpression, rzFields)
+                If lstrMsg <> "" Then rzErr.AddError(ModelError(lstrWhere & "rule of " & lzRule.FieldID & ": " & lstrMsg))
+            Next
+        Next
+    End Sub
+
+    Private Shared Function ModelError(ByVal rstrText As String) As CimeraError
+        Return New CimeraError("CIM202E", rstrText, "", RC_ERROR, 0)
+    End Function
+#End Region
+
 #Region " Merging (used by ItemType and Link inheritance) "
     ''' <summary>Parent fields first, then the child's fields the parent does not define.</summary>
     Public Shared Function MergeFields(ByVal rzParent As FieldDefCollection, ByVal rzChild As FieldDefCollection) As FieldDefCollection
