@@ -437,8 +437,8 @@ Public Class DashboardElement
     Private mblnExpandWidth As Boolean
     Private meView As UserQuery.ViewType
 
-    Public Sub New(ByVal rstrQueryObjId As String, ByVal rstrTitle As String, ByVal rintWidth As Int32, ByVal rintHeight As Int32,
-                   ByVal rblnExpandWidth As Boolean, ByVal reView As UserQuery.ViewType)
+    Public Sub New(ByVal rstrQueryObjId As String, ByVal rstrTitle As String, ByVal reView As UserQuery.ViewType, ByVal rintHeight As Int32,
+                   ByVal rintWidth As Int32, ByVal rblnExpandWidth As Boolean)
         mstrQueryObjId = If(rstrQueryObjId, "")
         mstrTitle = If(rstrTitle, "")
         mintWidth = rintWidth
@@ -448,7 +448,7 @@ Public Class DashboardElement
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        Me.New(rzSO.GetString(0), rzSO.GetString(1), rzSO.GetInt(2), rzSO.GetInt(3), rzSO.GetBoolean(4), CType(rzSO.GetInt(5), UserQuery.ViewType))
+        Me.New(rzSO.GetString(0), rzSO.GetString(1), CType(rzSO.GetInt(2), UserQuery.ViewType), rzSO.GetInt(3), rzSO.GetInt(4), rzSO.GetBoolean(5))
     End Sub
 
     Public ReadOnly Property QueryObjId() As String
@@ -488,7 +488,28 @@ Public Class DashboardElement
     End Property
 
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Return New SerializedObject(Me.GetType.Name, Nothing, mstrQueryObjId, mstrTitle, mintWidth, mintHeight, mblnExpandWidth, meView)
+        Return New SerializedObject(Me.GetType.Name, Nothing, mstrQueryObjId, mstrTitle, meView, mintHeight, mintWidth, mblnExpandWidth)
+    End Function
+
+End Class
+
+''' <summary>The panels of a dashboard, top to bottom.</summary>
+<Serializable()>
+Public Class DashboardElementList
+    Inherits List(Of DashboardElement)
+    Implements ICimeraSerializable
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        For lintIndex As Int32 = 0 To rzSO.Count - 1
+            Add(New DashboardElement(rzSO.GetSO(lintIndex)))
+        Next
+    End Sub
+
+    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+        Return New SerializedObject(Me.GetType.Name, Nothing, ToArray)
     End Function
 
 End Class
@@ -498,19 +519,16 @@ End Class
 Public Class Dashboard
     Inherits PublishableItem
 
-    Private mzElements As List(Of DashboardElement)
+    Private mzElements As DashboardElementList
 
-    Public Sub New(ByVal rzPublishingOptions As PublishingOptions, ByVal rzElements As IEnumerable(Of DashboardElement))
+    Public Sub New(ByVal rzPublishingOptions As PublishingOptions, ByVal rzElements As DashboardElementList)
         MyBase.New("", rzPublishingOptions)
-        mzElements = If(rzElements Is Nothing, New List(Of DashboardElement), New List(Of DashboardElement)(rzElements))
+        mzElements = If(rzElements, New DashboardElementList)
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
         MyBase.New(rzSO.SerializedBaseClass)
-        mzElements = New List(Of DashboardElement)
-        For lintIndex As Int32 = 0 To rzSO.Count - 1
-            mzElements.Add(New DashboardElement(rzSO.GetSO(lintIndex)))
-        Next
+        mzElements = New DashboardElementList(rzSO.GetSO(0))
     End Sub
 
     Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
@@ -523,14 +541,14 @@ Public Class Dashboard
         End Get
     End Property
 
-    Public ReadOnly Property Elements() As List(Of DashboardElement)
+    Public ReadOnly Property Elements() As DashboardElementList
         Get
             Return mzElements
         End Get
     End Property
 
     Public Overrides Function SerializeObject() As SerializedObject
-        Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, mzElements.ToArray)
+        Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, mzElements)
     End Function
 
 End Class
