@@ -69,6 +69,31 @@ Public Class ItemThresholds
         Return ""
     End Function
 
+    ''' <summary>
+    ''' The colours of the first threshold whose condition holds for the item, or none. A condition
+    ''' may use [$READONLY$] and [$MANDATORY$] for the state of the field.
+    ''' </summary>
+    Public Function GetColours(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDef As FieldDef, ByVal rzFieldDefs As FieldDefCollection,
+                               ByVal rzFields As FieldDataCollection, ByVal rblnReadOnlyConditional As Boolean, ByVal rblnReadOnlySecurity As Boolean,
+                               ByVal rblnReadOnlyDisplay As Boolean, ByVal rblnMandatory As Boolean) As ThresholdColours
+        Dim lstrReadOnly As String = If(rblnReadOnlyConditional OrElse rblnReadOnlySecurity OrElse rblnReadOnlyDisplay, "TRUE", "FALSE")
+        For Each lzEntry As Threshold In mzEntries
+            Dim lstrCondition As String = Text.RegularExpressions.Regex.Replace(lzEntry.Condition, "\[\$READONLY\$\]", lstrReadOnly, Text.RegularExpressions.RegexOptions.IgnoreCase)
+            lstrCondition = Text.RegularExpressions.Regex.Replace(lstrCondition, "\[\$MANDATORY\$\]", If(rblnMandatory, "TRUE", "FALSE"), Text.RegularExpressions.RegexOptions.IgnoreCase)
+            If rzEvaluator.EvaluateBoolean(lstrCondition, rzFields) Then Return New ThresholdColours(lzEntry.BackColour, lzEntry.ForeColour)
+        Next
+        Return New ThresholdColours(Color.Empty, Color.Empty)
+    End Function
+
+    ''' <summary>One threshold a line: "condition: back colour / fore colour".</summary>
+    Public Function ToStringCRLF() As String
+        Dim lzLines As New List(Of String)
+        For Each lzEntry As Threshold In mzEntries
+            lzLines.Add(lzEntry.Condition & ": " & lzEntry.BackColour.Name & " / " & lzEntry.ForeColour.Name)
+        Next
+        Return String.Join(vbCrLf, lzLines)
+    End Function
+
     Public Overrides Function ToString() As String
         Dim lzParts As New List(Of String)
         For Each lzEntry As Threshold In mzEntries
@@ -627,7 +652,9 @@ Public Class ItemType
         Dim lintRC As Int32 = MyBase.CacheValidation(rzCache, rzUser, rzErr)
         If rzCache IsNot Nothing Then
             Dim lzErr As New ErrorInfo
-            CacheValidation_Inheritance(rzCache, ParentTypeObjectIDs, mstrObjectID, mstrName, lzErr)
+            Dim lzParents As KeyList = mzSupplementalTypesObjIds.Clone
+            If mstrContainerTypeObjId <> "" Then lzParents.Insert(0, mstrContainerTypeObjId)
+            CacheValidation_Inheritance(rzCache, lzParents, mstrObjectID, mstrName, lzErr)
             If lzErr.RC > 0 Then lintRC = Math.Max(lintRC, rzErr.AddError(lzErr))
             If mstrLifeCycleObjectId <> "" AndAlso Not rzCache.IsLifeCycle(mstrLifeCycleObjectId) Then
                 lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Item type '" & mstrName & "' uses lifecycle " & mstrLifeCycleObjectId & ", which does not exist.")))
