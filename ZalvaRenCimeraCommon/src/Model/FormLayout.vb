@@ -8,6 +8,13 @@ Public Enum PreferredPositionEnum
     Bottom = 4
 End Enum
 
+''' <summary>Which sections and display items a subset takes.</summary>
+Public Enum eFDIFilterCriteria
+    All = 0
+    ''' <summary>Only those not hidden from lists.</summary>
+    ShownInLists = 1
+End Enum
+
 ''' <summary>How a position is agreed with the parent's layout. -1 (Inherit) marks an override record.</summary>
 Public Enum PositionNegotiationEnum
     Inherit = -1
@@ -204,6 +211,33 @@ Public Class FormSection
     End Property
 #End Region
 
+#Region " Expressions "
+    ''' <summary>Hidden on the item form when the hide expression holds for the item.</summary>
+    Public Function IsHideFromForm(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection) As Boolean
+        Return mstrHideFromDisplayItemExpressionString <> FieldRule.INHERIT AndAlso rzEvaluator.EvaluateBoolean(mstrHideFromDisplayItemExpressionString, rzFields)
+    End Function
+
+    Public Shared Function ValidateReadOnlyExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateMandatoryExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateHideFromDisplayItemExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Function ReadOnlyExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(rzItemType.CIFields, rzItemType.CIVFields), rzCache).ConvertToUserReadable(mstrReadOnlyExpressionString)
+    End Function
+
+    Public Function MandatoryExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(rzItemType.CIFields, rzItemType.CIVFields), rzCache).ConvertToUserReadable(mstrMandatoryExpressionString)
+    End Function
+#End Region
+
 #Region " Validation (empty string = valid) "
     Public Shared Function ValidateId(ByVal rstrID As String) As String
         If rstrID Is Nothing OrElse Not rstrID.StartsWith("TAB:", StringComparison.OrdinalIgnoreCase) OrElse rstrID.Length < 5 Then Return "A section ID must start with 'TAB:' and hold at least one more character."
@@ -212,6 +246,15 @@ Public Class FormSection
 
     Public Shared Function ValidateName(ByVal rstrName As String) As String
         Return FieldDef.ValidateName(rstrName)
+    End Function
+
+    ''' <summary>A name no other section of the form uses.</summary>
+    Public Shared Function ValidateName(ByVal rstrName As String, ByVal rstrSectionID As String, ByVal rzSections As FormSectionCollection) As String
+        Dim lstrMsg As String = ValidateName(rstrName)
+        If lstrMsg <> "" Then Return lstrMsg
+        Dim lzOther As FormSection = rzSections.FindByName(rstrName.Trim)
+        If lzOther IsNot Nothing AndAlso lzOther.ID <> rstrSectionID Then Return "Section '" & lzOther.ID & "' already has the name '" & rstrName.Trim & "'."
+        Return ""
     End Function
 
     Public Shared Function ValidateDescription(ByVal rstrDescription As String) As String
@@ -270,11 +313,11 @@ Public Class FormSectionCollection
         Return Nothing
     End Function
 
-    ''' <summary>The sections whose IDs are listed, in this collection's order.</summary>
-    Public Function GetSubset(ByVal rzIDs As KeyList) As FormSectionCollection
+    ''' <summary>The sections that meet the criteria, in order.</summary>
+    Public Function GetSubset(ByVal reCriteria As eFDIFilterCriteria) As FormSectionCollection
         Dim lzSubset As New FormSectionCollection
         For Each lzSection As FormSection In mzList
-            If rzIDs.Contains(lzSection.ID) Then lzSubset.Add(lzSection)
+            If reCriteria = eFDIFilterCriteria.All OrElse lzSection.HideFromLists <> FormDisplayItem.InheritableBoolean.Yes Then lzSubset.Add(lzSection)
         Next
         Return lzSubset
     End Function
@@ -606,6 +649,158 @@ Public Class FormDisplayItem
     End Property
 #End Region
 
+#Region " Control format "
+    ''' <summary>The options a valid-link display item's control format may hold.</summary>
+    Public Enum ControlFormatSettings_ValidLink
+        Sticky
+        ExcludeInFinalState
+        LinksCIObjectID
+        Ascending_Order
+        DoNot_Add
+        DoNot_Add_New
+        DoNot_Paste_Target
+        DoNot_Add_Or_Paste_Target
+        DoNot_Add_Remove_Or_Paste
+        OVERRIDE_ItemsInFinalsDisplay_Show
+        OVERRIDE_ItemsInFinalsDisplay_Hide
+        Do_Not_List_All_Items
+        List_All_Available_Items
+        ReportOther
+    End Enum
+
+    ''' <summary>The "name=value" settings a control format may hold (mostly plug-in class names).</summary>
+    Public Enum eControlFormatSettings_GetValue
+        PlugInClassName
+        EventPlugIn
+        PlugInRelatedItems
+        PlugInValidLink
+        Add_Items_List_Allowed
+        ValidLinksAllowed
+        PropertyGridClick
+    End Enum
+
+    ''' <summary>The control format split at commas, spaces, line breaks and bars.</summary>
+    Private Shared Function ControlFormatTokens(ByVal rstrControlFormat As String) As String()
+        Return If(rstrControlFormat, "").Split(New Char() {","c, " "c, ControlChars.Cr, ControlChars.Lf, "|"c}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+    Public Function ControlFormatSettings_IsOptionSet(ByVal reOption As ControlFormatSettings_ValidLink) As Boolean
+        For Each lstrToken As String In ControlFormatTokens(mstrControlFormat)
+            If String.Equals(lstrToken, reOption.ToString, StringComparison.OrdinalIgnoreCase) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>The value of a "name=value" setting, or "" when the format does not hold it.</summary>
+    Public Function ControlFormatSettings_GetValue(ByVal reSetting As eControlFormatSettings_GetValue) As String
+        For Each lstrToken As String In ControlFormatTokens(mstrControlFormat)
+            Dim lintEquals As Int32 = lstrToken.IndexOf("="c)
+            If lintEquals > 0 AndAlso String.Equals(lstrToken.Substring(0, lintEquals), reSetting.ToString, StringComparison.OrdinalIgnoreCase) Then
+                Return lstrToken.Substring(lintEquals + 1)
+            End If
+        Next
+        Return ""
+    End Function
+
+    Public Shared Function ControlFormatSettings_ValidateOption(ByVal rstrToken As String) As Boolean
+        Dim leOption As ControlFormatSettings_ValidLink
+        Return Not rstrToken.Contains("=") AndAlso [Enum].TryParse(rstrToken.Trim, True, leOption) AndAlso [Enum].IsDefined(GetType(ControlFormatSettings_ValidLink), leOption)
+    End Function
+
+    Public Shared Function ControlFormatSettings_ValidateGetValueSetting(ByVal rstrToken As String) As Boolean
+        Dim lintEquals As Int32 = rstrToken.IndexOf("="c)
+        If lintEquals <= 0 OrElse lintEquals = rstrToken.Length - 1 Then Return False
+        Dim leSetting As eControlFormatSettings_GetValue
+        Return [Enum].TryParse(rstrToken.Substring(0, lintEquals).Trim, True, leSetting) AndAlso [Enum].IsDefined(GetType(eControlFormatSettings_GetValue), leSetting)
+    End Function
+
+    ''' <summary>Empty when every part of a valid-link format is an option or setting and the valid link exists.</summary>
+    Public Shared Function ValidateControlFormat_ValidLink(ByVal rstrControlFormat As String, ByVal rzValidLinkKey As ValidLinkKey, ByVal rzCache As CacheBase) As String
+        If rzCache IsNot Nothing AndAlso Not rzCache.IsValidLink(rzValidLinkKey.Id) Then Return "Valid link " & rzValidLinkKey.Id & " does not exist."
+        For Each lstrToken As String In ControlFormatTokens(rstrControlFormat)
+            If Not ControlFormatSettings_ValidateOption(lstrToken) AndAlso Not ControlFormatSettings_ValidateGetValueSetting(lstrToken) Then
+                Return "Control Format value '" & lstrToken & "' is not a valid option or setting."
+            End If
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>Boolean fields take "[TrueText],[FalseText]"; other fields take any text.</summary>
+    Public Shared Function ValidateControlFormat_Field(ByVal rstrControlFormat As String, ByVal reType As FieldDef.FieldType) As String
+        If reType = FieldDef.FieldType.Boolean AndAlso If(rstrControlFormat, "").Split(","c).Length > 2 Then
+            Return "The control format of a Boolean field is ""TrueText,FalseText""."
+        End If
+        Return ""
+    End Function
+
+    ''' <summary>A custom action's format is "Button Text|Expression", with button text.</summary>
+    Public Shared Function ValidateControlFormat_CustomAction(ByVal rstrControlFormat As String) As String
+        Dim lastrParts() As String = If(rstrControlFormat, "").Split(New Char() {"|"c}, 2)
+        If lastrParts.Length <> 2 OrElse lastrParts(0).Trim = "" Then Return "Control Format for a custom action must be in the format ""Button Text|Expression""."
+        Return ""
+    End Function
+#End Region
+
+#Region " Validation (empty string = valid) "
+    Public Shared Function ValidateLabelText(ByVal rstrValue As String) As String
+        Return ValidateText(rstrValue, 100, "label")
+    End Function
+
+    Public Shared Function ValidateDisplayItemLabelText(ByVal rstrValue As String) As String
+        Return ValidateText(rstrValue, 100, "display label")
+    End Function
+
+    Public Shared Function ValidateHelpText(ByVal rstrValue As String) As String
+        Return ValidateText(rstrValue, 1000, "help text")
+    End Function
+
+    Private Shared Function ValidateText(ByVal rstrValue As String, ByVal rintMax As Int32, ByVal rstrWhat As String) As String
+        If rstrValue IsNot Nothing AndAlso rstrValue.Length > rintMax Then Return "The " & rstrWhat & " may be at most " & rintMax & " characters long."
+        Return ""
+    End Function
+
+    Public Shared Function ValidateControlHeight(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 1, 50, "control height (lines)")
+    End Function
+
+    Public Shared Function ValidateControlWidth(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 2000, "control width")
+    End Function
+
+    Public Shared Function ValidateLabelWidth(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 1000, "label width")
+    End Function
+
+    Public Shared Function ValidatePixelsBeforeLabel(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 1000, "space before the label")
+    End Function
+
+    Public Shared Function ValidatePixelsBeforeControl(ByVal rzValue As Object) As String
+        Return ValidateNumber(rzValue, 0, 1000, "space before the control")
+    End Function
+
+    Private Shared Function ValidateNumber(ByVal rzValue As Object, ByVal rintMin As Int32, ByVal rintMax As Int32, ByVal rstrWhat As String) As String
+        Dim lintValue As Int32
+        If Not Int32.TryParse(CStr(rzValue), lintValue) OrElse lintValue < rintMin OrElse lintValue > rintMax Then
+            Return "The " & rstrWhat & " must be a whole number from " & rintMin & " to " & rintMax & "."
+        End If
+        Return ""
+    End Function
+#End Region
+
+#Region " Expressions "
+    ''' <summary>Hidden on the item form when the hide expression holds for the item.</summary>
+    Public Function IsHideFromForm(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection) As Boolean
+        Return mstrHideFromDisplayItemExpressionString <> FieldRule.INHERIT AndAlso rzEvaluator.EvaluateBoolean(mstrHideFromDisplayItemExpressionString, rzFields)
+    End Function
+
+    ''' <summary>The expression must be well formed, name only known fields and not refer to the item it hides.</summary>
+    Public Shared Function ValidateHideFromDisplayItemExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        If rstrSelfID <> "" AndAlso If(rstrExpression, "").IndexOf("[" & rstrSelfID & "]", StringComparison.OrdinalIgnoreCase) >= 0 Then Return "The expression may not refer to the display item it hides."
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+#End Region
+
 #Region " Display item type "
     Public Shared Function GetDisplayItemType(ByVal rstrObjectID As String) As eFormDisplayItemType
         Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
@@ -644,6 +839,14 @@ Public Class FormDisplayItem
         Return New FormDisplayItem(Me.SerializeObject)
     End Function
 
+    Public Function XMLSerializeObject(ByVal rzSerializer As CimeraXMLSerializer) As Xml.XmlElement
+        Return rzSerializer.Serialize(Me.SerializeObject)
+    End Function
+
+    Public Function GetXMLFormattedString() As String
+        Return CimeraXMLSerializer.GetXMLFormattedString(XMLSerializeObject(New CimeraXMLSerializer).OuterXml)
+    End Function
+
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrSectionID, mstrObjectID, mintControlHeight, mintControlWidth,
                                     mstrLabelText, mstrDisplayItemLabelText, mstrHelpText, mePreferredPosition, mePositionNegotiation,
@@ -677,11 +880,12 @@ Public Class FormDisplayItemCollection
         Return Me.Item(rstrObjectID)
     End Function
 
-    ''' <summary>The display items placed in one section, in order.</summary>
-    Public Function GetSubset_InSection(ByVal rstrSectionID As String) As FormDisplayItemCollection
+    ''' <summary>The display items placed in one section that meet the criteria, in order.</summary>
+    Public Function GetSubset_InSection(ByVal rstrSectionID As String, ByVal reCriteria As eFDIFilterCriteria) As FormDisplayItemCollection
         Dim lzSubset As New FormDisplayItemCollection
         For Each lzItem As FormDisplayItem In mzList
-            If String.Equals(lzItem.SectionID, rstrSectionID, StringComparison.OrdinalIgnoreCase) Then lzSubset.Add(lzItem)
+            If Not String.Equals(lzItem.SectionID, rstrSectionID, StringComparison.OrdinalIgnoreCase) Then Continue For
+            If reCriteria = eFDIFilterCriteria.All OrElse lzItem.HideFromLists <> FormDisplayItem.InheritableBoolean.Yes Then lzSubset.Add(lzItem)
         Next
         Return lzSubset
     End Function
