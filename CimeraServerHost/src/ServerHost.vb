@@ -56,6 +56,11 @@ Public Class ServerHost
     ''' </summary>
     Public Function Start(ByRef rzErr As ErrorInfo) As Integer
         If rzErr Is Nothing Then rzErr = New ErrorInfo
+        If mblnUseWindowsAuthentication AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+            ' Mono's net.tcp has no Windows stream security: its channels would run unsecured.
+            Log("Windows authentication cannot be negotiated on Mono: users log on by userid and password")
+            mblnUseWindowsAuthentication = False
+        End If
         mzUpdateServer = New UpdateServer(False, mblnUseWindowsAuthentication)
         Dim eRC As Integer = mzUpdateServer.Start(rzErr)
         If eRC > RC_WARNING Then
