@@ -30,6 +30,7 @@ Public Module ServerProxy
         Try
             Dim zClient As TClient = CType(Activator.CreateInstance(GetType(TClient), GetBinding(rblnUseWindowsAuthentication, rblnStreamed), New EndpointAddress(rstrUri)), TClient)
             If rzCredentials IsNot Nothing Then zClient.ClientCredentials.Windows.ClientCredential = rzCredentials
+            If rblnUseWindowsAuthentication AndAlso NoWindowsStreamSecurity.IsNeeded Then zClient.Endpoint.Behaviors.Add(New NoWindowsStreamSecurity)
             rzProxy = CType(CObj(zClient), TContract)
             Return RC_OK
         Catch ex As Exception

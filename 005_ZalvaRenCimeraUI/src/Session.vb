@@ -673,7 +673,7 @@ Public Class Session
     Private Function ProcessCommonServerCallExceptions(ByVal rzServer As Object, rzEx As Exception, ByRef rzErr As ErrorInfo) As Integer
 
         Select Case True
-            Case TypeOf rzEx Is ServiceModel.EndpointNotFoundException
+            Case TypeOf rzEx Is ServiceModel.EndpointNotFoundException, TypeOf rzEx Is Net.Sockets.SocketException ' Mono: a refused connection
                 'Could not contact UpdateServer on "mstrServerName"
                 'Could not contact QueryServer on "mstrServerName"
 

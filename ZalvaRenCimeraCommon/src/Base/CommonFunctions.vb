@@ -34,7 +34,12 @@ Public Module CommonFunctions
 
     Public Sub AbortProxy(ByVal rzProxy As Object)
         Dim lzComm As ICommunicationObject = TryCast(rzProxy, ICommunicationObject)
-        If lzComm IsNot Nothing Then lzComm.Abort()
+        If lzComm Is Nothing Then Exit Sub
+        Try
+            lzComm.Abort()
+        Catch ex As Net.Sockets.SocketException
+            ' Mono's ClientBase connects a channel in order to abort it: a server that is gone has none.
+        End Try
     End Sub
 #End Region
 
