@@ -98,7 +98,7 @@ Public Class ServerHost
         mzSharedPorts.Clear()
         For Each lzHost As ServiceHost In mzHosts
             If lzHost.State = CommunicationState.Opened Then
-                lzHost.Close()
+                OnOwnThread(AddressOf lzHost.Close)
             Else
                 lzHost.Abort()
             End If
@@ -124,8 +124,27 @@ Public Class ServerHost
         lzBehavior.IncludeExceptionDetailInFaults = True
         lzHost.AddServiceEndpoint(rzContract, GetBinding(mblnUseWindowsAuthentication, rblnStreamed), New Uri(lstrUri), lzListenUri)
         mzHosts.Add(lzHost)
-        lzHost.Open()
+        OnOwnThread(AddressOf lzHost.Open)
         Log("Serving " & rzContract.Name & " at " & lstrUri)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's WCF leaves an ambient transaction scope on the thread that opens a service host, and
+    ''' a database connection opened later on that thread then fails; so hosts are opened and
+    ''' closed on a thread of their own.
+    ''' </summary>
+    Private Shared Sub OnOwnThread(ByVal rzAction As System.Action)
+        Dim lzError As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
+        Dim lzThread As New Threading.Thread(Sub()
+                                                 Try
+                                                     rzAction()
+                                                 Catch ex As Exception
+                                                     lzError = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
+                                                 End Try
+                                             End Sub)
+        lzThread.Start()
+        lzThread.Join()
+        If lzError IsNot Nothing Then lzError.Throw()
     End Sub
 
     Private Sub NotServed(ByVal rstrServer As String, ByVal rintPort As Integer, ByVal rstrPath As String)
