@@ -62,8 +62,8 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' An unsaved version copied from a version (or the current version of a stem), with its
-    ''' stem's links when asked for.
+    ''' An unsaved version copied from a version (or from a stem), in the initial status of its
+    ''' type's lifecycle, with the links of the item it was copied from when asked for.
     ''' </summary>
     Private Sub GetNewCIVersion(ByVal rzRequest As ServerRequest_GetNewCIVersion, ByVal rzErr As ErrorInfo)
         Dim lzFrom As CIObject = ReadableItem(rzRequest.FromCIObjID, rzErr)
@@ -72,6 +72,8 @@ Partial Public Class RequestProcessor
         Dim lzVersion As New CIVersion("", lzFrom.CIType, lstrStem, CopyFields(lzFrom))
         lzVersion.Fields.SetValue(CIObject.FLD_STEMID, lstrStem)
         lzVersion.CIVersionName = ""
+        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, lzFrom.CIType), ItemType)
+        If lzType IsNot Nothing Then lzVersion.Fields.SetValue(CIObject.FLD_STATUS, InitialStatusOf(lzType))
         rzRequest.NewCIVersion = lzVersion
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzFrom.ObjectID, Nothing, False)
     End Sub
@@ -124,6 +126,10 @@ Partial Public Class RequestProcessor
         End If
         If Not ServerStore.CacheObjectExists(mzManager, lzCI.CIType) Then
             rzErr.AddError(CimeraServerError.CIS060(lzCI.CIType))
+            Return
+        End If
+        If TypeOf lzCI Is CIVersion AndAlso Not TypeOf ServerStore.GetItem(mzManager, CType(lzCI, CIVersion).CIStem) Is CIStem Then
+            rzErr.AddError(CimeraServerError.CIS060(CType(lzCI, CIVersion).CIStem))
             Return
         End If
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eCreate, "create this item", rzErr) Then Return

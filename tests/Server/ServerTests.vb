@@ -200,6 +200,33 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub NewVersionIsCreatedUnderItsStemAndADuplicateVersionNameIsRefused()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Application", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0))
+        Update(lzToken, lzType, lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
+        Update(lzToken, lzNew, lzErr)
+        Assert.IsType(Of CIStem)(lzNew.NewCI)
+        Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
+        Assert.Equal(RC_OK, Update(lzToken, lzStem, lzErr))
+
+        For lintTry As Integer = 1 To 2
+            Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
+            Assert.Equal(RC_OK, Update(lzToken, lzNewVersion, lzErr))
+            lzNewVersion.NewCIVersion.CIVersionName = "1.0"
+            Dim lzVersionErr As New ErrorInfo
+            Dim lzVersion As New ServerRequest_CreateCI(lzNewVersion.NewCIVersion)
+            Update(lzToken, lzVersion, lzVersionErr)
+            If lintTry = 1 Then
+                Assert.Equal(lzStem.CICreated.ObjectID, CType(lzVersion.CICreated, CIVersion).CIStem)
+            Else
+                Assert.Equal("CIS045E", lzVersionErr.Errors(0).MessageID)
+            End If
+        Next
+    End Sub
+
+    <Fact>
     Public Sub FileUploadedToTheItemLibraryDownloadsAndOtherPathsAreRefused()
         Dim lzDbs As CimeraDbCollection = Nothing
         mzServer.GetDBList(lzDbs, "", New ErrorInfo)
