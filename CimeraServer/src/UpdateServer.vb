@@ -208,11 +208,13 @@ Public Class UpdateServer
         Try
             rzDBInfos = New CimeraDbCollection
             For Each lzManager As CimeraDBManager In DBManagers
-                If lzManager.Status = CimeraServiceStatus.RUNNING Then
-                    If String.IsNullOrEmpty(rstrWindowsUserID) OrElse ServerStore.FindUserSecurity(lzManager, UseridOf(rstrWindowsUserID)) IsNot Nothing Then
-                        rzDBInfos.Add(lzManager.CimeraDb)
+                SyncLock lzManager.SyncRoot
+                    If lzManager.Status = CimeraServiceStatus.RUNNING Then
+                        If String.IsNullOrEmpty(rstrWindowsUserID) OrElse ServerStore.FindUserSecurity(lzManager, UseridOf(rstrWindowsUserID)) IsNot Nothing Then
+                            rzDBInfos.Add(lzManager.CimeraDb)
+                        End If
                     End If
-                End If
+                End SyncLock
             Next
             Return RC_OK
         Catch ex As Exception
