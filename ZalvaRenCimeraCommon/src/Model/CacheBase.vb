@@ -217,15 +217,15 @@ Public Class CacheBase
 
     ''' <summary>Display item IDs: fields are FLD:, custom actions CA:, related-item lists RI:.</summary>
     Public Function IsField(ByVal rstrObjectID As String) As Boolean
-        Return FormDisplayItem.GetDisplayItemType(rstrObjectID) = FormDisplayItem.eFormDisplayItemType.Field
+        Return FormDisplayItem.DisplayItemTypeOf(rstrObjectID) = FormDisplayItem.DisplayItemType.Field
     End Function
 
     Public Function IsCustomAction(ByVal rstrObjectID As String) As Boolean
-        Return FormDisplayItem.GetDisplayItemType(rstrObjectID) = FormDisplayItem.eFormDisplayItemType.CustomAction
+        Return FormDisplayItem.DisplayItemTypeOf(rstrObjectID) = FormDisplayItem.DisplayItemType.CustomAction
     End Function
 
     Public Function IsRelatedItems(ByVal rstrObjectID As String) As Boolean
-        Return FormDisplayItem.GetDisplayItemType(rstrObjectID) = FormDisplayItem.eFormDisplayItemType.RelatedItems
+        Return FormDisplayItem.DisplayItemTypeOf(rstrObjectID) = FormDisplayItem.DisplayItemType.RelatedItems
     End Function
 #End Region
 

@@ -355,11 +355,13 @@ Public Class FormDisplayItem
         Right = 3
     End Enum
 
-    Public Enum eFormDisplayItemType
+    ''' <summary>What a display item shows, told by its ID's prefix.</summary>
+    Public Enum DisplayItemType
         Field
-        ValidLink
+        ValidLinkField
         CustomAction
         RelatedItems
+        Label
     End Enum
 
 #Region " Declarations "
@@ -802,35 +804,35 @@ Public Class FormDisplayItem
 #End Region
 
 #Region " Display item type "
-    Public Shared Function GetDisplayItemType(ByVal rstrObjectID As String) As eFormDisplayItemType
+    ''' <summary>VLK: valid link, CA: custom action, RI: related items, LBL: label; anything else a field.</summary>
+    Public Shared Function DisplayItemTypeOf(ByVal rstrObjectID As String) As DisplayItemType
         Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
-        If lstrID.StartsWith("VLK:") Then Return eFormDisplayItemType.ValidLink
-        If lstrID.StartsWith("CA:") Then Return eFormDisplayItemType.CustomAction
-        If lstrID.StartsWith("RI:") Then Return eFormDisplayItemType.RelatedItems
-        Return eFormDisplayItemType.Field
+        If lstrID.StartsWith("VLK:") Then Return DisplayItemType.ValidLinkField
+        If lstrID.StartsWith("CA:") Then Return DisplayItemType.CustomAction
+        If lstrID.StartsWith("RI:") Then Return DisplayItemType.RelatedItems
+        If lstrID.StartsWith("LBL:") Then Return DisplayItemType.Label
+        Return DisplayItemType.Field
     End Function
 
-    Public ReadOnly Property DisplayItemType() As eFormDisplayItemType
-        Get
-            Return GetDisplayItemType(mstrObjectID)
-        End Get
-    End Property
+    Public Function GetDisplayItemType() As DisplayItemType
+        Return DisplayItemTypeOf(mstrObjectID)
+    End Function
 
     Public ReadOnly Property DisplaysAField() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.Field
+            Return GetDisplayItemType() = DisplayItemType.Field
         End Get
     End Property
 
     Public ReadOnly Property DisplaysAValidLink() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.ValidLink
+            Return GetDisplayItemType() = DisplayItemType.ValidLinkField
         End Get
     End Property
 
     Public ReadOnly Property DisplaysACustomAction() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.CustomAction
+            Return GetDisplayItemType() = DisplayItemType.CustomAction
         End Get
     End Property
 #End Region
