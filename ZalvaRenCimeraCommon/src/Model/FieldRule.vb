@@ -167,12 +167,12 @@ Public Class FieldRule
         End Set
     End Property
 
-    Public Property ConditionalValues() As String
+    Public Property ConditionalValues() As ConditionalValueList
         Get
-            Return mstrConditionalValues
+            Return New ConditionalValueList(If(mstrConditionalValues = INHERIT, "", mstrConditionalValues), ChrW(3))
         End Get
-        Set(ByVal value As String)
-            mstrConditionalValues = value
+        Set(ByVal value As ConditionalValueList)
+            mstrConditionalValues = value.ToString
         End Set
     End Property
 
@@ -271,6 +271,16 @@ Public Class FieldRule
         Return Readable(mstrCrossFieldValidation, rzItemType, rzCache)
     End Function
 
+    Public Function ConditionalValuesUserReadable(ByVal rzItemType As ItemType, Optional ByVal rzCache As CacheBase = Nothing) As ConditionalValueList
+        Return New ConditionalValueList(Readable(ConditionalValues.ToString, rzItemType, rzCache), ChrW(3))
+    End Function
+
+    ''' <summary>The expression on one line: line breaks and tabs (as typed in a multi-line box) become spaces.</summary>
+    Public Shared Function ConvertExpressionToInfragisticsTolerantString(ByVal rstrExpression As String) As String
+        If rstrExpression Is Nothing Then Return ""
+        Return rstrExpression.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace(vbTab, " ").Trim
+    End Function
+
     Public Function ThresholdsUserReadable(ByVal rzItemType As ItemType, Optional ByVal rzCache As CacheBase = Nothing) As ItemThresholds
         Return New ItemThresholds(Readable(mzThresholds.ToString, rzItemType, rzCache), ChrW(3))
     End Function
@@ -341,6 +351,57 @@ Public Class FieldRuleCollection
             lzClone.Add(lzRule.Clone)
         Next
         Return lzClone
+    End Function
+
+End Class
+
+''' <summary>
+''' The values a field takes under conditions: each entry is "condition|value", the entries
+''' separated by a delimiter character. The first entry whose condition holds gives the value.
+''' </summary>
+Public Class ConditionalValueList
+
+    Private mzEntries As New List(Of KeyValuePair(Of String, String))
+    Private mstrDelimiter As String
+
+    Public Sub New(ByVal rstrValues As String, ByVal rstrDelimiter As String)
+        mstrDelimiter = rstrDelimiter
+        If String.IsNullOrEmpty(rstrValues) Then Return
+        For Each lstrEntry As String In rstrValues.Split(New String() {rstrDelimiter}, StringSplitOptions.RemoveEmptyEntries)
+            Dim lintBar As Int32 = lstrEntry.LastIndexOf("|"c)
+            If lintBar > 0 Then mzEntries.Add(New KeyValuePair(Of String, String)(lstrEntry.Substring(0, lintBar), lstrEntry.Substring(lintBar + 1)))
+        Next
+    End Sub
+
+    Public ReadOnly Property Count() As Int32
+        Get
+            Return mzEntries.Count
+        End Get
+    End Property
+
+    ''' <summary>The value of the first entry whose condition holds for the item, or Nothing.</summary>
+    Public Function GetValue(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFields As FieldDataCollection) As String
+        For Each lzEntry As KeyValuePair(Of String, String) In mzEntries
+            If rzEvaluator.EvaluateBoolean(lzEntry.Key, rzFields) Then Return lzEntry.Value
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>One entry a line: "condition: value".</summary>
+    Public Function ToStringCRLF() As String
+        Dim lzLines As New List(Of String)
+        For Each lzEntry As KeyValuePair(Of String, String) In mzEntries
+            lzLines.Add(lzEntry.Key & ": " & lzEntry.Value)
+        Next
+        Return String.Join(vbCrLf, lzLines)
+    End Function
+
+    Public Overrides Function ToString() As String
+        Dim lzParts As New List(Of String)
+        For Each lzEntry As KeyValuePair(Of String, String) In mzEntries
+            lzParts.Add(lzEntry.Key & "|" & lzEntry.Value)
+        Next
+        Return String.Join(mstrDelimiter, lzParts)
     End Function
 
 End Class

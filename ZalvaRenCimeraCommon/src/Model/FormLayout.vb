@@ -803,6 +803,31 @@ Public Class FormDisplayItem
     End Function
 #End Region
 
+    ''' <summary>
+    ''' A field value as HTML for the printable item view: booleans in the display item's own words
+    ''' ("TrueText,FalseText" control format) or Yes/No, user and group IDs as names, dates in the
+    ''' local short form, text encoded with its line breaks kept.
+    ''' </summary>
+    Public Function GetFormattedHTML(ByVal reType As FieldDef.FieldType, ByVal rstrValue As String, ByVal rzCache As CacheBase) As String
+        Dim lstrText As String = If(rstrValue, "")
+        Dim ldtm As Date
+        Select Case reType
+            Case FieldDef.FieldType.Boolean
+                Dim lastrWords() As String = If(mstrControlFormat = "" OrElse mstrControlFormat = FieldRule.INHERIT, "Yes,No", mstrControlFormat & ",No").Split(","c)
+                Dim lbln As Boolean
+                If Boolean.TryParse(lstrText, lbln) Then lstrText = If(lbln, lastrWords(0), lastrWords(1))
+            Case FieldDef.FieldType.User, FieldDef.FieldType.Group, FieldDef.FieldType.LinkTypeUser, FieldDef.FieldType.LinkTypeGroup
+                If rzCache IsNot Nothing Then lstrText = rzCache.ToString(lstrText)
+            Case FieldDef.FieldType.Date
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString
+            Case FieldDef.FieldType.Time
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortTimeString
+            Case FieldDef.FieldType.DateTime
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString & " " & ldtm.ToShortTimeString
+        End Select
+        Return Net.WebUtility.HtmlEncode(lstrText).Replace(vbCrLf, "<br>").Replace(vbLf, "<br>")
+    End Function
+
 #Region " Display item type "
     ''' <summary>VLK: valid link, CA: custom action, RI: related items, LBL: label; anything else a field.</summary>
     Public Shared Function DisplayItemTypeOf(ByVal rstrObjectID As String) As DisplayItemType
