@@ -140,6 +140,15 @@ Public Class CommonModelTests
             Assert.Equal(lstrText, lzRead.SerializeObject.ToString)
             Assert.False(lzRead.IsChanged(lzObject))
         Next
+        Dim lzAll As New CacheObjects
+        lzAll.Add(lzCache.GetCachedObject("TYP:C"))
+        Dim lzFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        Using lzStream As New IO.MemoryStream
+            lzFormatter.Serialize(lzStream, lzAll)
+            lzStream.Position = 0
+            Dim lzBack As CacheObjects = CType(lzFormatter.Deserialize(lzStream), CacheObjects)
+            Assert.Equal(lzAll.SerializeObject.ToString, lzBack.SerializeObject.ToString)
+        End Using
     End Sub
 
     <Fact>
