@@ -42,6 +42,7 @@ Public Class CQLTests
         Assert.Equal({"FLD:A$CICREATED", "2026-12-14"}, {lzCreated.FieldID, lzCreated.Values(0)})
         Assert.Equal(QueryCondition.QueryOperator.GreaterThan, lzCreated.Operator)
         Assert.Equal("CI:1", Run("FIND server WHERE name like 'svr%' AND created>soweek"))
+        Assert.Equal("CI:1,CI:3", Run("FIND server WHERE created >= '15/12/2026'"))
     End Sub
 
     <Fact>

@@ -112,7 +112,8 @@ End Class
 
 ''' <summary>
 ''' A test of one field against values. The values are text (IDs, names, numbers or dates in
-''' yyyy-MM-dd HH:mm:ss). A field that holds an object ID also matches on that object's name.
+''' yyyy-MM-dd HH:mm:ss). A field that holds an object ID also matches on that object's name, and a
+''' group/user value (GRP:1/USR:2) on group-name/user-name.
 ''' Slots: 0 FieldID, 1 operator, 2 NOT, 3.. values.
 ''' </summary>
 <Serializable()>
@@ -202,8 +203,9 @@ Public Class QueryCondition
         For Each lstrHeld As String In rzHeld
             Dim lzForms As New List(Of String) From {lstrHeld}
             If rzResolver IsNot Nothing Then
-                Dim lstrName As String = rzResolver.GetObjectName(lstrHeld)
-                If lstrName IsNot Nothing AndAlso lstrName <> "" AndAlso lstrName <> lstrHeld Then lzForms.Add(lstrName)
+                ' A group/user value (GRP:1/USR:2) is also named part by part: Admins/Ann Smith.
+                Dim lstrName As String = String.Join("/", lstrHeld.Split("/"c).Select(Function(lstrPart) If(rzResolver.GetObjectName(lstrPart), lstrPart)))
+                If lstrName <> "" AndAlso lstrName <> lstrHeld Then lzForms.Add(lstrName)
             End If
             For Each lstrForm As String In lzForms
                 For Each lstrValue As String In Values

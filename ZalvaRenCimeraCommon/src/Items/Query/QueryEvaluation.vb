@@ -27,7 +27,7 @@ End Interface
 ''' </summary>
 Public NotInheritable Class QueryValueComparer
 
-    Private Shared ReadOnly mzDateFormats As String() = {"yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm", "yyyy-MM-dd", "yyyy-MM-ddTHH:mm:ss", "yyyy-MM-ddTHH:mm:ss.fffffff", "dd/MM/yyyy HH:mm:ss", "dd/MM/yyyy HH:mm", "dd/MM/yyyy"}
+    Private Shared ReadOnly mzDateFormats As String() = {"yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm", "yyyy-MM-dd", "yyyy-MM-ddTHH:mm:ss", "yyyy-MM-ddTHH:mm:ss.fffffff", "d/M/yyyy H:mm:ss", "d/M/yyyy H:mm", "d/M/yyyy h:mmtt", "d/M/yyyy", "d-M-yyyy H:mm", "d-M-yyyy"}
 
     Private Sub New()
     End Sub
