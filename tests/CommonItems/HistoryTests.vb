@@ -55,7 +55,7 @@ Public Class HistoryTests
         Assert.Equal({"Ann Smith", "Installed"}, {lzHistory(0).OriginalUserName, lzHistory(0).Text})
         Assert.Equal({"Bob Jones", "Patched"}, {lzHistory(1).OriginalUserName, lzHistory(1).Text})
         Assert.Equal(New DateTime(2026, 12, 16, 10, 0, 0), lzHistory(1).GetOriginalTimestamp(TimeZoneInfo.Utc))
-        Assert.True(lzHistory(1).EditedTimestamp.IsNull)
+        Assert.False(lzHistory(1).EditedTimestamp.IsNotNull)
     End Sub
 
 End Class

@@ -244,3 +244,15 @@ Public Class HistoryEntryListChanges
     End Function
 
 End Class
+
+''' <summary>
+''' The history display asks whether an entry's edited time is set.
+''' </summary>
+Public Module HistoryTimestampExtensions
+
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function IsNotNull(ByVal rzTimestamp As CimeraDateTime) As Boolean
+        Return rzTimestamp IsNot Nothing AndAlso Not rzTimestamp.IsNull
+    End Function
+
+End Module
