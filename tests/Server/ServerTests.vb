@@ -269,3 +269,11 @@ Public Class ServerTests
     End Class
 
 End Class
+
+''' <summary>
+''' Tests that start the in-process servers share their settings and databases, so they run one
+''' at a time and apart from the other tests. Such tests carry Collection("CimeraServer").
+''' </summary>
+<CollectionDefinition("CimeraServer", DisableParallelization:=True)>
+Public Class CimeraServerCollection
+End Class
