@@ -142,6 +142,7 @@ Partial Public Class RequestProcessor
             ServerStore.SaveUserSecurity(mzManager, CType(rzObject, User), rstrPasswordKey)
         End If
         ServerStore.SaveCacheObject(mzManager, rzObject)
+        mzItemTypes = Nothing
         ServerStore.SaveMemberPrivileges(mzManager, rzObject.ObjectID, rzPrivileges)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Create, rzObject.ObjectID, rzObject.Name, mzReason)
     End Sub
@@ -165,6 +166,7 @@ Partial Public Class RequestProcessor
             ServerStore.SaveUserSecurity(mzManager, CType(rzObject, User), Nothing)
         End If
         ServerStore.SaveCacheObject(mzManager, rzObject)
+        mzItemTypes = Nothing
         ServerStore.SaveMemberPrivileges(mzManager, rzObject.ObjectID, rzPrivileges)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Update, rzObject.ObjectID, rzObject.Name, mzReason)
     End Sub
@@ -188,6 +190,7 @@ Partial Public Class RequestProcessor
             Return
         End If
         ServerStore.DeleteCacheObject(mzManager, rstrObjectID)
+        mzItemTypes = Nothing
         mzManager.Execute("DELETE FROM UserSecurity WHERE UserObjectID = @p0", rstrObjectID)
         mzManager.Execute("DELETE FROM StoredObjects WHERE Kind = 'MemberPrivileges' AND OwnerObjectID = @p0", rstrObjectID)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Delete, rstrObjectID, lzObject.Name, mzReason)

@@ -38,7 +38,7 @@ Partial Public Class RequestProcessor
     ''' initial status of the type's lifecycle.
     ''' </summary>
     Private Sub GetNewCI(ByVal rzRequest As ServerRequest_GetNewCI, ByVal rzErr As ErrorInfo)
-        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, rzRequest.TypeObjID), ItemType)
+        Dim lzType As ItemType = ItemTypeOf(rzRequest.TypeObjID)
         If lzType Is Nothing Then
             rzErr.AddError(CimeraServerError.CIS060(rzRequest.TypeObjID))
             Return
@@ -72,7 +72,7 @@ Partial Public Class RequestProcessor
         Dim lzVersion As New CIVersion("", lzFrom.CIType, lstrStem, CopyFields(lzFrom))
         lzVersion.Fields.SetValue(CIObject.FLD_STEMID, lstrStem)
         lzVersion.CIVersionName = ""
-        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, lzFrom.CIType), ItemType)
+        Dim lzType As ItemType = ItemTypeOf(lzFrom.CIType)
         If lzType IsNot Nothing Then lzVersion.Fields.SetValue(CIObject.FLD_STATUS, InitialStatusOf(lzType))
         rzRequest.NewCIVersion = lzVersion
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzFrom.ObjectID, Nothing, False)
@@ -260,7 +260,7 @@ Partial Public Class RequestProcessor
     ''' administrator may take any transition the lifecycle knows); otherwise CIS061.
     ''' </summary>
     Private Function IsTransitionAllowed(ByVal rzCI As CIObject, ByVal rstrFrom As String, ByVal rstrTo As String, ByVal rzErr As ErrorInfo) As Boolean
-        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, rzCI.CIType), ItemType)
+        Dim lzType As ItemType = ItemTypeOf(rzCI.CIType)
         Dim lzLifeCycle As LifeCycle = If(lzType Is Nothing, Nothing, TryCast(ServerStore.GetCacheObject(mzManager, If(lzType.LifeCycleObjectId, "")), LifeCycle))
         If lzLifeCycle Is Nothing OrElse lzLifeCycle.IsTransitionAllowed(rstrFrom, rstrTo, mzSession.IsAdministrator) Then Return True
         rzErr.AddError(CimeraServerError.CIS061(rzCI.ObjectID, "its lifecycle does not lead from " & rstrFrom & " to " & rstrTo))
@@ -268,9 +268,40 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' Marks every field's value as the stored one.
+    ''' The item type as built with all it inherits; Nothing for an unknown type. The types are
+    ''' read once a batch, and again after the batch changes a cache object.
     ''' </summary>
-    Private Shared Sub Settle(ByVal rzCI As CIObject)
+    Private Function ItemTypeOf(ByVal rstrTypeID As String) As ItemType
+        If mzItemTypes Is Nothing Then
+            mzItemTypes = New ItemTypes
+            For Each lzType As ItemType In ServerStore.GetCacheObjectsOfClass(Of ItemType)(mzManager)
+                mzItemTypes.Add(lzType)
+            Next
+        End If
+        If Not mzItemTypes.Exists(If(rstrTypeID, "")) Then Return Nothing
+        Return mzItemTypes(rstrTypeID)
+    End Function
+
+    ''' <summary>
+    ''' Gives the item its object spec from its type's format; a version's follows its stem's.
+    ''' </summary>
+    Private Sub SetObjectSpec(ByVal rzCI As CIObject)
+        Dim lzType As ItemType = ItemTypeOf(rzCI.CIType)
+        If lzType Is Nothing Then Return
+        Dim lstrStemSpec As String = ""
+        If TypeOf rzCI Is CIVersion Then
+            Dim lzStem As CIObject = ServerStore.GetItem(mzManager, CType(rzCI, CIVersion).CIStem)
+            If lzStem IsNot Nothing Then lstrStemSpec = lzStem.ToString
+        End If
+        rzCI.SetObjectSpec(lzType, lstrStemSpec)
+    End Sub
+
+    ''' <summary>
+    ''' Makes the item ready to store: its object spec, and every field's value marked as the
+    ''' stored one.
+    ''' </summary>
+    Private Sub Settle(ByVal rzCI As CIObject)
+        SetObjectSpec(rzCI)
         For Each lzField As FieldData In rzCI.Fields
             lzField.OriginalValue = lzField.Value
         Next
@@ -371,7 +402,7 @@ Partial Public Class RequestProcessor
     Private Sub GetObjectSpec(ByVal rzRequest As ServerRequest_GetObjectSpec, ByVal rzErr As ErrorInfo)
         Dim lzCI As CIObject = ReadableItem(rzRequest.ObjectID, rzErr)
         If lzCI Is Nothing Then Return
-        rzRequest.ObjectSpec = New ObjectSpec(lzCI.ObjectID, lzCI.CIType, lzCI.ObjType, lzCI.CIStatus, lzCI.ToString)
+        rzRequest.ObjectSpec = lzCI.ToObjectSpec
     End Sub
 
     Private Sub GetCILink(ByVal rzRequest As ServerRequest_GetCILink, ByVal rzErr As ErrorInfo)

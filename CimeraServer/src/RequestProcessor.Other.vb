@@ -39,14 +39,15 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' Stores again each item of the type (stems and non-versionable items, versions, or both)
-    ''' so that what the server keeps of it follows the type's current definition, and returns
-    ''' them so that the client's copies follow too.
+    ''' Gives each item of the type (stems and non-versionable items, versions, or both) the
+    ''' object spec of the type's current format, and returns them so that the client's cache
+    ''' follows. Items are taken in ID order, so stems (CIS:) come before their versions (CIV:).
     ''' </summary>
     Private Sub RefreshItemsOfType(ByVal rzRequest As ServerRequest_UpdateObjectSpecForItemsOfItemType, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator("refresh the items of a type", rzRequest.ItemTypeObjId, rzErr) Then Return
         For Each lzCI As CIObject In ServerStore.GetItems(mzManager, New KeyList(rzRequest.ItemTypeObjId))
             If If(TypeOf lzCI Is CIVersion, rzRequest.UpdateCIV, rzRequest.UpdateCIorStem) Then
+                SetObjectSpec(lzCI)
                 ServerStore.SaveItem(mzManager, lzCI)
                 mzObjectBucket.AddIfNotPresent(lzCI)
             End If

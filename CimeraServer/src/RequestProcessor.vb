@@ -17,6 +17,7 @@ Partial Public Class RequestProcessor
     Private mzObjectBucket As LiveObjects
     Private mzReadPermitted As ReadPermittedBucketsAndItemTypes
     Private mblnUpdateServer As Boolean
+    Private mzItemTypes As ItemTypes
 #End Region
 
     Public Sub New(ByVal rzSession As ServerSession)

@@ -227,6 +227,23 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub ObjectSpecsFollowTheFormatOfTheirTypeWhenRefreshed()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzItem As CIObject = NewItem(lzToken, "web01", lzErr)
+        Dim lzCache As CacheObjects = Nothing
+        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Dim lzType As ItemType = lzCache.OfType(Of ItemType).First(Function(rzType) rzType.ObjectID = "TYP:SERVER")
+        lzType.CIObjectSpecFormat = "Server [FLD:A$CINAME]"
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCacheObject(lzType), lzErr))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateObjectSpecForItemsOfItemType("TYP:SERVER", True, True), lzErr))
+
+        Dim lzSpec As New ServerRequest_GetObjectSpec(lzItem.ObjectID)
+        Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
+        Assert.Equal("Server web01", lzSpec.ObjectSpec.ToString)
+    End Sub
+
+    <Fact>
     Public Sub FileUploadedToTheItemLibraryDownloadsAndOtherPathsAreRefused()
         Dim lzDbs As CimeraDbCollection = Nothing
         mzServer.GetDBList(lzDbs, "", New ErrorInfo)
