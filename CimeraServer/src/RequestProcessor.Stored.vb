@@ -24,6 +24,13 @@ Partial Public Class RequestProcessor
                 End If
             Case TypeOf rzRequest Is ServerRequest_GetVisiblePublishableItems
                 Dim lzRequest As ServerRequest_GetVisiblePublishableItems = CType(rzRequest, ServerRequest_GetVisiblePublishableItems)
+                ' Only an administrator may look with another user's eyes; others are members of
+                ' the groups they name only when the server knows them as members.
+                If Not mzSession.IsAdministrator Then
+                    lzRequest.UserObjId = mzSession.UserObjectID
+                    Dim lzMemberOf As KeyList = ServerStore.GetMemberPrivileges(mzManager, mzSession.UserObjectID).GroupMemberships.GetGroups
+                    lzRequest.GroupIds = New KeyList(If(lzRequest.GroupIds, New KeyList).Where(Function(rstrGroup) lzMemberOf.Contains(rstrGroup)))
+                End If
                 lzRequest.PublishableItems = New PublishableItemCollection
                 For Each lzItem As PublishableItem In PublishableItemsOf(lzRequest.Types)
                     If lzItem.IsVisibleToUser(lzRequest.UserObjId, If(lzRequest.GroupIds, New KeyList)) Then lzRequest.PublishableItems.Add(lzItem)
@@ -87,30 +94,35 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' The owner and administrators see every publishable item; others those published to them.
+    ''' Administrators and those who may save a publishable item see it; others see those
+    ''' published to them.
     ''' </summary>
     Private Function CanSee(ByVal rzItem As PublishableItem) As Boolean
-        If mzSession.IsAdministrator OrElse rzItem.PublishingOptions.Owner = mzSession.UserObjectID Then Return True
+        If CanPublishAs(rzItem.PublishingOptions.Owner) Then Return True
         Return rzItem.IsVisibleToUser(mzSession.UserObjectID, ServerStore.GetMemberPrivileges(mzManager, mzSession.UserObjectID).GroupMemberships.GetGroups)
     End Function
 
     ''' <summary>
-    ''' Saves a publishable item. A new one belongs to the user who saves it (or, saved by an
-    ''' administrator, to the owner it names); only its owner or an administrator may change it,
-    ''' others must save it as a new item (CIS003).
+    ''' Saves a publishable item. Its owner is a user (a private item) or a group (a public
+    ''' one); the user may save it for themselves, or for a group in which they hold the
+    ''' publisher role, and an administrator for anyone. An item the user may not save keeps its
+    ''' stored form, and the user must save it as a new one (CIS003).
     ''' </summary>
     Private Sub SavePublishableItem(ByVal rzItem As PublishableItem, ByVal rblnNew As Boolean, ByVal rzErr As ErrorInfo)
         Dim lstrOwner As String = rzItem.PublishingOptions.Owner
         If rblnNew Then
-            If lstrOwner <> mzSession.UserObjectID AndAlso Not CheckAdministrator("save an item for another user", lstrOwner, rzErr) Then Return
+            If Not CanPublishAs(lstrOwner) Then
+                rzErr.AddError(CimeraServerError.CIS050("publish for " & lstrOwner, lstrOwner))
+                Return
+            End If
             rzItem.SetObjectID(ServerStore.NewObjectID(mzManager, "QRY"))
         Else
-            lstrOwner = ServerStore.GetStoredObjectOwner(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rzItem.ObjectID)
-            If lstrOwner Is Nothing Then
+            Dim lstrStoredOwner As String = ServerStore.GetStoredObjectOwner(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rzItem.ObjectID)
+            If lstrStoredOwner Is Nothing Then
                 rzErr.AddError(CimeraServerError.CIS060(rzItem.ObjectID))
                 Return
             End If
-            If lstrOwner <> mzSession.UserObjectID AndAlso Not mzSession.IsAdministrator Then
+            If Not CanPublishAs(lstrStoredOwner) OrElse Not CanPublishAs(lstrOwner) Then
                 rzErr.AddError(CimeraServerError.CIS003(rzItem.ObjectID))
                 Return
             End If
@@ -119,11 +131,16 @@ Partial Public Class RequestProcessor
         ServerStore.LogActivity(mzManager, mzSession, If(rblnNew, Activity.ActivityType.Create, Activity.ActivityType.Update), rzItem.ObjectID, rzItem.PublishingOptions.Name, mzReason)
     End Sub
 
+    Private Function CanPublishAs(ByVal rstrOwner As String) As Boolean
+        If mzSession.IsAdministrator OrElse rstrOwner = mzSession.UserObjectID Then Return True
+        Return ServerStore.GetMemberPrivileges(mzManager, mzSession.UserObjectID).GroupMemberships.HasRole(rstrOwner, "ROL:$PUBLISHER")
+    End Function
+
     Private Sub DeletePublishableItem(ByVal rstrObjectID As String, ByVal rzErr As ErrorInfo)
         Dim lstrOwner As String = ServerStore.GetStoredObjectOwner(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rstrObjectID)
         If lstrOwner Is Nothing Then
             rzErr.AddError(CimeraServerError.CIS060(rstrObjectID))
-        ElseIf lstrOwner <> mzSession.UserObjectID AndAlso Not mzSession.IsAdministrator Then
+        ElseIf Not CanPublishAs(lstrOwner) Then
             rzErr.AddError(CimeraServerError.CIS050("delete another user's item", rstrObjectID))
         Else
             DeleteStored(ServerStore.KIND_PUBLISHABLEITEM, rstrObjectID, rzErr)

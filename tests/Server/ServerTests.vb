@@ -71,6 +71,15 @@ Public Class ServerTests
         Return lzCreate.CICreated
     End Function
 
+    ''' <summary>
+    ''' Creates the user JOE (password pw, no administration) and logs him on.
+    ''' </summary>
+    Private Function NewUser(ByVal rzAdmin As SecurityToken, ByVal rzErr As ErrorInfo) As SecurityToken
+        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Update(rzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", rzAdmin.SessionKey), rzErr)
+        Return Logon("joe", "pw", rzErr)
+    End Function
+
     <Fact>
     Public Sub StarterAdministratorLogsOnAndWrongPasswordIsRefused()
         Dim lzErr As New ErrorInfo
@@ -140,9 +149,7 @@ Public Class ServerTests
         Dim lzErr As New ErrorInfo
         Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
         Dim lzItem As CIObject = NewItem(lzAdmin, "gamma", lzErr)
-        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
-        Assert.Equal(RC_OK, Update(lzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", lzAdmin.SessionKey), lzErr))
-        Dim lzJoe As SecurityToken = Logon("joe", "pw", lzErr)
+        Dim lzJoe As SecurityToken = NewUser(lzAdmin, lzErr)
         Assert.Equal(RC_OK, lzErr.RC)
 
         Dim lzRefused As New ErrorInfo
@@ -241,6 +248,23 @@ Public Class ServerTests
         Dim lzSpec As New ServerRequest_GetObjectSpec(lzItem.ObjectID)
         Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
         Assert.Equal("Server web01", lzSpec.ObjectSpec.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub QueryOfAnotherUserIsHiddenAndMustBeSavedAsNew()
+        Dim lzErr As New ErrorInfo
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzJoe As SecurityToken = NewUser(lzAdmin, lzErr)
+        Dim lzQuery As New UserQuery(New PublishingOptions("Mine", "", "", "USR:ADMIN", Nothing), UserQuery.QueryType.cql, "FIND Server", "", "", UserQuery.ViewType.Grid, Nothing)
+        Dim lzCreate As New ServerRequest_CreatePublishableItem(lzQuery)
+        Assert.Equal(RC_OK, Update(lzAdmin, lzCreate, lzErr))
+
+        Dim lzSaveAs As New ErrorInfo
+        Update(lzJoe, New ServerRequest_UpdatePublishableItem(lzCreate.PublishableItem), lzSaveAs)
+        Assert.Equal("CIS003E", lzSaveAs.Errors(0).MessageID)
+        Dim lzVisible As New ServerRequest_GetVisiblePublishableItems(PublishableItemTypeFlags.All, "USR:JOE", New KeyList)
+        Assert.Equal(RC_OK, Query(lzJoe, lzVisible, lzErr))
+        Assert.Equal(0, lzVisible.PublishableItems.Count)
     End Sub
 
     <Fact>
