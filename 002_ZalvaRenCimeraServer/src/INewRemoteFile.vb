@@ -3,6 +3,7 @@ Imports System.ServiceModel.Web
 
 <ServiceContract(Namespace:="http://zalvaren.com")>
 Public Interface INewRemoteFile
+	Inherits IDisposable
 
 	''' <summary>
 	''' This operation is not one-way, so each chunk call waits for the service to reply.

@@ -3,6 +3,7 @@ Imports System.ServiceModel.Web
 
 <ServiceContract(Namespace:="http://zalvaren.com")>
 Public Interface IReadOnlyRemoteFile
+	Inherits IDisposable
 
 	<OperationContract()>
 	Function GetChunk(ByVal rintChunkSize As Integer) As Byte()

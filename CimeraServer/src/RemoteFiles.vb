@@ -5,7 +5,7 @@ Imports System.IO
 ''' The file stays open until the last chunk has been read or the object is disposed.
 ''' </summary>
 Public Class ReadOnlyRemoteFile
-    Implements IReadOnlyRemoteFile, IDisposable
+    Implements IReadOnlyRemoteFile
 
     Private mzInfo As FileInfo
     Private mzStream As FileStream
@@ -75,7 +75,18 @@ Public Class NewRemoteFileWriter
 
     Public Sub Save() Implements INewRemoteFile.Save
         mzStream.Dispose()
+        mzStream = Nothing
         File.Move(mstrTempPath, mstrPath)
+    End Sub
+
+    ''' <summary>
+    ''' Ends the transfer; the chunks of a file never saved are thrown away.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If mzStream Is Nothing Then Return
+        mzStream.Dispose()
+        mzStream = Nothing
+        File.Delete(mstrTempPath)
     End Sub
 
 End Class
