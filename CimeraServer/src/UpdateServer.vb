@@ -5,8 +5,10 @@ Imports ZalvaRen.Cimera.Common
 ''' The update server: starts the databases listed in CimeraDB.config, logs users on by
 ''' challenge and response, serves the metadata cache and processes batches of update requests,
 ''' each batch in one transaction. In LOCAL mode the session holds it in-process; the query and
-''' file servers reach the same databases and sessions through the shared members.
+''' file servers reach the same databases and sessions through the shared members. A host serves
+''' one instance to every caller at once (what it shares, it locks itself).
 ''' </summary>
+<ServiceModel.ServiceBehavior(InstanceContextMode:=ServiceModel.InstanceContextMode.Single, ConcurrencyMode:=ServiceModel.ConcurrencyMode.Multiple)>
 Public Class UpdateServer
     Implements IUpdateServer
 
