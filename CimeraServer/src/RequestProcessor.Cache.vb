@@ -172,7 +172,8 @@ Partial Public Class RequestProcessor
     End Sub
 
     ''' <summary>
-    ''' Deletes a cache object; the system's own objects and the user's own account stay.
+    ''' Deletes a cache object; the system's own objects, the user's own account and an item type
+    ''' or bucket that items use stay.
     ''' </summary>
     Private Sub DeleteCacheObject(ByVal rstrObjectID As String, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator("delete this object", rstrObjectID, rzErr) Then Return
@@ -187,6 +188,11 @@ Partial Public Class RequestProcessor
         End If
         If rstrObjectID = mzSession.UserObjectID Then
             rzErr.AddError(CimeraServerError.CIS061(rstrObjectID, "it is your own account"))
+            Return
+        End If
+        Dim lintUses As Integer = CInt(mzManager.ReadRows("SELECT COUNT(*) FROM Items WHERE ItemType = @p0 OR Bucket = @p0", rstrObjectID)(0)(0))
+        If lintUses > 0 Then
+            rzErr.AddError(CimeraServerError.CIS061(rstrObjectID, lintUses & " items use it"))
             Return
         End If
         ServerStore.DeleteCacheObject(mzManager, rstrObjectID)

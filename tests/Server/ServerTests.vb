@@ -101,8 +101,8 @@ Public Class ServerTests
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
         Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Disk", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0))
         Assert.Equal(RC_OK, Update(lzToken, lzType, lzErr))
-        Dim lzCache As CacheObjects = Nothing
-        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Dim lzCache As CacheObjects = Nothing, lintLevel As Integer
+        mzServer.GetEntireCache("CIMERA", lzCache, lintLevel, lzErr)
         Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.Name = "Disk")
         Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.ObjectID = ItemType.ROOT)
 
@@ -138,7 +138,14 @@ Public Class ServerTests
         Assert.Equal("alpha", lzChange.OldValue)
         Assert.Equal("beta", lzChange.NewValue)
 
+        Dim lzInUse As New ErrorInfo
+        Update(lzToken, New ServerRequest_DeleteCacheObject(lzType.NewCacheObject.ObjectID), lzInUse)
+        Assert.Equal("CIS061E", lzInUse.Errors(0).MessageID)
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCI(lstrID), lzErr))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCacheObject(lzType.NewCacheObject.ObjectID), lzErr))
+        Dim lzChanged As CacheObjects = Nothing, lstrDeleted As String = Nothing
+        mzServer.GetCacheUpdates("CIMERA", lzChanged, lstrDeleted, lintLevel, lzErr)
+        Assert.Contains(lzType.NewCacheObject.ObjectID, New KeyList(lstrDeleted))
         Dim lzGone As New ErrorInfo
         Assert.True(Query(lzToken, New ServerRequest_GetReadOnlyCI(lstrID, ge_CIDetail.Summary), lzGone) > RC_WARNING)
         Assert.Equal("CIS060E", lzGone.Errors(0).MessageID)
