@@ -296,6 +296,16 @@ Public Class NonVersionableCI
         MyBase.New(rstrObjectID, rstrCIType, rzFields)
     End Sub
 
+    ''' <summary>
+    ''' A new item, not yet saved.
+    ''' </summary>
+    Public Sub New(ByVal rstrCIType As String, ByVal rstrCIName As String, ByVal rstrCIStatus As String, ByVal rstrCIBucket As String)
+        MyBase.New("", rstrCIType, Nothing)
+        Fields.SetValue(FLD_NAME, rstrCIName)
+        Fields.SetValue(FLD_STATUS, rstrCIStatus)
+        Fields.SetValue(FLD_BUCKET, rstrCIBucket)
+    End Sub
+
     Public Sub New(ByVal rzSO As SerializedObject)
         MyBase.New(rzSO)
     End Sub
@@ -324,6 +334,15 @@ Public Class CIStem
 
     Public Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, Optional ByVal rzFields As FieldDataCollection = Nothing)
         MyBase.New(rstrObjectID, rstrCIType, rzFields)
+    End Sub
+
+    ''' <summary>
+    ''' A new stem, not yet saved.
+    ''' </summary>
+    Public Sub New(ByVal rstrCIType As String, ByVal rstrCIName As String, ByVal rstrCIBucket As String)
+        MyBase.New("", rstrCIType, Nothing)
+        Fields.SetValue(FLD_NAME, rstrCIName)
+        Fields.SetValue(FLD_BUCKET, rstrCIBucket)
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
@@ -355,6 +374,15 @@ Public Class CIVersion
     Public Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, ByVal rstrCIStem As String, Optional ByVal rzFields As FieldDataCollection = Nothing)
         MyBase.New(rstrObjectID, rstrCIType, rzFields)
         Fields.SetValue(FLD_STEMID, rstrCIStem)
+    End Sub
+
+    ''' <summary>
+    ''' A new version of a stem, not yet saved.
+    ''' </summary>
+    Public Sub New(ByVal rzStem As ObjectSpec, ByVal rstrCIType As String, ByVal rstrCIStatus As String, ByVal rstrCIVersionName As String)
+        Me.New("", rstrCIType, rzStem.ObjectID)
+        Fields.SetValue(FLD_STATUS, rstrCIStatus)
+        Fields.SetValue(FLD_VERSIONNAME, rstrCIVersionName)
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
