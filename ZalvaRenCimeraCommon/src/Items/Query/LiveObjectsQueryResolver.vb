@@ -9,6 +9,8 @@ Public Class LiveObjectsQueryResolver
 
     Private ReadOnly mzItems As New Dictionary(Of String, IQueryTarget)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly mzLinks As New List(Of CILink)
+    ' The IDs each object links to, by object ID and valid link key ("CI:1|VLK:3:F").
+    Private ReadOnly mzLinked As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly mzNameOf As Func(Of String, String)
     Private ReadOnly mzFinalStatuses As HashSet(Of String)
 
@@ -27,6 +29,10 @@ Public Class LiveObjectsQueryResolver
                 Next
             Next
         Next
+        For Each lzLink As CILink In mzLinks
+            AddLinked(lzLink.SourceObjectID, lzLink.ValidLinkKey, lzLink.TargetObjectID)
+            AddLinked(lzLink.TargetObjectID, ReverseKey(lzLink.ValidLinkKey), lzLink.SourceObjectID)
+        Next
         mzNameOf = rzNameOf
         mzFinalStatuses = New HashSet(Of String)(If(rzFinalStatusIDs, New String() {}), StringComparer.OrdinalIgnoreCase)
     End Sub
@@ -43,17 +49,19 @@ Public Class LiveObjectsQueryResolver
     ''' VLK:n:B.
     ''' </summary>
     Public Function GetLinkedObjectIDs(ByVal rstrObjectID As String, ByVal rstrValidLinkKey As String) As IList(Of String) Implements IQueryResolver.GetLinkedObjectIDs
-        Dim lzIDs As New List(Of String)
-        Dim lstrReverse As String = ReverseKey(rstrValidLinkKey)
-        For Each lzLink As CILink In mzLinks
-            If String.Equals(lzLink.ValidLinkKey, rstrValidLinkKey, StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(lzLink.SourceObjectID, rstrObjectID, StringComparison.OrdinalIgnoreCase) Then
-                lzIDs.Add(lzLink.TargetObjectID)
-            ElseIf String.Equals(lzLink.ValidLinkKey, lstrReverse, StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(lzLink.TargetObjectID, rstrObjectID, StringComparison.OrdinalIgnoreCase) Then
-                lzIDs.Add(lzLink.SourceObjectID)
-            End If
-        Next
-        Return lzIDs
+        Dim lzIDs As List(Of String) = Nothing
+        If mzLinked.TryGetValue(rstrObjectID & "|" & rstrValidLinkKey, lzIDs) Then Return lzIDs.AsReadOnly
+        Return New List(Of String)
     End Function
+
+    Private Sub AddLinked(ByVal rstrFrom As String, ByVal rstrValidLinkKey As String, ByVal rstrTo As String)
+        Dim lzIDs As List(Of String) = Nothing
+        If Not mzLinked.TryGetValue(rstrFrom & "|" & rstrValidLinkKey, lzIDs) Then
+            lzIDs = New List(Of String)
+            mzLinked.Add(rstrFrom & "|" & rstrValidLinkKey, lzIDs)
+        End If
+        lzIDs.Add(rstrTo)
+    End Sub
 
     Public Shared Function ReverseKey(ByVal rstrValidLinkKey As String) As String
         Return New ValidLinkKey(rstrValidLinkKey).ToReverseKey.ToString
