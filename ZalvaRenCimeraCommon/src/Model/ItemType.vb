@@ -26,33 +26,30 @@ Public Class ThresholdColours
 End Class
 
 ''' <summary>
-''' The colour thresholds of an item type, field or section: each entry is a condition with the
-''' back and fore colour (ARGB) shown while it holds, written "condition|back|fore" and the entries
-''' separated by a delimiter character.
+''' Colour thresholds of an item type, field or section: one entry a line, written
+''' "condition | back colour | fore colour" (a colour is a name such as Red, "#RRGGBB" or a
+''' number; the fore colour may be left out). Stored with the entries separated by a delimiter
+''' character.
 ''' </summary>
 <Serializable()>
 Public Class ItemThresholds
 
-    Public Class Threshold
-        Public Condition As String
-        Public BackColour As Color
-        Public ForeColour As Color
-    End Class
+    Private mzEntries As New List(Of String)
+    Private mstrDelimiter As String = ChrW(3)
 
-    Private mzEntries As New List(Of Threshold)
-    Private mstrDelimiter As String
+    Public Sub New()
+    End Sub
 
     Public Sub New(ByVal rstrThresholds As String, ByVal rstrDelimiter As String)
         mstrDelimiter = rstrDelimiter
-        If String.IsNullOrEmpty(rstrThresholds) Then Return
-        For Each lstrEntry As String In rstrThresholds.Split(New String() {rstrDelimiter}, StringSplitOptions.RemoveEmptyEntries)
-            Dim lastrParts() As String = lstrEntry.Split("|"c)
-            If lastrParts.Length = 3 Then Add(lastrParts(0), Color.FromArgb(CInt(lastrParts(1))), Color.FromArgb(CInt(lastrParts(2))))
-        Next
+        If Not String.IsNullOrEmpty(rstrThresholds) Then Add(rstrThresholds.Split(New String() {rstrDelimiter}, StringSplitOptions.None))
     End Sub
 
-    Public Sub Add(ByVal rstrCondition As String, ByVal rzBackColour As Color, ByVal rzForeColour As Color)
-        mzEntries.Add(New Threshold With {.Condition = rstrCondition, .BackColour = rzBackColour, .ForeColour = rzForeColour})
+    ''' <summary>Adds the lines that hold anything but blanks.</summary>
+    Public Sub Add(ByVal rastrLines() As String)
+        For Each lstrLine As String In rastrLines
+            If lstrLine IsNot Nothing AndAlso lstrLine.Trim <> "" Then mzEntries.Add(lstrLine.Trim)
+        Next
     End Sub
 
     Public ReadOnly Property Count() As Int32
@@ -61,45 +58,72 @@ Public Class ItemThresholds
         End Get
     End Property
 
-    ''' <summary>Empty when every entry has a condition, else the reason.</summary>
-    Public Function ValidateThresholds() As String
-        For Each lzEntry As Threshold In mzEntries
-            If lzEntry.Condition Is Nothing OrElse lzEntry.Condition.Trim = "" Then Return "Every threshold needs a condition."
+    ''' <summary>Splits an entry into condition and colours; False when it is not in the entry form.</summary>
+    Private Shared Function ParseEntry(ByVal rstrEntry As String, ByRef rstrCondition As String, ByRef rzBack As Color, ByRef rzFore As Color) As Boolean
+        Dim lastrParts() As String = rstrEntry.Split("|"c)
+        If lastrParts.Length < 2 OrElse lastrParts.Length > 3 OrElse lastrParts(0).Trim = "" Then Return False
+        rstrCondition = lastrParts(0).Trim
+        rzFore = Color.Empty
+        Return ParseColour(lastrParts(1), rzBack) AndAlso (lastrParts.Length = 2 OrElse ParseColour(lastrParts(2), rzFore))
+    End Function
+
+    Private Shared Function ParseColour(ByVal rstrText As String, ByRef rzColour As Color) As Boolean
+        Dim lstrText As String = rstrText.Trim
+        Dim lint As Int32
+        If lstrText = "" Then
+            rzColour = Color.Empty
+        ElseIf lstrText.StartsWith("#") AndAlso lstrText.Length = 7 AndAlso Int32.TryParse(lstrText.Substring(1), Globalization.NumberStyles.HexNumber, Nothing, lint) Then
+            rzColour = Color.FromArgb(255, Color.FromArgb(lint))
+        ElseIf Int32.TryParse(lstrText, lint) Then
+            rzColour = Color.FromArgb(lint)
+        Else
+            rzColour = Color.FromName(lstrText)
+            If Not rzColour.IsKnownColor Then Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>Empty when every entry is in the entry form, names real colours and has a sound condition.</summary>
+    Public Function ValidateThresholds(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        For Each lstrEntry As String In mzEntries
+            Dim lstrCondition As String = "", lzBack As Color, lzFore As Color
+            If Not ParseEntry(lstrEntry, lstrCondition, lzBack, lzFore) Then Return "'" & lstrEntry & "' is not ""condition | back colour | fore colour"" with known colours."
+            Dim lstrMsg As String = rzEvaluator.Validate(StateFree(lstrCondition, "FALSE", "FALSE"), rzFieldDefs)
+            If lstrMsg <> "" Then Return lstrMsg
         Next
         Return ""
     End Function
 
+    Private Shared Function StateFree(ByVal rstrCondition As String, ByVal rstrReadOnly As String, ByVal rstrMandatory As String) As String
+        Dim lstrResult As String = Text.RegularExpressions.Regex.Replace(rstrCondition, "\[\$READONLY\$\]", rstrReadOnly, Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Return Text.RegularExpressions.Regex.Replace(lstrResult, "\[\$MANDATORY\$\]", rstrMandatory, Text.RegularExpressions.RegexOptions.IgnoreCase)
+    End Function
+
     ''' <summary>
-    ''' The colours of the first threshold whose condition holds for the item, or none. A condition
-    ''' may use [$READONLY$] and [$MANDATORY$] for the state of the field.
+    ''' The colours of the first entry whose condition holds for the item, or none. A condition may
+    ''' use [$READONLY$] and [$MANDATORY$] for the state of the field.
     ''' </summary>
     Public Function GetColours(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDef As FieldDef, ByVal rzFieldDefs As FieldDefCollection,
                                ByVal rzFields As FieldDataCollection, ByVal rblnReadOnlyConditional As Boolean, ByVal rblnReadOnlySecurity As Boolean,
                                ByVal rblnReadOnlyDisplay As Boolean, ByVal rblnMandatory As Boolean) As ThresholdColours
         Dim lstrReadOnly As String = If(rblnReadOnlyConditional OrElse rblnReadOnlySecurity OrElse rblnReadOnlyDisplay, "TRUE", "FALSE")
-        For Each lzEntry As Threshold In mzEntries
-            Dim lstrCondition As String = Text.RegularExpressions.Regex.Replace(lzEntry.Condition, "\[\$READONLY\$\]", lstrReadOnly, Text.RegularExpressions.RegexOptions.IgnoreCase)
-            lstrCondition = Text.RegularExpressions.Regex.Replace(lstrCondition, "\[\$MANDATORY\$\]", If(rblnMandatory, "TRUE", "FALSE"), Text.RegularExpressions.RegexOptions.IgnoreCase)
-            If rzEvaluator.EvaluateBoolean(lstrCondition, rzFields) Then Return New ThresholdColours(lzEntry.BackColour, lzEntry.ForeColour)
+        For Each lstrEntry As String In mzEntries
+            Dim lstrCondition As String = "", lzBack As Color, lzFore As Color
+            If ParseEntry(lstrEntry, lstrCondition, lzBack, lzFore) AndAlso
+               rzEvaluator.EvaluateBoolean(StateFree(lstrCondition, lstrReadOnly, If(rblnMandatory, "TRUE", "FALSE")), rzFields) Then
+                Return New ThresholdColours(lzBack, lzFore)
+            End If
         Next
         Return New ThresholdColours(Color.Empty, Color.Empty)
     End Function
 
-    ''' <summary>One threshold a line: "condition: back colour / fore colour".</summary>
+    ''' <summary>One entry a line, as the editors show them.</summary>
     Public Function ToStringCRLF() As String
-        Dim lzLines As New List(Of String)
-        For Each lzEntry As Threshold In mzEntries
-            lzLines.Add(lzEntry.Condition & ": " & lzEntry.BackColour.Name & " / " & lzEntry.ForeColour.Name)
-        Next
-        Return String.Join(vbCrLf, lzLines)
+        Return String.Join(vbCrLf, mzEntries)
     End Function
 
     Public Overrides Function ToString() As String
-        Dim lzParts As New List(Of String)
-        For Each lzEntry As Threshold In mzEntries
-            lzParts.Add(lzEntry.Condition & "|" & lzEntry.BackColour.ToArgb & "|" & lzEntry.ForeColour.ToArgb)
-        Next
-        Return String.Join(mstrDelimiter, lzParts)
+        Return String.Join(mstrDelimiter, mzEntries)
     End Function
 
 End Class
@@ -575,7 +599,7 @@ Public Class ItemType
 
     ''' <summary>The thresholds with the object IDs in their conditions replaced by names.</summary>
     Public Function ThresholdsUserReadable(ByVal rzCache As CacheBase) As String
-        Return rzCache.ResolveObjectReferences(mzThresholds.ToString.Replace(ChrW(3), "; "))
+        Return New ReferenceResolver(ItemTypes.MergeFields(mzCIFields, mzCIVFields), rzCache).ConvertToUserReadable(mzThresholds.ToString.Replace(ChrW(3), "; "))
     End Function
 
     Public Shared Function ValidateItemObjectSpec(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
