@@ -32,7 +32,11 @@ Public Class FieldDef
         AdvancedFind = 21
     End Enum
 
-    ''' <summary>The storage format, named by the character that follows "FLD:" in a field ID.</summary>
+    ''' <summary>
+    ''' The storage format, told by the character after "FLD:" in a field ID: A text, M multi-line
+    ''' text, F float, I integer, D date/time, B boolean, O object reference, T attachments,
+    ''' H history, L selection list.
+    ''' </summary>
     Public Enum FieldFormat
         sText = 0
         MultiLineText = 1
@@ -46,7 +50,7 @@ Public Class FieldDef
         lSelectionList = 9
     End Enum
 
-    Private Const mcstrFormatChars As String = "SMFIDBRAHL"
+    Private Const mcstrFormatChars As String = "AMFIDBOTHL"
     Public Const MaxNameLength As Int32 = 50
     Public Const MaxDescriptionLength As Int32 = 255
     Public Const MaxTextLength As Int32 = 4000
@@ -288,12 +292,12 @@ Public Class FieldDef
             Case FieldType.Numeric, FieldType.Currency, FieldType.Percentage, FieldType.Measurement : Return "F"
             Case FieldType.Date, FieldType.Time, FieldType.DateTime : Return "D"
             Case FieldType.Boolean : Return "B"
-            Case FieldType.User, FieldType.Group, FieldType.LinkTypeUser, FieldType.LinkTypeGroup, FieldType.CIObject : Return "R"
-            Case FieldType.FileAttachments : Return "A"
+            Case FieldType.User, FieldType.Group, FieldType.LinkTypeUser, FieldType.LinkTypeGroup, FieldType.CIObject : Return "O"
+            Case FieldType.FileAttachments : Return "T"
             Case FieldType.History : Return "H"
             Case FieldType.StandardSelectionList, FieldType.UserSelectionList, FieldType.CalculatedSelectionList, FieldType.BooleanOR : Return "L"
         End Select
-        Return "S"
+        Return "A"
     End Function
 
     ''' <summary>The format character is the one after "FLD:"; an ID without one is plain text.</summary>
@@ -303,9 +307,9 @@ Public Class FieldDef
         Return If(lintPos < 0, FieldFormat.sText, CType(lintPos, FieldFormat))
     End Function
 
-    ''' <summary>System fields are held by the server on every item ("FLD:$..." IDs).</summary>
+    ''' <summary>System fields are kept by the server on every item: "$" follows the format character (FLD:A$CINAME).</summary>
     Public Shared Function IsSystemField(ByVal rstrFieldID As String) As Boolean
-        Return rstrFieldID IsNot Nothing AndAlso rstrFieldID.StartsWith("FLD:$", StringComparison.OrdinalIgnoreCase)
+        Return rstrFieldID IsNot Nothing AndAlso rstrFieldID.Length > 5 AndAlso rstrFieldID.StartsWith("FLD:", StringComparison.OrdinalIgnoreCase) AndAlso rstrFieldID(5) = "$"c
     End Function
 #End Region
 
@@ -381,7 +385,7 @@ Public Class FieldDef
     Public Function ValidateFieldValue(ByVal rstrValue As String, ByVal rzCache As CacheBase) As String
         If rstrValue Is Nothing OrElse rstrValue = "" Then Return ""
         Select Case GetFieldFormatCharFromFieldType(meType)
-            Case "S", "M"
+            Case "A", "M"
                 If mintTextLength > 0 AndAlso rstrValue.Length > mintTextLength Then Return "'" & mstrName & "' may be at most " & mintTextLength & " characters long."
             Case "F"
                 Dim ldbl As Double
@@ -396,7 +400,7 @@ Public Class FieldDef
                 If Not Boolean.TryParse(rstrValue, lbln) Then Return "'" & mstrName & "' must be True or False."
             Case "L"
                 If meType = FieldType.StandardSelectionList AndAlso Not GetRangeSelectionList.Contains(rstrValue) Then Return "'" & rstrValue & "' is not one of the values of '" & mstrName & "'."
-            Case "R"
+            Case "O"
                 If rzCache IsNot Nothing AndAlso (meType = FieldType.User OrElse meType = FieldType.LinkTypeUser) AndAlso Not rzCache.IsUser(rstrValue) Then Return "'" & rstrValue & "' is not a user."
                 If rzCache IsNot Nothing AndAlso (meType = FieldType.Group OrElse meType = FieldType.LinkTypeGroup) AndAlso Not rzCache.IsGroup(rstrValue) Then Return "'" & rstrValue & "' is not a group."
         End Select
