@@ -301,7 +301,7 @@ Public Class ItemType
         mzCIVFieldRules = New FieldRuleCollection(rzSO.GetSO(21))
         mzCIVSections = New FormSectionCollection(rzSO.GetSO(22))
         mzCIVDisplayItems = New FormDisplayItemCollection(rzSO.GetSO(23))
-        mzReasonRules = New ReasonRules(rzSO.GetSO(24))
+        If Not rzSO.IsNull(24) Then mzReasonRules = New ReasonRules(rzSO.GetSO(24))
     End Sub
 
     Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
