@@ -146,7 +146,7 @@ Partial Public Class RequestProcessor
         Dim lzActivity As New Activity(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, Activity.ActivityType.Create, lzNew.ObjectID, lzNew.ToString)
         Dim lzAction As New Action(lzActivity.ID, lzActivity.DateTime, Action.ActionType.Create, lzNew.ObjectID, lzNew.ToString, "", "", "", "")
         For Each lzField As FieldData In lzNew.Fields
-            If Not String.IsNullOrEmpty(lzField.Value) Then lzAction.FieldActions.Add(New FieldAction(lzField.FieldObjectID, lzField.FieldObjectID, "", lzField.Value))
+            If Not String.IsNullOrEmpty(lzField.Value) Then lzAction.FieldActions.Add(New FieldAction(lzField.FieldObjectID, FieldNameOf(lzNew, lzField.FieldObjectID), "", lzField.Value))
         Next
         lzActivity.Actions.Add(lzAction)
         If Not SaveLinkChanges(lzNew, lzActivity, rzErr) Then Return
@@ -191,7 +191,7 @@ Partial Public Class RequestProcessor
         If IsDuplicateName(lzStored, rzErr) Then Return
         If Not rblnSilent Then lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
 
-        Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Nothing)
+        Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Function(rstrFieldID) FieldNameOf(lzStored, rstrFieldID))
         If Not SaveLinkChanges(lzChanged, lzActivity, rzErr) Then Return
         Settle(lzStored)
         ServerStore.SaveItem(mzManager, lzStored)
@@ -245,7 +245,7 @@ Partial Public Class RequestProcessor
         If Not IsTransitionAllowed(lzStored, rzRequest.FromState, rzRequest.ToState, rzErr) Then Return
         lzStored.Fields.SetValue(CIObject.FLD_STATUS, rzRequest.ToState)
         lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
-        Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Nothing)
+        Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Function(rstrFieldID) FieldNameOf(lzStored, rstrFieldID))
         lzActivity.Type = Activity.ActivityType.PromoteCI
         Settle(lzStored)
         ServerStore.SaveItem(mzManager, lzStored)
@@ -280,6 +280,18 @@ Partial Public Class RequestProcessor
         End If
         If Not mzItemTypes.Exists(If(rstrTypeID, "")) Then Return Nothing
         Return mzItemTypes(rstrTypeID)
+    End Function
+
+    ''' <summary>
+    ''' The name the item's type gives a field (a version's fields are those of the versions);
+    ''' the field's ID when the type does not define it.
+    ''' </summary>
+    Private Function FieldNameOf(ByVal rzCI As CIObject, ByVal rstrFieldID As String) As String
+        Dim lzType As ItemType = ItemTypeOf(rzCI.CIType)
+        If lzType Is Nothing Then Return rstrFieldID
+        Dim lzField As FieldDef = If(TypeOf rzCI Is CIVersion, lzType.CIVFields, lzType.CIFields)(rstrFieldID)
+        If lzField Is Nothing AndAlso TypeOf rzCI Is CIVersion Then lzField = lzType.CIFields(rstrFieldID)
+        Return If(lzField Is Nothing, rstrFieldID, lzField.Name)
     End Function
 
     ''' <summary>

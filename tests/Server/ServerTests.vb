@@ -135,6 +135,7 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
         Assert.Equal(2, lzHistory.Results.Count)
         Dim lzChange As FieldAction = lzHistory.Results(2).Actions(0).FieldActions(0)
+        Assert.Equal("Name", lzChange.FieldName)
         Assert.Equal("alpha", lzChange.OldValue)
         Assert.Equal("beta", lzChange.NewValue)
 
