@@ -75,7 +75,7 @@ Partial Public Class RequestProcessor
         Dim lzType As ItemType = ItemTypeOf(lzFrom.CIType)
         If lzType IsNot Nothing Then lzVersion.Fields.SetValue(CIObject.FLD_STATUS, InitialStatusOf(lzType))
         rzRequest.NewCIVersion = lzVersion
-        If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzFrom.ObjectID, Nothing, False)
+        If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzFrom, Nothing, False, Nothing)
     End Sub
 
     Private Sub GetNewCopiedCI(ByVal rzRequest As ServerRequest_GetNewCopiedCI, ByVal rzErr As ErrorInfo)
@@ -353,7 +353,7 @@ Partial Public Class RequestProcessor
         ServerStore.LockItem(mzManager, lzCI.ObjectID, mzSession)
         AttachLinkSets(lzCI)
         rzRequest.CI = lzCI
-        If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzCI.ObjectID, Nothing, rzRequest.IgnoreLinkedItemsInFinalState)
+        If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzCI, Nothing, rzRequest.IgnoreLinkedItemsInFinalState, Nothing)
     End Sub
 
     Private Sub GetReadOnlyCI(ByVal rzRequest As ServerRequest_GetReadOnlyCI, ByVal rzErr As ErrorInfo)
@@ -362,7 +362,7 @@ Partial Public Class RequestProcessor
         AttachLinkSets(lzCI)
         rzRequest.CI = lzCI
         If rzRequest.LinkedItemsRequired Then
-            rzRequest.LinkedItems = LinkedItemsOf(lzCI.ObjectID, rzRequest.TYP_VLK_DisplayLinkedItemsTrue, rzRequest.IgnoreLinkedItemsInFinalState)
+            rzRequest.LinkedItems = LinkedItemsOf(lzCI, rzRequest.TYP_VLK_DisplayLinkedItemsTrue, rzRequest.IgnoreLinkedItemsInFinalState, rzRequest.TYP_VLK_IgnoreLinkedItemsInFinalState)
         End If
     End Sub
 
@@ -389,17 +389,22 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' The links of an item and the readable items at their other ends; only links of the given
-    ''' valid link keys when some are given, and no items in a final status when asked.
+    ''' The links of an item and the readable items at their other ends. A link counts by its
+    ''' valid link key as seen from the item, paired with the item's type ("TYP:x/VLK:y:F"): when
+    ''' display pairs are given, only links of those pairs; when items in a final status are to
+    ''' be left out, those at the end of the given pairs (or of every link when none are given).
     ''' </summary>
-    Private Function LinkedItemsOf(ByVal rstrObjectID As String, ByVal rzValidLinkKeys As KeyList, ByVal rblnIgnoreFinal As Boolean) As LiveObjects
+    Private Function LinkedItemsOf(ByVal rzCI As CIObject, ByVal rzDisplayPairs As KeyList, ByVal rblnIgnoreFinal As Boolean, ByVal rzIgnorePairs As KeyList) As LiveObjects
         Dim lzLinked As New LiveObjects
         Dim lzFinal As KeyList = FinalStatusIDs()
-        For Each lzLink As CILink In ServerStore.GetLinks(mzManager, rstrObjectID)
-            If rzValidLinkKeys Is Nothing OrElse rzValidLinkKeys.Count = 0 OrElse rzValidLinkKeys.Contains(lzLink.ValidLinkKey) Then
-                Dim lstrOther As String = If(lzLink.SourceObjectID = rstrObjectID, lzLink.TargetObjectID, lzLink.SourceObjectID)
-                Dim lzOther As CIObject = ServerStore.GetItem(mzManager, lstrOther)
-                If lzOther IsNot Nothing AndAlso CanRead(lzOther) AndAlso Not (rblnIgnoreFinal AndAlso lzFinal.Contains(lzOther.CIStatus)) Then
+        For Each lzLink As CILink In ServerStore.GetLinks(mzManager, rzCI.ObjectID)
+            Dim lzKey As New ValidLinkKey(lzLink.ValidLinkKey)
+            If lzLink.SourceObjectID <> rzCI.ObjectID Then lzKey = lzKey.ToReverseKey
+            Dim lstrPair As String = rzCI.CIType & "/" & lzKey.ToString
+            If rzDisplayPairs Is Nothing OrElse rzDisplayPairs.Count = 0 OrElse rzDisplayPairs.Contains(lstrPair) Then
+                Dim lzOther As CIObject = ServerStore.GetItem(mzManager, If(lzLink.SourceObjectID = rzCI.ObjectID, lzLink.TargetObjectID, lzLink.SourceObjectID))
+                Dim lblnHide As Boolean = rblnIgnoreFinal AndAlso (rzIgnorePairs Is Nothing OrElse rzIgnorePairs.Count = 0 OrElse rzIgnorePairs.Contains(lstrPair))
+                If lzOther IsNot Nothing AndAlso CanRead(lzOther) AndAlso Not (lblnHide AndAlso lzFinal.Contains(lzOther.CIStatus)) Then
                     lzLinked.AddIfNotPresent(lzLink)
                     lzLinked.AddIfNotPresent(lzOther)
                 End If

@@ -183,9 +183,10 @@ Public Class ServerTests
         lzHost.LinkSets(lzKey).CILinks.Add(New CILink("", ge_CILinkDetail.Standard, lzKey, lzHost.ObjectID, lzDisk.ObjectID, "", ""))
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzHost), lzErr))
 
-        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full)
+        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full, True)
         Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr))
         Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
+        Assert.True(lzRead.LinkedItems.Exists(lzHost.ObjectID))
 
         Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_SECONDARYOBJID2, QueryCondition.QueryOperator.Equals, lzDisk.ObjectID)))
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
