@@ -93,6 +93,16 @@ Public Class ServerTests
         Dim lzUnknown As New ErrorInfo
         Assert.Null(Logon("NOBODY", "admin", lzUnknown))
         Assert.Equal("CIS041E", lzUnknown.Errors(0).MessageID)
+
+        ' The Windows account logs on as the Cimera user of the same userid, with the key SSPI.
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzWindowsUser As New User("", Environment.UserName.ToUpper, "", "", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Update(lzAdmin, New ServerRequest_CreateUser(lzWindowsUser, New MemberPrivileges, "unused", lzAdmin.SessionKey), lzErr)
+        Dim lstrSessionID As String = "", lzDb As CimeraDb = Nothing, lzUser As User = Nothing, lzPrivs As MemberPrivileges = Nothing
+        Dim lzRead As ReadPermittedBucketsAndItemTypes = Nothing, lzStatus As CimeraStatus = Nothing
+        Assert.Equal(RC_OK, mzServer.Security_LogonAuthenticatedUser("CIMERA", lstrSessionID, lzDb, lzUser, lzPrivs, lzRead, lzStatus, lzErr))
+        Assert.Equal(Environment.UserName.ToUpper, lzUser.Userid)
+        Assert.Equal(RC_OK, Query(New SecurityToken(lstrSessionID, "SSPI"), New ServerRequest_GetSecProfiles, lzErr))
     End Sub
 
     <Fact>
