@@ -86,6 +86,8 @@ Public Class CimeraDBManager
                 If lblnCreate Then Directory.CreateDirectory(Path.GetDirectoryName(lstrFile))
                 mzConnection = New SqliteConnection("Data Source=" & lstrFile)
                 mzConnection.Open()
+                ' Another process (a second client in LOCAL mode) may hold the file for a moment.
+                Execute("PRAGMA busy_timeout = 30000")
                 If lblnCreate Then CreateDatabase(rzErr)
                 If Not String.IsNullOrEmpty(ItemLibraryDir) Then Directory.CreateDirectory(ItemLibraryDir)
                 meStatus = CimeraServiceStatus.RUNNING
