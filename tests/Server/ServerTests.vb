@@ -300,6 +300,32 @@ Public Class ServerTests
         Assert.Throws(Of UnauthorizedAccessException)(Function() New FileDownloadServer().DownloadFile(New DownloadRequest(Path.Combine(mstrDir, "CimeraDB.config"))))
     End Sub
 
+    ''' <summary>
+    ''' A database of CimeraDB.config that cannot be served (here the installer's Access form) is
+    ''' a warning; the others are served.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseThatCannotStartIsLeftOutWithAWarning()
+        mzServer.Stop(New ErrorInfo)
+        CimeraServerSettings.ServerDir = Path.Combine(mstrDir, "second")
+        Directory.CreateDirectory(CimeraServerSettings.ServerDir)
+        File.WriteAllText(CimeraServerSettings.ConfigFilePath, "<Databases>" &
+            "<Database ID=""OLD"" DBType=""JET"" ConnectionType=""OLEDB"" ConnectionString=""Provider=Microsoft.Jet.OLEDB.4.0; Data Source=old.mdb"" ItemLibrary=""old"" />" &
+            "<Database ID=""NEW"" DBType=""SQLite"" ConnectionString=""Data Source=new.db"" ItemLibrary=""library"" /></Databases>")
+        Dim lzServer As New UpdateServer(True, False)
+        Dim lzErr As New ErrorInfo
+        Try
+            Assert.Equal(RC_WARNING, lzServer.Start(lzErr))
+            Assert.Equal("CIS010W", lzErr.Errors(0).MessageID)
+            Dim lzDbs As CimeraDbCollection = Nothing
+            lzServer.GetDBList(lzDbs, "", lzErr)
+            Assert.Equal(1, lzDbs.Count)
+            Assert.NotNull(lzDbs.Find("NEW"))
+        Finally
+            lzServer.Stop(lzErr)
+        End Try
+    End Sub
+
     Private Class VetoExits
         Implements ICustomerExits
 
