@@ -24,6 +24,7 @@ Public Class ServerTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mzServer.Stop(New ErrorInfo)
+        CimeraServerSettings.ServerDir = Nothing
         Directory.Delete(mstrDir, True)
     End Sub
 
