@@ -124,7 +124,7 @@ Public Class LocalCachePersistent
 				'Copy a fresh local cache from the Cimera directory to the cache location
 				File.Copy(AppDomain.CurrentDomain.BaseDirectory & "\" & mcstrLocalCache, mstrLocalCacheDir & "\" & mcstrLocalCache)
 				'The file just copied to the new location inherits all properties of the original file including Read-Only so turn off Read-Only here
-				ZalvaRen.Utilities.FileOperations.TurnOffReadOnly(mstrLocalCacheDir & "\" & mcstrLocalCache)
+				ZalvaRen.Utilities.FileOperations.File_ReadOnlyOff(mstrLocalCacheDir & "\" & mcstrLocalCache)
 				Return 0
 			Catch lzEx As Exception
 				Return rzErr.AddError(CimeraUiError.CIU251(lzEx, AppDomain.CurrentDomain.BaseDirectory & "\" & mcstrLocalCache, mstrLocalCacheDir & "\" & mcstrLocalCache))
@@ -759,7 +759,7 @@ Public Class RecentItemsList
 	''' </summary>
 	Public Sub SetRecentItems(ByVal rzRecentItems As Common.KeyList)
 		mzRecentItemsList = New Common.KeyList
-		mzRecentItemsList.Add(rzRecentItems)
+		mzRecentItemsList.AddRange(rzRecentItems)
 	End Sub
 
 	Public Function GetRecentItems() As Common.KeyList

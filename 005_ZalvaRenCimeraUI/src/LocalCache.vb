@@ -48,16 +48,16 @@ Public MustInherit Class LocalCache
             ' Membership in rzCacheObjectsCreated by ObjectID is the only test. Anything not
             ' listed is reported as an update.
             If rzCacheObjectsCreated.Exists(zCacheObject.ObjectID) Then
-                RaiseEvent CacheObjectUpdate(Common.ObjectAction.ActionCreate, zCacheObject.ObjectID, zCacheObject)
+                RaiseEvent CacheObjectUpdate(Common.ObjectAction.Create, zCacheObject.ObjectID, zCacheObject)
             Else
-                RaiseEvent CacheObjectUpdate(Common.ObjectAction.ActionUpdate, zCacheObject.ObjectID, zCacheObject)
+                RaiseEvent CacheObjectUpdate(Common.ObjectAction.Update, zCacheObject.ObjectID, zCacheObject)
             End If
         Next zCacheObject
 
         '  Send messages to all subscribers that these system objects have been deleted
         For Each strObjID As String In rzCacheObjectIdsDeleted
             ' Deletes are raised after all creates and updates, in list order.
-            RaiseEvent CacheObjectUpdate(Common.ObjectAction.ActionDelete, strObjID, Nothing)
+            RaiseEvent CacheObjectUpdate(Common.ObjectAction.Delete, strObjID, Nothing)
         Next strObjID
     End Sub
 

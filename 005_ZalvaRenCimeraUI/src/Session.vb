@@ -1787,7 +1787,7 @@ Public Class Session
                 ' until the rules below run.
                 If Not FieldDef.IsSystemField(oFieldDef.ID) Then
                     ' The link will contain some fields - do not copy system fields.
-                    Dim oFieldData As New FieldData(oFieldDef.ID, "", ge_AccessLevel.[ReadOnly], Nothing)
+                    Dim oFieldData As New FieldData(oFieldDef.ID, "", ge_AccessLevel.eRead, Nothing)
                     rzNewCILink.Fields.Add(oFieldData)
                 End If
             Next
@@ -2052,20 +2052,20 @@ Public Class Session
                             Dim zObject As IServerRequestCreate
                             zObject = CType(oServerRequest, IServerRequestCreate)
                             If Not zObject.NewObject Is Nothing Then
-                                RaiseEvent CimeraObjectUpdate(ObjectAction.Created, zObject.NewObject.ObjectID, zObject.NewObject)
+                                RaiseEvent CimeraObjectUpdate(ObjectAction.Create, zObject.NewObject.ObjectID, zObject.NewObject)
                             End If
 
                         Case TypeOf oServerRequest Is IServerRequestUpdate
                             Dim zObject As IServerRequestUpdate
                             zObject = CType(oServerRequest, IServerRequestUpdate)
                             If Not zObject.UpdatedObject Is Nothing Then
-                                RaiseEvent CimeraObjectUpdate(ObjectAction.Updated, zObject.UpdatedObject.ObjectID, zObject.UpdatedObject)
+                                RaiseEvent CimeraObjectUpdate(ObjectAction.Update, zObject.UpdatedObject.ObjectID, zObject.UpdatedObject)
                             End If
 
                         Case TypeOf oServerRequest Is IServerRequestDelete
                             Dim zObject As IServerRequestDelete
                             zObject = CType(oServerRequest, IServerRequestDelete)
-                            RaiseEvent CimeraObjectUpdate(ObjectAction.Deleted, zObject.DeletedObjectID, Nothing)
+                            RaiseEvent CimeraObjectUpdate(ObjectAction.Delete, zObject.DeletedObjectID, Nothing)
                     End Select
                 Catch ex As Exception
                     rzErr.AddError(CimeraUiError.CIU301(ex))
@@ -2210,7 +2210,7 @@ Public Class Session
             For Each oLinkSet As LinkSet In rzCIObject.LinkSets
                 For Each oCILinkData As CILinkData In oLinkSet.CILinks
                     Select Case oCILinkData.ChangeType
-                        Case CILinkData.LinkChange.NewUnlinked, CILinkData.LinkChange.OldUnlinked
+                        Case CILinkData.LinkChange.Added, CILinkData.LinkChange.Changed
                             If oCILinkData.CILink.Fields.Count > 7 Then
                                 'Has the possibility of attachments.
                                 eRC = UploadAttachments(oCILinkData.CILink.Fields, rzErr)
@@ -2342,11 +2342,11 @@ Public Class Session
             Dim eRC As Integer
 
             ' We assume item is not a CIV unless it has CIV prefix.
-            Dim zBasicObjectType As ge_BasicObjectType = ge_BasicObjectType.CI
+            Dim zBasicObjectType As ge_BasicObjectType = ge_BasicObjectType.CIObject
             ' A case-sensitive prefix test decides whether the link settings are looked up for a
             ' version or for a CI.
             If rstrObjID.StartsWith("CIV") Then
-                zBasicObjectType = ge_BasicObjectType.CIV
+                zBasicObjectType = ge_BasicObjectType.CIVersion
             End If
 
             ' Get the Types for which sticky LinkedItems need to be identified.
@@ -2531,8 +2531,8 @@ Public Class Session
 
             ' Fetches the listed items as leaf items by matching the object ID field against the
             ' list.
-            Dim zQueryCondition As QueryCondition = New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.In, rzObjIDs)
-            Dim zCIQuery As CIQuery = New CIQuery(CIObject.CIObjectType.LeafItem, reRequiredCIDetail, reRequiredCIVDetail, reRequiredCIVersionStemDetail, zQueryCondition, False, False, Nothing, False)
+            Dim zQueryCondition As QueryCondition = New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.IsAnyOf, rzObjIDs)
+            Dim zCIQuery As CIQuery = New CIQuery(CIObject.CIObjectType.NonVersionable Or CIObject.CIObjectType.Version, reRequiredCIDetail, reRequiredCIVDetail, reRequiredCIVersionStemDetail, zQueryCondition, False, False, Nothing, False)
 
             Return GetItems(zCIQuery, rzRelatedQueryParametersCollection, rzQueryResults, rzCIStems, rzErr)
 

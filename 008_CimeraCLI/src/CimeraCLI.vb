@@ -372,7 +372,7 @@ Module CimeraCLI
             Else
                 ' Version queries use the CIV sections, display items and fields instead of the CI
                 ' ones.
-                WriteCSV(zCQLParser.ItemType, zCQLParser.Query.CIObjType = CIObject.CIObjectType.ciVersion, zLOs, zWriter)
+                WriteCSV(zCQLParser.ItemType, zCQLParser.Query.CIObjType = CIObject.CIObjectType.Version, zLOs, zWriter)
             End If
         Finally
             If zWriter IsNot Nothing Then
@@ -434,7 +434,7 @@ Module CimeraCLI
         Dim zLabels As New Strings
         Dim zFieldIDs As New Strings
         ' Controlled items get a leading CI column that holds the object spec.
-        If gzSession.Cache.CITypes.GetCategory(rzItemType.ObjectID) = ItemType.Category.ControlledItem Then
+        If gzSession.Cache.CITypes.GetCategory(rzItemType.ObjectID) = ItemType.CategoryType.Creatable Then
             zLabels.Add("CI")
             zFieldIDs.Add("ObjectSpec")
         End If
@@ -450,7 +450,7 @@ Module CimeraCLI
                         Dim zField As FieldDef = zFields(zDisplayItem.ObjectID)
                         Select Case zField.Type
                             ' Attachment and memo fields never get a column.
-                            Case FieldDef.FieldType.Attachment, FieldDef.FieldType.Memo
+                            Case FieldDef.FieldType.FileAttachments, FieldDef.FieldType.LargeText
                                 Continue For
                         End Select
                         zLabels.Add(zDisplayItem.LabelText)
@@ -459,7 +459,7 @@ Module CimeraCLI
                         'Can only show links to a single item
                         Dim strValidLinkKey As String = zDisplayItem.ObjectID
                         Dim strValidLinkID As String = ValidLink.ExtractIDfromValidLinkKey(strValidLinkKey)
-                        Dim eDir As ValidLink.eDirection = ValidLink.ExtractDirectionfromValidLinkKey(strValidLinkKey)
+                        Dim eDir As ValidLink.Direction = ValidLink.ExtractDirectionfromValidLinkKey(strValidLinkKey)
                         ' A link column is added only when the source side of the valid link is a
                         ' list link.
                         If gzSession.Cache.ValidLinks(strValidLinkID).SourcePart(eDir).ListLink Then

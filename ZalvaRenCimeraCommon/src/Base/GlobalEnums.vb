@@ -24,6 +24,8 @@ Public Enum ge_CIDetail
     Full
     ''' <summary>The whole item, read for an update.</summary>
     FullForUpdate
+    ''' <summary>What a form shows of the item before it is edited (Session.GetCI's default).</summary>
+    Editable
 End Enum
 
 ''' <summary>
