@@ -53,6 +53,8 @@ Namespace Win
         Public ReadOnly Property Element As UIElement
     End Class
 
+    Public Delegate Sub UIElementEventHandler(ByVal sender As Object, ByVal e As UIElementEventArgs)
+
     Public Class ValidateCheckStateEventArgs
         Inherits System.ComponentModel.CancelEventArgs
 
