@@ -202,6 +202,10 @@ Namespace Win
             BackColor = Color.Empty
         End Sub
 
+        Public Sub ResetBackColor2()
+            BackColor2 = Color.Empty
+        End Sub
+
         Public Sub Reset()
             mzBackColor = Color.Empty
             mzBackColor2 = Color.Empty

@@ -176,9 +176,16 @@ Namespace Win
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
-        Public Sub Insert(ByVal riIndex As Integer, ByVal rzItem As ValueListItem)
-            mzList.Insert(riIndex, rzItem)
+        Public Function Insert(ByVal riIndex As Integer, ByVal roDataValue As Object, ByVal rstrDisplayText As String) As ValueListItem
+            Dim lzItem As New ValueListItem(roDataValue, rstrDisplayText)
+            mzList.Insert(riIndex, lzItem)
+            Sort()
             RaiseEvent Changed(Me, EventArgs.Empty)
+            Return lzItem
+        End Function
+
+        Public Sub Remove(ByVal riIndex As Integer)
+            RemoveAt(riIndex)
         End Sub
 
         Public Sub Remove(ByVal rzItem As ValueListItem)

@@ -318,11 +318,15 @@ Namespace Win.UltraWinTabControl
             End Set
         End Property
 
-        Public ReadOnly Property Appearance As Appearance
+        Public Property Appearance As Appearance
             Get
                 If mzAppearance Is Nothing Then mzAppearance = New Appearance
                 Return mzAppearance
             End Get
+            Set(ByVal value As Appearance)
+                mzAppearance = value
+                Control?.Invalidate()
+            End Set
         End Property
 
         Friend ReadOnly Property HasAppearance As Boolean

@@ -26,9 +26,11 @@ Namespace Win.UltraWinTree
             HideSelection = False
         End Sub
 
+        Friend ReadOnly HiddenRoots As New List(Of UltraTreeNode)
+
         Public Shadows ReadOnly Property Nodes As TreeNodesCollection
             Get
-                Return New TreeNodesCollection(MyBase.Nodes)
+                Return New TreeNodesCollection(MyBase.Nodes, HiddenRoots)
             End Get
         End Property
 

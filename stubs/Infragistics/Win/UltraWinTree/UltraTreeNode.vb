@@ -145,14 +145,18 @@ Namespace Win.UltraWinTree
             End Set
         End Property
 
+        Friend ReadOnly HiddenChildren As New List(Of UltraTreeNode)
+        Private moHiddenOwner As Object
+
         Public Shadows ReadOnly Property Nodes As TreeNodesCollection
             Get
-                Return New TreeNodesCollection(MyBase.Nodes)
+                Return New TreeNodesCollection(MyBase.Nodes, HiddenChildren)
             End Get
         End Property
 
         Public Shadows ReadOnly Property Parent As UltraTreeNode
             Get
+                If moHiddenOwner IsNot Nothing Then Return TryCast(moHiddenOwner, UltraTreeNode)
                 Return TryCast(MyBase.Parent, UltraTreeNode)
             End Get
         End Property
@@ -160,17 +164,53 @@ Namespace Win.UltraWinTree
         ''' <summary>The collection this node sits in: its parent's nodes or the tree's root nodes.</summary>
         Public ReadOnly Property ParentNodesCollection As TreeNodesCollection
             Get
-                If MyBase.Parent IsNot Nothing Then Return New TreeNodesCollection(MyBase.Parent.Nodes)
-                If TreeView IsNot Nothing Then Return New TreeNodesCollection(TreeView.Nodes)
+                Dim lzParent As UltraTreeNode = Parent
+                If lzParent IsNot Nothing Then Return lzParent.Nodes
+                Dim lzTree As UltraTree = Control
+                If lzTree IsNot Nothing Then Return lzTree.Nodes
                 Return Nothing
             End Get
         End Property
 
         Public ReadOnly Property Control As UltraTree
             Get
+                If TypeOf moHiddenOwner Is UltraTree Then Return DirectCast(moHiddenOwner, UltraTree)
+                If TypeOf moHiddenOwner Is UltraTreeNode Then Return DirectCast(moHiddenOwner, UltraTreeNode).Control
                 Return TryCast(TreeView, UltraTree)
             End Get
         End Property
+
+        ''' <summary>A hidden node leaves the tree view but stays in its parent's Nodes until shown again.</summary>
+        Public Property Visible As Boolean
+            Get
+                Return moHiddenOwner Is Nothing
+            End Get
+            Set(ByVal value As Boolean)
+                If value = Visible Then Return
+                If Not value Then
+                    Dim lzOwner As Object = If(CObj(TryCast(MyBase.Parent, UltraTreeNode)), TryCast(TreeView, UltraTree))
+                    If lzOwner Is Nothing Then Return
+                    HiddenListOf(lzOwner).Add(Me)
+                    Remove()
+                    moHiddenOwner = lzOwner
+                Else
+                    Dim lzOwner As Object = moHiddenOwner
+                    moHiddenOwner = Nothing
+                    HiddenListOf(lzOwner).Remove(Me)
+                    If TypeOf lzOwner Is UltraTreeNode Then DirectCast(lzOwner, TreeNode).Nodes.Add(Me) Else DirectCast(lzOwner, TreeView).Nodes.Add(Me)
+                    ApplyOverride()
+                End If
+            End Set
+        End Property
+
+        Private Shared Function HiddenListOf(ByVal roOwner As Object) As List(Of UltraTreeNode)
+            If TypeOf roOwner Is UltraTreeNode Then Return DirectCast(roOwner, UltraTreeNode).HiddenChildren
+            Return DirectCast(roOwner, UltraTree).HiddenRoots
+        End Function
+
+        Public Sub CollapseAll()
+            Collapse(False)
+        End Sub
 
         Public Property Override As Override
             Get
@@ -257,31 +297,40 @@ Namespace Win.UltraWinTree
         Implements IEnumerable
 
         Private ReadOnly mzNodes As TreeNodeCollection
+        Private ReadOnly mzHidden As List(Of UltraTreeNode)
 
-        Friend Sub New(ByVal rzNodes As TreeNodeCollection)
+        Friend Sub New(ByVal rzNodes As TreeNodeCollection, ByVal rzHidden As List(Of UltraTreeNode))
             mzNodes = rzNodes
+            mzHidden = rzHidden
         End Sub
+
+        ''' <summary>The shown nodes followed by the hidden ones.</summary>
+        Private Function All() As List(Of UltraTreeNode)
+            Dim lzAll As List(Of UltraTreeNode) = mzNodes.OfType(Of UltraTreeNode).ToList
+            lzAll.AddRange(mzHidden)
+            Return lzAll
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get
-                Return mzNodes.Count
+                Return mzNodes.Count + mzHidden.Count
             End Get
         End Property
 
         Default Public ReadOnly Property Item(ByVal riIndex As Integer) As UltraTreeNode
             Get
-                Return DirectCast(mzNodes(riIndex), UltraTreeNode)
+                Return All()(riIndex)
             End Get
         End Property
 
         Default Public ReadOnly Property Item(ByVal rstrKey As String) As UltraTreeNode
             Get
-                Return DirectCast(mzNodes(rstrKey), UltraTreeNode)
+                Return All().FirstOrDefault(Function(n) n.Key = rstrKey)
             End Get
         End Property
 
         Public Function Exists(ByVal rstrKey As String) As Boolean
-            Return mzNodes.ContainsKey(rstrKey)
+            Return All().Any(Function(n) n.Key = rstrKey)
         End Function
 
         Public Function Add(ByVal rzNode As UltraTreeNode) As UltraTreeNode
@@ -312,19 +361,20 @@ Namespace Win.UltraWinTree
         End Sub
 
         Public Sub Remove(ByVal rzNode As UltraTreeNode)
-            mzNodes.Remove(rzNode)
+            If Not mzHidden.Remove(rzNode) Then mzNodes.Remove(rzNode)
         End Sub
 
         Public Sub Clear()
+            mzHidden.Clear()
             mzNodes.Clear()
         End Sub
 
         Public Function IndexOf(ByVal rzNode As UltraTreeNode) As Integer
-            Return mzNodes.IndexOf(rzNode)
+            Return All().IndexOf(rzNode)
         End Function
 
         Public Function GetEnumerator() As NodeEnumerator
-            Return New NodeEnumerator(mzNodes.Cast(Of TreeNode).ToArray)
+            Return New NodeEnumerator(All().ToArray)
         End Function
 
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
@@ -335,16 +385,16 @@ Namespace Win.UltraWinTree
     Public Class NodeEnumerator
         Implements IEnumerator
 
-        Private ReadOnly mzNodes As TreeNode()
+        Private ReadOnly mzNodes As UltraTreeNode()
         Private miIndex As Integer = -1
 
-        Friend Sub New(ByVal rzNodes As TreeNode())
+        Friend Sub New(ByVal rzNodes As UltraTreeNode())
             mzNodes = rzNodes
         End Sub
 
         Public ReadOnly Property Current As UltraTreeNode
             Get
-                Return DirectCast(mzNodes(miIndex), UltraTreeNode)
+                Return mzNodes(miIndex)
             End Get
         End Property
 
