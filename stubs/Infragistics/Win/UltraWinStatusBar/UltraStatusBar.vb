@@ -86,6 +86,7 @@ Namespace Win.UltraWinStatusBar
 
     Public Class UltraStatusBar
         Inherits StatusStrip
+        Implements ISupportInitialize
 
         Private ReadOnly mzToolTip As New ToolTip
 
@@ -101,6 +102,10 @@ Namespace Win.UltraWinStatusBar
         ''' <summary>Text shown for a control of the form while the pointer rests on it.</summary>
         Public Sub SetStatusBarText(ByVal rzControl As Control, ByVal rstrText As String)
             mzToolTip.SetToolTip(rzControl, rstrText)
+        End Sub
+
+        Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
+            PerformLayout()
         End Sub
     End Class
 
