@@ -187,7 +187,10 @@ Namespace Win.UltraWinEditors
             End Get
             Set(ByVal value As String)
                 mstrText = value
-                If ButtonControl IsNot Nothing Then ButtonControl.Text = value
+                If ButtonControl IsNot Nothing Then
+                    ButtonControl.Text = value
+                    ButtonControl.Width = Math.Max(20, TextRenderer.MeasureText(value, ButtonControl.Font).Width + 12)
+                End If
             End Set
         End Property
     End Class
@@ -205,7 +208,8 @@ Namespace Win.UltraWinEditors
 
         Protected Overrides Sub InsertItem(ByVal riIndex As Integer, ByVal rzItem As EditorButton)
             MyBase.InsertItem(riIndex, rzItem)
-            Dim lzButton As New Button With {.Text = rzItem.Text, .Dock = meDock, .AutoSize = True, .TabStop = False}
+            Dim lzButton As New Button With {.Text = rzItem.Text, .Dock = meDock, .TabStop = False,
+                .Width = Math.Max(20, TextRenderer.MeasureText(rzItem.Text, mzOwner.Font).Width + 12)}
             rzItem.ButtonControl = lzButton
             AddHandler lzButton.Click, Sub(s, e) mzOwner.OnEditorButtonClick(rzItem)
             mzOwner.Controls.Add(lzButton)

@@ -156,7 +156,10 @@ Namespace Win.UltraWinEditors
             MyBase.OnLayout(levent)
             Dim liX As Integer = 0, liY As Integer = 0, liRowHeight As Integer = 0
             For Each lzButton As RadioButton In mzButtons
-                Dim lzSize As Size = lzButton.GetPreferredSize(Size.Empty)
+                Dim lzText As Size = TextRenderer.MeasureText(lzButton.Text, lzButton.Font)
+                Dim lzSize As New Size(lzText.Width + 20, Math.Max(lzText.Height, 16))
+                lzButton.AutoSize = False
+                lzButton.Size = lzSize
                 If liX > 0 AndAlso liX + lzSize.Width > ClientSize.Width Then
                     liX = 0
                     liY += liRowHeight + miItemSpacingVertical
