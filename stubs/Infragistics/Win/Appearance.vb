@@ -60,10 +60,7 @@ Namespace Win
         Private meTextVAlign As VAlign = VAlign.Default
         Private WithEvents mzFontData As New FontData
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = Nothing)
             Key = rstrKey
         End Sub
 

@@ -10,10 +10,7 @@ Namespace Win
 
         Public Event ListChanged As EventHandler
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = Nothing)
             Key = rstrKey
         End Sub
 
@@ -63,14 +60,7 @@ Namespace Win
         Private mstrDisplayText As String
         Private mzAppearance As Appearance
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal roDataValue As Object)
-            moDataValue = roDataValue
-        End Sub
-
-        Public Sub New(ByVal roDataValue As Object, ByVal rstrDisplayText As String)
+        Public Sub New(Optional ByVal roDataValue As Object = Nothing, Optional ByVal rstrDisplayText As String = Nothing)
             moDataValue = roDataValue
             mstrDisplayText = rstrDisplayText
         End Sub

@@ -168,11 +168,8 @@ Namespace Win.UltraWinDock
         Private mblnVisible As Boolean = True
         Private mblnInitializing As Boolean
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rzContainer As IContainer)
-            rzContainer.Add(Me)
+        Public Sub New(Optional ByVal rzContainer As IContainer = Nothing)
+            rzContainer?.Add(Me)
         End Sub
 
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>

@@ -171,10 +171,7 @@ Namespace Win.UltraWinEditors
     Public Class EditorButton
         Private mstrText As String = ""
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = Nothing)
             Key = rstrKey
         End Sub
 

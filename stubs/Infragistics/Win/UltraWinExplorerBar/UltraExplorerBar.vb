@@ -114,10 +114,7 @@ Namespace Win.UltraWinExplorerBar
     End Class
 
     Public Class UltraExplorerBarItem
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = "")
             Key = rstrKey
         End Sub
 

@@ -42,11 +42,8 @@ Namespace Win.UltraWinSpellChecker
         Private mzUserWords As HashSet(Of String)
         Private ReadOnly mzSpellOptions As New SpellOptions
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rzContainer As IContainer)
-            rzContainer.Add(Me)
+        Public Sub New(Optional ByVal rzContainer As IContainer = Nothing)
+            rzContainer?.Add(Me)
         End Sub
 
         Public Property ContainingControl As ContainerControl

@@ -285,10 +285,7 @@ Namespace Win.UltraWinTabControl
         Private mzTabPage As UltraTabPageControl
         Private mzAppearance As Appearance
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = "")
             Key = rstrKey
         End Sub
 

@@ -229,11 +229,8 @@ Namespace Win.UltraWinToolbars
 
         Public Event ToolClick As ToolClickEventHandler
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rzContainer As IContainer)
-            rzContainer.Add(Me)
+        Public Sub New(Optional ByVal rzContainer As IContainer = Nothing)
+            rzContainer?.Add(Me)
         End Sub
 
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>

@@ -124,14 +124,7 @@ Namespace Win.UltraWinTree
         Private WithEvents mzOverride As Override
         Private meCheckedState As CheckState = CheckState.Unchecked
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
-            Name = rstrKey
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String, ByVal rstrText As String)
+        Public Sub New(Optional ByVal rstrKey As String = "", Optional ByVal rstrText As String = "")
             Name = rstrKey
             Text = rstrText
         End Sub
