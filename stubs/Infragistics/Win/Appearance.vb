@@ -53,7 +53,6 @@ Namespace Win
         Private mzBackColor2 As Color = Color.Empty
         Private mzBackColorDisabled As Color = Color.Empty
         Private mzForeColor As Color = Color.Empty
-        Private mzForeColorDisabled As Color = Color.Empty
         Private mzBorderColor As Color = Color.Empty
         Private moImage As Object
         Private meTextHAlign As HAlign = HAlign.Default
@@ -100,7 +99,6 @@ Namespace Win
         Public Property ThemedElementAlpha As Alpha
         Public Property BackGradientStyle As GradientStyle
         Public Property BackGradientAlignment As GradientAlignment
-        Public Property ImageBackgroundAlpha As Alpha
 
         Public Overrides Property ForeColor As Color
             Get
@@ -108,16 +106,6 @@ Namespace Win
             End Get
             Set(ByVal value As Color)
                 mzForeColor = value
-                OnChanged()
-            End Set
-        End Property
-
-        Public Property ForeColorDisabled As Color
-            Get
-                Return mzForeColorDisabled
-            End Get
-            Set(ByVal value As Color)
-                mzForeColorDisabled = value
                 OnChanged()
             End Set
         End Property
@@ -208,7 +196,6 @@ Namespace Win
             mzBackColor2 = Color.Empty
             mzBackColorDisabled = Color.Empty
             mzForeColor = Color.Empty
-            mzForeColorDisabled = Color.Empty
             mzBorderColor = Color.Empty
             moImage = Nothing
             meTextHAlign = HAlign.Default

@@ -23,13 +23,10 @@ Namespace Win
 
     Public Enum UIElementButtonStyle
         [Default] = 0
-        Button
-        Button3D
         Flat
         FlatBorderless
         Borderless
         PopupBorderless
-        ButtonSoft
         Office2007RibbonButton
         Office2010Button
         Office2013
@@ -52,16 +49,12 @@ Namespace Win
         None
         Solid
         Dotted
-        Dashed
         Raised
         Inset
         RaisedSoft
         InsetSoft
-        Rounded1
         Rounded4
-        TwoColor
         Etched
-        WindowsVista
     End Enum
 
     Public Enum GradientStyle
@@ -69,41 +62,26 @@ Namespace Win
         None
         Vertical
         Horizontal
-        BackwardDiagonal
-        ForwardDiagonal
-        Elliptical
-        Rectangular
-        Circular
     End Enum
 
     Public Enum GradientAlignment
         [Default] = 0
         Element
-        Client
-        Form
-        Container
     End Enum
 
     Public Enum Alpha
         [Default] = 0
-        UseAlphaLevel
-        Opaque
         Transparent
     End Enum
 
     Public Enum AlphaBlendMode
         [Default] = 0
         Disabled
-        Optimized
-        Standard
     End Enum
 
     Public Enum ButtonDisplayStyle
         Always = 0
         OnMouseEnter
-        OnMouseHover
-        OnFocus
-        OnMouseEnterOrFocus
         Never
     End Enum
 
@@ -128,22 +106,17 @@ Namespace Win
 
     Public Enum AutoSuggestFilterMode
         [Default] = 0
-        StartsWith
         Contains
     End Enum
 
     Public Enum HeaderStyle
         [Default] = 0
-        Standard
         WindowsXPCommand
-        XPThemed
     End Enum
 
     Public Enum ScaleImage
         [Default] = 0
         Never
-        OnlyWhenNeeded
-        Always
     End Enum
 
     Public Enum TextRenderingMode
@@ -154,12 +127,7 @@ Namespace Win
 
     Public Enum TextTrimming
         [Default] = 0
-        None
-        Character
-        Word
         EllipsisCharacter
-        EllipsisWord
-        EllipsisPath
     End Enum
 
     Public Enum ValueListSortStyle

@@ -16,12 +16,6 @@ Namespace Win
         Public Property Rect As Rectangle
         Public Property Context As Object
 
-        Public ReadOnly Property ChildElements As List(Of UIElement)
-            Get
-                Return mzChildElements
-            End Get
-        End Property
-
         ''' <summary>The context of the given type held by this element or the nearest parent that has one.</summary>
         Public Function GetContext(ByVal rzType As Type) As Object
             Dim lzElement As UIElement = Me

@@ -9,26 +9,18 @@ Namespace Win.UltraWinDock
     Public Enum DockedLocation
         Floating = 0
         DockedLeft
-        DockedRight
-        DockedTop
-        DockedBottom
     End Enum
 
     Public Enum AnimationSpeed
         [Default] = 0
         Disabled
-        StandardSpeed
-        Slow
         Medium
-        Fast
     End Enum
 
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class PaneSettings
         Public Property Appearance As Appearance
         Public Property ActiveTabAppearance As Appearance
-        Public Property TabAppearance As Appearance
-        Public Property AllowClose As DefaultableBoolean
     End Class
 
     Public MustInherit Class DockablePaneBase

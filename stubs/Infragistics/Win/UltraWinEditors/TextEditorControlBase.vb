@@ -12,7 +12,6 @@ Namespace Win.UltraWinEditors
         Private WithEvents mzAppearance As Appearance
         Private meBorderStyle As UIElementBorderStyle
         Private ReadOnly mzButtonsRight As New EditorButtonsCollection(Me, DockStyle.Right)
-        Private ReadOnly mzButtonsLeft As New EditorButtonsCollection(Me, DockStyle.Left)
 
         Public Event ValueChanged As EventHandler
         Public Event EditorButtonClick As EditorButtonEventHandler
@@ -97,13 +96,6 @@ Namespace Win.UltraWinEditors
         Public ReadOnly Property ButtonsRight As EditorButtonsCollection
             Get
                 Return mzButtonsRight
-            End Get
-        End Property
-
-        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
-        Public ReadOnly Property ButtonsLeft As EditorButtonsCollection
-            Get
-                Return mzButtonsLeft
             End Get
         End Property
 

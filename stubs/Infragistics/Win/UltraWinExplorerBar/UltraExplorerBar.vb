@@ -9,54 +9,38 @@ Namespace Win.UltraWinExplorerBar
 
     Public Enum GroupStyle
         [Default] = 0
-        SmallImagesWithText
-        LargeImagesWithText
         ControlContainer
     End Enum
 
     Public Enum ItemSortType
         [Default] = 0
-        None
         Ascending
-        Descending
     End Enum
 
     Public Enum ItemDragStyle
         [Default] = 0
-        Disabled
         Enabled
     End Enum
 
     Public Enum ItemHotTrackStyle
         [Default] = 0
-        None
-        HighlightEntireItem
         ItemTextColorAndAppearance
     End Enum
 
     Public Enum UltraExplorerBarStyle
         [Default] = 0
-        ExplorerBar
         Listbar
-        Toolbox
         OutlookNavigationPane
-        VisualStudio2005Toolbox
     End Enum
 
     Public Enum UltraExplorerBarViewStyle
         [Default] = 0
-        Standard
-        Office2003
-        Office2007
         VisualStudio2005
-        XP
     End Enum
 
     Public Enum AnimationSpeed
         [Default] = 0
-        Slow
         Medium
-        Fast
     End Enum
 
     <TypeConverter(GetType(ExpandableObjectConverter))>

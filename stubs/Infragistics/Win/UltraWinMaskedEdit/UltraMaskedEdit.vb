@@ -8,19 +8,12 @@ Namespace Win.UltraWinMaskedEdit
 
     Public Enum MaskMode
         Raw = 0
-        IncludeLiterals
-        IncludePromptChars
-        IncludeBoth
     End Enum
 
     Public Enum EditAsType
         UseSpecifiedMask = 0
-        [String]
-        [Date]
         Time
         FormsTime
-        [Double]
-        [Integer]
     End Enum
 
     Public Class UltraMaskedEdit

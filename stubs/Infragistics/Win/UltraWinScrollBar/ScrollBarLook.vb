@@ -5,10 +5,6 @@ Namespace Win.UltraWinScrollBar
 
     Public Enum ScrollBarViewStyle
         [Default] = 0
-        Standard
-        Office2007
-        Office2010
-        Office2013
         VisualStudio2013
     End Enum
 

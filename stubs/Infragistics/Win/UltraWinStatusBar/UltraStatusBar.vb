@@ -6,9 +6,7 @@ Namespace Win.UltraWinStatusBar
 
     Public Enum PanelSizingMode
         [Default] = 0
-        Fixed
         Automatic
-        Adjustable
         Spring
     End Enum
 

@@ -8,10 +8,7 @@ Namespace Win.UltraWinTabs
 
     Public Enum TabStyle
         [Default] = 0
-        Standard
         Flat
-        Office2007Ribbon
-        VisualStudio2005
     End Enum
 
 End Namespace

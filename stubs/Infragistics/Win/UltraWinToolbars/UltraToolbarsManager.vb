@@ -11,7 +11,6 @@ Namespace Win.UltraWinToolbars
         Bottom
         Left
         Right
-        Floating
     End Enum
 
     <TypeConverter(GetType(ExpandableObjectConverter))>
@@ -121,8 +120,6 @@ Namespace Win.UltraWinToolbars
         Public Property AllowDockBottom As DefaultableBoolean
         Public Property AllowDockLeft As DefaultableBoolean
         Public Property AllowDockRight As DefaultableBoolean
-        Public Property AllowDockTop As DefaultableBoolean
-        Public Property AllowFloating As DefaultableBoolean
         Public Property AllowHiding As DefaultableBoolean
         Public Property Appearance As Appearance
     End Class

@@ -7,11 +7,9 @@ Namespace Win.UltraWinTree
 
     Public Enum NodeStyle
         [Default] = 0
-        Standard
         CheckBox
         CheckBoxTriState
         OptionButton
-        Synchronized
     End Enum
 
     Public Enum SortType
@@ -25,9 +23,7 @@ Namespace Win.UltraWinTree
         [Default] = 0
         None
         [Single]
-        SingleAutoDrag
         Extended
-        ExtendedAutoDrag
     End Enum
 
     Public Enum ScrollBounds
@@ -221,7 +217,7 @@ Namespace Win.UltraWinTree
         End Sub
 
         ''' <summary>The node style from this node's override, else the tree's.</summary>
-        Public ReadOnly Property NodeStyleResolved As NodeStyle
+        Friend ReadOnly Property NodeStyleResolved As NodeStyle
             Get
                 If mzOverride IsNot Nothing AndAlso mzOverride.NodeStyle <> NodeStyle.Default Then Return mzOverride.NodeStyle
                 If Control IsNot Nothing Then Return Control.Override.NodeStyle
