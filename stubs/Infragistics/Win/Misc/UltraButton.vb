@@ -56,6 +56,16 @@ Namespace Win.Misc
             TextImageRelation = If(MyBase.Image IsNot Nothing AndAlso Text <> "", If(lzAppearance.ImageHAlign = HAlign.Right, TextImageRelation.TextBeforeImage, TextImageRelation.ImageBeforeText), TextImageRelation.Overlay)
         End Sub
 
+        Public Shadows Property ImageList As ImageList
+            Get
+                Return MyBase.ImageList
+            End Get
+            Set(ByVal value As ImageList)
+                MyBase.ImageList = value
+                ApplyAppearance()
+            End Set
+        End Property
+
         Public Property ButtonStyle As UIElementButtonStyle
             Get
                 Return meButtonStyle
