@@ -112,6 +112,11 @@ Namespace Win.UltraWinEditors
 
         Public Property TextRenderingMode As TextRenderingMode
 
+        Protected Overrides Sub OnContextMenuStripChanged(ByVal e As EventArgs)
+            MyBase.OnContextMenuStripChanged(e)
+            InnerControl.ContextMenuStrip = ContextMenuStrip
+        End Sub
+
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
             InnerControl.Focus()
