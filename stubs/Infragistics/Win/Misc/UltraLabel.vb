@@ -87,14 +87,23 @@ Namespace Win.Misc
             End Set
         End Property
 
+        Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
+            Dim leGradient As GradientStyle = If(mzAppearance Is Nothing, GradientStyle.Default, mzAppearance.BackGradientStyle)
+            If (leGradient = GradientStyle.Vertical OrElse leGradient = GradientStyle.Horizontal) AndAlso Not mzAppearance.BackColor2.IsEmpty AndAlso Width > 0 AndAlso Height > 0 Then
+                Using lzBrush As New Drawing2D.LinearGradientBrush(ClientRectangle, BackColor, mzAppearance.BackColor2,
+                        If(leGradient = GradientStyle.Vertical, Drawing2D.LinearGradientMode.Vertical, Drawing2D.LinearGradientMode.Horizontal))
+                    e.Graphics.FillRectangle(lzBrush, ClientRectangle)
+                End Using
+            Else
+                MyBase.OnPaintBackground(e)
+            End If
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             If mblnWrapText Then
                 MyBase.OnPaint(e)
                 Return
             End If
-            Using lzBack As New SolidBrush(BackColor)
-                If BackColor.A > 0 Then e.Graphics.FillRectangle(lzBack, ClientRectangle)
-            End Using
             If MyBase.Image IsNot Nothing Then
                 Dim lzImageRect As New Rectangle(Point.Empty, MyBase.Image.Size)
                 Dim lzLayout As Rectangle = ClientRectangle
