@@ -12,7 +12,6 @@ Namespace Win.UltraWinEditors
         Private WithEvents mzAppearance As Appearance
         Private meBorderStyle As UIElementBorderStyle
         Private ReadOnly mzButtonsRight As New EditorButtonsCollection(Me, DockStyle.Right)
-        Private ReadOnly mzButtonsLeft As New EditorButtonsCollection(Me, DockStyle.Left)
 
         Public Event ValueChanged As EventHandler
         Public Event EditorButtonClick As EditorButtonEventHandler
@@ -100,13 +99,6 @@ Namespace Win.UltraWinEditors
             End Get
         End Property
 
-        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
-        Public ReadOnly Property ButtonsLeft As EditorButtonsCollection
-            Get
-                Return mzButtonsLeft
-            End Get
-        End Property
-
         Friend Sub OnEditorButtonClick(ByVal rzButton As EditorButton)
             RaiseEvent EditorButtonClick(Me, New EditorButtonEventArgs(rzButton))
         End Sub
@@ -119,6 +111,11 @@ Namespace Win.UltraWinEditors
         Public Property NullText As String = ""
 
         Public Property TextRenderingMode As TextRenderingMode
+
+        Protected Overrides Sub OnContextMenuStripChanged(ByVal e As EventArgs)
+            MyBase.OnContextMenuStripChanged(e)
+            InnerControl.ContextMenuStrip = ContextMenuStrip
+        End Sub
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
@@ -171,10 +168,7 @@ Namespace Win.UltraWinEditors
     Public Class EditorButton
         Private mstrText As String = ""
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = Nothing)
             Key = rstrKey
         End Sub
 
@@ -187,7 +181,10 @@ Namespace Win.UltraWinEditors
             End Get
             Set(ByVal value As String)
                 mstrText = value
-                If ButtonControl IsNot Nothing Then ButtonControl.Text = value
+                If ButtonControl IsNot Nothing Then
+                    ButtonControl.Text = value
+                    ButtonControl.Width = Math.Max(20, TextRenderer.MeasureText(value, ButtonControl.Font).Width + 12)
+                End If
             End Set
         End Property
     End Class
@@ -205,7 +202,8 @@ Namespace Win.UltraWinEditors
 
         Protected Overrides Sub InsertItem(ByVal riIndex As Integer, ByVal rzItem As EditorButton)
             MyBase.InsertItem(riIndex, rzItem)
-            Dim lzButton As New Button With {.Text = rzItem.Text, .Dock = meDock, .AutoSize = True, .TabStop = False}
+            Dim lzButton As New Button With {.Text = rzItem.Text, .Dock = meDock, .TabStop = False,
+                .Width = Math.Max(20, TextRenderer.MeasureText(rzItem.Text, mzOwner.Font).Width + 12)}
             rzItem.ButtonControl = lzButton
             AddHandler lzButton.Click, Sub(s, e) mzOwner.OnEditorButtonClick(rzItem)
             mzOwner.Controls.Add(lzButton)
