@@ -60,6 +60,57 @@ Public MustInherit Class LiveObject
         Return New List(Of String)
     End Function
 
+    Private Shared ReadOnly mzStoredDate As New System.Text.RegularExpressions.Regex("^\d{4}-\d{2}-\d{2}( \d{2}:\d{2}:\d{2}Z?)?$")
+
+    ''' <summary>
+    ''' A field's value, raw or for display. rstrFieldID may also be "ObjectSpec" (the object's spec)
+    ''' or a valid link key (the specs of the items linked through it, joined by ", "). For display,
+    ''' a stored date is shown in local time with rstrFormat (default yyyy-MM-dd HH:mm, or
+    ''' yyyy-MM-dd for a date alone), object IDs by their names, an item by its spec; line breaks
+    ''' become spaces unless rblnMultiLine, and text longer than rintMaxLength (when above 0) is cut
+    ''' with "...".
+    ''' </summary>
+    Public Function GetValue(ByVal reFormat As Format, ByVal rzCache As CacheBase, ByVal rzObjectSpecs As ObjectSpecs, ByVal rstrFieldID As String,
+                             Optional ByVal rstrFormat As String = "", Optional ByVal rintMaxLength As Integer = 0, Optional ByVal rblnMultiLine As Boolean = False) As String
+        Dim lstrValue As String
+        If String.Equals(rstrFieldID, "ObjectSpec", StringComparison.OrdinalIgnoreCase) Then
+            lstrValue = ToString()
+        ElseIf rstrFieldID.StartsWith("VLK:", StringComparison.OrdinalIgnoreCase) Then
+            Dim lzNames As New List(Of String)
+            If LinkSets IsNot Nothing AndAlso LinkSets.Exists(rstrFieldID) Then
+                For Each lstrID As String In LinkSets(rstrFieldID).GetTargetIds
+                    lzNames.Add(If(reFormat = Format.Raw, lstrID, DisplayName(lstrID, rzCache, rzObjectSpecs)))
+                Next
+            End If
+            Return String.Join(", ", lzNames)
+        Else
+            lstrValue = If(GetQueryValues(rstrFieldID).FirstOrDefault, "")
+        End If
+        If reFormat = Format.Raw Then Return lstrValue
+
+        If mzStoredDate.IsMatch(lstrValue) Then
+            Dim lzDate As New CimeraDateTime(If(lstrValue.Length = 10, lstrValue & " 00:00:00", lstrValue))
+            Dim lstrDefault As String = If(lstrValue.Length = 10, "yyyy-MM-dd", "yyyy-MM-dd HH:mm")
+            lstrValue = lzDate.ToDateAndTime(CimeraDateTime.TimeZoneMode.Local).ToString(If(String.IsNullOrEmpty(rstrFormat), lstrDefault, rstrFormat))
+        ElseIf CimeraObject.IsValidCimeraObjectId(lstrValue) Then
+            lstrValue = DisplayName(lstrValue, rzCache, rzObjectSpecs)
+        ElseIf rzCache IsNot Nothing Then
+            lstrValue = rzCache.ResolveObjectReferences(lstrValue)
+        End If
+        If Not rblnMultiLine Then lstrValue = lstrValue.Replace(vbCrLf, " ").Replace(vbLf, " ").Replace(vbCr, " ")
+        If rintMaxLength > 0 AndAlso lstrValue.Length > rintMaxLength Then lstrValue = lstrValue.Substring(0, Math.Max(rintMaxLength - 3, 0)) & "..."
+        Return lstrValue
+    End Function
+
+    ''' <summary>
+    ''' An item by the spec in the general object cache, anything else by its name in the cache.
+    ''' </summary>
+    Private Shared Function DisplayName(ByVal rstrObjectID As String, ByVal rzCache As CacheBase, ByVal rzObjectSpecs As ObjectSpecs) As String
+        If rzCache Is Nothing Then Return rstrObjectID
+        Dim lzSpec As ObjectSpec = rzCache.GetObjectSpec(rstrObjectID, rzObjectSpecs)
+        Return rzCache.ResolveObjectReferences(If(lzSpec Is Nothing, rstrObjectID, lzSpec.ToString))
+    End Function
+
     ''' <summary>
     ''' A deep copy, made by writing the object out and reading it back.
     ''' </summary>
@@ -76,6 +127,7 @@ Public MustInherit Class LiveObject
             Case GetType(CIVersion).Name : Return New CIVersion(rzSO)
             Case GetType(NonVersionableCI).Name : Return New NonVersionableCI(rzSO)
             Case GetType(CILink).Name : Return New CILink(rzSO)
+            Case GetType(ObjectSpec).Name : Return New ObjectSpec(rzSO)
         End Select
         Throw New FormatException("Unknown live object " & rzSO.ClassName)
     End Function
@@ -84,8 +136,9 @@ End Class
 
 ''' <summary>
 ''' An item: a non-versionable CI, the stem of a versionable CI, or one of its versions. Its
-''' standard fields hold its ID, item type, name, status and bucket.
-''' Slots: 0 ObjectID, 1 Fields, 2 LinkSets.
+''' standard fields hold its ID, item type, name, status and bucket. Its object spec is the text
+''' that names it in lists, built from its item type's object spec format.
+''' Slots: 0 ObjectID, 1 Fields, 2 LinkSets, 3 object spec text.
 ''' </summary>
 <Serializable()>
 Public MustInherit Class CIObject
@@ -109,6 +162,13 @@ Public MustInherit Class CIObject
     Public Const FLD_VERSIONNAME As String = "FLD:A$CIVERSIONNAME"
     Public Const FLD_STEMID As String = "FLD:A$CIVCIID"
 
+    Public Const DefaultItemObjectSpecFormat As String = "[^[FLD:O$CITYPE]^] [FLD:A$CINAME] (^[FLD:O$CISTATUS]^)"
+    Public Const DefaultStemObjectSpecFormat As String = "[^[FLD:O$CITYPE]^] [FLD:A$CINAME]"
+    Public Const DefaultVersionObjectSpecFormat As String = "[FLD:A$CIVERSIONNAME] (^[FLD:O$CISTATUS]^)"
+
+    Private Shared ReadOnly mzSpecField As New System.Text.RegularExpressions.Regex("\^?\[(FLD:[^\[\]]+)\]\^?")
+    Private mstrObjectSpecText As String = ""
+
     Protected Sub New(ByVal rstrObjectID As String, ByVal rstrCIType As String, ByVal rzFields As FieldDataCollection)
         MyBase.New(rstrObjectID, rzFields)
         If rstrCIType IsNot Nothing Then Fields.SetValue(FLD_TYPE, rstrCIType)
@@ -118,10 +178,48 @@ Public MustInherit Class CIObject
     Protected Sub New(ByVal rzSO As SerializedObject)
         MyBase.New(rzSO)
         LinkSets = If(rzSO.IsNull(2), New LinkSetCollection, New LinkSetCollection(rzSO.GetSO(2)))
+        mstrObjectSpecText = If(rzSO.GetString(3), "")
     End Sub
 
     Public Overrides Function SerializeObject() As SerializedObject
-        Return New SerializedObject(Me.GetType.Name, Nothing, ObjectID, Fields, LinkSets)
+        Return New SerializedObject(Me.GetType.Name, Nothing, ObjectID, Fields, LinkSets, mstrObjectSpecText)
+    End Function
+
+    ''' <summary>
+    ''' The format with each [FLD:x] (or ^[FLD:x]^, a field holding an object ID that is named when
+    ''' the text is shown) replaced by the field's value.
+    ''' </summary>
+    Public Function FormatObjectSpec(ByVal rstrFormat As String) As String
+        Return mzSpecField.Replace(If(rstrFormat, ""), Function(lzMatch) Fields.GetValue(lzMatch.Groups(1).Value))
+    End Function
+
+    ''' <summary>
+    ''' Builds the object spec from the item type's format, or the default one. A version's spec
+    ''' follows its stem's, joined by "-".
+    ''' </summary>
+    Public Sub SetObjectSpec(ByVal rzItemType As ItemType, Optional ByVal rstrStemObjectSpec As String = "")
+        Select Case ObjType
+            Case CIObjectType.Version
+                Dim lstrFormat As String = If(rzItemType.CIVObjectSpecFormat = "", DefaultVersionObjectSpecFormat, rzItemType.CIVObjectSpecFormat)
+                mstrObjectSpecText = If(rstrStemObjectSpec = "", "", rstrStemObjectSpec & "-") & FormatObjectSpec(lstrFormat)
+            Case CIObjectType.Stem
+                mstrObjectSpecText = FormatObjectSpec(If(rzItemType.CIObjectSpecFormat = "", DefaultStemObjectSpecFormat, rzItemType.CIObjectSpecFormat))
+            Case Else
+                mstrObjectSpecText = FormatObjectSpec(If(rzItemType.CIObjectSpecFormat = "", DefaultItemObjectSpecFormat, rzItemType.CIObjectSpecFormat))
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' The object spec (object IDs in it are named through the cache's ResolveObjectReferences);
+    ''' before one is built, the item's name.
+    ''' </summary>
+    Public Overrides Function ToString() As String
+        If mstrObjectSpecText <> "" Then Return mstrObjectSpecText
+        Return Fields.GetValue(If(ObjType = CIObjectType.Version, FLD_VERSIONNAME, FLD_NAME))
+    End Function
+
+    Public Function ToObjectSpec() As ObjectSpec
+        Return New ObjectSpec(ObjectID, CIType, ObjType, CIStatus, ToString)
     End Function
 
     Public MustOverride ReadOnly Property ObjType As CIObjectType
@@ -214,9 +312,6 @@ Public Class NonVersionableCI
         End Get
     End Property
 
-    Public Overrides Function ToString() As String
-        Return CIName
-    End Function
 
 End Class
 
@@ -247,9 +342,6 @@ Public Class CIStem
         End Get
     End Property
 
-    Public Overrides Function ToString() As String
-        Return CIName
-    End Function
 
 End Class
 
@@ -290,8 +382,5 @@ Public Class CIVersion
         End Set
     End Property
 
-    Public Overrides Function ToString() As String
-        Return CIVersionName
-    End Function
 
 End Class

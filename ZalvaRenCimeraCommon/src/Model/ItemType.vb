@@ -69,6 +69,31 @@ Public Class ItemThresholds
         Return ""
     End Function
 
+    ''' <summary>
+    ''' The colours of the first threshold whose condition holds for the item, or none. A condition
+    ''' may use [$READONLY$] and [$MANDATORY$] for the state of the field.
+    ''' </summary>
+    Public Function GetColours(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDef As FieldDef, ByVal rzFieldDefs As FieldDefCollection,
+                               ByVal rzFields As FieldDataCollection, ByVal rblnReadOnlyConditional As Boolean, ByVal rblnReadOnlySecurity As Boolean,
+                               ByVal rblnReadOnlyDisplay As Boolean, ByVal rblnMandatory As Boolean) As ThresholdColours
+        Dim lstrReadOnly As String = If(rblnReadOnlyConditional OrElse rblnReadOnlySecurity OrElse rblnReadOnlyDisplay, "TRUE", "FALSE")
+        For Each lzEntry As Threshold In mzEntries
+            Dim lstrCondition As String = Text.RegularExpressions.Regex.Replace(lzEntry.Condition, "\[\$READONLY\$\]", lstrReadOnly, Text.RegularExpressions.RegexOptions.IgnoreCase)
+            lstrCondition = Text.RegularExpressions.Regex.Replace(lstrCondition, "\[\$MANDATORY\$\]", If(rblnMandatory, "TRUE", "FALSE"), Text.RegularExpressions.RegexOptions.IgnoreCase)
+            If rzEvaluator.EvaluateBoolean(lstrCondition, rzFields) Then Return New ThresholdColours(lzEntry.BackColour, lzEntry.ForeColour)
+        Next
+        Return New ThresholdColours(Color.Empty, Color.Empty)
+    End Function
+
+    ''' <summary>One threshold a line: "condition: back colour / fore colour".</summary>
+    Public Function ToStringCRLF() As String
+        Dim lzLines As New List(Of String)
+        For Each lzEntry As Threshold In mzEntries
+            lzLines.Add(lzEntry.Condition & ": " & lzEntry.BackColour.Name & " / " & lzEntry.ForeColour.Name)
+        Next
+        Return String.Join(vbCrLf, lzLines)
+    End Function
+
     Public Overrides Function ToString() As String
         Dim lzParts As New List(Of String)
         For Each lzEntry As Threshold In mzEntries
@@ -160,9 +185,10 @@ Public Class ItemType
     Private mstrCIVObjectSpecFormat As String = ""
     Private mstrCISortFields As String = ""
     Private mstrCIVSortFields As String = ""
-    Private mstrThresholds As String = ""
+    Private mzThresholds As New ItemThresholds("", ChrW(3))
     Private meUniqueness As UniquenessLevel = UniquenessLevel.Container
     Private mzReasonTypeObjectIDs As New KeyList
+    Private mzReasonRules As New ReasonRules
     Private mzCIFields As New FieldDefCollection
     Private mzCIFieldRules As New FieldRuleCollection
     Private mzCISections As New FormSectionCollection
@@ -210,10 +236,11 @@ Public Class ItemType
         If mstrCIVObjectSpecFormat = "" Then mstrCIVObjectSpecFormat = rzParent.mstrCIVObjectSpecFormat
         If mstrCISortFields = "" Then mstrCISortFields = rzParent.mstrCISortFields
         If mstrCIVSortFields = "" Then mstrCIVSortFields = rzParent.mstrCIVSortFields
-        If mstrThresholds = "" Then mstrThresholds = rzParent.mstrThresholds
+        If mzThresholds.Count = 0 Then mzThresholds = New ItemThresholds(rzParent.mzThresholds.ToString, ChrW(3))
         For Each lstrID As String In rzParent.mzReasonTypeObjectIDs
             mzReasonTypeObjectIDs.AddIfNotPresent(lstrID)
         Next
+        mzReasonRules = mzReasonRules.MergedWithParent(rzParent.mzReasonRules)
         mzCIFields = ItemTypes.MergeFields(rzParent.mzCIFields, rzChild.mzCIFields)
         mzCIFieldRules = ItemTypes.MergeRules(rzParent.mzCIFieldRules, rzChild.mzCIFieldRules)
         mzCISections = ItemTypes.MergeSections(rzParent.mzCISections, rzChild.mzCISections)
@@ -239,7 +266,7 @@ Public Class ItemType
         mstrCIVObjectSpecFormat = rzSO.GetString(10)
         mstrCISortFields = rzSO.GetString(11)
         mstrCIVSortFields = rzSO.GetString(12)
-        mstrThresholds = rzSO.GetString(13)
+        mzThresholds = New ItemThresholds(rzSO.GetString(13), ChrW(3))
         meUniqueness = CType(rzSO.GetInt(14), UniquenessLevel)
         mzReasonTypeObjectIDs = New KeyList(rzSO.GetSO(15))
         mzCIFields = New FieldDefCollection(rzSO.GetSO(16))
@@ -250,6 +277,7 @@ Public Class ItemType
         mzCIVFieldRules = New FieldRuleCollection(rzSO.GetSO(21))
         mzCIVSections = New FormSectionCollection(rzSO.GetSO(22))
         mzCIVDisplayItems = New FormDisplayItemCollection(rzSO.GetSO(23))
+        mzReasonRules = New ReasonRules(rzSO.GetSO(24))
     End Sub
 
     Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
@@ -409,12 +437,12 @@ Public Class ItemType
         End Set
     End Property
 
-    Public Property Thresholds() As String
+    Public Property Thresholds() As ItemThresholds
         Get
-            Return mstrThresholds
+            Return mzThresholds
         End Get
-        Set(ByVal value As String)
-            mstrThresholds = value
+        Set(ByVal value As ItemThresholds)
+            mzThresholds = value
         End Set
     End Property
 
@@ -435,6 +463,12 @@ Public Class ItemType
         Set(ByVal value As KeyList)
             mzReasonTypeObjectIDs = value
         End Set
+    End Property
+
+    Public ReadOnly Property ReasonRules() As ReasonRules
+        Get
+            Return mzReasonRules
+        End Get
     End Property
 
     Public ReadOnly Property CIFields() As FieldDefCollection
@@ -527,6 +561,57 @@ Public Class ItemType
         Return rzCache.LifeCycles(mstrLifeCycleObjectId).GetAllStatuses(rzCache)
     End Function
 
+    ''' <summary>
+    ''' "TYP:x/VLK:n:F" for each valid-link display item of this (built) type, on the item side
+    ''' (CIObject) or version side (CIVersion), whose control format sets the option.
+    ''' </summary>
+    Public Function GetTYP_VLK_Pairs_WithControlFormatSetting(ByVal reSide As ge_BasicObjectType, ByVal reOption As FormDisplayItem.ControlFormatSettings_ValidLink) As KeyList
+        Dim lzPairs As New KeyList
+        For Each lzItem As FormDisplayItem In If(reSide = ge_BasicObjectType.CIVersion, mzCIVDisplayItems, mzCIDisplayItems)
+            If lzItem.DisplaysAValidLink AndAlso lzItem.ControlFormatSettings_IsOptionSet(reOption) Then lzPairs.Add(mstrObjectID & "/" & lzItem.ObjectID)
+        Next
+        Return lzPairs
+    End Function
+
+    ''' <summary>The thresholds with the object IDs in their conditions replaced by names.</summary>
+    Public Function ThresholdsUserReadable(ByVal rzCache As CacheBase) As String
+        Return rzCache.ResolveObjectReferences(mzThresholds.ToString.Replace(ChrW(3), "; "))
+    End Function
+
+    Public Shared Function ValidateItemObjectSpec(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateObjectSpecFormat(rstrFormat, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateVersionObjectSpec(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateObjectSpecFormat(rstrFormat, rzFieldDefs)
+    End Function
+
+    ''' <summary>Every "[name]" in a spec format must name one of the fields (by name or ID).</summary>
+    Private Shared Function ValidateObjectSpecFormat(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        For Each lzMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(If(rstrFormat, ""), "\[([^\[\]]*)\]")
+            Dim lstrRef As String = lzMatch.Groups(1).Value.Trim
+            If rzFieldDefs.FindByName(lstrRef) Is Nothing AndAlso Not rzFieldDefs.Exists(lstrRef) Then Return "'" & lstrRef & "' is not a field of this item type."
+        Next
+        Return ""
+    End Function
+
+    Public Shared Function ValidateItemSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateSortFields(rstrFormat, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateVersionSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateSortFields(rstrFormat, rzFieldDefs)
+    End Function
+
+    ''' <summary>Sort fields are stored "field ID,A" or "field ID,D".</summary>
+    Private Shared Function ValidateSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        If String.IsNullOrEmpty(rstrFormat) Then Return ""
+        Dim lastrParts() As String = rstrFormat.Split(","c)
+        If lastrParts.Length <> 2 OrElse (lastrParts(1) <> "A" AndAlso lastrParts(1) <> "D") Then Return "The sort order must be 'field ID,A' or 'field ID,D'."
+        If Not rzFieldDefs.Exists(lastrParts(0)) Then Return "'" & lastrParts(0) & "' is not a field of this item type."
+        Return ""
+    End Function
+
     Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
         For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
             If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
@@ -581,9 +666,9 @@ Public Class ItemType
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, meCategory, mstrContainerTypeObjId, mzSupplementalTypesObjIds,
                                     mblnIsVersionable, mblnIsListAllowed, mblnIsChangeAgent, mblnIsFile, mstrLifeCycleObjectId,
                                     mstrAutoGeneratedIDPrefix, mstrCIObjectSpecFormat, mstrCIVObjectSpecFormat, mstrCISortFields,
-                                    mstrCIVSortFields, mstrThresholds, meUniqueness, mzReasonTypeObjectIDs,
+                                    mstrCIVSortFields, mzThresholds.ToString, meUniqueness, mzReasonTypeObjectIDs,
                                     mzCIFields, mzCIFieldRules, mzCISections, mzCIDisplayItems,
-                                    mzCIVFields, mzCIVFieldRules, mzCIVSections, mzCIVDisplayItems)
+                                    mzCIVFields, mzCIVFieldRules, mzCIVSections, mzCIVDisplayItems, mzReasonRules)
     End Function
 
 End Class
@@ -620,6 +705,60 @@ Public Class ItemTypeCollection
             lzNames.Add(lzType.Name)
         Next
         Return lzNames
+    End Function
+
+End Class
+
+''' <summary>
+''' Which actions on which kind of item of a type need a reason (and what the reason must hold),
+''' keyed by item kind and activity type.
+''' </summary>
+<Serializable()>
+Public Class ReasonRules
+    Implements ICimeraSerializable
+
+    Private mzRules As New Dictionary(Of String, ReasonRule)
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        For lintIndex As Int32 = 0 To rzSO.Count - 1 Step 2
+            mzRules(rzSO.GetString(lintIndex)) = New ReasonRule(rzSO.GetSO(lintIndex + 1))
+        Next
+    End Sub
+
+    Private Shared Function KeyOf(ByVal reObjType As CIObject.CIObjectType, ByVal reActivity As Activity.ActivityType) As String
+        Return CInt(reObjType) & "/" & CInt(reActivity)
+    End Function
+
+    Public Sub Add(ByVal reObjType As CIObject.CIObjectType, ByVal reActivity As Activity.ActivityType, ByVal rzRule As ReasonRule)
+        mzRules(KeyOf(reObjType, reActivity)) = rzRule
+    End Sub
+
+    ''' <summary>The rule for the action on that kind of item, or Nothing when no reason is needed.</summary>
+    Public Function FindRule(ByVal reObjType As CIObject.CIObjectType, ByVal reActivity As Activity.ActivityType) As ReasonRule
+        Dim lzRule As ReasonRule = Nothing
+        mzRules.TryGetValue(KeyOf(reObjType, reActivity), lzRule)
+        Return lzRule
+    End Function
+
+    ''' <summary>These rules, with the parent's added for the actions these do not cover.</summary>
+    Public Function MergedWithParent(ByVal rzParent As ReasonRules) As ReasonRules
+        Dim lzResult As New ReasonRules(Me.SerializeObject)
+        For Each lzEntry As KeyValuePair(Of String, ReasonRule) In rzParent.mzRules
+            If Not lzResult.mzRules.ContainsKey(lzEntry.Key) Then lzResult.mzRules(lzEntry.Key) = lzEntry.Value
+        Next
+        Return lzResult
+    End Function
+
+    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+        Dim lzSlots As New List(Of Object)
+        For Each lzEntry As KeyValuePair(Of String, ReasonRule) In mzRules
+            lzSlots.Add(lzEntry.Key)
+            lzSlots.Add(lzEntry.Value)
+        Next
+        Return New SerializedObject(Me.GetType.Name, Nothing, lzSlots.ToArray)
     End Function
 
 End Class
