@@ -25,6 +25,9 @@ Public NotInheritable Class CimeraDBConfig
         For Each lxelDb As XmlElement In ldomConfig.SelectNodes("Databases/Database")
             lxelDb.SetAttribute("ConnectionString", "Data Source=" & CimeraServerSettings.ResolvePath(DataSourceOf(lxelDb.GetAttribute("ConnectionString"))))
             lxelDb.SetAttribute("ItemLibrary", CimeraServerSettings.ResolvePath(lxelDb.GetAttribute("ItemLibrary")))
+            For Each lxelReporting As XmlElement In lxelDb.SelectNodes("ReportingDatabase")
+                lxelReporting.SetAttribute("ConnectionString", "Data Source=" & CimeraServerSettings.ResolvePath(DataSourceOf(lxelReporting.GetAttribute("ConnectionString"))))
+            Next
         Next
         Directory.CreateDirectory(CimeraServerSettings.ServerDir)
         ldomConfig.Save(rstrConfig)

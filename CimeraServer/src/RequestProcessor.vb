@@ -74,7 +74,8 @@ Partial Public Class RequestProcessor
                 ElseIf Not ProcessItemRequest(lzRequest, rzErr) _
                 AndAlso Not ProcessCacheRequest(lzRequest, rzErr) _
                 AndAlso Not ProcessStoredObjectRequest(lzRequest, rzErr) _
-                AndAlso Not ProcessOtherRequest(lzRequest, rzErr) Then
+                AndAlso Not ProcessOtherRequest(lzRequest, rzErr) _
+                AndAlso Not ProcessServiceRequest(lzRequest, rzErr) Then
                     rzErr.AddError(CimeraServerError.CIS070(lzRequest.GetType.Name, If(mblnUpdateServer, "Update Server", "Query Server")))
                 End If
             Catch ex As Exception

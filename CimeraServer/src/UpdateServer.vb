@@ -187,6 +187,7 @@ Public Class UpdateServer
         If lzManager Is Nothing Then Return rzErr.RC
         If zInfo Is Nothing Then zInfo = New CimeraSystemInfo
         zInfo.DBInfo_ConfigFilePath = CimeraServerSettings.ConfigFilePath
+        JobScheduler.AddSystemInfo(lzManager, zInfo)
         Return RC_OK
     End Function
 

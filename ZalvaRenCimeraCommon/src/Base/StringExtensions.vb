@@ -36,4 +36,14 @@ Public Module StringExtensions
         Return leType = reType
     End Function
 
+    ''' <summary>The text as a SQL table or column name: anything but letters, digits and "_" becomes "_".</summary>
+    <Extension()>
+    Public Function ToValidSqlObjectName(ByVal rstrName As String) As String
+        Dim lzSB As New Text.StringBuilder
+        For Each lchr As Char In If(rstrName, "")
+            lzSB.Append(If(Char.IsLetterOrDigit(lchr) OrElse lchr = "_"c, lchr, "_"c))
+        Next
+        Return lzSB.ToString
+    End Function
+
 End Module
