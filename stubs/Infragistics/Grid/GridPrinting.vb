@@ -1,0 +1,182 @@
+' Stands in for the printing side of Infragistics.Win.UltraWinGrid (LogicalPageLayoutInfo,
+' PrintPreviewSettings and the grid's print engine): lays the shown rows and the print layout's
+' visible columns out on PrintDocument pages, fitted to the requested number of pages wide.
+Imports System.Drawing.Printing
+
+Namespace Win.UltraWinGrid
+
+    Public Class LogicalPageLayoutInfo
+        Public Property FitWidthToPages As Integer
+        Public Property PageHeader As String = ""
+        Public Property PageHeaderHeight As Integer
+        Public Property PageHeaderAppearance As New Appearance
+        Public Property PageHeaderBorderStyle As UIElementBorderStyle
+        ''' <summary>"&lt;#&gt;" in the footer or header is replaced with the page number.</summary>
+        Public Property PageFooter As String = ""
+        Public Property PageFooterHeight As Integer
+        Public Property PageFooterAppearance As New Appearance
+        Public Property PageFooterBorderStyle As UIElementBorderStyle
+        Public Property ClippingOverride As ClippingOverride
+    End Class
+
+    Public Class PrintPreviewSettings
+        Public Property Zoom As Double = 1.0
+        Public Property DialogIcon As Icon
+        Public Property DialogLeft As Integer = -1
+        Public Property DialogTop As Integer = -1
+        Public Property DialogWidth As Integer
+        Public Property DialogHeight As Integer
+
+        Friend Sub ApplyTo(ByVal rzDialog As PrintPreviewDialog)
+            rzDialog.PrintPreviewControl.Zoom = Zoom
+            If DialogIcon IsNot Nothing Then rzDialog.Icon = DialogIcon
+            If DialogWidth > 0 AndAlso DialogHeight > 0 Then
+                rzDialog.StartPosition = FormStartPosition.Manual
+                rzDialog.Bounds = New Rectangle(Math.Max(DialogLeft, 0), Math.Max(DialogTop, 0), DialogWidth, DialogHeight)
+            End If
+        End Sub
+    End Class
+
+    Friend Class GridPrinter
+        Private ReadOnly mzGrid As UltraGrid
+        Private ReadOnly mzArgs As CancelablePrintEventArgs
+        Private ReadOnly mzDocument As PrintDocument
+        Private mzColumns As List(Of UltraGridColumn)
+        Private mzRows As List(Of UltraGridRow)
+        Private mzSlices As List(Of List(Of UltraGridColumn))
+        Private mdblScale As Double
+        Private mintPage As Integer
+        Private mintRow As Integer
+        Private mintSlice As Integer
+        Private mintBlockStart As Integer
+
+        Public Sub New(ByVal rzGrid As UltraGrid, ByVal rzArgs As CancelablePrintEventArgs)
+            mzGrid = rzGrid
+            mzArgs = rzArgs
+            mzDocument = rzArgs.PrintDocument
+            AddHandler mzDocument.BeginPrint, AddressOf Document_BeginPrint
+            AddHandler mzDocument.PrintPage, AddressOf Document_PrintPage
+        End Sub
+
+        Public Sub Detach()
+            RemoveHandler mzDocument.BeginPrint, AddressOf Document_BeginPrint
+            RemoveHandler mzDocument.PrintPage, AddressOf Document_PrintPage
+        End Sub
+
+        Private Sub Document_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+            If e.PrintAction <> PrintAction.PrintToPreview AndAlso Not mzGrid.RaiseBeforePrint(New CancelablePrintEventArgs(mzArgs.PrintLayout, mzDocument)) Then
+                e.Cancel = True
+                Return
+            End If
+            mzColumns = New List(Of UltraGridColumn)
+            For Each lzColumn As UltraGridColumn In mzArgs.PrintLayout.Bands(0).Columns
+                If Not lzColumn.Hidden Then mzColumns.Add(lzColumn)
+            Next
+            mzColumns.Sort(Function(a, b) a.Header.VisiblePosition.CompareTo(b.Header.VisiblePosition))
+            mzRows = New List(Of UltraGridRow)
+            For Each lzRow As UltraGridRow In mzGrid.Rows
+                If Not lzRow.IsFilteredOut Then mzRows.Add(lzRow)
+            Next
+            mintPage = 0
+            mintRow = 0
+            mintSlice = 0
+            mintBlockStart = 0
+            mzSlices = Nothing
+        End Sub
+
+        ''' <summary>Splits the columns over the pages wide, shrinking them so they fit FitWidthToPages pages.</summary>
+        Private Sub PlanSlices(ByVal rintPageWidth As Integer)
+            Dim lintTotal As Integer = Math.Max(1, mzColumns.Sum(Function(c) c.Width))
+            Dim lintPages As Integer = mzArgs.DefaultLogicalPageLayoutInfo.FitWidthToPages
+            mdblScale = If(lintPages > 0, Math.Min(1.0, lintPages * rintPageWidth / lintTotal), 1.0)
+            mzSlices = New List(Of List(Of UltraGridColumn)) From {New List(Of UltraGridColumn)}
+            Dim lintUsed As Integer = 0
+            For Each lzColumn As UltraGridColumn In mzColumns
+                Dim lintWidth As Integer = CInt(lzColumn.Width * mdblScale)
+                If lintUsed + lintWidth > rintPageWidth + 1 AndAlso mzSlices.Last.Count > 0 Then
+                    mzSlices.Add(New List(Of UltraGridColumn))
+                    lintUsed = 0
+                End If
+                mzSlices.Last.Add(lzColumn)
+                lintUsed += lintWidth
+            Next
+        End Sub
+
+        Private Sub Document_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+            Dim lzInfo As LogicalPageLayoutInfo = mzArgs.DefaultLogicalPageLayoutInfo
+            Dim lzBounds As Rectangle = e.MarginBounds
+            If mzSlices Is Nothing Then PlanSlices(lzBounds.Width)
+            mintPage += 1
+            Dim lintTop As Integer = lzBounds.Top
+            If lzInfo.PageHeader <> "" Then
+                DrawBand(e.Graphics, lzInfo.PageHeader, lzInfo.PageHeaderAppearance, New Rectangle(lzBounds.Left, lintTop, lzBounds.Width, Math.Max(lzInfo.PageHeaderHeight, 20)), lzInfo.PageHeaderBorderStyle)
+                lintTop += Math.Max(lzInfo.PageHeaderHeight, 20)
+            End If
+            Dim lintFooter As Integer = If(lzInfo.PageFooter <> "", Math.Max(lzInfo.PageFooterHeight, 20), 0)
+            Dim lintBottom As Integer = lzBounds.Bottom - lintFooter
+            Using lzFont As New Font(mzGrid.Font.FontFamily, CSng(Math.Max(4, mzGrid.Font.SizeInPoints * mdblScale)))
+                Using lzBold As New Font(lzFont, FontStyle.Bold)
+                    Dim lzColumns As List(Of UltraGridColumn) = mzSlices(mintSlice)
+                    Dim lintHeader As Integer = CInt(lzBold.GetHeight(e.Graphics)) + 6
+                    DrawRow(e.Graphics, lzColumns, Function(c) c.Header.Caption, lzBold, lzBounds.Left, lintTop, lintHeader, True)
+                    lintTop += lintHeader
+                    mintRow = mintBlockStart
+                    Do While mintRow < mzRows.Count
+                        Dim lzRow As UltraGridRow = mzRows(mintRow)
+                        Dim lintHeight As Integer = RowHeight(e.Graphics, lzRow, lzColumns, lzFont)
+                        If lintTop + lintHeight > lintBottom AndAlso mintRow > mintBlockStart Then Exit Do
+                        DrawRow(e.Graphics, lzColumns, Function(c) lzRow.Cells(c.Key).Text, lzFont, lzBounds.Left, lintTop, lintHeight, False)
+                        lintTop += lintHeight
+                        mintRow += 1
+                    Loop
+                End Using
+            End Using
+            If lintFooter > 0 Then DrawBand(e.Graphics, lzInfo.PageFooter, lzInfo.PageFooterAppearance, New Rectangle(lzBounds.Left, lintBottom, lzBounds.Width, lintFooter), lzInfo.PageFooterBorderStyle)
+            If mintSlice < mzSlices.Count - 1 Then
+                mintSlice += 1
+            Else
+                mintSlice = 0
+                mintBlockStart = mintRow
+            End If
+            e.HasMorePages = mintSlice > 0 OrElse mintBlockStart < mzRows.Count
+        End Sub
+
+        Private Function RowHeight(ByVal rzGraphics As Graphics, ByVal rzRow As UltraGridRow, ByVal rzColumns As List(Of UltraGridColumn), ByVal rzFont As Font) As Integer
+            Dim lintHeight As Integer = CInt(rzFont.GetHeight(rzGraphics)) + 4
+            For Each lzColumn As UltraGridColumn In rzColumns
+                If lzColumn.CellMultiLine <> DefaultableBoolean.True Then Continue For
+                Dim lzSize As SizeF = rzGraphics.MeasureString(rzRow.Cells(lzColumn.Key).Text, rzFont, Math.Max(1, CInt(lzColumn.Width * mdblScale) - 4))
+                lintHeight = Math.Max(lintHeight, CInt(lzSize.Height) + 4)
+            Next
+            Return lintHeight
+        End Function
+
+        Private Sub DrawRow(ByVal rzGraphics As Graphics, ByVal rzColumns As List(Of UltraGridColumn), ByVal rzText As Func(Of UltraGridColumn, String), ByVal rzFont As Font, ByVal rintLeft As Integer, ByVal rintTop As Integer, ByVal rintHeight As Integer, ByVal rblnHeader As Boolean)
+            Dim lintX As Integer = rintLeft
+            For Each lzColumn As UltraGridColumn In rzColumns
+                Dim lzRect As New Rectangle(lintX, rintTop, CInt(lzColumn.Width * mdblScale), rintHeight)
+                If rblnHeader Then rzGraphics.FillRectangle(Brushes.Gainsboro, lzRect)
+                rzGraphics.DrawRectangle(Pens.Gray, lzRect)
+                Dim lzText As New RectangleF(lzRect.X + 2, lzRect.Y + 2, lzRect.Width - 4, lzRect.Height - 4)
+                Using lzFormat As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter}
+                    If lzColumn.CellMultiLine <> DefaultableBoolean.True AndAlso Not rblnHeader Then lzFormat.FormatFlags = StringFormatFlags.NoWrap
+                    rzGraphics.DrawString(rzText(lzColumn), rzFont, Brushes.Black, lzText, lzFormat)
+                End Using
+                lintX += lzRect.Width
+            Next
+        End Sub
+
+        Private Sub DrawBand(ByVal rzGraphics As Graphics, ByVal rstrText As String, ByVal rzAppearance As Appearance, ByVal rzRect As Rectangle, ByVal reBorder As UIElementBorderStyle)
+            Dim lsngSize As Single = If(rzAppearance.FontData.SizeInPoints > 0, rzAppearance.FontData.SizeInPoints, mzGrid.Font.SizeInPoints)
+            Dim leStyle As FontStyle = If(rzAppearance.FontData.Bold = DefaultableBoolean.True, FontStyle.Bold, FontStyle.Regular) Or If(rzAppearance.FontData.Italic = DefaultableBoolean.True, FontStyle.Italic, FontStyle.Regular)
+            Using lzFont As New Font(If(String.IsNullOrEmpty(rzAppearance.FontData.Name), mzGrid.Font.FontFamily.Name, rzAppearance.FontData.Name), lsngSize, leStyle)
+                Using lzFormat As New StringFormat With {.LineAlignment = StringAlignment.Center}
+                    lzFormat.Alignment = If(rzAppearance.TextHAlign = HAlign.Center, StringAlignment.Center, If(rzAppearance.TextHAlign = HAlign.Right, StringAlignment.Far, StringAlignment.Near))
+                    rzGraphics.DrawString(rstrText.Replace("<#>", CStr(mintPage)), lzFont, Brushes.Black, rzRect, lzFormat)
+                End Using
+            End Using
+            If reBorder <> UIElementBorderStyle.None AndAlso reBorder <> UIElementBorderStyle.Default Then rzGraphics.DrawRectangle(Pens.Black, rzRect)
+        End Sub
+    End Class
+
+End Namespace
