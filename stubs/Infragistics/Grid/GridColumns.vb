@@ -10,6 +10,7 @@ Namespace Win.UltraWinGrid
         Private ReadOnly mzHeader As ColumnHeader
         Private mzView As DataGridViewColumn
         Private mintWidth As Integer = 100
+        Private mblnWidthSet As Boolean
         Private mblnHidden As Boolean
         Private mstrFormat As String = ""
         Private meCellMultiLine As DefaultableBoolean
@@ -60,9 +61,14 @@ Namespace Win.UltraWinGrid
         End Property
 
         Friend Sub Attach(ByVal rzView As DataGridViewColumn)
+            Dim lblnAgain As Boolean = mzView IsNot Nothing
             mzView = rzView
             If rzView.ValueType IsNot Nothing Then mzDataType = rzView.ValueType
-            If mzHeader.CaptionSet Then rzView.HeaderText = mzHeader.Caption
+            If mzHeader.CaptionSet Then rzView.HeaderText = mzHeader.StoredCaption
+            If lblnAgain Then
+                If mblnWidthSet Then rzView.Width = mintWidth
+                If mzValueList IsNot Nothing AndAlso Not TypeOf rzView Is DataGridViewComboBoxColumn Then UseComboColumn()
+            End If
             ApplyToView()
         End Sub
 
@@ -88,6 +94,7 @@ Namespace Win.UltraWinGrid
             End Get
             Set(ByVal value As Integer)
                 mintWidth = value
+                mblnWidthSet = True
                 If mzView IsNot Nothing Then mzView.Width = Math.Max(value, mzView.MinimumWidth)
             End Set
         End Property
@@ -176,7 +183,7 @@ Namespace Win.UltraWinGrid
                 If Not lzItems.Exists(Function(i) ValueListItem.ValuesEqual(i.DataValue, loValue)) Then lzItems.Add(New ValueListItem(loValue, Convert.ToString(loValue)))
             Next
             Dim lzCombo As New DataGridViewComboBoxColumn With {.DataPropertyName = mzView.DataPropertyName, .Name = mzView.Name,
-                .HeaderText = mzView.HeaderText, .Width = mzView.Width, .DisplayIndex = mzView.DisplayIndex,
+                .HeaderText = mzView.HeaderText, .Width = mzView.Width,
                 .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, .FlatStyle = FlatStyle.Flat,
                 .ValueMember = "DataValue", .DisplayMember = "DisplayText", .DataSource = lzItems,
                 .MaxDropDownItems = Math.Max(1, mzValueList.MaxDropDownItems), .SortMode = DataGridViewColumnSortMode.Automatic}
@@ -231,6 +238,7 @@ Namespace Win.UltraWinGrid
             mzView.DataGridView.AutoResizeColumn(mzView.Index, leMode)
             If mzValueList IsNot Nothing OrElse mzBand.FilteringAllowed Then mzView.Width += 16
             mintWidth = mzView.Width
+            mblnWidthSet = True
         End Sub
 
         ''' <summary>True while the band groups its rows by this column.</summary>
@@ -282,6 +290,12 @@ Namespace Win.UltraWinGrid
             End Get
         End Property
 
+        Friend ReadOnly Property StoredCaption As String
+            Get
+                Return mstrCaption
+            End Get
+        End Property
+
         Public Property Caption As String
             Get
                 If mzColumn.ViewColumn IsNot Nothing Then Return mzColumn.ViewColumn.HeaderText
@@ -301,8 +315,14 @@ Namespace Win.UltraWinGrid
             End Get
             Set(ByVal value As Integer)
                 mintVisiblePosition = value
+                ' Moved within the collection: Mono's grid does not keep DisplayIndex changes apart from Index.
                 Dim lzView As DataGridViewColumn = mzColumn.ViewColumn
-                If lzView IsNot Nothing Then lzView.DisplayIndex = Math.Max(0, Math.Min(value, lzView.DataGridView.Columns.Count - 1))
+                If lzView Is Nothing OrElse lzView.DataGridView Is Nothing Then Return
+                Dim lzColumns As DataGridViewColumnCollection = lzView.DataGridView.Columns
+                Dim lintTarget As Integer = Math.Max(0, Math.Min(value, lzColumns.Count - 1))
+                If lzView.Index = lintTarget Then Return
+                lzColumns.Remove(lzView)
+                lzColumns.Insert(lintTarget, lzView)
             End Set
         End Property
 

@@ -232,15 +232,27 @@ Namespace Win.UltraWinGrid
 
         ''' <summary>Keeps one column object per grid column, matched by key, after the view's columns were built.</summary>
         Friend Sub SyncColumns()
-            Dim lzKeep As New List(Of UltraGridColumn)
-            For Each lzViewColumn As DataGridViewColumn In Grid.View.Columns
+            Dim lzViewColumns As New Dictionary(Of String, DataGridViewColumn)(StringComparer.OrdinalIgnoreCase)
+            Dim lzOrder As New List(Of String)
+            For Each lzViewColumn As DataGridViewColumn In Grid.View.Columns.Cast(Of DataGridViewColumn).ToArray
                 Dim lstrKey As String = If(lzViewColumn.DataPropertyName <> "", lzViewColumn.DataPropertyName, lzViewColumn.Name)
-                Dim lzColumn As UltraGridColumn = mzColumns.Find(lstrKey)
-                If lzColumn Is Nothing Then lzColumn = New UltraGridColumn(Me, lstrKey)
-                lzColumn.Attach(lzViewColumn)
-                lzKeep.Add(lzColumn)
+                If lzViewColumns.ContainsKey(lstrKey) Then Continue For
+                lzViewColumns(lstrKey) = lzViewColumn
+                lzOrder.Add(lstrKey)
+            Next
+            ' Known columns keep their place in the band; new ones follow in the view's order.
+            Dim lzKeep As New List(Of UltraGridColumn)
+            For Each lzColumn As UltraGridColumn In mzColumns
+                If lzViewColumns.ContainsKey(lzColumn.Key) Then lzKeep.Add(lzColumn)
+            Next
+            For Each lstrKey As String In lzOrder
+                If mzColumns.Find(lstrKey) Is Nothing Then lzKeep.Add(New UltraGridColumn(Me, lstrKey))
             Next
             mzColumns.Replace(lzKeep)
+            For Each lzColumn As UltraGridColumn In lzKeep
+                Dim lzViewColumn As DataGridViewColumn = lzViewColumns(lzColumn.Key)
+                If lzColumn.ViewColumn IsNot lzViewColumn AndAlso lzViewColumn.DataGridView IsNot Nothing Then lzColumn.Attach(lzViewColumn)
+            Next
         End Sub
 
         Friend Function ColumnFor(ByVal rzViewColumn As DataGridViewColumn) As UltraGridColumn
@@ -256,7 +268,8 @@ Namespace Win.UltraWinGrid
             Dim lzParts As New List(Of String)
             Dim lintPosition As Integer = 0
             For Each lzColumn As UltraGridColumn In mzSorted.GroupByColumns
-                If lzColumn.ViewColumn IsNot Nothing Then lzColumn.ViewColumn.DisplayIndex = lintPosition : lintPosition += 1
+                lzColumn.Header.VisiblePosition = lintPosition
+                lintPosition += 1
             Next
             For Each lzEntry As SortedColumnsCollection.Entry In mzSorted.Ordered
                 lzParts.Add("[" & lzEntry.Column.Key.Replace("]", "\]") & "]" & If(lzEntry.Descending, " DESC", ""))

@@ -68,6 +68,10 @@ Namespace Win.UltraWinGrid
                 e.Cancel = True
                 Return
             End If
+            Prepare()
+        End Sub
+
+        Private Sub Prepare()
             mzColumns = New List(Of UltraGridColumn)
             For Each lzColumn As UltraGridColumn In mzArgs.PrintLayout.Bands(0).Columns
                 If Not lzColumn.Hidden Then mzColumns.Add(lzColumn)
@@ -82,6 +86,52 @@ Namespace Win.UltraWinGrid
             mintSlice = 0
             mintBlockStart = 0
             mzSlices = Nothing
+        End Sub
+
+        ''' <summary>The pages drawn on bitmaps (100 per inch), for a preview where no printer is installed.</summary>
+        Public Function RenderPages() As List(Of Bitmap)
+            Dim lzPage As New Rectangle(0, 0, 850, 1100)
+            Dim lzMargins As New Margins(100, 100, 100, 100)
+            Try
+                Dim lzSettings As PageSettings = mzDocument.DefaultPageSettings
+                lzMargins = lzSettings.Margins
+                lzPage = New Rectangle(0, 0, lzSettings.PaperSize.Width, lzSettings.PaperSize.Height)
+                If lzSettings.Landscape Then lzPage = New Rectangle(0, 0, lzPage.Height, lzPage.Width)
+            Catch ex As Exception
+                ' No printer: US Letter with one inch margins.
+            End Try
+            Dim lzMarginBounds As New Rectangle(lzMargins.Left, lzMargins.Top, lzPage.Width - lzMargins.Left - lzMargins.Right, lzPage.Height - lzMargins.Top - lzMargins.Bottom)
+            Dim lzPages As New List(Of Bitmap)
+            Prepare()
+            Dim lzArgs As PrintPageEventArgs
+            Do
+                Dim lzBitmap As New Bitmap(lzPage.Width, lzPage.Height)
+                Using lzGraphics As Graphics = Graphics.FromImage(lzBitmap)
+                    lzGraphics.Clear(Color.White)
+                    lzArgs = New PrintPageEventArgs(lzGraphics, lzMarginBounds, lzPage, Nothing)
+                    Document_PrintPage(Me, lzArgs)
+                End Using
+                lzPages.Add(lzBitmap)
+            Loop While lzArgs.HasMorePages AndAlso lzPages.Count < 500
+            Return lzPages
+        End Function
+
+        ''' <summary>Shows rendered pages in a scrolling window laid out by the preview settings.</summary>
+        Public Sub ShowImagePreview(ByVal rzOwner As IWin32Window, ByVal rzSettings As PrintPreviewSettings)
+            Using lzForm As New Form With {.Text = "Print Preview", .Width = 900, .Height = 700, .StartPosition = FormStartPosition.CenterParent}
+                Dim lzPanel As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False, .BackColor = SystemColors.AppWorkspace}
+                lzForm.Controls.Add(lzPanel)
+                For Each lzBitmap As Bitmap In RenderPages()
+                    lzPanel.Controls.Add(New PictureBox With {.Image = lzBitmap, .SizeMode = PictureBoxSizeMode.Zoom, .Margin = New Padding(10),
+                        .Size = New Size(CInt(lzBitmap.Width * rzSettings.Zoom), CInt(lzBitmap.Height * rzSettings.Zoom))})
+                Next
+                If rzSettings.DialogIcon IsNot Nothing Then lzForm.Icon = rzSettings.DialogIcon
+                If rzSettings.DialogWidth > 0 AndAlso rzSettings.DialogHeight > 0 Then
+                    lzForm.StartPosition = FormStartPosition.Manual
+                    lzForm.Bounds = New Rectangle(Math.Max(rzSettings.DialogLeft, 0), Math.Max(rzSettings.DialogTop, 0), rzSettings.DialogWidth, rzSettings.DialogHeight)
+                End If
+                lzForm.ShowDialog(rzOwner)
+            End Using
         End Sub
 
         ''' <summary>Splits the columns over the pages wide, shrinking them so they fit FitWidthToPages pages.</summary>

@@ -171,7 +171,18 @@ Namespace Win.UltraWinGrid
             mblnUpdating = True
             View.DataSource = Nothing
             View.Columns.Clear()
-            View.AutoGenerateColumns = True
+            View.AutoGenerateColumns = False
+            If loSource IsNot Nothing Then
+                For Each lzProperty As PropertyDescriptor In ListBindingHelper.GetListItemProperties(loSource)
+                    Dim lzColumn As DataGridViewColumn = If(lzProperty.PropertyType Is GetType(Boolean), New DataGridViewCheckBoxColumn, New DataGridViewTextBoxColumn)
+                    lzColumn.DataPropertyName = lzProperty.Name
+                    lzColumn.Name = lzProperty.Name
+                    lzColumn.HeaderText = lzProperty.DisplayName
+                    lzColumn.ValueType = lzProperty.PropertyType
+                    lzColumn.SortMode = DataGridViewColumnSortMode.Automatic
+                    View.Columns.Add(lzColumn)
+                Next
+            End If
             View.DataSource = loSource
             mblnUpdating = False
             mzLayout.Bands(0).SyncColumns()
@@ -668,7 +679,20 @@ Namespace Win.UltraWinGrid
             If lzCell IsNot Nothing Then RaiseEvent DoubleClickCell(Me, New DoubleClickCellEventArgs(lzCell))
         End Sub
 
-        Private Sub View_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles View.Sorted, View.Scroll, View.ColumnWidthChanged, View.RowHeightChanged, View.ColumnDisplayIndexChanged, View.SizeChanged, View.DataBindingComplete
+        Private Sub View_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles View.Sorted, View.Scroll, View.ColumnWidthChanged, View.RowHeightChanged, View.ColumnDisplayIndexChanged, View.SizeChanged
+            RowsChanged()
+        End Sub
+
+        ''' <summary>The view may build its columns again on rebinding: the band's columns follow by key.</summary>
+        Private Sub View_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles View.DataBindingComplete
+            If mblnUpdating Then Return
+            mblnUpdating = True
+            Try
+                mzLayout.Bands(0).SyncColumns()
+                mzLayout.Bands(0).ApplySorting()
+            Finally
+                mblnUpdating = False
+            End Try
             RowsChanged()
         End Sub
 
@@ -720,13 +744,28 @@ Namespace Win.UltraWinGrid
             RaiseEvent InitializePrintPreview(Me, lzArgs)
             If lzArgs.Cancel Then Return
             Dim lzPrinter As New GridPrinter(Me, lzArgs)
-            Using lzDialog As New PrintPreviewDialog
-                lzDialog.Document = rzDocument
-                lzArgs.PrintPreviewSettings.ApplyTo(lzDialog)
-                lzDialog.ShowDialog(FindForm)
-            End Using
-            lzPrinter.Detach()
+            Try
+                If PrinterInstalled() Then
+                    Using lzDialog As New PrintPreviewDialog
+                        lzDialog.Document = rzDocument
+                        lzArgs.PrintPreviewSettings.ApplyTo(lzDialog)
+                        lzDialog.ShowDialog(FindForm)
+                    End Using
+                Else
+                    lzPrinter.ShowImagePreview(FindForm, lzArgs.PrintPreviewSettings)
+                End If
+            Finally
+                lzPrinter.Detach()
+            End Try
         End Sub
+
+        Private Shared Function PrinterInstalled() As Boolean
+            Try
+                Return PrinterSettings.InstalledPrinters.Count > 0
+            Catch ex As Exception
+                Return False
+            End Try
+        End Function
 
         Public Sub Print()
             Print(mzLayout, New PrintDocument)
