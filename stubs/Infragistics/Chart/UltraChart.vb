@@ -427,9 +427,10 @@ Namespace Win.UltraWinChart
                             New RectangleF(Math.Min(lsngA, lsngB), lsngOffset + lsngInset / 2, Math.Abs(lsngB - lsngA), lsngWidth - lsngInset),
                             New RectangleF(lsngOffset + lsngInset / 2, Math.Min(lsngA, lsngB), lsngWidth - lsngInset, Math.Abs(lsngB - lsngA)))
                         lzHit.Path.AddRectangle(lzRect)
+                        FillShape(rzGraphics, lzColor, lzHit.Path)
                         If lblnBar Then DrawChartText(rzGraphics, lzHit, lzRect)
                     End If
-                    FillShape(rzGraphics, lzColor, lzHit.Path)
+                    If lblnLine Then FillShape(rzGraphics, lzColor, lzHit.Path)
                     rzHits.Add(lzHit)
                 Next
                 ' Item label of the category
