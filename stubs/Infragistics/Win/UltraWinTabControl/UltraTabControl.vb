@@ -285,10 +285,7 @@ Namespace Win.UltraWinTabControl
         Private mzTabPage As UltraTabPageControl
         Private mzAppearance As Appearance
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = "")
             Key = rstrKey
         End Sub
 
@@ -318,11 +315,15 @@ Namespace Win.UltraWinTabControl
             End Set
         End Property
 
-        Public ReadOnly Property Appearance As Appearance
+        Public Property Appearance As Appearance
             Get
                 If mzAppearance Is Nothing Then mzAppearance = New Appearance
                 Return mzAppearance
             End Get
+            Set(ByVal value As Appearance)
+                mzAppearance = value
+                Control?.Invalidate()
+            End Set
         End Property
 
         Friend ReadOnly Property HasAppearance As Boolean
