@@ -190,6 +190,7 @@ Namespace Win.UltraWinGrid
             lzCombo.ValueType = mzView.ValueType
             Dim lintIndex As Integer = mzView.Index
             lzGridView.Columns.RemoveAt(lintIndex)
+            lzCombo.DisplayIndex = lintIndex
             lzGridView.Columns.Insert(lintIndex, lzCombo)
             mzView = lzCombo
             ApplyToView()
@@ -322,6 +323,7 @@ Namespace Win.UltraWinGrid
                 Dim lintTarget As Integer = Math.Max(0, Math.Min(value, lzColumns.Count - 1))
                 If lzView.Index = lintTarget Then Return
                 lzColumns.Remove(lzView)
+                lzView.DisplayIndex = lintTarget
                 lzColumns.Insert(lintTarget, lzView)
             End Set
         End Property

@@ -25,6 +25,7 @@ Namespace Win.UltraWinGrid
         Private mstrDataMember As String = ""
         Private WithEvents mzDataView As DataView
         Private mzRowList As List(Of UltraGridRow)
+        Private mzIndexMap As Dictionary(Of Object, Integer)
         Private mzElement As UIElement
         Private mintInit As Integer
         Private mblnUpdating As Boolean
@@ -232,10 +233,13 @@ Namespace Win.UltraWinGrid
         ''' <summary>Grid index of a row's data object, or -1 when it is filtered out.</summary>
         Friend Function ViewIndexOf(ByVal roKey As Object) As Integer
             If TypeOf roKey Is DataGridViewRow Then Return DirectCast(roKey, DataGridViewRow).Index
+            Dim lintIndex As Integer
+            If mzIndexMap IsNot Nothing AndAlso mzIndexMap.TryGetValue(roKey, lintIndex) AndAlso lintIndex < View.Rows.Count AndAlso KeyOf(View.Rows(lintIndex)) Is roKey Then Return lintIndex
+            mzIndexMap = New Dictionary(Of Object, Integer)
             For Each lzViewRow As DataGridViewRow In View.Rows
-                If KeyOf(lzViewRow) Is roKey Then Return lzViewRow.Index
+                mzIndexMap(KeyOf(lzViewRow)) = lzViewRow.Index
             Next
-            Return -1
+            Return If(mzIndexMap.TryGetValue(roKey, lintIndex), lintIndex, -1)
         End Function
 
         ''' <summary>All rows: the shown ones in display order, then those the filters hide.</summary>
@@ -261,6 +265,7 @@ Namespace Win.UltraWinGrid
         ''' <summary>Drops the cached row order and hit-test elements after the rows change.</summary>
         Friend Sub RowsChanged()
             mzRowList = Nothing
+            mzIndexMap = Nothing
             mzElement = Nothing
             UpdateFooter()
         End Sub
