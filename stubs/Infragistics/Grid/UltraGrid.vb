@@ -412,7 +412,8 @@ Namespace Win.UltraWinGrid
             Dim lzCell As UltraGridCell = CellFor(e.RowIndex, e.ColumnIndex)
             If lzCell Is Nothing Then Return
             Dim lstrNew As String = If(e.FormattedValue Is Nothing, "", e.FormattedValue.ToString)
-            If lstrNew = lzCell.Text Then Return
+            Dim loShown As Object = View.Rows(e.RowIndex).Cells(e.ColumnIndex).FormattedValue
+            If lstrNew = If(loShown Is Nothing, "", loShown.ToString) Then Return
             Dim loNew As Object = lzCell.Column.ConvertValue(If(TypeOf e.FormattedValue Is String, lzCell.Column.ParseText(lstrNew), e.FormattedValue))
             If RaiseBeforeCellUpdate(lzCell, loNew) Then
                 RecordChange(lzCell, lzCell.Value, loNew)
