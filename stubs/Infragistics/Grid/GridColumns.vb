@@ -80,6 +80,8 @@ Namespace Win.UltraWinGrid
             mzView.DefaultCellStyle.WrapMode = If(meCellMultiLine = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.NotSet)
             mzView.ReadOnly = meCellActivation <> Activation.AllowEdit
             Dim lzLayout As UltraGridLayout = mzBand.Layout
+            Dim leClick As HeaderClickAction = mzBand.Override.Resolve(mzBand.Override.HeaderClickAction, lzLayout.Override.HeaderClickAction)
+            mzView.SortMode = If(leClick = HeaderClickAction.Select, DataGridViewColumnSortMode.NotSortable, DataGridViewColumnSortMode.Automatic)
             mzView.Frozen = lzLayout.UseFixedHeaders AndAlso mzHeader.Fixed AndAlso mzView.DisplayIndex < lzLayout.Grid.View.Columns.Count
             If mzHeader.HasAppearance Then
                 Dim lzAppearance As Appearance = mzHeader.Appearance

@@ -685,7 +685,7 @@ Namespace Win.UltraWinGrid
             If lzCell IsNot Nothing Then RaiseEvent DoubleClickCell(Me, New DoubleClickCellEventArgs(lzCell))
         End Sub
 
-        Private Sub View_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles View.Sorted, View.Scroll, View.ColumnWidthChanged, View.RowHeightChanged, View.ColumnDisplayIndexChanged, View.SizeChanged
+        Private Sub View_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles View.Sorted, View.Scroll, View.ColumnWidthChanged, View.RowHeightChanged, View.ColumnDisplayIndexChanged, View.SizeChanged, View.ColumnStateChanged
             RowsChanged()
         End Sub
 
