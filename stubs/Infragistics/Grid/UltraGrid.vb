@@ -633,7 +633,8 @@ Namespace Win.UltraWinGrid
             Dim lblnActive As Boolean = lzColumn IsNot Nothing AndAlso lzColumn.Band.ColumnFilters(lzColumn).FilterConditions.Count > 0
             Dim lzRect As Rectangle = FilterGlyphRect(e.CellBounds)
             Dim lzPoints As Point() = {New Point(lzRect.Left + 2, lzRect.Top + 5), New Point(lzRect.Right - 2, lzRect.Top + 5), New Point(lzRect.Left + lzRect.Width \ 2, lzRect.Bottom - 4)}
-            e.Graphics.FillPolygon(If(lblnActive, Brushes.DarkGreen, SystemBrushes.ControlDarkDark), lzPoints)
+            e.Graphics.FillPolygon(If(lblnActive, Brushes.RoyalBlue, SystemBrushes.ControlDarkDark), lzPoints)
+            If lblnActive Then e.Graphics.DrawPolygon(Pens.White, lzPoints)
             e.Handled = True
         End Sub
 
