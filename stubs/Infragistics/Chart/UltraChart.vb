@@ -82,12 +82,23 @@ Namespace Win.UltraWinChart
             Return False
         End Function
 
+        ''' <summary>A numeric column, or one (not the first) whose every value reads as a number.</summary>
+        Private Shared Function IsNumericColumn(ByVal rzTable As DataTable, ByVal rintColumn As Integer) As Boolean
+            If IsNumericType(rzTable.Columns(rintColumn).DataType) Then Return True
+            If rintColumn = 0 Then Return False
+            Dim ldblValue As Double
+            For Each lzRow As DataRow In rzTable.Rows
+                If Not IsDBNull(lzRow(rintColumn)) AndAlso Not Double.TryParse(Convert.ToString(lzRow(rintColumn)), ldblValue) Then Return False
+            Next
+            Return True
+        End Function
+
         Private Function BuildTable() As ChartTable
             Dim lzTable As DataTable = SourceTable()
             If lzTable Is Nothing OrElse lzTable.Rows.Count = 0 Then Return Nothing
             Dim lzData As New ChartTable With {.Table = lzTable}
             For lintColumn As Integer = 0 To lzTable.Columns.Count - 1
-                If IsNumericType(lzTable.Columns(lintColumn).DataType) Then
+                If IsNumericColumn(lzTable, lintColumn) Then
                     lzData.NumericColumns.Add(lintColumn)
                 ElseIf lzData.LabelColumn < 0 Then
                     lzData.LabelColumn = lintColumn
