@@ -78,7 +78,6 @@ Namespace Win.UltraWinGrid
             mzView.Visible = Not mblnHidden
             mzView.DefaultCellStyle.Format = mstrFormat
             mzView.DefaultCellStyle.WrapMode = If(meCellMultiLine = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.NotSet)
-            mzView.ReadOnly = meCellActivation <> Activation.AllowEdit
             Dim lzLayout As UltraGridLayout = mzBand.Layout
             Dim leClick As HeaderClickAction = mzBand.Override.Resolve(mzBand.Override.HeaderClickAction, lzLayout.Override.HeaderClickAction)
             mzView.SortMode = If(leClick = HeaderClickAction.Select, DataGridViewColumnSortMode.NotSortable, DataGridViewColumnSortMode.Automatic)

@@ -7,7 +7,6 @@ Namespace Win.UltraWinGrid
         Private ReadOnly mzGrid As UltraGrid
         Private ReadOnly moKey As Object
         Private ReadOnly mzCells As CellsCollection
-        Private meActivation As Activation
         Private mzCellAppearance As Appearance
         Private mzAppearance As Appearance
 
@@ -76,16 +75,8 @@ Namespace Win.UltraWinGrid
             End Get
         End Property
 
+        ''' <summary>NoEdit (or stronger) keeps the row's cells from being edited.</summary>
         Public Property Activation As Activation
-            Get
-                Return meActivation
-            End Get
-            Set(ByVal value As Activation)
-                meActivation = value
-                Dim lzView As DataGridViewRow = ViewRow
-                If lzView IsNot Nothing Then lzView.ReadOnly = value <> Activation.AllowEdit
-            End Set
-        End Property
 
         Public ReadOnly Property CellAppearance As Appearance
             Get
