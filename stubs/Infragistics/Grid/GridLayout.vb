@@ -1,5 +1,6 @@
 ' Stands in for Infragistics.Win.UltraWinGrid.UltraGridLayout, UltraGridBand, BandsCollection,
-' UltraGridOverride, GroupByBox and ValueListsCollection: the settings a grid applies to its view.
+' UltraGridOverride, GroupByBox and Infragistics.Win.ValueListsCollection: the settings a grid
+' applies to its view.
 Imports System.ComponentModel
 
 Namespace Win.UltraWinGrid
@@ -575,6 +576,10 @@ Namespace Win.UltraWinGrid
         Public Property BorderStyle As UIElementBorderStyle
         Public Property Hidden As Boolean
     End Class
+
+End Namespace
+
+Namespace Win
 
     ''' <summary>The grid's named value lists, looked up by key without regard to case.</summary>
     Public Class ValueListsCollection
