@@ -120,7 +120,6 @@ Namespace UltraChart.Resources.Appearance
         Public Property Extent As Integer = 60
         Public Property LineThickness As Integer = 1
         Public Property LineColor As Color = Color.Black
-        Public Property Visible As Boolean = True
     End Class
 
     <TypeConverter(GetType(ExpandableObjectConverter))>
@@ -133,7 +132,6 @@ Namespace UltraChart.Resources.Appearance
         Public Property Orientation As TextOrientation
         Public Property Font As Font = New Font("Verdana", 7)
         Public Property FontColor As Color = Color.DimGray
-        Public Property Visible As Boolean = True
         Public ReadOnly Property SeriesLabels As New SeriesLabelAppearance
     End Class
 
