@@ -12,7 +12,6 @@ Namespace Win.UltraWinEditors
         Private WithEvents mzAppearance As Appearance
         Private meBorderStyle As UIElementBorderStyle
         Private ReadOnly mzButtonsRight As New EditorButtonsCollection(Me, DockStyle.Right)
-        Private ReadOnly mzButtonsLeft As New EditorButtonsCollection(Me, DockStyle.Left)
 
         Public Event ValueChanged As EventHandler
         Public Event EditorButtonClick As EditorButtonEventHandler
@@ -100,13 +99,6 @@ Namespace Win.UltraWinEditors
             End Get
         End Property
 
-        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
-        Public ReadOnly Property ButtonsLeft As EditorButtonsCollection
-            Get
-                Return mzButtonsLeft
-            End Get
-        End Property
-
         Friend Sub OnEditorButtonClick(ByVal rzButton As EditorButton)
             RaiseEvent EditorButtonClick(Me, New EditorButtonEventArgs(rzButton))
         End Sub
@@ -119,6 +111,11 @@ Namespace Win.UltraWinEditors
         Public Property NullText As String = ""
 
         Public Property TextRenderingMode As TextRenderingMode
+
+        Protected Overrides Sub OnContextMenuStripChanged(ByVal e As EventArgs)
+            MyBase.OnContextMenuStripChanged(e)
+            InnerControl.ContextMenuStrip = ContextMenuStrip
+        End Sub
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
