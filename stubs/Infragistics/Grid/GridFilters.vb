@@ -32,6 +32,12 @@ Namespace Win.UltraWinGrid
             End Get
         End Property
 
+        Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As ColumnFilter
+            Get
+                Return Item(mzBand.Columns(rintIndex))
+            End Get
+        End Property
+
         Public Sub ClearAllFilters()
             For Each lzFilter As ColumnFilter In Me
                 lzFilter.ClearFilterConditions()
