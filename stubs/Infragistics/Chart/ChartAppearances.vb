@@ -246,9 +246,6 @@ Namespace UltraChart.Resources.Appearance
 
     ''' <summary>Text drawn on the data points of a row and column (-2 means every row or column).</summary>
     Public Class ChartTextAppearance
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal rzChart As Object, ByVal rintColumn As Integer, ByVal rintRow As Integer, ByVal rblnVisible As Boolean, ByVal rzFont As Font, ByVal rzColor As Color,
                        ByVal rstrItemFormatString As String, ByVal reHorizontal As StringAlignment, ByVal reVertical As StringAlignment, ByVal rintClipTextLength As Integer)
             Column = rintColumn

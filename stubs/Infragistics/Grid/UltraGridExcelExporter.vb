@@ -11,6 +11,7 @@ Namespace Win.UltraWinGrid.ExcelExport
         Inherits Component
 
         Public Sub New()
+            Me.New(Nothing)
         End Sub
 
         Public Sub New(ByVal rzContainer As IContainer)
