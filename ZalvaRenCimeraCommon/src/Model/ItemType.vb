@@ -26,33 +26,30 @@ Public Class ThresholdColours
 End Class
 
 ''' <summary>
-''' The colour thresholds of an item type, field or section: each entry is a condition with the
-''' back and fore colour (ARGB) shown while it holds, written "condition|back|fore" and the entries
-''' separated by a delimiter character.
+''' Colour thresholds of an item type, field or section: one entry a line, written
+''' "condition | back colour | fore colour" (a colour is a name such as Red, "#RRGGBB" or a
+''' number; the fore colour may be left out). Stored with the entries separated by a delimiter
+''' character.
 ''' </summary>
 <Serializable()>
 Public Class ItemThresholds
 
-    Public Class Threshold
-        Public Condition As String
-        Public BackColour As Color
-        Public ForeColour As Color
-    End Class
+    Private mzEntries As New List(Of String)
+    Private mstrDelimiter As String = ChrW(3)
 
-    Private mzEntries As New List(Of Threshold)
-    Private mstrDelimiter As String
+    Public Sub New()
+    End Sub
 
     Public Sub New(ByVal rstrThresholds As String, ByVal rstrDelimiter As String)
         mstrDelimiter = rstrDelimiter
-        If String.IsNullOrEmpty(rstrThresholds) Then Return
-        For Each lstrEntry As String In rstrThresholds.Split(New String() {rstrDelimiter}, StringSplitOptions.RemoveEmptyEntries)
-            Dim lastrParts() As String = lstrEntry.Split("|"c)
-            If lastrParts.Length = 3 Then Add(lastrParts(0), Color.FromArgb(CInt(lastrParts(1))), Color.FromArgb(CInt(lastrParts(2))))
-        Next
+        If Not String.IsNullOrEmpty(rstrThresholds) Then Add(rstrThresholds.Split(New String() {rstrDelimiter}, StringSplitOptions.None))
     End Sub
 
-    Public Sub Add(ByVal rstrCondition As String, ByVal rzBackColour As Color, ByVal rzForeColour As Color)
-        mzEntries.Add(New Threshold With {.Condition = rstrCondition, .BackColour = rzBackColour, .ForeColour = rzForeColour})
+    ''' <summary>Adds the lines that hold anything but blanks.</summary>
+    Public Sub Add(ByVal rastrLines() As String)
+        For Each lstrLine As String In rastrLines
+            If lstrLine IsNot Nothing AndAlso lstrLine.Trim <> "" Then mzEntries.Add(lstrLine.Trim)
+        Next
     End Sub
 
     Public ReadOnly Property Count() As Int32
@@ -61,20 +58,72 @@ Public Class ItemThresholds
         End Get
     End Property
 
-    ''' <summary>Empty when every entry has a condition, else the reason.</summary>
-    Public Function ValidateThresholds() As String
-        For Each lzEntry As Threshold In mzEntries
-            If lzEntry.Condition Is Nothing OrElse lzEntry.Condition.Trim = "" Then Return "Every threshold needs a condition."
+    ''' <summary>Splits an entry into condition and colours; False when it is not in the entry form.</summary>
+    Private Shared Function ParseEntry(ByVal rstrEntry As String, ByRef rstrCondition As String, ByRef rzBack As Color, ByRef rzFore As Color) As Boolean
+        Dim lastrParts() As String = rstrEntry.Split("|"c)
+        If lastrParts.Length < 2 OrElse lastrParts.Length > 3 OrElse lastrParts(0).Trim = "" Then Return False
+        rstrCondition = lastrParts(0).Trim
+        rzFore = Color.Empty
+        Return ParseColour(lastrParts(1), rzBack) AndAlso (lastrParts.Length = 2 OrElse ParseColour(lastrParts(2), rzFore))
+    End Function
+
+    Private Shared Function ParseColour(ByVal rstrText As String, ByRef rzColour As Color) As Boolean
+        Dim lstrText As String = rstrText.Trim
+        Dim lint As Int32
+        If lstrText = "" Then
+            rzColour = Color.Empty
+        ElseIf lstrText.StartsWith("#") AndAlso lstrText.Length = 7 AndAlso Int32.TryParse(lstrText.Substring(1), Globalization.NumberStyles.HexNumber, Nothing, lint) Then
+            rzColour = Color.FromArgb(255, Color.FromArgb(lint))
+        ElseIf Int32.TryParse(lstrText, lint) Then
+            rzColour = Color.FromArgb(lint)
+        Else
+            rzColour = Color.FromName(lstrText)
+            If Not rzColour.IsKnownColor Then Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>Empty when every entry is in the entry form, names real colours and has a sound condition.</summary>
+    Public Function ValidateThresholds(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        For Each lstrEntry As String In mzEntries
+            Dim lstrCondition As String = "", lzBack As Color, lzFore As Color
+            If Not ParseEntry(lstrEntry, lstrCondition, lzBack, lzFore) Then Return "'" & lstrEntry & "' is not ""condition | back colour | fore colour"" with known colours."
+            Dim lstrMsg As String = rzEvaluator.Validate(StateFree(lstrCondition, "FALSE", "FALSE"), rzFieldDefs)
+            If lstrMsg <> "" Then Return lstrMsg
         Next
         Return ""
     End Function
 
-    Public Overrides Function ToString() As String
-        Dim lzParts As New List(Of String)
-        For Each lzEntry As Threshold In mzEntries
-            lzParts.Add(lzEntry.Condition & "|" & lzEntry.BackColour.ToArgb & "|" & lzEntry.ForeColour.ToArgb)
+    Private Shared Function StateFree(ByVal rstrCondition As String, ByVal rstrReadOnly As String, ByVal rstrMandatory As String) As String
+        Dim lstrResult As String = Text.RegularExpressions.Regex.Replace(rstrCondition, "\[\$READONLY\$\]", rstrReadOnly, Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Return Text.RegularExpressions.Regex.Replace(lstrResult, "\[\$MANDATORY\$\]", rstrMandatory, Text.RegularExpressions.RegexOptions.IgnoreCase)
+    End Function
+
+    ''' <summary>
+    ''' The colours of the first entry whose condition holds for the item, or none. A condition may
+    ''' use [$READONLY$] and [$MANDATORY$] for the state of the field.
+    ''' </summary>
+    Public Function GetColours(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDef As FieldDef, ByVal rzFieldDefs As FieldDefCollection,
+                               ByVal rzFields As FieldDataCollection, ByVal rblnReadOnlyConditional As Boolean, ByVal rblnReadOnlySecurity As Boolean,
+                               ByVal rblnReadOnlyDisplay As Boolean, ByVal rblnMandatory As Boolean) As ThresholdColours
+        Dim lstrReadOnly As String = If(rblnReadOnlyConditional OrElse rblnReadOnlySecurity OrElse rblnReadOnlyDisplay, "TRUE", "FALSE")
+        For Each lstrEntry As String In mzEntries
+            Dim lstrCondition As String = "", lzBack As Color, lzFore As Color
+            If ParseEntry(lstrEntry, lstrCondition, lzBack, lzFore) AndAlso
+               rzEvaluator.EvaluateBoolean(StateFree(lstrCondition, lstrReadOnly, If(rblnMandatory, "TRUE", "FALSE")), rzFields) Then
+                Return New ThresholdColours(lzBack, lzFore)
+            End If
         Next
-        Return String.Join(mstrDelimiter, lzParts)
+        Return New ThresholdColours(Color.Empty, Color.Empty)
+    End Function
+
+    ''' <summary>One entry a line, as the editors show them.</summary>
+    Public Function ToStringCRLF() As String
+        Return String.Join(vbCrLf, mzEntries)
+    End Function
+
+    Public Overrides Function ToString() As String
+        Return String.Join(mstrDelimiter, mzEntries)
     End Function
 
 End Class
@@ -160,9 +209,10 @@ Public Class ItemType
     Private mstrCIVObjectSpecFormat As String = ""
     Private mstrCISortFields As String = ""
     Private mstrCIVSortFields As String = ""
-    Private mstrThresholds As String = ""
+    Private mzThresholds As New ItemThresholds("", ChrW(3))
     Private meUniqueness As UniquenessLevel = UniquenessLevel.Container
     Private mzReasonTypeObjectIDs As New KeyList
+    Private mzReasonRules As New ReasonRules
     Private mzCIFields As New FieldDefCollection
     Private mzCIFieldRules As New FieldRuleCollection
     Private mzCISections As New FormSectionCollection
@@ -210,10 +260,11 @@ Public Class ItemType
         If mstrCIVObjectSpecFormat = "" Then mstrCIVObjectSpecFormat = rzParent.mstrCIVObjectSpecFormat
         If mstrCISortFields = "" Then mstrCISortFields = rzParent.mstrCISortFields
         If mstrCIVSortFields = "" Then mstrCIVSortFields = rzParent.mstrCIVSortFields
-        If mstrThresholds = "" Then mstrThresholds = rzParent.mstrThresholds
+        If mzThresholds.Count = 0 Then mzThresholds = New ItemThresholds(rzParent.mzThresholds.ToString, ChrW(3))
         For Each lstrID As String In rzParent.mzReasonTypeObjectIDs
             mzReasonTypeObjectIDs.AddIfNotPresent(lstrID)
         Next
+        mzReasonRules = mzReasonRules.MergedWithParent(rzParent.mzReasonRules)
         mzCIFields = ItemTypes.MergeFields(rzParent.mzCIFields, rzChild.mzCIFields)
         mzCIFieldRules = ItemTypes.MergeRules(rzParent.mzCIFieldRules, rzChild.mzCIFieldRules)
         mzCISections = ItemTypes.MergeSections(rzParent.mzCISections, rzChild.mzCISections)
@@ -239,7 +290,7 @@ Public Class ItemType
         mstrCIVObjectSpecFormat = rzSO.GetString(10)
         mstrCISortFields = rzSO.GetString(11)
         mstrCIVSortFields = rzSO.GetString(12)
-        mstrThresholds = rzSO.GetString(13)
+        mzThresholds = New ItemThresholds(rzSO.GetString(13), ChrW(3))
         meUniqueness = CType(rzSO.GetInt(14), UniquenessLevel)
         mzReasonTypeObjectIDs = New KeyList(rzSO.GetSO(15))
         mzCIFields = New FieldDefCollection(rzSO.GetSO(16))
@@ -250,6 +301,7 @@ Public Class ItemType
         mzCIVFieldRules = New FieldRuleCollection(rzSO.GetSO(21))
         mzCIVSections = New FormSectionCollection(rzSO.GetSO(22))
         mzCIVDisplayItems = New FormDisplayItemCollection(rzSO.GetSO(23))
+        If Not rzSO.IsNull(24) Then mzReasonRules = New ReasonRules(rzSO.GetSO(24))
     End Sub
 
     Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
@@ -409,12 +461,12 @@ Public Class ItemType
         End Set
     End Property
 
-    Public Property Thresholds() As String
+    Public Property Thresholds() As ItemThresholds
         Get
-            Return mstrThresholds
+            Return mzThresholds
         End Get
-        Set(ByVal value As String)
-            mstrThresholds = value
+        Set(ByVal value As ItemThresholds)
+            mzThresholds = value
         End Set
     End Property
 
@@ -435,6 +487,12 @@ Public Class ItemType
         Set(ByVal value As KeyList)
             mzReasonTypeObjectIDs = value
         End Set
+    End Property
+
+    Public ReadOnly Property ReasonRules() As ReasonRules
+        Get
+            Return mzReasonRules
+        End Get
     End Property
 
     Public ReadOnly Property CIFields() As FieldDefCollection
@@ -527,6 +585,57 @@ Public Class ItemType
         Return rzCache.LifeCycles(mstrLifeCycleObjectId).GetAllStatuses(rzCache)
     End Function
 
+    ''' <summary>
+    ''' "TYP:x/VLK:n:F" for each valid-link display item of this (built) type, on the item side
+    ''' (CIObject) or version side (CIVersion), whose control format sets the option.
+    ''' </summary>
+    Public Function GetTYP_VLK_Pairs_WithControlFormatSetting(ByVal reSide As ge_BasicObjectType, ByVal reOption As FormDisplayItem.ControlFormatSettings_ValidLink) As KeyList
+        Dim lzPairs As New KeyList
+        For Each lzItem As FormDisplayItem In If(reSide = ge_BasicObjectType.CIVersion, mzCIVDisplayItems, mzCIDisplayItems)
+            If lzItem.DisplaysAValidLink AndAlso lzItem.ControlFormatSettings_IsOptionSet(reOption) Then lzPairs.Add(mstrObjectID & "/" & lzItem.ObjectID)
+        Next
+        Return lzPairs
+    End Function
+
+    ''' <summary>The thresholds with the object IDs in their conditions replaced by names.</summary>
+    Public Function ThresholdsUserReadable(ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(mzCIFields, mzCIVFields), rzCache).ConvertToUserReadable(mzThresholds.ToString.Replace(ChrW(3), "; "))
+    End Function
+
+    Public Shared Function ValidateItemObjectSpec(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateObjectSpecFormat(rstrFormat, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateVersionObjectSpec(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateObjectSpecFormat(rstrFormat, rzFieldDefs)
+    End Function
+
+    ''' <summary>Every "[name]" in a spec format must name one of the fields (by name or ID).</summary>
+    Private Shared Function ValidateObjectSpecFormat(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        For Each lzMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(If(rstrFormat, ""), "\[([^\[\]]*)\]")
+            Dim lstrRef As String = lzMatch.Groups(1).Value.Trim
+            If rzFieldDefs.FindByName(lstrRef) Is Nothing AndAlso Not rzFieldDefs.Exists(lstrRef) Then Return "'" & lstrRef & "' is not a field of this item type."
+        Next
+        Return ""
+    End Function
+
+    Public Shared Function ValidateItemSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateSortFields(rstrFormat, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateVersionSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return ValidateSortFields(rstrFormat, rzFieldDefs)
+    End Function
+
+    ''' <summary>Sort fields are stored "field ID,A" or "field ID,D".</summary>
+    Private Shared Function ValidateSortFields(ByVal rstrFormat As String, ByVal rzFieldDefs As FieldDefCollection) As String
+        If String.IsNullOrEmpty(rstrFormat) Then Return ""
+        Dim lastrParts() As String = rstrFormat.Split(","c)
+        If lastrParts.Length <> 2 OrElse (lastrParts(1) <> "A" AndAlso lastrParts(1) <> "D") Then Return "The sort order must be 'field ID,A' or 'field ID,D'."
+        If Not rzFieldDefs.Exists(lastrParts(0)) Then Return "'" & lastrParts(0) & "' is not a field of this item type."
+        Return ""
+    End Function
+
     Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
         For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
             If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
@@ -567,7 +676,9 @@ Public Class ItemType
         Dim lintRC As Int32 = MyBase.CacheValidation(rzCache, rzUser, rzErr)
         If rzCache IsNot Nothing Then
             Dim lzErr As New ErrorInfo
-            CacheValidation_Inheritance(rzCache, ParentTypeObjectIDs, mstrObjectID, mstrName, lzErr)
+            Dim lzParents As KeyList = mzSupplementalTypesObjIds.Clone
+            If mstrContainerTypeObjId <> "" Then lzParents.Insert(0, mstrContainerTypeObjId)
+            CacheValidation_Inheritance(rzCache, lzParents, mstrObjectID, mstrName, lzErr)
             If lzErr.RC > 0 Then lintRC = Math.Max(lintRC, rzErr.AddError(lzErr))
             If mstrLifeCycleObjectId <> "" AndAlso Not rzCache.IsLifeCycle(mstrLifeCycleObjectId) Then
                 lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Item type '" & mstrName & "' uses lifecycle " & mstrLifeCycleObjectId & ", which does not exist.")))
@@ -581,9 +692,9 @@ Public Class ItemType
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, meCategory, mstrContainerTypeObjId, mzSupplementalTypesObjIds,
                                     mblnIsVersionable, mblnIsListAllowed, mblnIsChangeAgent, mblnIsFile, mstrLifeCycleObjectId,
                                     mstrAutoGeneratedIDPrefix, mstrCIObjectSpecFormat, mstrCIVObjectSpecFormat, mstrCISortFields,
-                                    mstrCIVSortFields, mstrThresholds, meUniqueness, mzReasonTypeObjectIDs,
+                                    mstrCIVSortFields, mzThresholds.ToString, meUniqueness, mzReasonTypeObjectIDs,
                                     mzCIFields, mzCIFieldRules, mzCISections, mzCIDisplayItems,
-                                    mzCIVFields, mzCIVFieldRules, mzCIVSections, mzCIVDisplayItems)
+                                    mzCIVFields, mzCIVFieldRules, mzCIVSections, mzCIVDisplayItems, mzReasonRules)
     End Function
 
 End Class
@@ -620,6 +731,60 @@ Public Class ItemTypeCollection
             lzNames.Add(lzType.Name)
         Next
         Return lzNames
+    End Function
+
+End Class
+
+''' <summary>
+''' Which actions on which kind of item of a type need a reason (and what the reason must hold),
+''' keyed by item kind and activity type.
+''' </summary>
+<Serializable()>
+Public Class ReasonRules
+    Implements ICimeraSerializable
+
+    Private mzRules As New Dictionary(Of String, ReasonRule)
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal rzSO As SerializedObject)
+        For lintIndex As Int32 = 0 To rzSO.Count - 1 Step 2
+            mzRules(rzSO.GetString(lintIndex)) = New ReasonRule(rzSO.GetSO(lintIndex + 1))
+        Next
+    End Sub
+
+    Private Shared Function KeyOf(ByVal reObjType As CIObject.CIObjectType, ByVal reActivity As Activity.ActivityType) As String
+        Return CInt(reObjType) & "/" & CInt(reActivity)
+    End Function
+
+    Public Sub Add(ByVal reObjType As CIObject.CIObjectType, ByVal reActivity As Activity.ActivityType, ByVal rzRule As ReasonRule)
+        mzRules(KeyOf(reObjType, reActivity)) = rzRule
+    End Sub
+
+    ''' <summary>The rule for the action on that kind of item, or Nothing when no reason is needed.</summary>
+    Public Function FindRule(ByVal reObjType As CIObject.CIObjectType, ByVal reActivity As Activity.ActivityType) As ReasonRule
+        Dim lzRule As ReasonRule = Nothing
+        mzRules.TryGetValue(KeyOf(reObjType, reActivity), lzRule)
+        Return lzRule
+    End Function
+
+    ''' <summary>These rules, with the parent's added for the actions these do not cover.</summary>
+    Public Function MergedWithParent(ByVal rzParent As ReasonRules) As ReasonRules
+        Dim lzResult As New ReasonRules(Me.SerializeObject)
+        For Each lzEntry As KeyValuePair(Of String, ReasonRule) In rzParent.mzRules
+            If Not lzResult.mzRules.ContainsKey(lzEntry.Key) Then lzResult.mzRules(lzEntry.Key) = lzEntry.Value
+        Next
+        Return lzResult
+    End Function
+
+    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+        Dim lzSlots As New List(Of Object)
+        For Each lzEntry As KeyValuePair(Of String, ReasonRule) In mzRules
+            lzSlots.Add(lzEntry.Key)
+            lzSlots.Add(lzEntry.Value)
+        Next
+        Return New SerializedObject(Me.GetType.Name, Nothing, lzSlots.ToArray)
     End Function
 
 End Class
