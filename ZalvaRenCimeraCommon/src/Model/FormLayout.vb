@@ -355,11 +355,13 @@ Public Class FormDisplayItem
         Right = 3
     End Enum
 
-    Public Enum eFormDisplayItemType
+    ''' <summary>What a display item shows, told by its ID's prefix.</summary>
+    Public Enum DisplayItemType
         Field
-        ValidLink
+        ValidLinkField
         CustomAction
         RelatedItems
+        Label
     End Enum
 
 #Region " Declarations "
@@ -801,36 +803,61 @@ Public Class FormDisplayItem
     End Function
 #End Region
 
-#Region " Display item type "
-    Public Shared Function GetDisplayItemType(ByVal rstrObjectID As String) As eFormDisplayItemType
-        Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
-        If lstrID.StartsWith("VLK:") Then Return eFormDisplayItemType.ValidLink
-        If lstrID.StartsWith("CA:") Then Return eFormDisplayItemType.CustomAction
-        If lstrID.StartsWith("RI:") Then Return eFormDisplayItemType.RelatedItems
-        Return eFormDisplayItemType.Field
+    ''' <summary>
+    ''' A field value as HTML for the printable item view: booleans in the display item's own words
+    ''' ("TrueText,FalseText" control format) or Yes/No, user and group IDs as names, dates in the
+    ''' local short form, text encoded with its line breaks kept.
+    ''' </summary>
+    Public Function GetFormattedHTML(ByVal reType As FieldDef.FieldType, ByVal rstrValue As String, ByVal rzCache As CacheBase) As String
+        Dim lstrText As String = If(rstrValue, "")
+        Dim ldtm As Date
+        Select Case reType
+            Case FieldDef.FieldType.Boolean
+                Dim lastrWords() As String = If(mstrControlFormat = "" OrElse mstrControlFormat = FieldRule.INHERIT, "Yes,No", mstrControlFormat & ",No").Split(","c)
+                Dim lbln As Boolean
+                If Boolean.TryParse(lstrText, lbln) Then lstrText = If(lbln, lastrWords(0), lastrWords(1))
+            Case FieldDef.FieldType.User, FieldDef.FieldType.Group, FieldDef.FieldType.LinkTypeUser, FieldDef.FieldType.LinkTypeGroup
+                If rzCache IsNot Nothing Then lstrText = rzCache.ToString(lstrText)
+            Case FieldDef.FieldType.Date
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString
+            Case FieldDef.FieldType.Time
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortTimeString
+            Case FieldDef.FieldType.DateTime
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString & " " & ldtm.ToShortTimeString
+        End Select
+        Return Net.WebUtility.HtmlEncode(lstrText).Replace(vbCrLf, "<br>").Replace(vbLf, "<br>")
     End Function
 
-    Public ReadOnly Property DisplayItemType() As eFormDisplayItemType
-        Get
-            Return GetDisplayItemType(mstrObjectID)
-        End Get
-    End Property
+#Region " Display item type "
+    ''' <summary>VLK: valid link, CA: custom action, RI: related items, LBL: label; anything else a field.</summary>
+    Public Shared Function DisplayItemTypeOf(ByVal rstrObjectID As String) As DisplayItemType
+        Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
+        If lstrID.StartsWith("VLK:") Then Return DisplayItemType.ValidLinkField
+        If lstrID.StartsWith("CA:") Then Return DisplayItemType.CustomAction
+        If lstrID.StartsWith("RI:") Then Return DisplayItemType.RelatedItems
+        If lstrID.StartsWith("LBL:") Then Return DisplayItemType.Label
+        Return DisplayItemType.Field
+    End Function
+
+    Public Function GetDisplayItemType() As DisplayItemType
+        Return DisplayItemTypeOf(mstrObjectID)
+    End Function
 
     Public ReadOnly Property DisplaysAField() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.Field
+            Return GetDisplayItemType() = DisplayItemType.Field
         End Get
     End Property
 
     Public ReadOnly Property DisplaysAValidLink() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.ValidLink
+            Return GetDisplayItemType() = DisplayItemType.ValidLinkField
         End Get
     End Property
 
     Public ReadOnly Property DisplaysACustomAction() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.CustomAction
+            Return GetDisplayItemType() = DisplayItemType.CustomAction
         End Get
     End Property
 #End Region
