@@ -142,6 +142,7 @@ Partial Public Class RequestProcessor
             ServerStore.SaveUserSecurity(mzManager, CType(rzObject, User), rstrPasswordKey)
         End If
         ServerStore.SaveCacheObject(mzManager, rzObject)
+        mzItemTypes = Nothing
         ServerStore.SaveMemberPrivileges(mzManager, rzObject.ObjectID, rzPrivileges)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Create, rzObject.ObjectID, rzObject.Name, mzReason)
     End Sub
@@ -165,12 +166,14 @@ Partial Public Class RequestProcessor
             ServerStore.SaveUserSecurity(mzManager, CType(rzObject, User), Nothing)
         End If
         ServerStore.SaveCacheObject(mzManager, rzObject)
+        mzItemTypes = Nothing
         ServerStore.SaveMemberPrivileges(mzManager, rzObject.ObjectID, rzPrivileges)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Update, rzObject.ObjectID, rzObject.Name, mzReason)
     End Sub
 
     ''' <summary>
-    ''' Deletes a cache object; the system's own objects and the user's own account stay.
+    ''' Deletes a cache object; the system's own objects, the user's own account and an item type
+    ''' or bucket that items use stay.
     ''' </summary>
     Private Sub DeleteCacheObject(ByVal rstrObjectID As String, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator("delete this object", rstrObjectID, rzErr) Then Return
@@ -187,7 +190,13 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS061(rstrObjectID, "it is your own account"))
             Return
         End If
+        Dim lintUses As Integer = CInt(mzManager.ReadRows("SELECT COUNT(*) FROM Items WHERE ItemType = @p0 OR Bucket = @p0", rstrObjectID)(0)(0))
+        If lintUses > 0 Then
+            rzErr.AddError(CimeraServerError.CIS061(rstrObjectID, lintUses & " items use it"))
+            Return
+        End If
         ServerStore.DeleteCacheObject(mzManager, rstrObjectID)
+        mzItemTypes = Nothing
         mzManager.Execute("DELETE FROM UserSecurity WHERE UserObjectID = @p0", rstrObjectID)
         mzManager.Execute("DELETE FROM StoredObjects WHERE Kind = 'MemberPrivileges' AND OwnerObjectID = @p0", rstrObjectID)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Delete, rstrObjectID, lzObject.Name, mzReason)

@@ -7,6 +7,7 @@ Partial Public Class RequestProcessor
 
     Public Const FLD_CREATED As String = "FLD:A$CICREATED"
     Public Const FLD_UPDATED As String = "FLD:A$CIUPDATED"
+    Public Const FLD_OWNER As String = "FLD:O$CIOWNER"
     Private Const mcstrDateFormat As String = "yyyy-MM-dd HH:mm:ss"
 
     Private Function ProcessItemRequest(ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Boolean
@@ -37,7 +38,7 @@ Partial Public Class RequestProcessor
     ''' initial status of the type's lifecycle.
     ''' </summary>
     Private Sub GetNewCI(ByVal rzRequest As ServerRequest_GetNewCI, ByVal rzErr As ErrorInfo)
-        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, rzRequest.TypeObjID), ItemType)
+        Dim lzType As ItemType = ItemTypeOf(rzRequest.TypeObjID)
         If lzType Is Nothing Then
             rzErr.AddError(CimeraServerError.CIS060(rzRequest.TypeObjID))
             Return
@@ -61,8 +62,8 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' An unsaved version copied from a version (or the current version of a stem), with its
-    ''' stem's links when asked for.
+    ''' An unsaved version copied from a version (or from a stem), in the initial status of its
+    ''' type's lifecycle, with the links of the item it was copied from when asked for.
     ''' </summary>
     Private Sub GetNewCIVersion(ByVal rzRequest As ServerRequest_GetNewCIVersion, ByVal rzErr As ErrorInfo)
         Dim lzFrom As CIObject = ReadableItem(rzRequest.FromCIObjID, rzErr)
@@ -71,6 +72,8 @@ Partial Public Class RequestProcessor
         Dim lzVersion As New CIVersion("", lzFrom.CIType, lstrStem, CopyFields(lzFrom))
         lzVersion.Fields.SetValue(CIObject.FLD_STEMID, lstrStem)
         lzVersion.CIVersionName = ""
+        Dim lzType As ItemType = ItemTypeOf(lzFrom.CIType)
+        If lzType IsNot Nothing Then lzVersion.Fields.SetValue(CIObject.FLD_STATUS, InitialStatusOf(lzType))
         rzRequest.NewCIVersion = lzVersion
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzFrom.ObjectID, Nothing, False)
     End Sub
@@ -125,6 +128,10 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS060(lzCI.CIType))
             Return
         End If
+        If TypeOf lzCI Is CIVersion AndAlso Not TypeOf ServerStore.GetItem(mzManager, CType(lzCI, CIVersion).CIStem) Is CIStem Then
+            rzErr.AddError(CimeraServerError.CIS060(CType(lzCI, CIVersion).CIStem))
+            Return
+        End If
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eCreate, "create this item", rzErr) Then Return
         If IsDuplicateName(lzCI, rzErr) Then Return
 
@@ -132,6 +139,7 @@ Partial Public Class RequestProcessor
         Dim lstrPrefix As String = If(TypeOf lzNew Is CIVersion, "CIV", If(TypeOf lzNew Is CIStem, "CIS", "CI"))
         lzNew.SetObjectID(ServerStore.NewObjectID(mzManager, lstrPrefix))
         Dim lstrNow As String = Date.Now.ToString(mcstrDateFormat)
+        If lzNew.Fields.GetValue(FLD_OWNER) = "" Then lzNew.Fields.SetValue(FLD_OWNER, mzSession.UserObjectID)
         lzNew.Fields.SetValue(FLD_CREATED, lstrNow)
         lzNew.Fields.SetValue(FLD_UPDATED, lstrNow)
 
@@ -171,6 +179,7 @@ Partial Public Class RequestProcessor
         If IsLockedByOther(lzStored.ObjectID, rzErr) Then Return
         If Not CheckItemAccess(lzStored, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
 
+        Dim lstrFromStatus As String = lzStored.CIStatus
         For Each lzField As FieldData In lzChanged.Fields
             Select Case lzField.FieldObjectID.ToUpperInvariant
                 Case CIObject.FLD_OBJID, CIObject.FLD_TYPE, FLD_CREATED, FLD_UPDATED
@@ -178,6 +187,7 @@ Partial Public Class RequestProcessor
                     If lzField.IsChanged Then lzStored.Fields.SetValue(lzField.FieldObjectID, lzField.Value)
             End Select
         Next
+        If lzStored.CIStatus <> lstrFromStatus AndAlso Not IsTransitionAllowed(lzStored, lstrFromStatus, lzStored.CIStatus, rzErr) Then Return
         If IsDuplicateName(lzStored, rzErr) Then Return
         If Not rblnSilent Then lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
 
@@ -232,12 +242,7 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS061(lzStored.ObjectID, "it is no longer in status " & rzRequest.FromState))
             Return
         End If
-        Dim lzType As ItemType = TryCast(ServerStore.GetCacheObject(mzManager, lzStored.CIType), ItemType)
-        Dim lzLifeCycle As LifeCycle = If(lzType Is Nothing, Nothing, TryCast(ServerStore.GetCacheObject(mzManager, If(lzType.LifeCycleObjectId, "")), LifeCycle))
-        If lzLifeCycle IsNot Nothing AndAlso Not lzLifeCycle.IsTransitionAllowed(rzRequest.FromState, rzRequest.ToState, mzSession.IsAdministrator) Then
-            rzErr.AddError(CimeraServerError.CIS061(lzStored.ObjectID, "its lifecycle does not lead from " & rzRequest.FromState & " to " & rzRequest.ToState))
-            Return
-        End If
+        If Not IsTransitionAllowed(lzStored, rzRequest.FromState, rzRequest.ToState, rzErr) Then Return
         lzStored.Fields.SetValue(CIObject.FLD_STATUS, rzRequest.ToState)
         lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
         Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Nothing)
@@ -251,9 +256,52 @@ Partial Public Class RequestProcessor
     End Sub
 
     ''' <summary>
-    ''' Marks every field's value as the stored one.
+    ''' True when the lifecycle of the item's type leads from one status to the other (an
+    ''' administrator may take any transition the lifecycle knows); otherwise CIS061.
     ''' </summary>
-    Private Shared Sub Settle(ByVal rzCI As CIObject)
+    Private Function IsTransitionAllowed(ByVal rzCI As CIObject, ByVal rstrFrom As String, ByVal rstrTo As String, ByVal rzErr As ErrorInfo) As Boolean
+        Dim lzType As ItemType = ItemTypeOf(rzCI.CIType)
+        Dim lzLifeCycle As LifeCycle = If(lzType Is Nothing, Nothing, TryCast(ServerStore.GetCacheObject(mzManager, If(lzType.LifeCycleObjectId, "")), LifeCycle))
+        If lzLifeCycle Is Nothing OrElse lzLifeCycle.IsTransitionAllowed(rstrFrom, rstrTo, mzSession.IsAdministrator) Then Return True
+        rzErr.AddError(CimeraServerError.CIS061(rzCI.ObjectID, "its lifecycle does not lead from " & rstrFrom & " to " & rstrTo))
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The item type as built with all it inherits; Nothing for an unknown type. The types are
+    ''' read once a batch, and again after the batch changes a cache object.
+    ''' </summary>
+    Private Function ItemTypeOf(ByVal rstrTypeID As String) As ItemType
+        If mzItemTypes Is Nothing Then
+            mzItemTypes = New ItemTypes
+            For Each lzType As ItemType In ServerStore.GetCacheObjectsOfClass(Of ItemType)(mzManager)
+                mzItemTypes.Add(lzType)
+            Next
+        End If
+        If Not mzItemTypes.Exists(If(rstrTypeID, "")) Then Return Nothing
+        Return mzItemTypes(rstrTypeID)
+    End Function
+
+    ''' <summary>
+    ''' Gives the item its object spec from its type's format; a version's follows its stem's.
+    ''' </summary>
+    Private Sub SetObjectSpec(ByVal rzCI As CIObject)
+        Dim lzType As ItemType = ItemTypeOf(rzCI.CIType)
+        If lzType Is Nothing Then Return
+        Dim lstrStemSpec As String = ""
+        If TypeOf rzCI Is CIVersion Then
+            Dim lzStem As CIObject = ServerStore.GetItem(mzManager, CType(rzCI, CIVersion).CIStem)
+            If lzStem IsNot Nothing Then lstrStemSpec = lzStem.ToString
+        End If
+        rzCI.SetObjectSpec(lzType, lstrStemSpec)
+    End Sub
+
+    ''' <summary>
+    ''' Makes the item ready to store: its object spec, and every field's value marked as the
+    ''' stored one.
+    ''' </summary>
+    Private Sub Settle(ByVal rzCI As CIObject)
+        SetObjectSpec(rzCI)
         For Each lzField As FieldData In rzCI.Fields
             lzField.OriginalValue = lzField.Value
         Next
@@ -354,7 +402,7 @@ Partial Public Class RequestProcessor
     Private Sub GetObjectSpec(ByVal rzRequest As ServerRequest_GetObjectSpec, ByVal rzErr As ErrorInfo)
         Dim lzCI As CIObject = ReadableItem(rzRequest.ObjectID, rzErr)
         If lzCI Is Nothing Then Return
-        rzRequest.ObjectSpec = New ObjectSpec(lzCI.ObjectID, lzCI.CIType, lzCI.ObjType, lzCI.CIStatus, lzCI.ToString)
+        rzRequest.ObjectSpec = lzCI.ToObjectSpec
     End Sub
 
     Private Sub GetCILink(ByVal rzRequest As ServerRequest_GetCILink, ByVal rzErr As ErrorInfo)

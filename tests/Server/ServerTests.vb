@@ -19,7 +19,7 @@ Public Class ServerTests
         CimeraServerSettings.ServerDir = mstrDir
         mzServer = New UpdateServer(True, False)
         Dim lzErr As New ErrorInfo
-        Assert.True(mzServer.Start(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(mzServer.Start(lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -71,6 +71,15 @@ Public Class ServerTests
         Return lzCreate.CICreated
     End Function
 
+    ''' <summary>
+    ''' Creates the user JOE (password pw, no administration) and logs him on.
+    ''' </summary>
+    Private Function NewUser(ByVal rzAdmin As SecurityToken, ByVal rzErr As ErrorInfo) As SecurityToken
+        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Update(rzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", rzAdmin.SessionKey), rzErr)
+        Return Logon("joe", "pw", rzErr)
+    End Function
+
     <Fact>
     Public Sub StarterAdministratorLogsOnAndWrongPasswordIsRefused()
         Dim lzErr As New ErrorInfo
@@ -92,8 +101,8 @@ Public Class ServerTests
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
         Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Disk", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0))
         Assert.Equal(RC_OK, Update(lzToken, lzType, lzErr))
-        Dim lzCache As CacheObjects = Nothing
-        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Dim lzCache As CacheObjects = Nothing, lintLevel As Integer
+        mzServer.GetEntireCache("CIMERA", lzCache, lintLevel, lzErr)
         Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.Name = "Disk")
         Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.ObjectID = ItemType.ROOT)
 
@@ -109,9 +118,16 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Update(lzToken, lzForUpdate, lzErr))
         lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
+        Dim lzBadStatus As New ErrorInfo
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_STATUS, "STA:RETIRED")
+        Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzBadStatus)
+        Assert.Equal("CIS061E", lzBadStatus.Errors(0).MessageID)
 
-        Dim lzQuery As New ServerRequest_Query(New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
-                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "beta"), False, False, Nothing, False), Nothing)
+        Dim lzClientCache As New CacheBase(Nothing)
+        For Each lzObject As CacheObject In lzCache
+            lzClientCache.AddCacheObject(lzObject)
+        Next
+        Dim lzQuery As New ServerRequest_Query(CQLParser.Parse("FIND Disk WHERE name = 'beta'", lzClientCache).Query, Nothing)
         Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
         Assert.Equal(lstrID, lzQuery.Results.GetCIObject(1).ObjectID)
 
@@ -122,7 +138,14 @@ Public Class ServerTests
         Assert.Equal("alpha", lzChange.OldValue)
         Assert.Equal("beta", lzChange.NewValue)
 
+        Dim lzInUse As New ErrorInfo
+        Update(lzToken, New ServerRequest_DeleteCacheObject(lzType.NewCacheObject.ObjectID), lzInUse)
+        Assert.Equal("CIS061E", lzInUse.Errors(0).MessageID)
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCI(lstrID), lzErr))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCacheObject(lzType.NewCacheObject.ObjectID), lzErr))
+        Dim lzChanged As CacheObjects = Nothing, lstrDeleted As String = Nothing
+        mzServer.GetCacheUpdates("CIMERA", lzChanged, lstrDeleted, lintLevel, lzErr)
+        Assert.Contains(lzType.NewCacheObject.ObjectID, New KeyList(lstrDeleted))
         Dim lzGone As New ErrorInfo
         Assert.True(Query(lzToken, New ServerRequest_GetReadOnlyCI(lstrID, ge_CIDetail.Summary), lzGone) > RC_WARNING)
         Assert.Equal("CIS060E", lzGone.Errors(0).MessageID)
@@ -133,9 +156,7 @@ Public Class ServerTests
         Dim lzErr As New ErrorInfo
         Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
         Dim lzItem As CIObject = NewItem(lzAdmin, "gamma", lzErr)
-        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
-        Assert.Equal(RC_OK, Update(lzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", lzAdmin.SessionKey), lzErr))
-        Dim lzJoe As SecurityToken = Logon("joe", "pw", lzErr)
+        Dim lzJoe As SecurityToken = NewUser(lzAdmin, lzErr)
         Assert.Equal(RC_OK, lzErr.RC)
 
         Dim lzRefused As New ErrorInfo
@@ -193,6 +214,67 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub NewVersionIsCreatedUnderItsStemAndADuplicateVersionNameIsRefused()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Application", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0))
+        Update(lzToken, lzType, lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
+        Update(lzToken, lzNew, lzErr)
+        Assert.IsType(Of CIStem)(lzNew.NewCI)
+        Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
+        Assert.Equal(RC_OK, Update(lzToken, lzStem, lzErr))
+
+        For lintTry As Integer = 1 To 2
+            Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
+            Assert.Equal(RC_OK, Update(lzToken, lzNewVersion, lzErr))
+            lzNewVersion.NewCIVersion.CIVersionName = "1.0"
+            Dim lzVersionErr As New ErrorInfo
+            Dim lzVersion As New ServerRequest_CreateCI(lzNewVersion.NewCIVersion)
+            Update(lzToken, lzVersion, lzVersionErr)
+            If lintTry = 1 Then
+                Assert.Equal(lzStem.CICreated.ObjectID, CType(lzVersion.CICreated, CIVersion).CIStem)
+            Else
+                Assert.Equal("CIS045E", lzVersionErr.Errors(0).MessageID)
+            End If
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ObjectSpecsFollowTheFormatOfTheirTypeWhenRefreshed()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzItem As CIObject = NewItem(lzToken, "web01", lzErr)
+        Dim lzCache As CacheObjects = Nothing
+        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Dim lzType As ItemType = lzCache.OfType(Of ItemType).First(Function(rzType) rzType.ObjectID = "TYP:SERVER")
+        lzType.CIObjectSpecFormat = "Server [FLD:A$CINAME]"
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCacheObject(lzType), lzErr))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateObjectSpecForItemsOfItemType("TYP:SERVER", True, True), lzErr))
+
+        Dim lzSpec As New ServerRequest_GetObjectSpec(lzItem.ObjectID)
+        Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
+        Assert.Equal("Server web01", lzSpec.ObjectSpec.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub QueryOfAnotherUserIsHiddenAndMustBeSavedAsNew()
+        Dim lzErr As New ErrorInfo
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzJoe As SecurityToken = NewUser(lzAdmin, lzErr)
+        Dim lzQuery As New UserQuery(New PublishingOptions("Mine", "", "", "USR:ADMIN", Nothing), UserQuery.QueryType.cql, "FIND Server", "", "", UserQuery.ViewType.Grid, Nothing)
+        Dim lzCreate As New ServerRequest_CreatePublishableItem(lzQuery)
+        Assert.Equal(RC_OK, Update(lzAdmin, lzCreate, lzErr))
+
+        Dim lzSaveAs As New ErrorInfo
+        Update(lzJoe, New ServerRequest_UpdatePublishableItem(lzCreate.PublishableItem), lzSaveAs)
+        Assert.Equal("CIS003E", lzSaveAs.Errors(0).MessageID)
+        Dim lzVisible As New ServerRequest_GetVisiblePublishableItems(PublishableItemTypeFlags.All, "USR:JOE", New KeyList)
+        Assert.Equal(RC_OK, Query(lzJoe, lzVisible, lzErr))
+        Assert.Equal(0, lzVisible.PublishableItems.Count)
+    End Sub
+
+    <Fact>
     Public Sub FileUploadedToTheItemLibraryDownloadsAndOtherPathsAreRefused()
         Dim lzDbs As CimeraDbCollection = Nothing
         mzServer.GetDBList(lzDbs, "", New ErrorInfo)
@@ -234,4 +316,12 @@ Public Class ServerTests
         End Function
     End Class
 
+End Class
+
+''' <summary>
+''' Tests that start the in-process servers share their settings and databases, so they run one
+''' at a time and apart from the other tests. Such tests carry Collection("CimeraServer").
+''' </summary>
+<CollectionDefinition("CimeraServer", DisableParallelization:=True)>
+Public Class CimeraServerCollection
 End Class
