@@ -11,7 +11,9 @@ Imports ZalvaRen.Cimera.Common
 ''' (T_type_V), with a column for the object ID (and stem ID) and for each field marked Store in
 ''' Reporting DB; a user field gives two columns, name_Userid and name_UserName. The views V_type
 ''' and V_type_V add the rows of the type's descendants, and are what the Reporting DB SQL of
-''' the query screen and its assistant read. Every name may carry a table prefix.
+''' the query screen and its assistant read. Each valid link has a table and view (T_VLK_n,
+''' V_VLK_n) of its links: LinkId, ParentId and SourceId (the source item), ChildId and TargetId
+''' (the target item), Created, Updated and its flagged fields. Every name may carry a prefix.
 ''' </summary>
 Friend Class ReportingDatabase
 
@@ -82,7 +84,25 @@ Friend Class ReportingDatabase
                 lzTables(lzType.ObjectID & "V") = lzVersions
             End If
         Next
+        For Each lzValidLink As ValidLink In rzCache.ValidLinks
+            Dim lzLinks As New TableSpec With {.TypeID = lzValidLink.ObjectID, .Name = rstrPrefix & lzValidLink.ReportingDbTableName, .ViewName = rstrPrefix & lzValidLink.ReportingDbViewName}
+            lzLinks.Add("LinkId", CILink.FLD_OBJID, "", "TEXT")
+            lzLinks.Add("ParentId", CILink.FLD_SOURCE, "", "TEXT")
+            lzLinks.Add("ChildId", CILink.FLD_TARGET, "", "TEXT")
+            lzLinks.Add("SourceId", CILink.FLD_SOURCE, "", "TEXT")
+            lzLinks.Add("TargetId", CILink.FLD_TARGET, "", "TEXT")
+            lzLinks.Add("Created", CILink.FLD_CREATED, "", "TEXT")
+            lzLinks.Add("Updated", CILink.FLD_UPDATED, "", "TEXT")
+            Dim lzLink As Link = rzCache.Links(lzValidLink.LinkObjectID)
+            If lzLink IsNot Nothing Then
+                For Each lzField As FieldDef In lzLink.Fields
+                    If lzField.StoreInReportingDb Then lzLinks.AddField(lzField)
+                Next
+            End If
+            lzTables(lzValidLink.ObjectID) = lzLinks
+        Next
         For Each lzTable As TableSpec In lzTables.Values
+            If lzTable.TypeID.StartsWith("VLK:", StringComparison.OrdinalIgnoreCase) Then Continue For
             For Each lstrID As String In rzCache.CITypes.GetDescendentsExclusive(lzTable.TypeID)
                 Dim lzDescendant As TableSpec = Nothing
                 If lzTables.TryGetValue(lstrID & If(lzTable.Versions, "V", ""), lzDescendant) Then lzTable.Descendants.Add(lzDescendant)
@@ -270,33 +290,41 @@ Friend Class ReportingDatabase
     ''' last written, and removes the rows of items no longer there.
     ''' </summary>
     Private Shared Sub Fill(ByVal rzConnection As SqliteConnection, ByVal rstrPrefix As String, ByVal rzLayout As Dictionary(Of String, TableSpec), ByVal rzManager As CimeraDBManager, ByVal rzLog As StringBuilder)
-        Dim lzItems As New Dictionary(Of String, CIObject)
+        Dim lzItems As New Dictionary(Of String, LiveObject)
         Dim lzData As New Dictionary(Of String, String)
         Dim lzCache As CacheBase
         SyncLock rzManager.SyncRoot
             lzCache = ServiceHelpers.LoadCache(rzManager)
-            For Each lzRow As Object() In rzManager.ReadRows("SELECT ObjectID, Data FROM Items")
+            For Each lzRow As Object() In rzManager.ReadRows("SELECT ObjectID, Data FROM Items UNION ALL SELECT ObjectID, Data FROM ItemLinks")
                 lzData(CStr(lzRow(0))) = CStr(lzRow(1))
-                lzItems(CStr(lzRow(0))) = CType(LiveObject.FromSO(New SerializedObject(CStr(lzRow(1)))), CIObject)
+                lzItems(CStr(lzRow(0))) = LiveObject.FromSO(New SerializedObject(CStr(lzRow(1))))
             Next
         End SyncLock
+        Dim lzByName As New Dictionary(Of String, TableSpec)(StringComparer.OrdinalIgnoreCase)
+        For Each lzTable As TableSpec In rzLayout.Values
+            lzByName(lzTable.Name) = lzTable
+        Next
         Dim lzStored As New Dictionary(Of String, Object())
         For Each lzRow As Object() In ReadRows(rzConnection, "SELECT ObjectID, TableName, Stamp FROM " & Quote(rstrPrefix & "ExtractItems"))
             lzStored(CStr(lzRow(0))) = lzRow
         Next
         Dim lintWritten As Integer = 0, lintRemoved As Integer = 0
-        For Each lzItem As CIObject In lzItems.Values
-            Dim lzStem As CIObject = Nothing
+        For Each lzItem As LiveObject In lzItems.Values
+            Dim lzStem As LiveObject = Nothing
             Dim lstrStamp As String = lzData(lzItem.ObjectID)
             If TypeOf lzItem Is CIVersion AndAlso lzItems.TryGetValue(CType(lzItem, CIVersion).CIStem, lzStem) Then lstrStamp &= lzData(lzStem.ObjectID)
             lstrStamp = ServiceHelpers.Stamp(lstrStamp)
             Dim lzTable As TableSpec = Nothing
-            rzLayout.TryGetValue(lzItem.CIType & If(TypeOf lzItem Is CIVersion, "V", ""), lzTable)
+            If TypeOf lzItem Is CILink Then
+                rzLayout.TryGetValue(CType(lzItem, CILink).ValidLinkObjectID, lzTable)
+            Else
+                rzLayout.TryGetValue(CType(lzItem, CIObject).CIType & If(TypeOf lzItem Is CIVersion, "V", ""), lzTable)
+            End If
             Dim lzOld As Object() = Nothing
             If lzStored.TryGetValue(lzItem.ObjectID, lzOld) Then
                 lzStored.Remove(lzItem.ObjectID)
                 If CStr(lzOld(2)) = lstrStamp Then Continue For
-                Execute(rzConnection, "DELETE FROM " & Quote(CStr(lzOld(1))) & " WHERE " & Quote(rzLayout.Values.First.Columns(0).Name) & " = @p0", lzItem.ObjectID)
+                DeleteRow(rzConnection, lzByName, lzOld)
             End If
             If lzTable Is Nothing Then Continue For
             WriteRow(rzConnection, lzTable, lzItem, lzStem, lzCache)
@@ -304,18 +332,26 @@ Friend Class ReportingDatabase
             lintWritten += 1
         Next
         For Each lzOld As Object() In lzStored.Values
-            Execute(rzConnection, "DELETE FROM " & Quote(CStr(lzOld(1))) & " WHERE " & Quote(rzLayout.Values.First.Columns(0).Name) & " = @p0", lzOld(0))
+            DeleteRow(rzConnection, lzByName, lzOld)
             Execute(rzConnection, "DELETE FROM " & Quote(rstrPrefix & "ExtractItems") & " WHERE ObjectID = @p0", lzOld(0))
             lintRemoved += 1
         Next
         rzLog.AppendLine(lintWritten & " items written, " & lintRemoved & " removed")
     End Sub
 
-    Private Shared Sub WriteRow(ByVal rzConnection As SqliteConnection, ByVal rzTable As TableSpec, ByVal rzItem As CIObject, ByVal rzStem As CIObject, ByVal rzCache As CacheBase)
+    ''' <summary>Removes the row an ExtractItems entry (ObjectID, TableName, Stamp) stands for.</summary>
+    Private Shared Sub DeleteRow(ByVal rzConnection As SqliteConnection, ByVal rzByName As Dictionary(Of String, TableSpec), ByVal rzStored As Object())
+        Dim lzTable As TableSpec = Nothing
+        If rzByName.TryGetValue(CStr(rzStored(1)), lzTable) Then
+            Execute(rzConnection, "DELETE FROM " & Quote(lzTable.Name) & " WHERE " & Quote(lzTable.Columns(0).Name) & " = @p0", rzStored(0))
+        End If
+    End Sub
+
+    Private Shared Sub WriteRow(ByVal rzConnection As SqliteConnection, ByVal rzTable As TableSpec, ByVal rzItem As LiveObject, ByVal rzStem As LiveObject, ByVal rzCache As CacheBase)
         Dim lzNames As New List(Of String), lzParams As New List(Of String), lzValues As New List(Of Object)
         For Each lzCol As ColumnSpec In rzTable.Columns
             Dim lstrValue As String = rzItem.Fields.GetValue(lzCol.FieldID)
-            If lzCol.FieldID = CIObject.FLD_OBJID Then lstrValue = rzItem.ObjectID
+            If lzCol.FieldID = CIObject.FLD_OBJID OrElse lzCol.FieldID = CILink.FLD_OBJID Then lstrValue = rzItem.ObjectID
             If String.IsNullOrEmpty(lstrValue) AndAlso rzStem IsNot Nothing AndAlso Not rzItem.Fields.Exists(lzCol.FieldID) Then lstrValue = rzStem.Fields.GetValue(lzCol.FieldID)
             lzNames.Add(Quote(lzCol.Name))
             lzParams.Add("@p" & lzValues.Count)

@@ -545,6 +545,19 @@ Public Class ValidLink
         End Get
     End Property
 
+    ''' <summary>The reporting-database table (T_VLK_n) and view (V_VLK_n) of the links made under this valid link.</summary>
+    Public ReadOnly Property ReportingDbTableName() As String
+        Get
+            Return "T_" & ObjectID.ToValidSqlObjectName
+        End Get
+    End Property
+
+    Public ReadOnly Property ReportingDbViewName() As String
+        Get
+            Return "V_" & ObjectID.ToValidSqlObjectName
+        End Get
+    End Property
+
     Public ReadOnly Property Type() As LinkType
         Get
             Return meType
