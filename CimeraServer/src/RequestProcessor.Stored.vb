@@ -58,6 +58,8 @@ Partial Public Class RequestProcessor
                 For Each lzSO As SerializedObject In ServerStore.GetStoredObjects(mzManager, ServerStore.KIND_SCHEDULEDJOB)
                     lzRequest.ScheduledJobs.Add(New ScheduledJob(lzSO))
                 Next
+                lzRequest.QueuedJobs = JobScheduler.Get(mzManager.CimeraDb.DBID).QueuedJobs
+                lzRequest.RunningJobs = JobScheduler.Get(mzManager.CimeraDb.DBID).RunningJobs
 
             Case TypeOf rzRequest Is ServerRequest_CreateSecProfile
                 Dim lzRequest As ServerRequest_CreateSecProfile = CType(rzRequest, ServerRequest_CreateSecProfile)

@@ -114,18 +114,13 @@ Public Class ServerServicesTests
         Assert.Equal(RC_OK, Update(lzJob, lzErr))
         Dim lstrJobID As String = lzJob.ScheduledJob.ObjectID
         Assert.Equal(RC_OK, Update(New ServerRequest_RunScheduledJob(lstrJobID), lzErr))
-        Dim lzList As New ServerRequest_GetScheduledJobLogsList(lstrJobID)
-        For lintTry As Integer = 1 To 100
-            Update(lzList, lzErr)
-            If lzList.LogFiles.Count > 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.Single(lzList.LogFiles)
-        Dim lzData As New ServerRequest_GetScheduledJobLogData(lstrJobID, lzList.LogFiles(0))
+        Dim lzLogs As Strings = WaitForLogs(lstrJobID)
+        Assert.Single(lzLogs)
+        Dim lzData As New ServerRequest_GetScheduledJobLogData(lstrJobID, lzLogs(0))
         Assert.Equal(RC_OK, Update(lzData, lzErr))
         Assert.Contains("Nightly extract", lzData.LogFileData)
         Assert.Contains("RC=0", lzData.LogFileData)
-        Assert.True(Update(New ServerRequest_GetScheduledJobLogData(lstrJobID, "../" & lzList.LogFiles(0)), New ErrorInfo) > RC_WARNING)
+        Assert.True(Update(New ServerRequest_GetScheduledJobLogData(lstrJobID, "../" & lzLogs(0)), New ErrorInfo) > RC_WARNING)
     End Sub
 
     <Fact>
@@ -209,12 +204,32 @@ Public Class ServerServicesTests
         Return lsbReceived.ToString
     End Function
 
+    Private Function WaitForLogs(ByVal rstrJobID As String) As Strings
+        Dim lzList As New ServerRequest_GetScheduledJobLogsList(rstrJobID)
+        For lintTry As Integer = 1 To 100
+            Update(lzList, New ErrorInfo)
+            If lzList.LogFiles.Count > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return lzList.LogFiles
+    End Function
+
     <Fact>
-    Public Sub SchedulerStartsAndSystemInfoShowsTheServices()
+    Public Sub StartedSchedulerRunsAJobOnItsCalendarAndSystemInfoShowsTheServices()
         Dim lzErr As New ErrorInfo
+        Dim lzDaily As New CalendarEntry_Daily With {.RunSunday = True, .RunMonday = True, .RunTuesday = True, .RunWednesday = True, .RunThursday = True,
+                                                     .RunFriday = True, .RunSaturday = True, .StartTime = New CimeraTime(Date.Now.AddSeconds(2))}
+        Dim lzJob As New ServerRequest_CreateScheduledJob(New ScheduledJob("", "Index", "", JobScheduler.JOB_INDEX, "", ScheduledJob.JobStatus.Enabled, lzDaily, 0))
+        Assert.Equal(RC_OK, Update(lzJob, lzErr))
+        ServerServicesSettings.PollPeriodMs = 300
         Dim lzStart As New ServerRequest_ControlScheduler(ServerRequest_ControlScheduler.Action.Start)
         Assert.Equal(RC_OK, Update(lzStart, lzErr))
         Assert.Equal(CimeraServiceStatus.Running, lzStart.Status)
+        Dim lzLogs As Strings = WaitForLogs(lzJob.ScheduledJob.ObjectID)
+        Dim lzData As New ServerRequest_GetScheduledJobLogData(lzJob.ScheduledJob.ObjectID, lzLogs(0))
+        Update(lzData, lzErr)
+        Assert.Contains("(scheduled)", lzData.LogFileData)
+
         Dim lzInfo As CimeraSystemInfo = Nothing
         mzServer.GetSystemInfo("CIMERA", lzInfo, lzErr)
         mzIndexing.GetSystemInfo("CIMERA", lzInfo, lzErr)

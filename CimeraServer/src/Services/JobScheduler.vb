@@ -68,7 +68,14 @@ Public NotInheritable Class JobScheduler
     Private Sub Tick(ByVal rzState As Object)
         Dim lzErr As New ErrorInfo
         Dim lzManager As CimeraDBManager = UpdateServer.GetDBManager(mstrDBID, lzErr)
-        If lzManager Is Nothing Then Return
+        If lzManager Is Nothing OrElse lzManager.SchedulerStatus <> CimeraServiceStatus.RUNNING Then
+            ' The database was stopped (and maybe started again) since the scheduler started.
+            SyncLock Me
+                If mzTimer IsNot Nothing Then mzTimer.Dispose()
+                mzTimer = Nothing
+            End SyncLock
+            Return
+        End If
         Dim ldtmFrom As Date = mdtmLastCheck, ldtmNow As Date = Date.Now
         mdtmLastCheck = ldtmNow
         Dim lzJobs As New List(Of SerializedObject)
@@ -114,8 +121,8 @@ Public NotInheritable Class JobScheduler
     End Property
 
     ''' <summary>
-    ''' Queues a job to run now on a thread of its own, as rstrUserObjectID (Nothing for the
-    ''' scheduler's user). A job already queued is not queued again.
+    ''' Queues a job to run now on a thread of its own, as the user of rzAskedBy (Nothing for
+    ''' the scheduler's user). A job already queued is not queued again.
     ''' </summary>
     Friend Sub Queue(ByVal rstrJobID As String, ByVal rzAskedBy As ServerSession)
         SyncLock Me
