@@ -87,6 +87,26 @@ Public Class ServerServicesTests
     End Sub
 
     <Fact>
+    Public Sub FullTextQueryFindsTextAttachmentAndPreviewsIt()
+        Dim lstrLibrary As String = Path.Combine(mstrDir, "CIMERA", "Item Library")
+        File.WriteAllText(Path.Combine(lstrLibrary, "g1 notes.txt"), "Restart the spooler weekly." & vbLf & "Nothing else.")
+        Dim lzFiles As New FileAttachmentCollection
+        lzFiles.Add(New FileAttachmentsEntry("notes.txt", "FIL:g1 notes.txt", "", 20, Nothing))
+        Dim lzErr As New ErrorInfo
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
+        Update(lzNew, lzErr)
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "Print host")
+        lzNew.NewCI.Fields.SetValue("FLD:TDOCS", lzFiles.SerializeData.ToString)
+        Assert.Equal(RC_OK, Update(New ServerRequest_CreateCI(lzNew.NewCI), lzErr))
+
+        Dim lzMatch As IndexQueryFieldMatchAttachment = CType(FullText("spooler").Results(0).FieldMatches(0), IndexQueryFieldMatchAttachment)
+        Assert.Equal("FIL:g1 notes.txt", lzMatch.Matches(0).ILMID)
+        Dim lzPreview As New ServerRequest_IndexQueryGetAttachmentPreview("spooler", lzMatch.Matches(0).ILMID)
+        Assert.Equal(RC_OK, New IndexQueryServer().ProcessRequests(mzToken, Db, New ServerRequests(lzPreview), Nothing, lzErr))
+        Assert.Equal("Restart the <B>spooler</B> weekly.<BR>Nothing else.", lzPreview.HighlitText)
+    End Sub
+
+    <Fact>
     Public Sub ReportingSqlReturnsTheItemsRowAfterUpdatesAreApplied()
         Dim lzErr As New ErrorInfo
         Dim lzItem As CIObject = NewItem("Reporting box")

@@ -146,7 +146,10 @@ Friend Class FullTextIndex
             If String.IsNullOrEmpty(lstrValue) OrElse Not IsIndexedField(lzField.FieldObjectID) Then Continue For
             If IsAttachmentsField(lzField.FieldObjectID) Then
                 For Each lzEntry As FileAttachmentsEntry In New FileAttachmentCollection(New SerializedData(lstrValue))
-                    Dim lstrFile As String = Path.Combine(If(rstrItemLibrary, ""), If(lzEntry.ItemLibraryID, ""))
+                    ' An attachment's FIL: ID names its file in the item library without the prefix.
+                    Dim lstrMember As String = If(lzEntry.ItemLibraryID, "")
+                    If lstrMember.StartsWith("FIL:", StringComparison.OrdinalIgnoreCase) Then lstrMember = lstrMember.Substring(4)
+                    Dim lstrFile As String = Path.Combine(If(rstrItemLibrary, ""), lstrMember)
                     If lzExtensions.Contains(Path.GetExtension(lzEntry.Name).ToLowerInvariant) AndAlso File.Exists(lstrFile) Then
                         AddText(rzCI.ObjectID, lzField.FieldObjectID, lzEntry.ItemLibraryID, lzEntry.Name, File.ReadAllText(lstrFile))
                     End If
@@ -170,9 +173,8 @@ Friend Class FullTextIndex
         Return True
     End Function
 
-    ''' <summary>An attachments field (format A); the standard "$" fields are plain values.</summary>
     Private Shared Function IsAttachmentsField(ByVal rstrFieldID As String) As Boolean
-        Return FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.aAttachments AndAlso Not rstrFieldID.Contains("$")
+        Return FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.aAttachments
     End Function
 
     Private Sub AddText(ByVal rstrObjectID As String, ByVal rstrFieldID As String, ByVal rstrILMID As String, ByVal rstrName As String, ByVal rstrText As String)
