@@ -6,6 +6,7 @@ Imports ZalvaRen.Cimera.Common
 ''' CimeraDB.config, refreshing it from the items every poll period. The index query server
 ''' searches the same indexes.
 ''' </summary>
+<ServiceModel.ServiceBehavior(InstanceContextMode:=ServiceModel.InstanceContextMode.Single, ConcurrencyMode:=ServiceModel.ConcurrencyMode.Multiple)>
 Public Class IndexingServer
     Implements IIndexingServer
 
@@ -126,6 +127,7 @@ End Class
 ''' The index is brought up to date before each batch, so a search finds the items as they
 ''' stand. Only hits the user may read are returned; the others are counted as hidden.
 ''' </summary>
+<ServiceModel.ServiceBehavior(InstanceContextMode:=ServiceModel.InstanceContextMode.Single, ConcurrencyMode:=ServiceModel.ConcurrencyMode.Multiple)>
 Public Class IndexQueryServer
     Implements IIndexQueryServer
 

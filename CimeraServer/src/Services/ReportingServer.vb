@@ -7,6 +7,7 @@ Imports ZalvaRen.Cimera.Common
 ''' enabled (a ReportingDatabase element in CimeraDB.config) up to date with the items, applying
 ''' the changes every poll period.
 ''' </summary>
+<ServiceModel.ServiceBehavior(InstanceContextMode:=ServiceModel.InstanceContextMode.Single, ConcurrencyMode:=ServiceModel.ConcurrencyMode.Multiple)>
 Public Class ReportingServer
     Implements IReportingServer
 
