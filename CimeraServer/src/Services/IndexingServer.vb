@@ -48,7 +48,7 @@ Public Class IndexingServer
                     Try
                         lzIndex.Open()
                         mzIndexes(lzManager.CimeraDb.DBID) = lzIndex
-                        Log.Write(lzManager.CimeraDb.DBID & ": index opened, " & lzIndex.Refresh(lzManager) & " objects indexed")
+                        Log.Write(lzManager.CimeraDb.DBID & ": index opened")
                     Catch ex As Exception
                         lzIndex.Close()
                         Log.Write(lzManager.CimeraDb.DBID & ": index could not be opened: " & ex.Message)
@@ -60,6 +60,7 @@ Public Class IndexingServer
             mblnStarted = True
             mintStartedServers += 1
         End SyncLock
+        RefreshAll(Nothing)
         Return rzErr.RC
     End Function
 

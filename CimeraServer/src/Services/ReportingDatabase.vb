@@ -190,53 +190,51 @@ Friend Class ReportingDatabase
     ''' fills them from the items.
     ''' </summary>
     Public Sub Create(ByVal rstrPrefix As String, ByVal rzManager As CimeraDBManager, ByVal rzLog As StringBuilder)
-        SyncLock SyncRoot
-            Using lzConnection As SqliteConnection = Connect()
-                Using lzTransaction As SqliteTransaction = lzConnection.BeginTransaction()
-                    DropAll(lzConnection, rstrPrefix, rzLog)
-                    Dim lzLayout As Dictionary(Of String, TableSpec)
-                    SyncLock rzManager.SyncRoot
-                        lzLayout = Layout(ServiceHelpers.LoadCache(rzManager), rstrPrefix)
-                    End SyncLock
-                    CreateSchema(lzConnection, rstrPrefix, lzLayout, rzLog)
-                    Fill(lzConnection, rstrPrefix, lzLayout, rzManager, rzLog)
-                    lzTransaction.Commit()
+        SyncLock rzManager.SyncRoot
+            SyncLock SyncRoot
+                Using lzConnection As SqliteConnection = Connect()
+                    Using lzTransaction As SqliteTransaction = lzConnection.BeginTransaction()
+                        DropAll(lzConnection, rstrPrefix, rzLog)
+                        Dim lzLayout As Dictionary(Of String, TableSpec) = Layout(ServiceHelpers.LoadCache(rzManager), rstrPrefix)
+                        CreateSchema(lzConnection, rstrPrefix, lzLayout, rzLog)
+                        Fill(lzConnection, rstrPrefix, lzLayout, rzManager, rzLog)
+                        lzTransaction.Commit()
+                    End Using
                 End Using
-            End Using
-            WriteLog(rzLog)
+                WriteLog(rzLog)
+            End SyncLock
         End SyncLock
     End Sub
 
     ''' <summary>
     ''' Writes the items changed since the last update into their tables and removes the rows of
     ''' deleted items; when the metadata now calls for other tables or columns, creates them all
-    ''' again.
+    ''' again. The database's lock is taken before the reporting database's, as everywhere.
     ''' </summary>
     Public Sub ApplyUpdates(ByVal rstrPrefix As String, ByVal rzManager As CimeraDBManager, ByVal rzLog As StringBuilder)
-        Dim lzLayout As Dictionary(Of String, TableSpec)
         SyncLock rzManager.SyncRoot
-            lzLayout = Layout(ServiceHelpers.LoadCache(rzManager), rstrPrefix)
-        End SyncLock
-        SyncLock SyncRoot
-            Using lzConnection As SqliteConnection = Connect()
-                Dim lstrStored As String = Nothing
-                Try
-                    Dim lzRows As List(Of Object()) = ReadRows(lzConnection, "SELECT Value FROM " & Quote(rstrPrefix & "ExtractInfo") & " WHERE Name = 'LayoutStamp'")
-                    If lzRows.Count > 0 Then lstrStored = CStr(lzRows(0)(0))
-                Catch ex As SqliteException
-                End Try
-                If lstrStored <> LayoutStamp(lzLayout) Then
-                    rzLog.AppendLine("The metadata has changed since the tables were made: creating them again")
-                    lzConnection.Close()
-                    Create(rstrPrefix, rzManager, rzLog)
-                    Return
-                End If
-                Using lzTransaction As SqliteTransaction = lzConnection.BeginTransaction()
-                    Fill(lzConnection, rstrPrefix, lzLayout, rzManager, rzLog)
-                    lzTransaction.Commit()
+            SyncLock SyncRoot
+                Dim lzLayout As Dictionary(Of String, TableSpec) = Layout(ServiceHelpers.LoadCache(rzManager), rstrPrefix)
+                Using lzConnection As SqliteConnection = Connect()
+                    Dim lstrStored As String = Nothing
+                    Try
+                        Dim lzRows As List(Of Object()) = ReadRows(lzConnection, "SELECT Value FROM " & Quote(rstrPrefix & "ExtractInfo") & " WHERE Name = 'LayoutStamp'")
+                        If lzRows.Count > 0 Then lstrStored = CStr(lzRows(0)(0))
+                    Catch ex As SqliteException
+                    End Try
+                    If lstrStored <> LayoutStamp(lzLayout) Then
+                        rzLog.AppendLine("The metadata has changed since the tables were made: creating them again")
+                        lzConnection.Close()
+                        Create(rstrPrefix, rzManager, rzLog)
+                        Return
+                    End If
+                    Using lzTransaction As SqliteTransaction = lzConnection.BeginTransaction()
+                        Fill(lzConnection, rstrPrefix, lzLayout, rzManager, rzLog)
+                        lzTransaction.Commit()
+                    End Using
                 End Using
-            End Using
-            WriteLog(rzLog)
+                WriteLog(rzLog)
+            End SyncLock
         End SyncLock
     End Sub
 
