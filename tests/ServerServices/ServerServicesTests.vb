@@ -143,25 +143,41 @@ Public Class ServerServicesTests
         Assert.True(Update(New ServerRequest_GetScheduledJobLogData(lstrJobID, "../" & lzLogs(0)), New ErrorInfo) > RC_WARNING)
     End Sub
 
+    ''' <summary>Runs SQL on a SQLite file through Mono.Data.Sqlite; returns the first value.</summary>
+    Private Shared Function Sqlite(ByVal rstrFile As String, ByVal rstrSQL As String, ByVal ParamArray rzValues() As Object) As Object
+        Using lzConnection As Common.DbConnection = Common.DbProviderFactories.GetFactory("Mono.Data.Sqlite").CreateConnection()
+            lzConnection.ConnectionString = "Data Source=" & rstrFile
+            lzConnection.Open()
+            Using lzCmd As Common.DbCommand = lzConnection.CreateCommand()
+                lzCmd.CommandText = rstrSQL
+                For lintIndex As Integer = 0 To rzValues.Length - 1
+                    Dim lzParameter As Common.DbParameter = lzCmd.CreateParameter()
+                    lzParameter.ParameterName = "@p" & lintIndex
+                    lzParameter.Value = rzValues(lintIndex)
+                    lzCmd.Parameters.Add(lzParameter)
+                Next
+                Return lzCmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
     <Fact>
     Public Sub ReconcileThroughOdbcCreatesThenUpdatesItems()
         Dim lstrSource As String = Path.Combine(mstrDir, "source.db")
-        Using lzConnection As Common.DbConnection = Common.DbProviderFactories.GetFactory("Mono.Data.Sqlite").CreateConnection()
-            lzConnection.ConnectionString = "Data Source=" & lstrSource
-            lzConnection.Open()
-            Using lzCmd As Common.DbCommand = lzConnection.CreateCommand()
-                lzCmd.CommandText = "CREATE TABLE Hosts (Name TEXT, Bucket TEXT); INSERT INTO Hosts VALUES ('odbc-one', 'BKT:GENERAL'), ('odbc-two', 'BKT:GENERAL')"
-                lzCmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Sqlite(lstrSource, "CREATE TABLE Hosts (Name TEXT, Bucket TEXT, Owner TEXT); INSERT INTO Hosts VALUES ('odbc-one', 'BKT:GENERAL', NULL), ('odbc-two', 'BKT:GENERAL', NULL)")
         Dim lzErr As New ErrorInfo
         Dim lzSource As New ExternalDataSource("", "Hosts", "", ExternalDataSource.DataSourceType.ODBC, "Driver=SQLite3;Database=" & lstrSource,
-                                               "SELECT Name, Bucket FROM Hosts", "TYP:SERVER", ExternalDataSource.ReconcileOptions.eCreateNew, Nothing, 0, 0)
+                                               "SELECT Name, Bucket, Owner FROM Hosts", "TYP:SERVER", ExternalDataSource.ReconcileOptions.eCreateNew, Nothing, 0, 0)
         Assert.Equal(RC_OK, Update(New ServerRequest_CreateExternalDataSource(lzSource), lzErr))
         Assert.Equal(RC_OK, Update(New ServerRequest_ReconcileExternalDataSource(lzSource.ObjectID), lzErr))
         Assert.Equal(2, FullText("odbc").TotalHits)
+
+        Sqlite(lstrSource, "UPDATE Hosts SET Owner = @p0 WHERE Name = @p1", "USR:ADMIN", "odbc-one")
         Assert.Equal(RC_OK, Update(New ServerRequest_ReconcileExternalDataSource(lzSource.ObjectID), lzErr))
         Assert.Equal(2, FullText("odbc").TotalHits)
+        Assert.Equal(RC_OK, Update(New ServerRequest_ExtractDatabaseMaintenance("", ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.ApplyUpdates), lzErr))
+        Dim lstrReporting As String = CimeraDBConfig.DataSourceOf(Db.ReportingDb.ConnectionString)
+        Assert.Equal("ADMIN", Sqlite(lstrReporting, "SELECT [Owner_Userid] FROM V_SERVER WHERE [Name] = @p0", "odbc-one"))
         Dim lzStored As New ServerRequest_GetExternalDataSource(lzSource.ObjectID)
         Update(lzStored, lzErr)
         Assert.NotEqual(Date.MinValue, lzStored.ExternalDataSource.LastSuccessfulRunUTC)
