@@ -1,0 +1,237 @@
+Imports System.IO
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Server
+
+''' <summary>
+''' The in-process servers on a fresh starter database in a folder of their own: logon by
+''' challenge and response, the life of an item through the update and query servers, and the
+''' checks that refuse what a user may not do.
+''' </summary>
+<Collection("CimeraServer")>
+Public Class ServerTests
+    Implements IDisposable
+
+    Private ReadOnly mzServer As UpdateServer
+    Private ReadOnly mstrDir As String
+
+    Public Sub New()
+        mstrDir = Path.Combine(Path.GetTempPath, "CimeraServerTests", Guid.NewGuid.ToString("N"))
+        CimeraServerSettings.ServerDir = mstrDir
+        mzServer = New UpdateServer(True, False)
+        Dim lzErr As New ErrorInfo
+        Assert.True(mzServer.Start(lzErr) <= RC_WARNING, lzErr.ToString)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mzServer.Stop(New ErrorInfo)
+        Directory.Delete(mstrDir, True)
+    End Sub
+
+    ''' <summary>
+    ''' Logs on as Session.Logon does; returns the security token, or Nothing with rzErr filled.
+    ''' </summary>
+    Private Function Logon(ByVal rstrUserid As String, ByVal rstrPassword As String, ByVal rzErr As ErrorInfo) As SecurityToken
+        Dim lstrChallenge As String = "", lstrAuthentication As String = ""
+        If mzServer.Security_RequestLogon("CIMERA", rstrUserid, lstrChallenge, lstrAuthentication, rzErr) > RC_WARNING Then Return Nothing
+        Dim lstrDecrypted() As String
+        Try
+            lstrDecrypted = SecurityServices.Decrypt(lstrAuthentication, SecurityServices.GetKeyFromPassword(rstrPassword)).Split("|"c)
+        Catch ex As Security.Cryptography.CryptographicException
+            rzErr.AddError(New CimeraError("CIU041E", "Invalid password specified", "", RC_ERROR, 0))
+            Return Nothing
+        End Try
+        Dim lzDb As CimeraDb = Nothing, lzUser As User = Nothing, lzPrivs As MemberPrivileges = Nothing
+        Dim lzRead As ReadPermittedBucketsAndItemTypes = Nothing, lzStatus As CimeraStatus = Nothing
+        Dim lstrAnswer As String = SecurityServices.Encrypt(lstrDecrypted(0), lstrDecrypted(1))
+        If mzServer.Security_AuthenticateLogon("CIMERA", lstrChallenge, lstrAnswer, lzDb, lzUser, lzPrivs, lzRead, lzStatus, rzErr) > RC_WARNING Then Return Nothing
+        Return New SecurityToken(lstrChallenge, lstrDecrypted(1))
+    End Function
+
+    Private Function Update(ByVal rzToken As SecurityToken, ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Integer
+        Dim lzBucket As LiveObjects = Nothing, lzStatus As CimeraStatus = Nothing
+        Return mzServer.ProcessRequests(rzToken, "CIMERA", New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
+    End Function
+
+    Private Function Query(ByVal rzToken As SecurityToken, ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Integer
+        Dim lzBucket As LiveObjects = Nothing, lzStatus As CimeraStatus = Nothing
+        Dim lzDbs As CimeraDbCollection = Nothing
+        mzServer.GetDBList(lzDbs, "", rzErr)
+        Return New QueryServer().ProcessRequests(rzToken, lzDbs.Find("CIMERA"), New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
+    End Function
+
+    ''' <summary>
+    ''' Creates an item of the starter type Server in the starter bucket under the given name.
+    ''' </summary>
+    Private Function NewItem(ByVal rzToken As SecurityToken, ByVal rstrName As String, ByVal rzErr As ErrorInfo) As CIObject
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
+        Update(rzToken, lzNew, rzErr)
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
+        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+        Update(rzToken, lzCreate, rzErr)
+        Return lzCreate.CICreated
+    End Function
+
+    <Fact>
+    Public Sub StarterAdministratorLogsOnAndWrongPasswordIsRefused()
+        Dim lzErr As New ErrorInfo
+        Assert.NotNull(Logon("admin", "admin", lzErr))
+        Assert.Equal(RC_OK, lzErr.RC)
+
+        Dim lzWrong As New ErrorInfo
+        Assert.Null(Logon("ADMIN", "nimda", lzWrong))
+        Assert.Equal("CIU041E", lzWrong.Errors(lzWrong.Errors.Count - 1).MessageID)
+
+        Dim lzUnknown As New ErrorInfo
+        Assert.Null(Logon("NOBODY", "admin", lzUnknown))
+        Assert.Equal("CIS041E", lzUnknown.Errors(0).MessageID)
+    End Sub
+
+    <Fact>
+    Public Sub ItemIsCreatedUpdatedFoundLoggedAndDeleted()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Disk", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0))
+        Assert.Equal(RC_OK, Update(lzToken, lzType, lzErr))
+        Dim lzCache As CacheObjects = Nothing
+        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.Name = "Disk")
+        Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.ObjectID = ItemType.ROOT)
+
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
+        Assert.Equal(RC_OK, Update(lzToken, lzNew, lzErr))
+        Assert.Equal("STA:$EXISTS", lzNew.NewCI.CIStatus)
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "alpha")
+        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+        Assert.Equal(RC_OK, Update(lzToken, lzCreate, lzErr))
+        Dim lstrID As String = lzCreate.CICreated.ObjectID
+
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(lstrID, ge_CIDetail.FullForUpdate)
+        Assert.Equal(RC_OK, Update(lzToken, lzForUpdate, lzErr))
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
+
+        Dim lzQuery As New ServerRequest_Query(New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
+                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "beta"), False, False, Nothing, False), Nothing)
+        Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
+        Assert.Equal(lstrID, lzQuery.Results.GetCIObject(1).ObjectID)
+
+        Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_PRIMARYOBJID, QueryCondition.QueryOperator.Equals, lstrID)))
+        Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
+        Assert.Equal(2, lzHistory.Results.Count)
+        Dim lzChange As FieldAction = lzHistory.Results(2).Actions(0).FieldActions(0)
+        Assert.Equal("alpha", lzChange.OldValue)
+        Assert.Equal("beta", lzChange.NewValue)
+
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCI(lstrID), lzErr))
+        Dim lzGone As New ErrorInfo
+        Assert.True(Query(lzToken, New ServerRequest_GetReadOnlyCI(lstrID, ge_CIDetail.Summary), lzGone) > RC_WARNING)
+        Assert.Equal("CIS060E", lzGone.Errors(0).MessageID)
+    End Sub
+
+    <Fact>
+    Public Sub UserWithoutAdministrationIsRefusedMetadataAndLockedItemIsRefused()
+        Dim lzErr As New ErrorInfo
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzItem As CIObject = NewItem(lzAdmin, "gamma", lzErr)
+        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Assert.Equal(RC_OK, Update(lzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", lzAdmin.SessionKey), lzErr))
+        Dim lzJoe As SecurityToken = Logon("joe", "pw", lzErr)
+        Assert.Equal(RC_OK, lzErr.RC)
+
+        Dim lzRefused As New ErrorInfo
+        Update(lzJoe, New ServerRequest_CreateCacheObject(New Bucket("", "Joe's", "", Nothing, 0)), lzRefused)
+        Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(lzItem.ObjectID, ge_CIDetail.FullForUpdate)
+        Assert.Equal(RC_OK, Update(lzAdmin, lzForUpdate, lzErr))
+        Dim lzLocked As New ErrorInfo
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "delta")
+        Update(lzJoe, New ServerRequest_UpdateCI(lzForUpdate.CI), lzLocked)
+        Assert.Equal("CIS020E", lzLocked.Errors(0).MessageID)
+    End Sub
+
+    <Fact>
+    Public Sub LinkAddedByAnUpdateIsStoredAndInTheHistoryOfItsTarget()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzHost As CIObject = NewItem(lzToken, "host", lzErr)
+        Dim lzDisk As CIObject = NewItem(lzToken, "disk", lzErr)
+        Dim lzKey As New ValidLinkKey("VLK:1", ValidLink.Direction.Forward)
+        lzHost.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))
+        lzHost.LinkSets(lzKey).CILinks.Add(New CILink("", ge_CILinkDetail.Standard, lzKey, lzHost.ObjectID, lzDisk.ObjectID, "", ""))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzHost), lzErr))
+
+        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full)
+        Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr))
+        Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
+
+        Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_SECONDARYOBJID2, QueryCondition.QueryOperator.Equals, lzDisk.ObjectID)))
+        Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
+        Assert.Equal(lzHost.ObjectID, lzHistory.Results(1).PrimaryObjectID)
+    End Sub
+
+    ''' <summary>
+    ''' A post-processing exit that finds, through ExitClasses, an item named "veto" refuses the
+    ''' batch, so nothing of it is stored.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomerExitRefusalRollsTheBatchBack()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        NewItem(lzToken, "first", lzErr)
+        CustomerExits.Exits = New VetoExits
+        Dim lzRefused As New ErrorInfo
+        Try
+            NewItem(lzToken, "veto", lzRefused)
+        Finally
+            CustomerExits.Exits = Nothing
+        End Try
+        Assert.Equal("CIS075E", lzRefused.Errors(lzRefused.Errors.Count - 1).MessageID)
+        Dim lzQuery As New ServerRequest_Query(VetoExits.NamedVeto, Nothing)
+        Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
+        Assert.Equal(0, lzQuery.Results.Count)
+    End Sub
+
+    <Fact>
+    Public Sub FileUploadedToTheItemLibraryDownloadsAndOtherPathsAreRefused()
+        Dim lzDbs As CimeraDbCollection = Nothing
+        mzServer.GetDBList(lzDbs, "", New ErrorInfo)
+        Dim lstrPath As String = Path.Combine(lzDbs.Find("CIMERA").GetItemLibrary(), "note.txt")
+        Using lzContent As New MemoryStream(Text.Encoding.UTF8.GetBytes("hello"))
+            Call New FileUploadServer().UploadFile(New NewRemoteFile(lstrPath, lzContent, Date.UtcNow))
+        End Using
+        Using lzFile As RemoteFile = New FileDownloadServer().DownloadFile(New DownloadRequest(lstrPath))
+            Assert.Equal("hello", New StreamReader(lzFile.FileByteStream).ReadToEnd)
+        End Using
+        Assert.Throws(Of UnauthorizedAccessException)(Function() New FileDownloadServer().DownloadFile(New DownloadRequest(Path.Combine(mstrDir, "CimeraDB.config"))))
+    End Sub
+
+    Private Class VetoExits
+        Implements ICustomerExits
+
+        Public Shared Function NamedVeto() As CIQuery
+            Return New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
+                               New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "veto"), False, False, Nothing, False)
+        End Function
+
+        Public Function UpdateServerPostProcExit(ByVal rzArgs As UpdateServerPostProcExitArgs) As Integer Implements ICustomerExits.UpdateServerPostProcExit
+            Dim lzFound As LiveObjects = Nothing
+            If ExitClasses.Exit_ProcessRequest_Query(rzArgs, NamedVeto(), lzFound) > 4 OrElse lzFound.Count = 0 Then Return 0
+            rzArgs.ExitMessage.Text = "veto"
+            Return 8
+        End Function
+
+        Public Function UpdateServerPreProcExit(ByVal rzArgs As UpdateServerPreProcExitArgs) As Integer Implements ICustomerExits.UpdateServerPreProcExit
+            Return 0
+        End Function
+
+        Public Function UpdateServerPostCommitExit(ByVal rzArgs As UpdateServerPostCommitExitArgs) As Integer Implements ICustomerExits.UpdateServerPostCommitExit
+            Return 0
+        End Function
+
+        Public Function QueryServerPreProcExit(ByVal rzArgs As QueryServerPreProcExitArgs) As Integer Implements ICustomerExits.QueryServerPreProcExit
+            Return 0
+        End Function
+    End Class
+
+End Class
