@@ -171,10 +171,7 @@ Namespace Win.UltraWinEditors
     Public Class EditorButton
         Private mstrText As String = ""
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = Nothing)
             Key = rstrKey
         End Sub
 
@@ -187,7 +184,10 @@ Namespace Win.UltraWinEditors
             End Get
             Set(ByVal value As String)
                 mstrText = value
-                If ButtonControl IsNot Nothing Then ButtonControl.Text = value
+                If ButtonControl IsNot Nothing Then
+                    ButtonControl.Text = value
+                    ButtonControl.Width = Math.Max(20, TextRenderer.MeasureText(value, ButtonControl.Font).Width + 12)
+                End If
             End Set
         End Property
     End Class
@@ -205,7 +205,8 @@ Namespace Win.UltraWinEditors
 
         Protected Overrides Sub InsertItem(ByVal riIndex As Integer, ByVal rzItem As EditorButton)
             MyBase.InsertItem(riIndex, rzItem)
-            Dim lzButton As New Button With {.Text = rzItem.Text, .Dock = meDock, .AutoSize = True, .TabStop = False}
+            Dim lzButton As New Button With {.Text = rzItem.Text, .Dock = meDock, .TabStop = False,
+                .Width = Math.Max(20, TextRenderer.MeasureText(rzItem.Text, mzOwner.Font).Width + 12)}
             rzItem.ButtonControl = lzButton
             AddHandler lzButton.Click, Sub(s, e) mzOwner.OnEditorButtonClick(rzItem)
             mzOwner.Controls.Add(lzButton)
