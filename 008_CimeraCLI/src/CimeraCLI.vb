@@ -163,7 +163,7 @@ Module CimeraCLI
                 Console.WriteLine("Connecting to " & parms.Item("Server").Value & "...")
                 intRtnCode = gzSession.Connect(parms.Item("Server").Value, CInt(parms.Item("ServerPort").Value),
                                   parms.Item("QueryServer").Value, CInt(parms.Item("QueryServerPort").Value),
-                                  parms.Item("IndexServer").Value, CInt(parms.Item("IndexServerPort").Value), rtnErr)
+                                  parms.Item("IndexServer").Value, CInt(parms.Item("IndexServerPort").Value), "", 0, rtnErr)
 
             End If
             ' Return codes 1 to 4 are warnings that are printed before continuing. Anything above
@@ -258,9 +258,11 @@ Module CimeraCLI
                     Console.Error.WriteLine(rtnErr.ToString)
                     If intRtnCode > 4 Then
                         ' Only the last error in the list is checked. Logon is retried with a
-                        ' newly prompted password only for this message and only in interactive
-                        ' mode. Any other error above 4 ends the run.
-                        If rtnErr.Errors(rtnErr.Errors.Count - 1).MessageID = "CIS041E" Then
+                        ' newly prompted password only for an invalid password (the server's
+                        ' CIS041E, or the session's CIU041E when the password does not open the
+                        ' server's reply) and only in interactive mode. Any other error above 4
+                        ' ends the run.
+                        If rtnErr.Errors(rtnErr.Errors.Count - 1).MessageID = "CIS041E" OrElse rtnErr.Errors(rtnErr.Errors.Count - 1).MessageID = "CIU041E" Then
                             If Not blnUseInteractiveMode Then Return 8
                             strPassword = GetParmFromUser(parms.Item("Password"))
                             blnNeedsParms = False
