@@ -116,7 +116,7 @@ Public Class ComboBoxWithHistory
 
 	End Sub
 
-	Protected Sub OnSelectionChangeCommitted(ByVal sender As Object, ByVal args As System.EventArgs)
+	Protected Sub OnSelectionChangeCommitted(ByVal sender As Object, ByVal args As System.EventArgs) Handles MyBase.SelectionChangeCommitted
 		' Purpose : On a commited change the list is adjusted and saved to settings
 		' ----------------------------------------------------------------------------------------------------
 		Try

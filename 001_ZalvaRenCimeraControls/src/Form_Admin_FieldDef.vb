@@ -453,11 +453,6 @@ Partial Public Class Form_Admin_FieldDef
         Return txtComments.Text.Trim(" "c)
     End Function
 
-    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Close()
-        Me.Dispose()
-    End Sub
-
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim rzFieldDef As FieldDef
         Dim rblnError As Boolean

@@ -84,13 +84,6 @@ Partial Public Class Form_Admin_FormDisplayItem
 
 #End Region
 #Region "Save and cancel Code"
-    ''' <summary>
-    ''' Handles cmdCancel. The form is closed and then disposed.
-    ''' </summary>
-    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Close()
-        Me.Dispose()
-    End Sub
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' The item is built once from the screen before validation starts. All checks below
         ' read this snapshot rather than the controls.

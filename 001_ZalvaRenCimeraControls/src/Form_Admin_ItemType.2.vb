@@ -1,7 +1,4 @@
-Imports ZalvaRen.Cimera.API.Admin
-Imports ZalvaRen.Cimera.API.Core
 Imports Infragistics.Win.Misc
-Imports ZalvaRen.Cimera.API.Controls
 
 
 Partial Public Class Form_Admin_ItemType

@@ -1,5 +1,5 @@
 Partial Class Form_Admin_LifeCycleTransition
-	Inherits System.Windows.Forms.Form
+	Inherits CimeraForm
 
 	'Form overrides dispose to clean up the component list.
 	Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)

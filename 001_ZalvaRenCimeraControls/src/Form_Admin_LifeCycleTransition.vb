@@ -1,4 +1,4 @@
-Public Class Form_Admin_LifeCycleTransition
+Partial Public Class Form_Admin_LifeCycleTransition
     Inherits CimeraForm
 
   Public Enum Mode
@@ -171,13 +171,6 @@ Public Class Form_Admin_LifeCycleTransition
 
  
 #Region " Event Handlers "
-
-  Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-
-    Me.Close()
-    Me.Dispose()
-
-  End Sub
 
   Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
 

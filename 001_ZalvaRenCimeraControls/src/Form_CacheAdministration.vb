@@ -96,7 +96,7 @@ Public Class Form_CacheAdministration
 
     End Sub
 
-    Private Sub lvwCacheObjects_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub lvwCacheObjects_DoubleClick(sender As Object, e As EventArgs) Handles lvwCacheObjects.DoubleClick
 
         Try
 

@@ -1,6 +1,6 @@
 Imports ZalvaRen.Cimera.Common
 
-Public Class UserControl_Admin_MetadataTabbed
+Partial Public Class UserControl_Admin_MetadataTabbed
     Implements IUpdateHandler
 
     ''' <summary>
