@@ -425,7 +425,7 @@ Public Class FieldControl_FileAttachments
                     IO.File.Copy(lzAttachment.ItemLibraryID, dlgSaveFile.FileName, True)
                 End If
                 ' Saved copies are made writable whatever attribute the source had.
-                File_ReadOnlyOff(dlgSaveFile.FileName)
+                FileOperations.File_ReadOnlyOff(dlgSaveFile.FileName)
             End If
 
         Next lzItem
@@ -701,7 +701,7 @@ Public Class FieldControl_FileAttachments
             AddFile(lstrPath)
         ElseIf rzData.GetDataPresent(DataFormats.StringFormat) Then
             Dim lstrPath As String = Environment.GetEnvironmentVariable("TEMP") & "\" & Now.ToString("yyyyMMdd HHmmss") & " Pasted Text.txt"
-            String_To_File(rzData.GetData(DataFormats.StringFormat).ToString, lstrPath, False)
+            FileOperations.String_To_File(rzData.GetData(DataFormats.StringFormat).ToString, lstrPath, False)
             lvwAttachments.SelectedItems.Clear()
             AddFile(lstrPath)
         ElseIf rzData.GetDataPresent(DataFormats.FileDrop) Then

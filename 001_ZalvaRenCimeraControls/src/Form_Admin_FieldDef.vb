@@ -940,7 +940,7 @@ Partial Public Class Form_Admin_FieldDef
     ''' This form registers itself in gzUpdateHandlers during Initialise. Notifications arrive here
     ''' but are ignored.
     ''' </summary>
-    Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As ZalvaRen.Cimera.Common.CimeraObject) Implements ZalvaRen.Cimera.Common.IUpdateHandler.UpdateHandler
+    Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As ZalvaRen.Cimera.Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
 
         ' this window doesn't actually respond to changes in the FieldDef
     End Sub

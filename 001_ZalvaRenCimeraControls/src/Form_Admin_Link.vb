@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class Form_Admin_Link
     Inherits CimeraForm
-    Implements CimeraColoursAndFonts.IUpdateHandler
+    Implements IUpdateHandler
     ''' <summary>
     ''' eDisplay is read-only. eAdd starts empty. eClone copies another link's general fields but
     ''' starts with a blank ID. eUpdate edits an existing link in place.
@@ -581,7 +581,7 @@ Public Class Form_Admin_Link
     ''' </summary>
     Public Sub UpdateHandler(ByVal reAction As Common.ObjectAction, _
                              ByVal rstrObjID As String, _
-                             ByVal rzAffectedObject As Common.CimeraObject) Implements CimeraColoursAndFonts.IUpdateHandler.UpdateHandler
+                             ByVal rzAffectedObject As Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
 
         '---The user control must provide the Update Handler to handle the cache
         '   updates.

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinTree
 Imports ZalvaRen.Cimera.Common
-Imports ZalvaRenUtilities
+Imports ZalvaRen.Utilities
 Imports ZalvaRen.Cimera.UI
 Imports Infragistics.Win.UltraWinToolbars
 

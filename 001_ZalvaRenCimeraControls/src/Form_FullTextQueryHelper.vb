@@ -3,7 +3,7 @@ Imports ZalvaRen.Cimera.Common
 #End Region
 #Region " Form_FullTextQueryHelper "
 Public Class Form_FullTextQueryHelper
-    Inherits Cimera.CimeraForm
+    Inherits CimeraForm
 #Region " Form_FullTextQueryHelper Displaying "
     ''' <summary>
     ''' Both ByRef arguments are written only when the dialog returns OK. On Cancel, the caller's

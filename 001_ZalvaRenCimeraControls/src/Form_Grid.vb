@@ -2,7 +2,7 @@
 Imports ZalvaRen.Cimera.Common
 #End Region
 Public Class Form_Grid
-    Inherits Cimera.CimeraForm
+    Inherits CimeraForm
 
 #Region "Form_Grid Displays..."
 

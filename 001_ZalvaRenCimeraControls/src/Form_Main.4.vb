@@ -1,7 +1,6 @@
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinTree
-Imports ZalvaRen.ZalvaRenGUIUtilities.CustomRendering
-Imports ZalvaRen.ZalvaRenGUIUtilities.GUIUtilities
+Imports ZalvaRen.GUIUtilities
 Imports ZalvaRen.Cimera.Common.ExtensionMethods
 Imports ZalvaRen.Cimera.Common
 Imports CimeraWebService

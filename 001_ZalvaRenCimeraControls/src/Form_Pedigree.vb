@@ -197,7 +197,7 @@ Public Partial Class Form_Pedigree
     ' fails.
     Try
       NetworkDiagram1.Draw(lzNetworkNodeCollection, rblnScrollHighlitNodeIntoView)
-    Catch ex As NetworkGrid.CircularReferenceException
+    Catch ex As NetworkDiagram.CircularReferenceException
       MsgBox("Couldn't draw pedigree:" & vbNewLine & ex.Message)
       Return 8
     End Try

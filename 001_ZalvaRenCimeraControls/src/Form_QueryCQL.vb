@@ -1334,7 +1334,7 @@ Public Class Form_QueryCQL
     ''' on only for versions. A Stub is always passed, with no object. Other actions are passed when
     ''' the item is in the results, or when it is a version whose stem item is.
     ''' </summary>
-    Public Sub UpdateHandler(ByVal reAction As Common.ObjectAction, ByVal rstrObjID As String, ByVal rzCimeraObject As Common.CimeraObject) Implements Common.IUpdateHandler.UpdateHandler
+    Public Sub UpdateHandler(ByVal reAction As Common.ObjectAction, ByVal rstrObjID As String, ByVal rzCimeraObject As Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
 
         If CIObject.IsCI(rstrObjID) = False Then
 

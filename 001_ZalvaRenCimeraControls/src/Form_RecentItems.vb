@@ -1,5 +1,5 @@
 Imports ZalvaRen.Cimera.Common
-Imports ZalvaRenUtilities
+Imports ZalvaRen.Utilities
 
 Public Class Form_RecentItems
     Inherits CimeraForm

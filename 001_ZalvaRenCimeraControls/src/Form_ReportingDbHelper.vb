@@ -1,5 +1,5 @@
 Imports ZalvaRen.Cimera.Common
-Imports ZalvaRen.Cimera.GUIUtilities
+Imports ZalvaRen.GUIUtilities
 Imports ZalvaRen.Cimera.UI
 
 Public Class Form_ReportingDbHelper

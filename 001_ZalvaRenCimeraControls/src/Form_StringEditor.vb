@@ -10,7 +10,7 @@ Public Class Form_StringEditor
         InitializeComponent()
     End Sub
 
-    Public Shared Function DisplayModal(ByVal rProp As Common.PropString, ByRef rstrValue As String) As DialogResult
+    Public Shared Function DisplayModal(ByVal rProp As PropString, ByRef rstrValue As String) As DialogResult
         Return DisplayModal(rProp, rstrValue, False)
     End Function
 
@@ -18,7 +18,7 @@ Public Class Form_StringEditor
     ''' rstrValue is overwritten only when the dialog returns OK; otherwise the caller keeps its
     ''' original string.
     ''' </summary>
-    Public Shared Function DisplayModal(ByVal rProp As Common.PropString, ByRef rstrValue As String, ByVal rReadOnly As Boolean) As DialogResult
+    Public Shared Function DisplayModal(ByVal rProp As PropString, ByRef rstrValue As String, ByVal rReadOnly As Boolean) As DialogResult
 
         Using [oF] As New Form_StringEditor
 
@@ -34,7 +34,7 @@ Public Class Form_StringEditor
 
     End Function
 
-    Private Sub Initialise(ByVal rProp As Common.PropString, ByVal rstrValue As String, ByVal rReadOnly As Boolean)
+    Private Sub Initialise(ByVal rProp As PropString, ByVal rstrValue As String, ByVal rReadOnly As Boolean)
 
         Me.LoadLocationAndSize()
 

@@ -7,7 +7,7 @@ Imports Infragistics.Win.UltraWinEditors
 
 Imports ZalvaRen.Collections
 Imports ZalvaRen.Utilities
-Imports ZalvaRenGUIUtilities
+Imports ZalvaRen.GUIUtilities
 
 Partial Public Class Form_SystemInfo
     Inherits CimeraForm

@@ -1,5 +1,4 @@
 Imports ZalvaRen.Utilities
-Imports ZalvaRen.Utilities.GUI.Microsoft_VisualBasic
 Imports ZalvaRen.Cimera
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.UI

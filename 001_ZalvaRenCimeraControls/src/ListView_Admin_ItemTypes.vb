@@ -9,7 +9,7 @@ Imports ZalvaRen.Cimera.Common
 ''' <remarks></remarks>
 '''--------------------------------------------------------------------------------------------
 Public Class ListView_Admin_ItemTypes
-  Implements ZalvaRen.GUIUtilities.IUpdateHandler
+  Implements IUpdateHandler
 
   ''' <summary>
   ''' OneItemTypeSelected is raised before ItemTypesSelected when exactly one row is selected, so
@@ -345,7 +345,7 @@ Public Class ListView_Admin_ItemTypes
 #End Region
 
 #Region " IUpdateHandler "
-  Public Sub UpdateHandler(ByVal reAction As ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As CimeraObject) Implements ZalvaRen.GUIUtilities.IUpdateHandler.UpdateHandler
+  Public Sub UpdateHandler(ByVal reAction As ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
     ' Notifications for objects that are not item types are ignored.
     If ZalvaRen.Cimera.Common.CacheBase.IsItemType(rstrObjID) Then
       Select Case reAction

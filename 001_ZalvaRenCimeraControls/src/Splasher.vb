@@ -1,4 +1,5 @@
 Imports System.Threading
+Imports ZalvaRen.Weltavel.Controls
 Public Class Splasher
 
     Private mzThread As Thread

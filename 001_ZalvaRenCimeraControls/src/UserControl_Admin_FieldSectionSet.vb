@@ -3,7 +3,7 @@ Option Strict On
 
 Imports Infragistics.Win.UltraWinExplorerBar
 Imports ZalvaRen.Cimera.Common
-Imports ZalvaRenGUIUtilities
+Imports ZalvaRen.GUIUtilities
 
 Public Class UserControl_Admin_FieldSectionSet
     Implements IUpdateHandler

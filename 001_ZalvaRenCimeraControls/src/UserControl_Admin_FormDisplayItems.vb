@@ -936,7 +936,7 @@ Partial Public Class UserControl_Admin_FormDisplayItems
     ''' Update notifications are accepted and ignored. The list changes only through the methods
     ''' of this control.
     ''' </summary>
-    Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As ZalvaRen.Cimera.Common.CimeraObject) Implements ZalvaRen.Cimera.Common.IUpdateHandler.UpdateHandler
+    Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As ZalvaRen.Cimera.Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
 
     End Sub
 

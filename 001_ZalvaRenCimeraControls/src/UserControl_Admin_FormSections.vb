@@ -2,7 +2,7 @@ Imports ZalvaRen.Cimera.Common
 
 Public Class UserControl_Admin_FormSections
     Inherits System.Windows.Forms.UserControl
-    Implements ZalvaRen.Cimera.Common.IUpdateHandler
+    Implements IUpdateHandler
 
     Private mzFormSections As New ZalvaRen.Cimera.Common.FormSectionCollection
     Private mzParentFieldSectionSet As UserControl_Admin_FieldSectionSet
@@ -660,7 +660,7 @@ Public Class UserControl_Admin_FormSections
     Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, _
                              ByVal rstrObjID As String, _
                              ByVal rzAffectedObject As ZalvaRen.Cimera.Common.CimeraObject) _
-                             Implements ZalvaRen.Cimera.Common.IUpdateHandler.UpdateHandler
+                             Implements IUpdateHandler.UpdateHandler
 
         ' Nothing required for managed globals
         '-------------------------------------

@@ -1,5 +1,5 @@
-Imports ZalvaRen.Cimera.GUIUtilities
-Imports ZalvaRen.Cimera.NetworkDiagram
+Imports ZalvaRen.GUIUtilities
+Imports ZalvaRen.NetworkDiagram
 Imports ZalvaRen.Cimera.Common
 
 
