@@ -387,9 +387,9 @@ Partial Public Class Form_Admin_FormDisplayItem
         End If
         muc_Att_DisplayItemLabelText_Local.TextBox_Value = ""
         muc_Att_HelpText_Local.TextBox_Value = ""
-        muc_Att_PreferredPosition_Local.Combo_PreferredPosition = PreferredPositionEnum.None
-        muc_Att_PositionNegotiation_Local.Combo_PositionNegotiation = PositionNegotiationEnum.None
-        muc_Att_DisplayOnNewLine_Local.Combo_InheritableBoolean = FormDisplayItem.InheritableBoolean.None
+        muc_Att_PreferredPosition_Local.Combo_PreferredPosition = PreferredPositionEnum.NotSet
+        muc_Att_PositionNegotiation_Local.Combo_PositionNegotiation = PositionNegotiationEnum.doNotMind
+        muc_Att_DisplayOnNewLine_Local.Combo_InheritableBoolean = FormDisplayItem.InheritableBoolean.No
         muc_Att_LabelAlignment_Local.Combo_InheritableHorizontalAlignment = FormDisplayItem.InheritableHorizontalAlignment.None
         muc_Att_PixelsBeforeLabel_Local.DefaultInheritNumeric_OptionSet = -2
         muc_Att_PixelsBeforeControl_Local.DefaultInheritNumeric_OptionSet = -2
@@ -397,8 +397,8 @@ Partial Public Class Form_Admin_FormDisplayItem
         muc_Att_LabelHeightLines_Local.DefaultInheritNumeric_OptionSet = -2
         ' Unlike the other choices, which start as None, the two hide flags start as an explicit
         ' False.
-        muc_Att_HideFromLists_Local.Combo_InheritableBoolean = FormDisplayItem.InheritableBoolean.False
-        muc_Att_HideFromDisplayItem_Local.Combo_InheritableBoolean = FormDisplayItem.InheritableBoolean.False
+        muc_Att_HideFromLists_Local.Combo_InheritableBoolean = FormDisplayItem.InheritableBoolean.No
+        muc_Att_HideFromDisplayItem_Local.Combo_InheritableBoolean = FormDisplayItem.InheritableBoolean.No
         muc_Att_ControlFormat_Local.TextBox_Value = ""
         muc_Att_Comments_Local.TextBox_Value = ""
     End Sub
@@ -415,6 +415,120 @@ Partial Public Class Form_Admin_FormDisplayItem
         Else
             mzFormDisplayItemInherited = Nothing
         End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Shows the Field, Valid Link, Custom Action or Related Items the item displays. Without a
+    ''' type the type is read from the ID. Field and Valid Link IDs are chosen with the select
+    ''' buttons; Custom Action and Related Items IDs are typed into the name box.
+    ''' </summary>
+    Private Sub PopulateFieldName_FLD_VLK_CA_RI(ByVal rstrObjectID As String)
+        PopulateFieldName_FLD_VLK_CA_RI(rstrObjectID, CType(FormDisplayItem.GetDisplayItemType(rstrObjectID), eFormDisplayItemType))
+    End Sub
+
+    Private Sub PopulateFieldName_FLD_VLK_CA_RI(ByVal rstrObjectID As String, ByVal reType As eFormDisplayItemType)
+
+        mstrFieldName_FLD_VLK_CA_RI_ObjectID = rstrObjectID
+        mblnSettingFDIType = True
+        Me.cboFDIType.Value = reType
+        mblnSettingFDIType = False
+        If Me.cboFDIType.SelectedItem IsNot Nothing Then Me.txtFDIType.Text = Me.cboFDIType.SelectedItem.DisplayText
+
+        Dim lblnTyped As Boolean = (reType = eFormDisplayItemType.CustomAction OrElse reType = eFormDisplayItemType.RelatedItems)
+        ' Display mode hides every select button in Initialise, and a refresh must not bring them back.
+        If meMode <> Mode.eDisplay Then
+            Me.cmdSelectFieldLocal.Visible = (reType = eFormDisplayItemType.Field)
+            Me.cmdSelectFieldInherited.Visible = (reType = eFormDisplayItemType.Field)
+            Me.cmdValidLinkSelect.Visible = (reType = eFormDisplayItemType.ValidLink)
+            Me.cmdValidLinksMaintain.Visible = (reType = eFormDisplayItemType.ValidLink)
+        End If
+        Me.cmdDisplayObject.Visible = Not lblnTyped
+        Me.uc_Att_FieldName.txtTextBox.ReadOnly = (Not lblnTyped) OrElse meMode = Mode.eDisplay
+        Me.uc_Att_FieldName.txtTextBox.BackColor = If(Me.uc_Att_FieldName.txtTextBox.ReadOnly, Color.WhiteSmoke, Color.White)
+
+        Select Case reType
+            Case eFormDisplayItemType.Field
+                Me.uc_Att_FieldName.AttributeName = "Field Name"
+                Dim lzFieldDef As FieldDef = GetFieldDef()
+                Me.uc_Att_FieldName.TextBox_Value = If(lzFieldDef Is Nothing, rstrObjectID, lzFieldDef.Name)
+            Case eFormDisplayItemType.ValidLink
+                Me.uc_Att_FieldName.AttributeName = "Valid Link"
+                If rstrObjectID <> "" AndAlso gzSession.Cache.ValidLinks.Exists(GetValidLinkID()) Then
+                    Me.uc_Att_FieldName.TextBox_Value = gzSession.Cache.ValidLinks(GetValidLinkID()).Name & " (" & ValidLink.ExtractDirectionfromValidLinkKey(rstrObjectID).ToString & ")"
+                Else
+                    Me.uc_Att_FieldName.TextBox_Value = rstrObjectID
+                End If
+            Case Else
+                Dim lstrPrefix As String = GetTypedIDPrefix(reType)
+                Me.uc_Att_FieldName.AttributeName = If(reType = eFormDisplayItemType.CustomAction, "Custom Action ID", "Related Items ID")
+                If rstrObjectID.StartsWith(lstrPrefix, StringComparison.OrdinalIgnoreCase) Then
+                    Me.uc_Att_FieldName.TextBox_Value = rstrObjectID.Substring(lstrPrefix.Length)
+                Else
+                    Me.uc_Att_FieldName.TextBox_Value = rstrObjectID
+                End If
+        End Select
+
+        ' A Field or a Valid Link must be chosen before its attributes can be set.
+        EnableAttributeUpdate(lblnTyped OrElse rstrObjectID <> "")
+
+    End Sub
+
+    Private Function GetTypedIDPrefix(ByVal reType As eFormDisplayItemType) As String
+        If reType = eFormDisplayItemType.CustomAction Then Return mcstr_CustomActionPrefix
+        Return mcstr_RelatedItemsPrefix
+    End Function
+
+    ''' <summary>
+    ''' Shows the parent's settings for the given ID in the read-only (blue) rows. With no parent
+    ''' those rows are folded away, and the attribute panel is sized to the rows that remain.
+    ''' </summary>
+    Private Sub PopulateInheritedDisplayItem(ByVal rstrObjectID As String)
+
+        SetInheritedFormDisplayItem(rstrObjectID)
+
+        Dim lazInheritedRows() As usercontrol_admin_attributeMaintain = { _
+            muc_Att_Section_Inherited, muc_Att_ControlHeight_Inherited, muc_Att_ControlWidth_Inherited, _
+            muc_Att_LabelText_Inherited, muc_Att_DisplayItemLabelText_Inherited, muc_Att_HelpText_Inherited, _
+            muc_Att_PreferredPosition_Inherited, muc_Att_PositionNegotiation_Inherited, muc_Att_DisplayOnNewLine_Inherited, _
+            muc_Att_LabelAlignment_Inherited, muc_Att_PixelsBeforeLabel_Inherited, muc_Att_PixelsBeforeControl_Inherited, _
+            muc_Att_LabelWidth_Inherited, muc_Att_LabelHeightLines_Inherited, muc_Att_HideFromLists_Inherited, _
+            muc_Att_HideFromDisplayItem_Inherited, muc_Att_ControlFormat_Inherited, muc_Att_Comments_Inherited}
+
+        For Each lzRow As usercontrol_admin_attributeMaintain In lazInheritedRows
+            If mzFormDisplayItemInherited Is Nothing Then
+                lzRow.AttributeHeight = 0
+            Else
+                lzRow.ResetAttributeHeight()
+            End If
+        Next
+
+        If mzFormDisplayItemInherited IsNot Nothing Then
+            With mzFormDisplayItemInherited
+                Dim lzSection As FormSection = Nothing
+                If mzFormSectionsInherited IsNot Nothing AndAlso mzFormSectionsInherited.Exists(.SectionID) Then lzSection = mzFormSectionsInherited(.SectionID)
+                muc_Att_Section_Inherited.Label_Value = If(lzSection Is Nothing, .SectionID, lzSection.Name)
+                muc_Att_ControlHeight_Inherited.DefaultInheritNumeric_Label = .ControlHeight.ToString
+                muc_Att_ControlWidth_Inherited.DefaultInheritNumeric_Label = .ControlWidth.ToString
+                muc_Att_LabelText_Inherited.TextBox_Value = .LabelText
+                muc_Att_DisplayItemLabelText_Inherited.TextBox_Value = .DisplayItemLabelText
+                muc_Att_HelpText_Inherited.TextBox_Value = .HelpText
+                muc_Att_PreferredPosition_Inherited.Label_Value = .PreferredPosition.ToString
+                muc_Att_PositionNegotiation_Inherited.Label_Value = .PositionNegotiation.ToString
+                muc_Att_DisplayOnNewLine_Inherited.Label_Value = .DisplayOnNewLine.ToString
+                muc_Att_LabelAlignment_Inherited.Label_Value = .LabelAlignment.ToString
+                muc_Att_PixelsBeforeLabel_Inherited.DefaultInheritNumeric_Label = .PixelsBeforeLabel.ToString
+                muc_Att_PixelsBeforeControl_Inherited.DefaultInheritNumeric_Label = .PixelsBeforeControl.ToString
+                muc_Att_LabelWidth_Inherited.DefaultInheritNumeric_Label = .LabelWidth.ToString
+                muc_Att_LabelHeightLines_Inherited.DefaultInheritNumeric_Label = .LabelHeightLines.ToString
+                muc_Att_HideFromLists_Inherited.Label_Value = .HideFromLists.ToString
+                muc_Att_HideFromDisplayItem_Inherited.Label_Value = .HideFromDisplayItem.ToString
+                muc_Att_ControlFormat_Inherited.TextBox_Value = .ControlFormat
+                muc_Att_Comments_Inherited.TextBox_Value = .Comments
+            End With
+        End If
+
+        SetScreenHeight()
 
     End Sub
 

@@ -10,6 +10,74 @@ Partial Public Class Form_Admin_FormDisplayItem
     Implements IUpdateHandler
 
 #Region "Getters"
+    Private Function GetFormDisplayItemType() As eFormDisplayItemType
+        ' cboFDIType holds the type in every mode; outside add mode it is only hidden.
+        Return CType(cboFDIType.Value, eFormDisplayItemType)
+    End Function
+    ''' <summary>
+    ''' Custom Action and Related Items IDs are the typed name with the type's prefix; Field and
+    ''' Valid Link IDs are the ones chosen.
+    ''' </summary>
+    Private Function GetFieldName_FLD_VLK_CA_RI_ObjectID() As String
+        Select Case GetFormDisplayItemType()
+            Case eFormDisplayItemType.CustomAction, eFormDisplayItemType.RelatedItems
+                Dim lstrPrefix As String = GetTypedIDPrefix(GetFormDisplayItemType())
+                Dim lstrID As String = uc_Att_FieldName.TextBox_Value
+                If lstrID.StartsWith(lstrPrefix, StringComparison.OrdinalIgnoreCase) Then Return lstrID
+                Return lstrPrefix & lstrID
+            Case Else
+                Return mstrFieldName_FLD_VLK_CA_RI_ObjectID
+        End Select
+    End Function
+    Private Function GetFieldDef() As FieldDef
+        Dim lstrFieldID As String = GetFieldName_FLD_VLK_CA_RI_ObjectID()
+        If mzFieldDefsLocal IsNot Nothing AndAlso mzFieldDefsLocal.Exists(lstrFieldID) Then Return mzFieldDefsLocal(lstrFieldID)
+        If mzFieldDefsInherited IsNot Nothing AndAlso mzFieldDefsInherited.Exists(lstrFieldID) Then Return mzFieldDefsInherited(lstrFieldID)
+        Return Nothing
+    End Function
+    Private Function GetValidLinkID() As String
+        Return ValidLink.ExtractIDfromValidLinkKey(GetFieldName_FLD_VLK_CA_RI_ObjectID())
+    End Function
+    Private Function GetSectionID() As String
+        Return muc_Att_Section_Local.Combo_Sections
+    End Function
+    Private Function GetControlHeight() As Integer
+        Return muc_Att_ControlHeight_Local.DefaultInheritNumeric_OptionSet
+    End Function
+    Private Function GetControlWidth() As Integer
+        Return muc_Att_ControlWidth_Local.DefaultInheritNumeric_OptionSet
+    End Function
+    ' For the label and help texts blank means inherit, so the text is taken as typed.
+    Private Function GetLabelText() As String
+        Return muc_Att_LabelText_Local.TextBox_Value
+    End Function
+    Private Function GetDisplayItemLabelText() As String
+        Return muc_Att_DisplayItemLabelText_Local.TextBox_Value
+    End Function
+    Private Function GetHelpText() As String
+        Return muc_Att_HelpText_Local.TextBox_Value
+    End Function
+    Private Function GetPreferredPosition() As PreferredPositionEnum
+        Return muc_Att_PreferredPosition_Local.Combo_PreferredPosition
+    End Function
+    Private Function GetPositionNegotiation() As PositionNegotiationEnum
+        Return muc_Att_PositionNegotiation_Local.Combo_PositionNegotiation
+    End Function
+    Private Function GetDisplayOnANewLine() As FormDisplayItem.InheritableBoolean
+        Return muc_Att_DisplayOnNewLine_Local.Combo_InheritableBoolean
+    End Function
+    Private Function GetLabelAlignment() As FormDisplayItem.InheritableHorizontalAlignment
+        Return muc_Att_LabelAlignment_Local.Combo_InheritableHorizontalAlignment
+    End Function
+    Private Function GetPixelsBeforeLabel() As Integer
+        Return muc_Att_PixelsBeforeLabel_Local.DefaultInheritNumeric_OptionSet
+    End Function
+    Private Function GetPixelsBeforeControl() As Integer
+        Return muc_Att_PixelsBeforeControl_Local.DefaultInheritNumeric_OptionSet
+    End Function
+    Private Function GetLabelWidth() As Integer
+        Return muc_Att_LabelWidth_Local.DefaultInheritNumeric_OptionSet
+    End Function
     Private Function GetLabelHeightLines() As Integer
         ' The value comes from the control's option-set number, which can hold the inherit
         ' value.
@@ -533,7 +601,7 @@ Partial Public Class Form_Admin_FormDisplayItem
                     MsgBox("Can not display Field Definition as there is not one selected")
                 Else
                     ' The field definition is opened read-only, in view mode.
-                    If Form_Admin_FieldDef.DisplayModal(Form_Admin_FieldDef.Mode.eView, meItemVersionLink, Nothing, lzFieldDef, Nothing) = DialogResult.OK Then
+                    If Form_Admin_FieldDef.DisplayModal(Form_Admin_FieldDef.Mode.eDisplay, meItemVersionLink, Nothing, lzFieldDef, Nothing) = DialogResult.OK Then
                     End If
                 End If
 
@@ -594,10 +662,10 @@ Partial Public Class Form_Admin_FormDisplayItem
         lzItemTypeKeys = mzHostItemTypeParentObjIDs.Clone
         lzItemTypeKeys.AddIfNotPresent(mstrHostObjectID)
         lzKeys = New KeyList
-        lzBasicObjectType = ge_BasicObjectType.Item
+        lzBasicObjectType = ge_BasicObjectType.CIObject
         ' Version mode looks up links by version, and every other mode by item.
         If meItemVersionLink = CimeraCommonFunctions.eItemVersionLink.Version Then
-            lzBasicObjectType = ge_BasicObjectType.Version
+            lzBasicObjectType = ge_BasicObjectType.CIVersion
         End If
 
         lzKeys = gzSession.Cache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes(lzItemTypeKeys, lzBasicObjectType, gzSession.Cache, True)
@@ -608,7 +676,7 @@ Partial Public Class Form_Admin_FormDisplayItem
         ' Therefore this line is added to add the VLK IF the Host is an AI
         ' See PopulateItemType for an explanation of some difficulties in generating the GetAllValidLinksKeysReferencingItemTypes
         If meItemVersionLink = CimeraCommonFunctions.eItemVersionLink.Version Then
-            lzKeys.Add(ValidLink.BuildKeyFromIDandDirection("VLK:$HISTORY", ValidLink.eDirection.Ancestor))
+            lzKeys.Add(ValidLink.BuildKeyFromIDandDirection("VLK:$HISTORY", ValidLink.Direction.Backward))
         End If
 
         Dim lzSelectedKey As KeyList
@@ -698,6 +766,223 @@ Partial Public Class Form_Admin_FormDisplayItem
                                                     muc_Att_HelpText_Inherited.HoveredOrSelected
         PopulateHelpText(GetHelpText_HelpText)
     End Sub
+    Private Sub SetHelpText_PreferredPosition() Handles muc_Att_PreferredPosition_Local.HoveredOrSelected, _
+                                                muc_Att_PreferredPosition_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_PreferredPosition)
+    End Sub
+    Private Sub SetHelpText_PositionNegotiation() Handles muc_Att_PositionNegotiation_Local.HoveredOrSelected, _
+                                                muc_Att_PositionNegotiation_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_PositionNegotiation)
+    End Sub
+    Private Sub SetHelpText_DisplayOnNewLine() Handles muc_Att_DisplayOnNewLine_Local.HoveredOrSelected, _
+                                                muc_Att_DisplayOnNewLine_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_DisplayOnNewLine)
+    End Sub
+    Private Sub SetHelpText_LabelAlignment() Handles muc_Att_LabelAlignment_Local.HoveredOrSelected, _
+                                                muc_Att_LabelAlignment_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_LabelAlignment)
+    End Sub
+    Private Sub SetHelpText_PixelsBeforeLabel() Handles muc_Att_PixelsBeforeLabel_Local.HoveredOrSelected, _
+                                                muc_Att_PixelsBeforeLabel_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_PixelsBeforeLabel)
+    End Sub
+    Private Sub SetHelpText_PixelsBeforeControl() Handles muc_Att_PixelsBeforeControl_Local.HoveredOrSelected, _
+                                                muc_Att_PixelsBeforeControl_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_PixelsBeforeControl)
+    End Sub
+    Private Sub SetHelpText_LabelWidth() Handles muc_Att_LabelWidth_Local.HoveredOrSelected, _
+                                                muc_Att_LabelWidth_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_LabelWidth)
+    End Sub
+    Private Sub SetHelpText_LabelHeightLines() Handles muc_Att_LabelHeightLines_Local.HoveredOrSelected, _
+                                                muc_Att_LabelHeightLines_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_LabelHeightLines)
+    End Sub
+    Private Sub SetHelpText_HideFromLists() Handles muc_Att_HideFromLists_Local.HoveredOrSelected, _
+                                                muc_Att_HideFromLists_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_HideFromLists)
+    End Sub
+    Private Sub SetHelpText_HideFromDisplayItem() Handles muc_Att_HideFromDisplayItem_Local.HoveredOrSelected, _
+                                                muc_Att_HideFromDisplayItem_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_HideFromDisplayItem)
+    End Sub
+    Private Sub SetHelpText_ControlFormat() Handles muc_Att_ControlFormat_Local.HoveredOrSelected, _
+                                                muc_Att_ControlFormat_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_ControlFormat)
+    End Sub
+    Private Sub SetHelpText_Comments() Handles muc_Att_Comments_Local.HoveredOrSelected, _
+                                                muc_Att_Comments_Inherited.HoveredOrSelected
+        PopulateHelpText(GetHelpText_Comments)
+    End Sub
+
+    ''' <summary>
+    ''' A type chosen in add mode starts again with no object and no parent.
+    ''' </summary>
+    Private Sub cboFDIType_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboFDIType.ValueChanged
+        If mblnSettingFDIType OrElse meMode <> Mode.eAdd Then Exit Sub
+        ClearAllErrors()
+        PopulateFieldName_FLD_VLK_CA_RI("", GetFormDisplayItemType())
+        PopulateInheritedDisplayItem("")
+        PopulateHelpText(GetHelpText_FieldType)
+    End Sub
+
+    Private Sub PopulateHelpText(ByVal rstrText As String)
+        ucWebBrowser_HelpText.DisplayHTML(rstrText)
+    End Sub
+
+    ''' <summary>
+    ''' mzHelp is one shared formatter, so each builder calls Initialise first to drop the previous
+    ''' text.
+    ''' </summary>
+    Private Function GetHelpText_FieldType() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Form Display Item Type")
+        mzHelp.AddText("A Form Display Item shows a Field, a Valid Link, a Custom Action button or a Related Items list on the item form. The type is chosen when the item is created and cannot be changed later.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_FieldName() As String
+        mzHelp.Initialise()
+        Select Case GetFormDisplayItemType()
+            Case eFormDisplayItemType.Field
+                mzHelp.AddHead("Field")
+                mzHelp.AddText("The Field this display item shows. Select it from the Local or the Inherited Fields; a Field already shown by a local display item is not offered.")
+            Case eFormDisplayItemType.ValidLink
+                mzHelp.AddHead("Valid Link")
+                mzHelp.AddText("The Valid Link, and its direction, whose linked items this display item lists.")
+            Case eFormDisplayItemType.CustomAction
+                mzHelp.AddHead("Custom Action ID")
+                mzHelp.AddText("The ID of the Custom Action button. It is stored as #EX" & mcstr_CustomActionPrefix & "&lt;ID&gt;#/EX and must be unique among the local display items.")
+            Case eFormDisplayItemType.RelatedItems
+                mzHelp.AddHead("Related Items ID")
+                mzHelp.AddText("The ID of the Related Items list. It is stored as #EX" & mcstr_RelatedItemsPrefix & "&lt;ID&gt;#/EX and must be unique among the local display items.")
+        End Select
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_Section() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Section")
+        mzHelp.AddText("The Section (tab) of the item form that holds this display item. Local Sections are shown in black and inherited ones in blue. #EXInherit#/EX keeps the parent's Section.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_ControlHeight() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Control Height")
+        mzHelp.AddText("The height of the control in lines. #EXDefault#/EX lets Cimera choose; #EXInherit#/EX takes the parent's value.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_ControlWidth() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Control Width")
+        mzHelp.AddText("The width of the control in pixels. #EXDefault#/EX lets Cimera choose; #EXInherit#/EX takes the parent's value.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_LabelText() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Label Text")
+        mzHelp.AddText("The label shown beside the control. Leave it blank to inherit the parent's label.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_DisplayItemLabelText() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Display Item Label Text")
+        mzHelp.AddText("The label used where the item is listed rather than shown on its form. Leave it blank to use the Label Text.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_HelpText() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Help Text")
+        mzHelp.AddText("The help shown to users for this control. Leave it blank to inherit the parent's help.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_ControlFormat() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Control Format")
+        Select Case GetFormDisplayItemType()
+            Case eFormDisplayItemType.CustomAction
+                mzHelp.AddText("For a Custom Action: #EXButton Text|Expression#/EX.")
+            Case eFormDisplayItemType.RelatedItems
+                mzHelp.AddText("For Related Items the Plug-in that finds them: #EXPlugInRelatedItems=NameSpace.MyPlugInName#/EX.")
+            Case Else
+                mzHelp.AddText("Options that format the control, separated by commas, spaces or new lines; each is an option on its own or #EXoption=setting#/EX.")
+        End Select
+        mzHelp.AddText("#EXInherit#/EX takes the parent's format.")
+        Return mzHelp.HTMLToString()
+    End Function
+
+    Private Function GetHelpText_PreferredPosition() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Preferred Position")
+        mzHelp.AddText("Where in its section the display item would like to stand: first, at the top, in the middle or at the bottom. #EXInherit#/EX takes the parents position.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_PositionNegotiation() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Position Negotiation")
+        mzHelp.AddText("How the preferred position is agreed with the display items of the parent layout. #EXInherit#/EX takes the parents setting.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_DisplayOnNewLine() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Display On New Line")
+        mzHelp.AddText("Should the display item start a new line of its section rather than follow the previous item on the same line.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_LabelAlignment() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Label Alignment")
+        mzHelp.AddText("The horizontal alignment of the label text beside the control.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_PixelsBeforeLabel() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Pixels Before Label")
+        mzHelp.AddText("The space in pixels left before the label. #EXDefault#/EX lets Cimera choose; #EXInherit#/EX takes the parents value.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_PixelsBeforeControl() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Pixels Before Control")
+        mzHelp.AddText("The space in pixels between the label and the control. #EXDefault#/EX lets Cimera choose; #EXInherit#/EX takes the parents value.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_LabelWidth() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Label Width")
+        mzHelp.AddText("The width of the label in pixels. #EXDefault#/EX lets Cimera choose; #EXInherit#/EX takes the parents value.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_LabelHeightLines() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Label Height Lines")
+        mzHelp.AddText("The height of the label in lines of text. #EXDefault#/EX lets Cimera choose; #EXInherit#/EX takes the parents value.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_HideFromLists() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Hide from Lists")
+        mzHelp.AddText("Should this display item be left out of the columns of item lists.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_HideFromDisplayItem() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Hide from Display Item")
+        mzHelp.AddText("Should this display item be left off the item form.")
+        Return mzHelp.HTMLToString()
+    End Function
+    Private Function GetHelpText_Comments() As String
+        mzHelp.Initialise()
+        mzHelp.AddHead("Comments")
+        mzHelp.AddText("Free format comments")
+        Return mzHelp.HTMLToString()
+    End Function
 #End Region
 
 End Class

@@ -31,6 +31,34 @@ Partial Public Class Form_Admin_FormDisplayItem
    ''' </summary>
    Private Const mcstr_NoObjectSelected As String = "No Object Selected"
 
+   Public Enum Mode
+      eDisplay
+      eAdd
+      eUpdate
+   End Enum
+   ''' <summary>
+   ''' Same order as FormDisplayItem.eFormDisplayItemType, which tells the type from an ID.
+   ''' </summary>
+   Public Enum eFormDisplayItemType
+      Field
+      ValidLink
+      CustomAction
+      RelatedItems
+   End Enum
+   ''' <summary>
+   ''' The ID chosen for a Field or a Valid Link. Typed IDs (Custom Action, Related Items) are read
+   ''' from the name box and carry these prefixes.
+   ''' </summary>
+   Private mstrFieldName_FLD_VLK_CA_RI_ObjectID As String = ""
+   Private Const mcstr_CustomActionPrefix As String = "CA:"
+   Private Const mcstr_RelatedItemsPrefix As String = "RI:"
+   ''' <summary>
+   ''' Set while the screen itself sets cboFDIType, so that cboFDIType_ValueChanged acts only on
+   ''' the user's choice.
+   ''' </summary>
+   Private mblnSettingFDIType As Boolean
+   Private mzHelp As New HelpTextFormatter
+
 #End Region
 
 
@@ -80,6 +108,20 @@ Partial Public Class Form_Admin_FormDisplayItem
    ''' ToolTip.
    ''' </summary>
    Private components As System.ComponentModel.IContainer
+
+#End Region
+
+#Region "IUpdateHandler Interface"
+
+   ''' <summary>
+   ''' A change to the Field or Valid Link on show refreshes the name shown for it.
+   ''' </summary>
+   Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, ByVal rstrObjID As String, ByVal rzCimeraObject As ZalvaRen.Cimera.Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
+      Dim lstrObjectID As String = GetFieldName_FLD_VLK_CA_RI_ObjectID()
+      If rstrObjID <> "" AndAlso (rstrObjID = lstrObjectID OrElse rstrObjID = GetValidLinkID()) Then
+         PopulateFieldName_FLD_VLK_CA_RI(lstrObjectID, GetFormDisplayItemType())
+      End If
+   End Sub
 
 #End Region
 

@@ -61,6 +61,25 @@ Public Class Form_Admin_Main
 
     End Function
 
+    ''' <summary>
+    ''' Shows a new instance modally, for callers that are modal dialogs themselves and would
+    ''' otherwise block the form.
+    ''' </summary>
+    Public Shared Function DisplayModal(ByVal reTabSelected As TabParameters.eTabKey) As DialogResult
+        Dim frmThis As Form_Admin_Main = Nothing
+        Try
+            Call CheckForCacheUpdates()
+            frmThis = New Form_Admin_Main
+            Call frmThis.Initialize(reTabSelected)
+            Return frmThis.ShowDialog()
+        Catch oEx As Exception
+            Call Form_ErrorDisplay.Display(CimeraGUIError.CIG048(oEx))
+            Return DialogResult.Abort
+        Finally
+            If frmThis IsNot Nothing Then frmThis.Dispose()
+        End Try
+    End Function
+
     Private Sub Initialize(ByVal reTabSelected As TabParameters.eTabKey)
         '----------------------------------------------------------------------------------------------------
         'Initialize form - description, tabs etc etc etc

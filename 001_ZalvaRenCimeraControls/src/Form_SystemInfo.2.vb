@@ -517,12 +517,12 @@ Partial Public Class Form_SystemInfo
         Try
             Dim nError As Integer = 0
             Dim zError As New ErrorInfo
-            Dim nStatus As CimeraServiceStatus = CimeraServiceStatus.STATUSUNKNOWN
+            Dim nStatus As CimeraServiceStatus = CimeraServiceStatus.Unknown
 
             nError = gzSession.GetSchedulerStatus(nStatus, zError)
             ' An unknown status leaves the previous text in place rather than overwriting it. The
             ' status is updated before any error is shown.
-            If nStatus <> CimeraServiceStatus.STATUSUNKNOWN Then
+            If nStatus <> CimeraServiceStatus.Unknown Then
                 txtSchedStatus.Text = nStatus.ToString
             End If
 
@@ -540,7 +540,7 @@ Partial Public Class Form_SystemInfo
         Try
             Dim nError As Integer = 0
             Dim zError As New ErrorInfo
-            Dim nStatus As CimeraServiceStatus = CimeraServiceStatus.STATUSUNKNOWN
+            Dim nStatus As CimeraServiceStatus = CimeraServiceStatus.Unknown
 
             ' The choice rests on the exact caption, including the access-key ampersand. Any other
             ' caption starts the scheduler.
@@ -552,7 +552,7 @@ Partial Public Class Form_SystemInfo
 
             ' As with refresh, an unknown result keeps the last known status on screen. The error
             ' is shown afterwards.
-            If nStatus <> CimeraServiceStatus.STATUSUNKNOWN Then
+            If nStatus <> CimeraServiceStatus.Unknown Then
                 txtSchedStatus.Text = nStatus.ToString
             End If
 
