@@ -223,6 +223,14 @@ Partial Public Class CimeraListView
         Return 24 + (17 * mintNumItemstoShow) + 24
     End Function
 
+    ''' <summary>
+    ''' The height the list needs to show the given number of rows, by the rule GetRequiredHeight
+    ''' uses for the rows it holds.
+    ''' </summary>
+    Public Function DisplaySpecificNumberofRows(ByVal rintRows As Integer) As Integer
+        Return 24 + (17 * rintRows) + 24
+    End Function
+
 
     Private Sub ListView_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         Try
@@ -929,6 +937,14 @@ Partial Public Class CimeraListView
         Next
 
     End Sub
+    ''' <summary>
+    ''' The table sToDataTable builds, for callers that need neither the column IDs nor the names.
+    ''' </summary>
+    Public Function ToDataTable() As DataTable
+        Dim ldtData As DataTable = Nothing
+        sToDataTable(ldtData, New KeyList, New KeyedCollection)
+        Return ldtData
+    End Function
     Public Function ToSelectedLiveObjects() As LiveObjects
         Dim mzReturn As New LiveObjects
 

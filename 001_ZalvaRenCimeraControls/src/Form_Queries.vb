@@ -98,6 +98,24 @@ Public Class Form_Queries
         End If
     End Function
 
+    ''' <summary>
+    ''' The queries the current user owns, which the query editors check a new name against. Errors
+    ''' are shown as in GetManageableQueries.
+    ''' </summary>
+    Public Shared Function GetPrivateQueries() As PublishableItemCollection
+        Dim lzOwnerList As New KeyList
+        Dim lzQueries As PublishableItemCollection = Nothing
+        Dim lzError As New ErrorInfo
+
+        lzOwnerList.Add(CimeraGlobal.gzSession.User.ObjectID)
+        Dim llngResult As Integer = CimeraGlobal.gzSession.GetPublishableItemsByOwner(PublishableItemTypeFlags.Query, lzOwnerList, lzQueries, lzError)
+        If llngResult > 0 Then
+            Form_ErrorDisplay.Display(lzError)
+        End If
+        If llngResult > 4 OrElse lzQueries Is Nothing Then Return New PublishableItemCollection
+        Return lzQueries
+    End Function
+
     Private Sub chkShowAllQueries_CheckedChanged(sender As Object, e As EventArgs) Handles chkShowAllQueries.CheckedChanged
         Try
 

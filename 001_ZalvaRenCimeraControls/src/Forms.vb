@@ -301,7 +301,7 @@ Public Class LinkControlContextMenu
 
 	' PUBLIC METHODS
 
-	Public Overrides Sub BuildMenu(ByRef rzSelectedListviewItems As System.Windows.Forms.ListView.SelectedListViewItemCollection)
+	Public Overrides Sub BuildMenu(ByVal rzSelectedListviewItems As System.Windows.Forms.ListView.SelectedListViewItemCollection)
 		Dim zListItem As System.Windows.Forms.ListViewItem ' A DISPLAY_ITEM
 
 		Dim zSelectedLink As System.Windows.Forms.ListViewItem

@@ -1,4 +1,14 @@
 ''' <summary>
+''' How an editor and its property managers show an object: read-only, being created or being
+''' updated.
+''' </summary>
+Public Enum DisplayMode
+    Display
+    Create
+    Update
+End Enum
+
+''' <summary>
 ''' Property manager stores the information required to render a property into a grid.
 ''' </summary>
 ''' <remarks></remarks>

@@ -14,7 +14,7 @@ Public Class PropertyManager_Field
 #End Region
 
 #Region " Constructor "
-    Public Sub New(ByVal rField As FieldDef, ByVal rInfo As FieldsAndFormItems, ByVal rMode As PropertyManager.DisplayMode)
+    Public Sub New(ByVal rField As FieldDef, ByVal rInfo As FieldsAndFormItems, ByVal rMode As DisplayMode)
         MyBase.New("Field Definition", rMode, rInfo)
 
         ' Inheritance is checked once, before any property is built. Every editable property below
@@ -26,7 +26,7 @@ Public Class PropertyManager_Field
         ' PropString (Name, Value As String, Default, ReadOnly As Boolean, HelpStringID As Integer, 
         '             ChangedValueProc: ChangedValueEventHandler, MaxLength As Integer, EditProperty As IEditProperty)
         Me.PropertyGroup.Properties.Add(New PropString("Name", mField.Name, "",
-                Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_Name, New PropString.ChangedValueHandler(AddressOf NameChanged), 50, Nothing))
+                Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_Name, New PropString.ChangedValueHandler(AddressOf NameChanged), 50, Nothing))
         ' The ID is always read-only, whatever the mode or inheritance.
         Me.PropertyGroup.Properties.Add(New PropString("Field ID", mField.ID, "", True, HelpTextElement.FLD_Id, Nothing, 0, Nothing))
 
@@ -44,7 +44,7 @@ Public Class PropertyManager_Field
             Me.PropertyGroup.Properties.Add(New PropString("Defined on", lDefinedOn, "", True, HelpTextElement.FLD_DefinedOn, Nothing, 0, Nothing))
         End If
 
-        Me.PropertyGroup.Properties.Add(New PropString("Description", mField.Description, "", Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited,
+        Me.PropertyGroup.Properties.Add(New PropString("Description", mField.Description, "", Mode = DisplayMode.Display OrElse lInherited,
                 HelpTextElement.FLD_Description, New PropString.ChangedValueHandler(AddressOf DescriptionChanged), 250, Nothing))
 
         ' The type is always read-only because the range, list and length properties above were
@@ -59,35 +59,35 @@ Public Class PropertyManager_Field
             lIsAuditedEditable = False
         End If
         Me.PropertyGroup.Properties.Add(New PropSelectionListBoolean("Audit changes", mField.IsAudited, lIsAuditedEditable,
-                Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_IsAudited, New PropSelectionListBoolean.ChangedValueHandler(AddressOf AuditChanged)))
+                Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_IsAudited, New PropSelectionListBoolean.ChangedValueHandler(AddressOf AuditChanged)))
 
         ' This third argument is always False, unlike the other boolean settings.
         Me.PropertyGroup.Properties.Add(New PropSelectionListBoolean("Aggregate field", mField.IsAggregate, False,
-                Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_AggregateField, New PropSelectionListBoolean.ChangedValueHandler(AddressOf AggregateChanged)))
+                Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_AggregateField, New PropSelectionListBoolean.ChangedValueHandler(AddressOf AggregateChanged)))
 
         Me.PropertyGroup.Properties.Add(New PropSelectionListBoolean("Store in Reporting DB", mField.StoreInReportingDb, True,
-                Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_StoreInReportingDb, New PropSelectionListBoolean.ChangedValueHandler(AddressOf StoreInReportingDbChanged)))
+                Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_StoreInReportingDb, New PropSelectionListBoolean.ChangedValueHandler(AddressOf StoreInReportingDbChanged)))
 
         ' When FieldDef.IsClonable is false, no Copy on clone property exists, so
         ' CopyOnCloneChanged is never wired for that field.
         If FieldDef.IsClonable(mField.ID, mField.Type) Then
             Me.PropertyGroup.Properties.Add(New PropSelectionListBoolean("Copy on clone", mField.CopyOnClone, True,
-                    Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_CopyOnClone, New PropSelectionListBoolean.ChangedValueHandler(AddressOf CopyOnCloneChanged)))
+                    Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_CopyOnClone, New PropSelectionListBoolean.ChangedValueHandler(AddressOf CopyOnCloneChanged)))
         End If
 
         Select Case rField.Type
             Case FieldDef.FieldType.decimal_integer, FieldDef.FieldType.time_period_object, FieldDef.FieldType.hexadecimal_integer,
                     FieldDef.FieldType.decimal_real, FieldDef.FieldType.scientific_real, FieldDef.FieldType.date, FieldDef.FieldType.time_24_hour
                 Me.PropertyGroup.Properties.Add(New PropString("Range (Low)", mField.RangeLow, "",
-                        Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_RangeLowAndHigh, New PropString.ChangedValueHandler(AddressOf RangeLowChanged), 0, Nothing))
+                        Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_RangeLowAndHigh, New PropString.ChangedValueHandler(AddressOf RangeLowChanged), 0, Nothing))
                 Me.PropertyGroup.Properties.Add(New PropString("Range (High)", mField.RangeHigh, "",
-                        Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_RangeLowAndHigh, New PropString.ChangedValueHandler(AddressOf RangeHighChanged), 0, Nothing))
+                        Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_RangeLowAndHigh, New PropString.ChangedValueHandler(AddressOf RangeHighChanged), 0, Nothing))
             Case FieldDef.FieldType.unordered_enumerated_value, FieldDef.FieldType.ordered_enumerated_value
                 ' For both enumerated types the list values are stored in RangeLow and go through
                 ' RangeLowChanged. RangeLowChanged passes the field type to validation, so it can
                 ' tell list text from a range bound.
                 Me.PropertyGroup.Properties.Add(New PropString("List Values", mField.RangeLow, "",
-                        Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_ListValues, New PropString.ChangedValueHandler(AddressOf RangeLowChanged), 0, Nothing))
+                        Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_ListValues, New PropString.ChangedValueHandler(AddressOf RangeLowChanged), 0, Nothing))
         End Select
 
         ' Only these three types get a text length; unordered_enumerated_value gets List Values
@@ -95,11 +95,11 @@ Public Class PropertyManager_Field
         Select Case rField.Type
             Case FieldDef.FieldType.alphanumeric, FieldDef.FieldType.english_text, FieldDef.FieldType.ordered_enumerated_value
                 Me.PropertyGroup.Properties.Add(New PropInteger("Max Text Length", mField.TextLength, 0,
-                        Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_MaxTextLength, New PropInteger.ChangedValueHandler(AddressOf TextLengthChanged)))
+                        Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_MaxTextLength, New PropInteger.ChangedValueHandler(AddressOf TextLengthChanged)))
         End Select
 
         Me.PropertyGroup.Properties.Add(New PropString("Comments", mField.Comments, "",
-                Mode = PropertyManager.DisplayMode.Viewing OrElse lInherited, HelpTextElement.FLD_Comments, New PropString.ChangedValueHandler(AddressOf CommentsChanged), 0, Nothing))
+                Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_Comments, New PropString.ChangedValueHandler(AddressOf CommentsChanged), 0, Nothing))
     End Sub
 #End Region
 

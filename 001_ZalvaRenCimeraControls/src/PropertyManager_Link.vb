@@ -21,7 +21,7 @@ Public Class PropertyManager_Link
         PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of Link.LinkType)("Type", mLink.Type, Link.LinkType.Ownership, True, HelpTextElement.LNK_LinkType, AddressOf LinkTypeChanged))
         PropertyGroup.Properties.Add(New PropString("Forward Text", mLink.ForwardText, "", Mode = controls.DisplayMode.Display, HelpTextElement.LNK_ForwardText, AddressOf ForwardTextChanged, 255, Nothing))
         PropertyGroup.Properties.Add(New PropString("Backward Text", mLink.BackwardText, "", Mode = controls.DisplayMode.Display, HelpTextElement.LNK_BackwardText, AddressOf BackwardTextChanged, 255, Nothing))
-        If Mode = DisplayMode.Edit Then
+        If Mode = DisplayMode.Update Then
             ' Added only in Edit mode. It is a read-only yes/no row showing whether the link has
             ' any fields, and it has no change handler.
             PropertyGroup.Properties.Add(New PropSelectionListBoolean("Fields defined on Link", (mLink.Fields.Count > 0), False, True, HelpTextElement.LNK_LinkFields, Nothing))

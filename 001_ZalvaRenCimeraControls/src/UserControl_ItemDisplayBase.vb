@@ -4,7 +4,7 @@ Imports ZalvaRen.Cimera.Common
 ''' Base panel for a record's fields. Derived panels reach the built field state through
 ''' ItemDisplayInfo.
 ''' </summary>
-Public Class UserControl_ItemDisplayBase
+Public MustInherit Class UserControl_ItemDisplayBase
     Implements IUpdateHandler
 
     Private mItemDisplayInfo As ItemDisplayInfo
@@ -49,6 +49,16 @@ Public Class UserControl_ItemDisplayBase
             mItemDisplayInfo = New ItemDisplayInfo(rMode, rDisplayItems, rFieldDefs, rFieldRules, rSections, rObject, rObjectDesc, ToolTip1, ErrorProvider1, rContextList, SpellChecker, zEvaluator, rGroupMembers)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' What each derived panel provides to Form_DisplayItem: it fills itself, states its preferred
+    ''' size and whether it may widen, focuses its first field and passes updates to its fields.
+    ''' </summary>
+    Public MustOverride Function Populate(ByVal rzLinkedItems As LiveObjects, ByVal rzErr As ErrorInfo) As Integer
+    Public MustOverride Shadows ReadOnly Property PreferredSize() As System.Drawing.Size
+    Public MustOverride ReadOnly Property IsExpandableWidth() As Boolean
+    Public MustOverride Sub SetInitialFocus()
+    Public MustOverride Sub UpdateHandler(ByVal reAction As ObjectAction, ByVal rstrObjID As String, ByVal rzCimeraObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
 
     Public Function IsChanged() As Boolean
         For Each zControl In Me.ItemDisplayInfo.GetValidatableControlList()
