@@ -214,7 +214,9 @@ Partial Public Class Form_SystemInfo
         Me.pnlMainScrollable.Controls.Add(Me.pnlMainContainer)
         Me.pnlMainScrollable.AutoScroll = True
         Me.pnlMainScrollable.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlMainScrollable.Location = New System.Drawing.Point(0, 0)
         Me.pnlMainScrollable.Name = "pnlMainScrollable"
+        Me.pnlMainScrollable.Size = New System.Drawing.Size(700, 564)
         Me.pnlMainScrollable.TabIndex = 0
         Me.pnlMainContainer.Controls.Add(Me.pnlScheduler)
         Me.pnlMainContainer.Controls.Add(Me.pnlMessagingManager)
@@ -225,13 +227,13 @@ Partial Public Class Form_SystemInfo
         Me.pnlMainContainer.Location = New System.Drawing.Point(0, 0)
         Me.pnlMainContainer.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.pnlMainContainer.Name = "pnlMainContainer"
-        Me.pnlMainContainer.Size = New System.Drawing.Size(680, 1261)
+        Me.pnlMainContainer.Size = New System.Drawing.Size(680, 1267)
         Me.pnlMainContainer.TabIndex = 0
         Me.pnlScheduler.Controls.Add(Me.grpScheduler)
-        Me.pnlScheduler.Padding = New System.Windows.Forms.Padding(4, 0, 4, 4)
+        Me.pnlScheduler.Padding = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.pnlScheduler.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlScheduler.Name = "pnlScheduler"
-        Me.pnlScheduler.Size = New System.Drawing.Size(680, 97)
+        Me.pnlScheduler.Size = New System.Drawing.Size(680, 95)
         Me.pnlScheduler.TabIndex = 0
         Me.grpScheduler.Controls.Add(Me.UltraLabel43)
         Me.grpScheduler.Controls.Add(Me.txtSchedStatus)
@@ -246,7 +248,9 @@ Partial Public Class Form_SystemInfo
         Me.grpScheduler.Controls.Add(Me.txtSchedLogPath)
         Me.grpScheduler.Controls.Add(Me.cmdSchedRecentLogHistory)
         Me.grpScheduler.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpScheduler.Location = New System.Drawing.Point(4, 0)
         Me.grpScheduler.Name = "grpScheduler"
+        Me.grpScheduler.Size = New System.Drawing.Size(672, 95)
         Me.grpScheduler.TabIndex = 0
         Me.grpScheduler.Text = "Scheduler"
         Me.UltraLabel43.Location = New System.Drawing.Point(8, 21)
@@ -304,19 +308,19 @@ Partial Public Class Form_SystemInfo
         Me.txtSchedLogPath.ReadOnly = True
         Me.txtSchedLogPath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtSchedLogPath.Name = "txtSchedLogPath"
-        Me.txtSchedLogPath.Size = New System.Drawing.Size(418, 21)
+        Me.txtSchedLogPath.Size = New System.Drawing.Size(398, 21)
         Me.txtSchedLogPath.TabIndex = 10
-        Me.cmdSchedRecentLogHistory.Location = New System.Drawing.Point(574, 63)
+        Me.cmdSchedRecentLogHistory.Location = New System.Drawing.Point(554, 63)
         Me.cmdSchedRecentLogHistory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdSchedRecentLogHistory.Name = "cmdSchedRecentLogHistory"
-        Me.cmdSchedRecentLogHistory.Size = New System.Drawing.Size(90, 23)
+        Me.cmdSchedRecentLogHistory.Size = New System.Drawing.Size(110, 23)
         Me.cmdSchedRecentLogHistory.TabIndex = 11
         Me.cmdSchedRecentLogHistory.Text = "Recent Lo&g"
         Me.pnlMessagingManager.Controls.Add(Me.grpMessagingManager)
-        Me.pnlMessagingManager.Padding = New System.Windows.Forms.Padding(4, 0, 4, 4)
+        Me.pnlMessagingManager.Padding = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.pnlMessagingManager.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlMessagingManager.Name = "pnlMessagingManager"
-        Me.pnlMessagingManager.Size = New System.Drawing.Size(680, 120)
+        Me.pnlMessagingManager.Size = New System.Drawing.Size(680, 118)
         Me.pnlMessagingManager.TabIndex = 1
         Me.grpMessagingManager.Controls.Add(Me.UltraLabel37)
         Me.grpMessagingManager.Controls.Add(Me.txtMsgStatus)
@@ -335,7 +339,9 @@ Partial Public Class Form_SystemInfo
         Me.grpMessagingManager.Controls.Add(Me.UltraLabel42)
         Me.grpMessagingManager.Controls.Add(Me.txtMsgLogPath)
         Me.grpMessagingManager.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpMessagingManager.Location = New System.Drawing.Point(4, 0)
         Me.grpMessagingManager.Name = "grpMessagingManager"
+        Me.grpMessagingManager.Size = New System.Drawing.Size(672, 118)
         Me.grpMessagingManager.TabIndex = 0
         Me.grpMessagingManager.Text = "Messaging Manager"
         Me.UltraLabel37.Location = New System.Drawing.Point(8, 21)
@@ -422,10 +428,10 @@ Partial Public Class Form_SystemInfo
         Me.txtMsgLogPath.Size = New System.Drawing.Size(514, 21)
         Me.txtMsgLogPath.TabIndex = 15
         Me.pnlReporting.Controls.Add(Me.grpReporting)
-        Me.pnlReporting.Padding = New System.Windows.Forms.Padding(4, 0, 4, 4)
+        Me.pnlReporting.Padding = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.pnlReporting.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlReporting.Name = "pnlReporting"
-        Me.pnlReporting.Size = New System.Drawing.Size(680, 304)
+        Me.pnlReporting.Size = New System.Drawing.Size(680, 302)
         Me.pnlReporting.TabIndex = 2
         Me.grpReporting.Controls.Add(Me.UltraLabel64)
         Me.grpReporting.Controls.Add(Me.txtReportingReportingServer)
@@ -471,7 +477,9 @@ Partial Public Class Form_SystemInfo
         Me.grpReporting.Controls.Add(Me.txtReportingEmailLogFilePath)
         Me.grpReporting.Controls.Add(Me.cmdReportingRecentEmailLogHistory)
         Me.grpReporting.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpReporting.Location = New System.Drawing.Point(4, 0)
         Me.grpReporting.Name = "grpReporting"
+        Me.grpReporting.Size = New System.Drawing.Size(672, 302)
         Me.grpReporting.TabIndex = 0
         Me.grpReporting.Text = "Reporting Manager"
         Me.UltraLabel64.Location = New System.Drawing.Point(8, 21)
@@ -502,12 +510,12 @@ Partial Public Class Form_SystemInfo
         Me.txtReportingError.ReadOnly = True
         Me.txtReportingError.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtReportingError.Name = "txtReportingError"
-        Me.txtReportingError.Size = New System.Drawing.Size(418, 21)
+        Me.txtReportingError.Size = New System.Drawing.Size(398, 21)
         Me.txtReportingError.TabIndex = 5
-        Me.cmdReportingError.Location = New System.Drawing.Point(574, 40)
+        Me.cmdReportingError.Location = New System.Drawing.Point(554, 40)
         Me.cmdReportingError.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdReportingError.Name = "cmdReportingError"
-        Me.cmdReportingError.Size = New System.Drawing.Size(90, 23)
+        Me.cmdReportingError.Size = New System.Drawing.Size(110, 23)
         Me.cmdReportingError.TabIndex = 6
         Me.cmdReportingError.Text = "De&tails"
         Me.UltraLabel70.Location = New System.Drawing.Point(8, 67)
@@ -674,12 +682,12 @@ Partial Public Class Form_SystemInfo
         Me.txtReportingLogFilePath.ReadOnly = True
         Me.txtReportingLogFilePath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtReportingLogFilePath.Name = "txtReportingLogFilePath"
-        Me.txtReportingLogFilePath.Size = New System.Drawing.Size(418, 21)
+        Me.txtReportingLogFilePath.Size = New System.Drawing.Size(398, 21)
         Me.txtReportingLogFilePath.TabIndex = 38
-        Me.cmdReportingRecentLogHistory.Location = New System.Drawing.Point(574, 247)
+        Me.cmdReportingRecentLogHistory.Location = New System.Drawing.Point(554, 247)
         Me.cmdReportingRecentLogHistory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdReportingRecentLogHistory.Name = "cmdReportingRecentLogHistory"
-        Me.cmdReportingRecentLogHistory.Size = New System.Drawing.Size(90, 23)
+        Me.cmdReportingRecentLogHistory.Size = New System.Drawing.Size(110, 23)
         Me.cmdReportingRecentLogHistory.TabIndex = 39
         Me.cmdReportingRecentLogHistory.Text = "Recent L&og"
         Me.UltraLabel83.Location = New System.Drawing.Point(8, 274)
@@ -691,19 +699,19 @@ Partial Public Class Form_SystemInfo
         Me.txtReportingEmailLogFilePath.ReadOnly = True
         Me.txtReportingEmailLogFilePath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtReportingEmailLogFilePath.Name = "txtReportingEmailLogFilePath"
-        Me.txtReportingEmailLogFilePath.Size = New System.Drawing.Size(418, 21)
+        Me.txtReportingEmailLogFilePath.Size = New System.Drawing.Size(398, 21)
         Me.txtReportingEmailLogFilePath.TabIndex = 41
-        Me.cmdReportingRecentEmailLogHistory.Location = New System.Drawing.Point(574, 270)
+        Me.cmdReportingRecentEmailLogHistory.Location = New System.Drawing.Point(554, 270)
         Me.cmdReportingRecentEmailLogHistory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdReportingRecentEmailLogHistory.Name = "cmdReportingRecentEmailLogHistory"
-        Me.cmdReportingRecentEmailLogHistory.Size = New System.Drawing.Size(90, 23)
+        Me.cmdReportingRecentEmailLogHistory.Size = New System.Drawing.Size(110, 23)
         Me.cmdReportingRecentEmailLogHistory.TabIndex = 42
         Me.cmdReportingRecentEmailLogHistory.Text = "Recent E&mail Log"
         Me.pnlIndexing.Controls.Add(Me.grpIndex)
-        Me.pnlIndexing.Padding = New System.Windows.Forms.Padding(4, 0, 4, 4)
+        Me.pnlIndexing.Padding = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.pnlIndexing.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlIndexing.Name = "pnlIndexing"
-        Me.pnlIndexing.Size = New System.Drawing.Size(680, 350)
+        Me.pnlIndexing.Size = New System.Drawing.Size(680, 348)
         Me.pnlIndexing.TabIndex = 3
         Me.grpIndex.Controls.Add(Me.UltraLabel52)
         Me.grpIndex.Controls.Add(Me.txtIndexingIndexServer)
@@ -754,7 +762,9 @@ Partial Public Class Form_SystemInfo
         Me.grpIndex.Controls.Add(Me.txtIndexingEmailLogFilePath)
         Me.grpIndex.Controls.Add(Me.cmdIndexingRecentEmailLogHistory)
         Me.grpIndex.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpIndex.Location = New System.Drawing.Point(4, 0)
         Me.grpIndex.Name = "grpIndex"
+        Me.grpIndex.Size = New System.Drawing.Size(672, 348)
         Me.grpIndex.TabIndex = 0
         Me.grpIndex.Text = "Indexing Manager"
         Me.UltraLabel52.Location = New System.Drawing.Point(8, 21)
@@ -777,12 +787,12 @@ Partial Public Class Form_SystemInfo
         Me.txtIndexingError.ReadOnly = True
         Me.txtIndexingError.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtIndexingError.Name = "txtIndexingError"
-        Me.txtIndexingError.Size = New System.Drawing.Size(418, 21)
+        Me.txtIndexingError.Size = New System.Drawing.Size(398, 21)
         Me.txtIndexingError.TabIndex = 3
-        Me.cmdIndexingError.Location = New System.Drawing.Point(574, 40)
+        Me.cmdIndexingError.Location = New System.Drawing.Point(554, 40)
         Me.cmdIndexingError.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdIndexingError.Name = "cmdIndexingError"
-        Me.cmdIndexingError.Size = New System.Drawing.Size(90, 23)
+        Me.cmdIndexingError.Size = New System.Drawing.Size(110, 23)
         Me.cmdIndexingError.TabIndex = 4
         Me.cmdIndexingError.Text = "&Details"
         Me.UltraLabel9.Location = New System.Drawing.Point(8, 67)
@@ -988,12 +998,12 @@ Partial Public Class Form_SystemInfo
         Me.txtIndexingLogFilePath.ReadOnly = True
         Me.txtIndexingLogFilePath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtIndexingLogFilePath.Name = "txtIndexingLogFilePath"
-        Me.txtIndexingLogFilePath.Size = New System.Drawing.Size(418, 21)
+        Me.txtIndexingLogFilePath.Size = New System.Drawing.Size(398, 21)
         Me.txtIndexingLogFilePath.TabIndex = 43
-        Me.cmdIndexingRecentLogHistory.Location = New System.Drawing.Point(574, 293)
+        Me.cmdIndexingRecentLogHistory.Location = New System.Drawing.Point(554, 293)
         Me.cmdIndexingRecentLogHistory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdIndexingRecentLogHistory.Name = "cmdIndexingRecentLogHistory"
-        Me.cmdIndexingRecentLogHistory.Size = New System.Drawing.Size(90, 23)
+        Me.cmdIndexingRecentLogHistory.Size = New System.Drawing.Size(110, 23)
         Me.cmdIndexingRecentLogHistory.TabIndex = 44
         Me.cmdIndexingRecentLogHistory.Text = "Recent &Log"
         Me.UltraLabel31.Location = New System.Drawing.Point(8, 320)
@@ -1005,19 +1015,19 @@ Partial Public Class Form_SystemInfo
         Me.txtIndexingEmailLogFilePath.ReadOnly = True
         Me.txtIndexingEmailLogFilePath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtIndexingEmailLogFilePath.Name = "txtIndexingEmailLogFilePath"
-        Me.txtIndexingEmailLogFilePath.Size = New System.Drawing.Size(418, 21)
+        Me.txtIndexingEmailLogFilePath.Size = New System.Drawing.Size(398, 21)
         Me.txtIndexingEmailLogFilePath.TabIndex = 46
-        Me.cmdIndexingRecentEmailLogHistory.Location = New System.Drawing.Point(574, 316)
+        Me.cmdIndexingRecentEmailLogHistory.Location = New System.Drawing.Point(554, 316)
         Me.cmdIndexingRecentEmailLogHistory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdIndexingRecentEmailLogHistory.Name = "cmdIndexingRecentEmailLogHistory"
-        Me.cmdIndexingRecentEmailLogHistory.Size = New System.Drawing.Size(90, 23)
+        Me.cmdIndexingRecentEmailLogHistory.Size = New System.Drawing.Size(110, 23)
         Me.cmdIndexingRecentEmailLogHistory.TabIndex = 47
         Me.cmdIndexingRecentEmailLogHistory.Text = "Recent &Email Log"
         Me.pnlDBInformation.Controls.Add(Me.grpDBInformation)
-        Me.pnlDBInformation.Padding = New System.Windows.Forms.Padding(4, 0, 4, 4)
+        Me.pnlDBInformation.Padding = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.pnlDBInformation.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlDBInformation.Name = "pnlDBInformation"
-        Me.pnlDBInformation.Size = New System.Drawing.Size(680, 309)
+        Me.pnlDBInformation.Size = New System.Drawing.Size(680, 307)
         Me.pnlDBInformation.TabIndex = 4
         Me.grpDBInformation.Controls.Add(Me.UltraLabel11)
         Me.grpDBInformation.Controls.Add(Me.txtDBID)
@@ -1045,7 +1055,9 @@ Partial Public Class Form_SystemInfo
         Me.grpDBInformation.Controls.Add(Me.txtDBConfigPath)
         Me.grpDBInformation.Controls.Add(Me.GroupBox1)
         Me.grpDBInformation.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpDBInformation.Location = New System.Drawing.Point(4, 0)
         Me.grpDBInformation.Name = "grpDBInformation"
+        Me.grpDBInformation.Size = New System.Drawing.Size(672, 307)
         Me.grpDBInformation.TabIndex = 0
         Me.grpDBInformation.Text = "Database"
         Me.UltraLabel11.Location = New System.Drawing.Point(8, 21)
@@ -1243,61 +1255,61 @@ Partial Public Class Form_SystemInfo
         Me.pnlHeader.Controls.Add(Me.txtWebUrl)
         Me.pnlHeader.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlHeader.Name = "pnlHeader"
-        Me.pnlHeader.Size = New System.Drawing.Size(680, 81)
+        Me.pnlHeader.Size = New System.Drawing.Size(680, 97)
         Me.pnlHeader.TabIndex = 5
         Me.UltraLabel87.Location = New System.Drawing.Point(8, 4)
         Me.UltraLabel87.Name = "UltraLabel87"
         Me.UltraLabel87.Size = New System.Drawing.Size(664, 17)
         Me.UltraLabel87.TabIndex = 0
         Me.UltraLabel87.Text = "Servers"
-        Me.UltraLabel1.Location = New System.Drawing.Point(8, 11)
+        Me.UltraLabel1.Location = New System.Drawing.Point(8, 27)
         Me.UltraLabel1.Name = "UltraLabel1"
         Me.UltraLabel1.Size = New System.Drawing.Size(140, 17)
         Me.UltraLabel1.TabIndex = 1
         Me.UltraLabel1.Text = "Update server:"
-        Me.txtServer.Location = New System.Drawing.Point(150, 8)
+        Me.txtServer.Location = New System.Drawing.Point(150, 24)
         Me.txtServer.ReadOnly = True
         Me.txtServer.Name = "txtServer"
         Me.txtServer.Size = New System.Drawing.Size(180, 21)
         Me.txtServer.TabIndex = 2
-        Me.UltraLabel17.Location = New System.Drawing.Point(345, 11)
+        Me.UltraLabel17.Location = New System.Drawing.Point(345, 27)
         Me.UltraLabel17.Name = "UltraLabel17"
         Me.UltraLabel17.Size = New System.Drawing.Size(140, 17)
         Me.UltraLabel17.TabIndex = 3
         Me.UltraLabel17.Text = "Query server:"
-        Me.txtQueryServer.Location = New System.Drawing.Point(487, 8)
+        Me.txtQueryServer.Location = New System.Drawing.Point(487, 24)
         Me.txtQueryServer.ReadOnly = True
         Me.txtQueryServer.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtQueryServer.Name = "txtQueryServer"
         Me.txtQueryServer.Size = New System.Drawing.Size(185, 21)
         Me.txtQueryServer.TabIndex = 4
-        Me.UltraLabel22.Location = New System.Drawing.Point(8, 34)
+        Me.UltraLabel22.Location = New System.Drawing.Point(8, 50)
         Me.UltraLabel22.Name = "UltraLabel22"
         Me.UltraLabel22.Size = New System.Drawing.Size(140, 17)
         Me.UltraLabel22.TabIndex = 5
         Me.UltraLabel22.Text = "Indexing server:"
-        Me.txtIndexServer.Location = New System.Drawing.Point(150, 31)
+        Me.txtIndexServer.Location = New System.Drawing.Point(150, 47)
         Me.txtIndexServer.ReadOnly = True
         Me.txtIndexServer.Name = "txtIndexServer"
         Me.txtIndexServer.Size = New System.Drawing.Size(180, 21)
         Me.txtIndexServer.TabIndex = 6
-        Me.UltraLabel60.Location = New System.Drawing.Point(345, 34)
+        Me.UltraLabel60.Location = New System.Drawing.Point(345, 50)
         Me.UltraLabel60.Name = "UltraLabel60"
         Me.UltraLabel60.Size = New System.Drawing.Size(140, 17)
         Me.UltraLabel60.TabIndex = 7
         Me.UltraLabel60.Text = "Reporting server:"
-        Me.txtReportingServer.Location = New System.Drawing.Point(487, 31)
+        Me.txtReportingServer.Location = New System.Drawing.Point(487, 47)
         Me.txtReportingServer.ReadOnly = True
         Me.txtReportingServer.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtReportingServer.Name = "txtReportingServer"
         Me.txtReportingServer.Size = New System.Drawing.Size(185, 21)
         Me.txtReportingServer.TabIndex = 8
-        Me.UltraLabel44.Location = New System.Drawing.Point(8, 57)
+        Me.UltraLabel44.Location = New System.Drawing.Point(8, 73)
         Me.UltraLabel44.Name = "UltraLabel44"
         Me.UltraLabel44.Size = New System.Drawing.Size(140, 17)
         Me.UltraLabel44.TabIndex = 9
         Me.UltraLabel44.Text = "Web URL:"
-        Me.txtWebUrl.Location = New System.Drawing.Point(150, 54)
+        Me.txtWebUrl.Location = New System.Drawing.Point(150, 70)
         Me.txtWebUrl.ReadOnly = True
         Me.txtWebUrl.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtWebUrl.Name = "txtWebUrl"
@@ -1307,6 +1319,7 @@ Partial Public Class Form_SystemInfo
         Me.pnlButtons.Controls.Add(Me.cmdCollectGarbage)
         Me.pnlButtons.Controls.Add(Me.cmdClose)
         Me.pnlButtons.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlButtons.Location = New System.Drawing.Point(0, 564)
         Me.pnlButtons.Name = "pnlButtons"
         Me.pnlButtons.Size = New System.Drawing.Size(700, 36)
         Me.pnlButtons.TabIndex = 1
