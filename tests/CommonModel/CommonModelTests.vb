@@ -29,6 +29,10 @@ Public Class CommonModelTests
         Dim lzOverride As FormDisplayItem = FormDisplayItem.NewOverrideSkeleton("FLD:SNAME")
         lzOverride.LabelText = "Title"
         lzC.CIDisplayItems.Add(lzOverride)
+        Dim lzRule As FieldRule = FieldRule.NewOverrideSkeleton("FLD:SNAME")
+        lzRule.ReadOnlyExpressionString = "[FLD:SNAME] = 'locked'"
+        lzC.CIFieldRules.Add(lzRule)
+        lzA.CIFieldRules.Add(New FieldRule("FLD:SNAME", "unnamed", "", "", "", "", "", "", "", "", "", ""))
         lzCache.AddCacheObject(lzC)
         lzCache.AddCacheObject(lzB)
         lzCache.AddCacheObject(lzA)
@@ -62,6 +66,35 @@ Public Class CommonModelTests
         Assert.Equal("Name", lzCache.CITypes("TYP:B").CIDisplayItems("FLD:SNAME").LabelText)
         Assert.False(lzCache.CITypes.RawItemTypes("TYP:C").CIFields.Exists("FLD:SNAME"))
         Assert.Equal("LCY:L", lzC.LifeCycleObjectId)
+    End Sub
+
+    <Fact>
+    Public Sub InheritedRuleWithLocalReadOnlyOverrideIsEvaluated()
+        Dim lzC As ItemType = NewCache().CITypes("TYP:C")
+        Dim lzRule As FieldRule = lzC.CIFieldRules("FLD:SNAME")
+        Assert.Equal("unnamed", lzRule.DefaultValue)
+        Dim lzFields As New FieldDataCollection
+        lzFields.SetValue("FLD:SNAME", "locked")
+        Using lzEvaluator As New ExpressionEvaluator(Nothing)
+            Assert.True(FieldRule.IsReadOnly(lzEvaluator, lzRule, "FLD:SNAME", lzC.CIFields, lzFields, Nothing))
+            lzFields.SetValue("FLD:SNAME", "open")
+            Assert.False(FieldRule.IsReadOnly(lzEvaluator, lzRule, "FLD:SNAME", lzC.CIFields, lzFields, Nothing))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeValidationFindsDisplayItemInMissingSection()
+        Dim lzCache As CacheBase = NewCache()
+        Dim lzErr As New ErrorInfo
+        ItemTypes.CacheValidation(lzCache, Nothing, lzCache.CITypes, lzCache.CITypes.KeyList, lzErr)
+        Assert.Equal(RC_OK, lzErr.RC)
+        Dim lzB As ItemType = lzCache.CITypes.RawItemTypes("TYP:B")
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:SSERIAL")
+        lzFdi.SectionID = "TAB:NONE"
+        lzB.CIDisplayItems.Add(lzFdi)
+        lzCache.AddCacheObject(lzB, True)
+        ItemTypes.CacheValidation(lzCache, Nothing, lzCache.CITypes, New KeyList("TYP:B"), lzErr)
+        Assert.True(lzErr.RC > RC_WARNING)
     End Sub
 
     <Fact>
@@ -107,6 +140,15 @@ Public Class CommonModelTests
             Assert.Equal(lstrText, lzRead.SerializeObject.ToString)
             Assert.False(lzRead.IsChanged(lzObject))
         Next
+        Dim lzAll As New CacheObjects
+        lzAll.Add(lzCache.GetCachedObject("TYP:C"))
+        Dim lzFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        Using lzStream As New IO.MemoryStream
+            lzFormatter.Serialize(lzStream, lzAll)
+            lzStream.Position = 0
+            Dim lzBack As CacheObjects = CType(lzFormatter.Deserialize(lzStream), CacheObjects)
+            Assert.Equal(lzAll.SerializeObject.ToString, lzBack.SerializeObject.ToString)
+        End Using
     End Sub
 
     <Fact>

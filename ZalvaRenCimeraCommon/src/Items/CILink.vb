@@ -1,32 +1,33 @@
 ''' <summary>
 ''' A link between two items (OLK:...) made under a valid link. ValidLinkKey is the valid link's
-''' ID with the direction the link is seen from (VLK:n:F or VLK:n:B); the link's own fields hold
-''' its ID and its created and updated times.
-''' Slots: 0 ObjectID, 1 Fields, 2 CILinkDetail, 3 ValidLinkKey, 4 SourceObjectID, 5 TargetObjectID.
+''' ID with the direction the link is seen from (VLK:n:F or VLK:n:B). The first seven fields are
+''' the link's own: its ID, valid link key, source and target items, created and updated times
+''' and who updated it last; the fields its link type defines follow them.
+''' Slots: 0 ObjectID, 1 Fields, 2 CILinkDetail.
 ''' </summary>
 <Serializable()>
 Public Class CILink
     Inherits LiveObject
 
     Public Const FLD_OBJID As String = "FLD:A$LKOBJID"
+    Public Const FLD_VALIDLINK As String = "FLD:A$LKVALIDLINK"
+    Public Const FLD_SOURCE As String = "FLD:A$LKSOURCE"
+    Public Const FLD_TARGET As String = "FLD:A$LKTARGET"
     Public Const FLD_CREATED As String = "FLD:A$LKCREATED"
     Public Const FLD_UPDATED As String = "FLD:A$LKUPDATED"
+    Public Const FLD_UPDATEDBY As String = "FLD:A$LKUPDATEDBY"
+    Public Shared ReadOnly OwnFieldIDs As String() = {FLD_OBJID, FLD_VALIDLINK, FLD_SOURCE, FLD_TARGET, FLD_CREATED, FLD_UPDATED, FLD_UPDATEDBY}
 
     Public Property CILinkDetail As ge_CILinkDetail
-    Public Property ValidLinkKey As String
-    Public Property SourceObjectID As String
-    Public Property TargetObjectID As String
 
     Public Sub New(ByVal rstrObjectID As String, ByVal reCILinkDetail As ge_CILinkDetail, ByVal rzValidLinkKey As Object,
                    ByVal rstrSourceObjectID As String, ByVal rstrTargetObjectID As String, ByVal rstrCreated As String, ByVal rstrUpdated As String)
         MyBase.New(rstrObjectID, Nothing)
         CILinkDetail = reCILinkDetail
-        ValidLinkKey = rzValidLinkKey.ToString
-        SourceObjectID = rstrSourceObjectID
-        TargetObjectID = rstrTargetObjectID
-        Fields.Add(New FieldData(FLD_OBJID, rstrObjectID, Nothing, rstrObjectID))
-        Fields.Add(New FieldData(FLD_CREATED, rstrCreated, Nothing, rstrCreated))
-        Fields.Add(New FieldData(FLD_UPDATED, rstrUpdated, Nothing, rstrUpdated))
+        Dim lzValues As String() = {rstrObjectID, rzValidLinkKey.ToString, rstrSourceObjectID, rstrTargetObjectID, rstrCreated, rstrUpdated, ""}
+        For i As Integer = 0 To OwnFieldIDs.Length - 1
+            Fields.Add(New FieldData(OwnFieldIDs(i), lzValues(i), Nothing, lzValues(i)))
+        Next
     End Sub
 
     ''' <summary>
@@ -39,14 +40,43 @@ Public Class CILink
     Public Sub New(ByVal rzSO As SerializedObject)
         MyBase.New(rzSO)
         CILinkDetail = CType(rzSO.GetInt(2), ge_CILinkDetail)
-        ValidLinkKey = rzSO.GetString(3)
-        SourceObjectID = rzSO.GetString(4)
-        TargetObjectID = rzSO.GetString(5)
     End Sub
 
     Public Overrides Function SerializeObject() As SerializedObject
-        Return New SerializedObject(Me.GetType.Name, Nothing, ObjectID, Fields, CILinkDetail, ValidLinkKey, SourceObjectID, TargetObjectID)
+        Return New SerializedObject(Me.GetType.Name, Nothing, ObjectID, Fields, CILinkDetail)
     End Function
+
+    Public Overrides Sub SetObjectID(ByVal rstrObjectID As String)
+        MyBase.SetObjectID(rstrObjectID)
+        Fields.SetValue(FLD_OBJID, rstrObjectID)
+    End Sub
+
+    Public Property ValidLinkKey As String
+        Get
+            Return Fields.GetValue(FLD_VALIDLINK)
+        End Get
+        Set(ByVal value As String)
+            Fields.SetValue(FLD_VALIDLINK, value)
+        End Set
+    End Property
+
+    Public Property SourceObjectID As String
+        Get
+            Return Fields.GetValue(FLD_SOURCE)
+        End Get
+        Set(ByVal value As String)
+            Fields.SetValue(FLD_SOURCE, value)
+        End Set
+    End Property
+
+    Public Property TargetObjectID As String
+        Get
+            Return Fields.GetValue(FLD_TARGET)
+        End Get
+        Set(ByVal value As String)
+            Fields.SetValue(FLD_TARGET, value)
+        End Set
+    End Property
 
     ''' <summary>
     ''' The valid link's own ID: VLK:n of VLK:n:F.
@@ -75,84 +105,6 @@ Public Class CILink
     Public Overrides Function GetQueryValues(ByVal rstrFieldID As String) As IList(Of String)
         If String.Equals(rstrFieldID, FLD_OBJID, StringComparison.OrdinalIgnoreCase) Then Return New List(Of String) From {ObjectID}
         Return MyBase.GetQueryValues(rstrFieldID)
-    End Function
-
-End Class
-
-''' <summary>
-''' A query resolver over items and links held in memory (LOCAL mode, or a server that has
-''' loaded them): the links given and those in the items' link sets are followed by valid link
-''' key in either direction, referenced objects are named by the function given, final statuses
-''' are the IDs listed.
-''' </summary>
-Public Class LiveObjectsQueryResolver
-    Implements IQueryResolver
-
-    Private ReadOnly mzItems As New Dictionary(Of String, IQueryTarget)(StringComparer.OrdinalIgnoreCase)
-    Private ReadOnly mzLinks As New List(Of CILink)
-    Private ReadOnly mzNameOf As Func(Of String, String)
-    Private ReadOnly mzFinalStatuses As HashSet(Of String)
-
-    Public Sub New(ByVal rzItems As IEnumerable, ByVal rzLinks As IEnumerable(Of CILink), ByVal rzNameOf As Func(Of String, String), ByVal rzFinalStatusIDs As IEnumerable(Of String))
-        For Each lzItem As Object In rzItems
-            If TypeOf lzItem Is IQueryTarget Then mzItems(CType(lzItem, IQueryTarget).QueryObjectID) = CType(lzItem, IQueryTarget)
-        Next
-        If rzLinks IsNot Nothing Then mzLinks.AddRange(rzLinks)
-        Dim lzKnown As New HashSet(Of String)(mzLinks.Select(Function(lzLink) lzLink.ObjectID))
-        For Each lzItem As Object In rzItems
-            Dim lzCI As CIObject = TryCast(lzItem, CIObject)
-            If lzCI Is Nothing OrElse lzCI.LinkSets Is Nothing Then Continue For
-            For Each lzSet As LinkSet In lzCI.LinkSets
-                For Each lzData As CILinkData In lzSet.CILinks
-                    If lzData.ChangeType <> CILinkData.LinkChange.Deleted AndAlso lzKnown.Add(lzData.ObjectID) Then mzLinks.Add(lzData.CILink)
-                Next
-            Next
-        Next
-        mzNameOf = rzNameOf
-        mzFinalStatuses = New HashSet(Of String)(If(rzFinalStatusIDs, New String() {}), StringComparer.OrdinalIgnoreCase)
-    End Sub
-
-    ''' <summary>
-    ''' Objects named as the cache names them (CacheBase.ToString); final statuses from the cache.
-    ''' </summary>
-    Public Sub New(ByVal rzItems As IEnumerable, ByVal rzLinks As IEnumerable(Of CILink), ByVal rzCache As CacheBase)
-        Me.New(rzItems, rzLinks, Function(lstrID As String) rzCache.ToString(lstrID), rzCache.Statuses.GetAllStatuses_FinalState(True))
-    End Sub
-
-    ''' <summary>
-    ''' A link stored as VLK:n:F from A to B is followed from A with VLK:n:F and from B with
-    ''' VLK:n:B.
-    ''' </summary>
-    Public Function GetLinkedObjectIDs(ByVal rstrObjectID As String, ByVal rstrValidLinkKey As String) As IList(Of String) Implements IQueryResolver.GetLinkedObjectIDs
-        Dim lzIDs As New List(Of String)
-        Dim lstrReverse As String = ReverseKey(rstrValidLinkKey)
-        For Each lzLink As CILink In mzLinks
-            If String.Equals(lzLink.ValidLinkKey, rstrValidLinkKey, StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(lzLink.SourceObjectID, rstrObjectID, StringComparison.OrdinalIgnoreCase) Then
-                lzIDs.Add(lzLink.TargetObjectID)
-            ElseIf String.Equals(lzLink.ValidLinkKey, lstrReverse, StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(lzLink.TargetObjectID, rstrObjectID, StringComparison.OrdinalIgnoreCase) Then
-                lzIDs.Add(lzLink.SourceObjectID)
-            End If
-        Next
-        Return lzIDs
-    End Function
-
-    Public Shared Function ReverseKey(ByVal rstrValidLinkKey As String) As String
-        Return New ValidLinkKey(rstrValidLinkKey).ToReverseKey.ToString
-    End Function
-
-    Public Function GetItem(ByVal rstrObjectID As String) As IQueryTarget Implements IQueryResolver.GetItem
-        Dim lzItem As IQueryTarget = Nothing
-        mzItems.TryGetValue(rstrObjectID, lzItem)
-        Return lzItem
-    End Function
-
-    Public Function GetObjectName(ByVal rstrObjectID As String) As String Implements IQueryResolver.GetObjectName
-        If mzNameOf Is Nothing Then Return Nothing
-        Return mzNameOf(rstrObjectID)
-    End Function
-
-    Public Function IsFinalStatus(ByVal rstrStatusID As String) As Boolean Implements IQueryResolver.IsFinalStatus
-        Return mzFinalStatuses.Contains(rstrStatusID)
     End Function
 
 End Class

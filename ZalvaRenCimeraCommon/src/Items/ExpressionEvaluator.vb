@@ -15,7 +15,7 @@ Public Class ExpressionEvaluator
     Private ReadOnly mzCalendar As WorkingCalendar
     Private ReadOnly mzUser As User
     Private ReadOnly mzAttributes As StringCollection
-    Private mzParsed As New Dictionary(Of String, Node)
+    Private ReadOnly mzParsed As New Dictionary(Of String, Node)
 
     Public Sub New(ByVal rzCalendar As WorkingCalendar, Optional ByVal rzUser As User = Nothing, Optional ByVal rzAttributes As StringCollection = Nothing)
         mzCalendar = rzCalendar
@@ -42,7 +42,8 @@ Public Class ExpressionEvaluator
 
     ''' <summary>
     ''' "" when the expression is well formed and names only fields of rzFieldDefs, date
-    ''' symbolics and attributes; otherwise what is wrong.
+    ''' symbolics, attributes and the [OVERRIDES_...] markers of an override of the parent's
+    ''' expression (which the owner replaces before evaluating); otherwise what is wrong.
     ''' </summary>
     Public Function Validate(ByVal rstrExpression As String, ByVal rzFieldDefs As FieldDefCollection) As String
         If String.IsNullOrWhiteSpace(rstrExpression) Then Return ""
@@ -55,7 +56,8 @@ Public Class ExpressionEvaluator
         For Each lstrReference As String In lzNode.References
             If lstrReference.StartsWith("FLD:", StringComparison.OrdinalIgnoreCase) Then
                 If rzFieldDefs Is Nothing OrElse rzFieldDefs(lstrReference) Is Nothing Then Return "Unknown field [" & lstrReference & "] in expression"
-            ElseIf Not CQLDates.IsSymbolic(lstrReference) AndAlso Not (lstrReference.StartsWith("$") AndAlso lstrReference.EndsWith("$")) Then
+            ElseIf Not CQLDates.IsSymbolic(lstrReference) AndAlso Not (lstrReference.StartsWith("$") AndAlso lstrReference.EndsWith("$")) AndAlso
+                   Not lstrReference.StartsWith("OVERRIDES_", StringComparison.OrdinalIgnoreCase) Then
                 Return "Unknown reference [" & lstrReference & "] in expression"
             End If
         Next
@@ -63,7 +65,6 @@ Public Class ExpressionEvaluator
     End Function
 
     Private Function GetParsed(ByVal rstrExpression As String) As Node
-        If mzParsed Is Nothing Then Throw New ObjectDisposedException(Me.GetType.Name)
         Dim lzNode As Node = Nothing
         If Not mzParsed.TryGetValue(rstrExpression, lzNode) Then
             lzNode = New Parser(rstrExpression).ParseAll
@@ -362,8 +363,12 @@ Public Class ExpressionEvaluator
     End Class
 #End Region
 
+    ''' <summary>
+    ''' Lets go of the parsed expressions. The evaluator stays usable (the display keeps it after its
+    ''' Using block ends) and parses again as needed.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        mzParsed = Nothing
+        mzParsed.Clear()
     End Sub
 
 End Class

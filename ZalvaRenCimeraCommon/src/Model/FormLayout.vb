@@ -8,6 +8,13 @@ Public Enum PreferredPositionEnum
     Bottom = 4
 End Enum
 
+''' <summary>Which sections and display items a subset takes.</summary>
+Public Enum eFDIFilterCriteria
+    All = 0
+    ''' <summary>Only those not hidden from lists.</summary>
+    ShownInLists = 1
+End Enum
+
 ''' <summary>How a position is agreed with the parent's layout. -1 (Inherit) marks an override record.</summary>
 Public Enum PositionNegotiationEnum
     Inherit = -1
@@ -204,6 +211,33 @@ Public Class FormSection
     End Property
 #End Region
 
+#Region " Expressions "
+    ''' <summary>Hidden on the item form when the hide expression holds for the item.</summary>
+    Public Function IsHideFromForm(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection) As Boolean
+        Return mstrHideFromDisplayItemExpressionString <> FieldRule.INHERIT AndAlso rzEvaluator.EvaluateBoolean(mstrHideFromDisplayItemExpressionString, rzFields)
+    End Function
+
+    Public Shared Function ValidateReadOnlyExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateMandatoryExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Shared Function ValidateHideFromDisplayItemExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+
+    Public Function ReadOnlyExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(rzItemType.CIFields, rzItemType.CIVFields), rzCache).ConvertToUserReadable(mstrReadOnlyExpressionString)
+    End Function
+
+    Public Function MandatoryExpressionUserReadable(ByVal rzItemType As ItemType, ByVal rzCache As CacheBase) As String
+        Return New ReferenceResolver(ItemTypes.MergeFields(rzItemType.CIFields, rzItemType.CIVFields), rzCache).ConvertToUserReadable(mstrMandatoryExpressionString)
+    End Function
+#End Region
+
 #Region " Validation (empty string = valid) "
     Public Shared Function ValidateId(ByVal rstrID As String) As String
         If rstrID Is Nothing OrElse Not rstrID.StartsWith("TAB:", StringComparison.OrdinalIgnoreCase) OrElse rstrID.Length < 5 Then Return "A section ID must start with 'TAB:' and hold at least one more character."
@@ -279,11 +313,11 @@ Public Class FormSectionCollection
         Return Nothing
     End Function
 
-    ''' <summary>The sections whose IDs are listed, in this collection's order.</summary>
-    Public Function GetSubset(ByVal rzIDs As KeyList) As FormSectionCollection
+    ''' <summary>The sections that meet the criteria, in order.</summary>
+    Public Function GetSubset(ByVal reCriteria As eFDIFilterCriteria) As FormSectionCollection
         Dim lzSubset As New FormSectionCollection
         For Each lzSection As FormSection In mzList
-            If rzIDs.Contains(lzSection.ID) Then lzSubset.Add(lzSection)
+            If reCriteria = eFDIFilterCriteria.All OrElse lzSection.HideFromLists <> FormDisplayItem.InheritableBoolean.Yes Then lzSubset.Add(lzSection)
         Next
         Return lzSubset
     End Function
@@ -321,11 +355,13 @@ Public Class FormDisplayItem
         Right = 3
     End Enum
 
-    Public Enum eFormDisplayItemType
+    ''' <summary>What a display item shows, told by its ID's prefix.</summary>
+    Public Enum DisplayItemType
         Field
-        ValidLink
+        ValidLinkField
         CustomAction
         RelatedItems
+        Label
     End Enum
 
 #Region " Declarations "
@@ -754,36 +790,74 @@ Public Class FormDisplayItem
     End Function
 #End Region
 
-#Region " Display item type "
-    Public Shared Function GetDisplayItemType(ByVal rstrObjectID As String) As eFormDisplayItemType
-        Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
-        If lstrID.StartsWith("VLK:") Then Return eFormDisplayItemType.ValidLink
-        If lstrID.StartsWith("CA:") Then Return eFormDisplayItemType.CustomAction
-        If lstrID.StartsWith("RI:") Then Return eFormDisplayItemType.RelatedItems
-        Return eFormDisplayItemType.Field
+#Region " Expressions "
+    ''' <summary>Hidden on the item form when the hide expression holds for the item.</summary>
+    Public Function IsHideFromForm(ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection, ByVal rzFields As FieldDataCollection) As Boolean
+        Return mstrHideFromDisplayItemExpressionString <> FieldRule.INHERIT AndAlso rzEvaluator.EvaluateBoolean(mstrHideFromDisplayItemExpressionString, rzFields)
     End Function
 
-    Public ReadOnly Property DisplayItemType() As eFormDisplayItemType
-        Get
-            Return GetDisplayItemType(mstrObjectID)
-        End Get
-    End Property
+    ''' <summary>The expression must be well formed, name only known fields and not refer to the item it hides.</summary>
+    Public Shared Function ValidateHideFromDisplayItemExpression(ByVal rstrExpression As String, ByVal rstrSelfID As String, ByVal rzEvaluator As ExpressionEvaluator, ByVal rzFieldDefs As FieldDefCollection) As String
+        If rstrSelfID <> "" AndAlso If(rstrExpression, "").IndexOf("[" & rstrSelfID & "]", StringComparison.OrdinalIgnoreCase) >= 0 Then Return "The expression may not refer to the display item it hides."
+        Return rzEvaluator.Validate(rstrExpression, rzFieldDefs)
+    End Function
+#End Region
+
+    ''' <summary>
+    ''' A field value as HTML for the printable item view: booleans in the display item's own words
+    ''' ("TrueText,FalseText" control format) or Yes/No, user and group IDs as names, dates in the
+    ''' local short form, text encoded with its line breaks kept.
+    ''' </summary>
+    Public Function GetFormattedHTML(ByVal reType As FieldDef.FieldType, ByVal rstrValue As String, ByVal rzCache As CacheBase) As String
+        Dim lstrText As String = If(rstrValue, "")
+        Dim ldtm As Date
+        Select Case reType
+            Case FieldDef.FieldType.Boolean
+                Dim lastrWords() As String = If(mstrControlFormat = "" OrElse mstrControlFormat = FieldRule.INHERIT, "Yes,No", mstrControlFormat & ",No").Split(","c)
+                Dim lbln As Boolean
+                If Boolean.TryParse(lstrText, lbln) Then lstrText = If(lbln, lastrWords(0), lastrWords(1))
+            Case FieldDef.FieldType.User, FieldDef.FieldType.Group, FieldDef.FieldType.LinkTypeUser, FieldDef.FieldType.LinkTypeGroup
+                If rzCache IsNot Nothing Then lstrText = rzCache.ToString(lstrText)
+            Case FieldDef.FieldType.Date
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString
+            Case FieldDef.FieldType.Time
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortTimeString
+            Case FieldDef.FieldType.DateTime
+                If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString & " " & ldtm.ToShortTimeString
+        End Select
+        Return Net.WebUtility.HtmlEncode(lstrText).Replace(vbCrLf, "<br>").Replace(vbLf, "<br>")
+    End Function
+
+#Region " Display item type "
+    ''' <summary>VLK: valid link, CA: custom action, RI: related items, LBL: label; anything else a field.</summary>
+    Public Shared Function DisplayItemTypeOf(ByVal rstrObjectID As String) As DisplayItemType
+        Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
+        If lstrID.StartsWith("VLK:") Then Return DisplayItemType.ValidLinkField
+        If lstrID.StartsWith("CA:") Then Return DisplayItemType.CustomAction
+        If lstrID.StartsWith("RI:") Then Return DisplayItemType.RelatedItems
+        If lstrID.StartsWith("LBL:") Then Return DisplayItemType.Label
+        Return DisplayItemType.Field
+    End Function
+
+    Public Function GetDisplayItemType() As DisplayItemType
+        Return DisplayItemTypeOf(mstrObjectID)
+    End Function
 
     Public ReadOnly Property DisplaysAField() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.Field
+            Return GetDisplayItemType() = DisplayItemType.Field
         End Get
     End Property
 
     Public ReadOnly Property DisplaysAValidLink() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.ValidLink
+            Return GetDisplayItemType() = DisplayItemType.ValidLinkField
         End Get
     End Property
 
     Public ReadOnly Property DisplaysACustomAction() As Boolean
         Get
-            Return DisplayItemType = eFormDisplayItemType.CustomAction
+            Return GetDisplayItemType() = DisplayItemType.CustomAction
         End Get
     End Property
 #End Region
@@ -833,11 +907,12 @@ Public Class FormDisplayItemCollection
         Return Me.Item(rstrObjectID)
     End Function
 
-    ''' <summary>The display items placed in one section, in order.</summary>
-    Public Function GetSubset_InSection(ByVal rstrSectionID As String) As FormDisplayItemCollection
+    ''' <summary>The display items placed in one section that meet the criteria, in order.</summary>
+    Public Function GetSubset_InSection(ByVal rstrSectionID As String, ByVal reCriteria As eFDIFilterCriteria) As FormDisplayItemCollection
         Dim lzSubset As New FormDisplayItemCollection
         For Each lzItem As FormDisplayItem In mzList
-            If String.Equals(lzItem.SectionID, rstrSectionID, StringComparison.OrdinalIgnoreCase) Then lzSubset.Add(lzItem)
+            If Not String.Equals(lzItem.SectionID, rstrSectionID, StringComparison.OrdinalIgnoreCase) Then Continue For
+            If reCriteria = eFDIFilterCriteria.All OrElse lzItem.HideFromLists <> FormDisplayItem.InheritableBoolean.Yes Then lzSubset.Add(lzItem)
         Next
         Return lzSubset
     End Function

@@ -78,8 +78,9 @@ Namespace Win.UltraWinGrid
             mzView.Visible = Not mblnHidden
             mzView.DefaultCellStyle.Format = mstrFormat
             mzView.DefaultCellStyle.WrapMode = If(meCellMultiLine = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.NotSet)
-            mzView.ReadOnly = meCellActivation <> Activation.AllowEdit
             Dim lzLayout As UltraGridLayout = mzBand.Layout
+            Dim leClick As HeaderClickAction = mzBand.Override.Resolve(mzBand.Override.HeaderClickAction, lzLayout.Override.HeaderClickAction)
+            mzView.SortMode = If(leClick = HeaderClickAction.Select, DataGridViewColumnSortMode.NotSortable, DataGridViewColumnSortMode.Automatic)
             mzView.Frozen = lzLayout.UseFixedHeaders AndAlso mzHeader.Fixed AndAlso mzView.DisplayIndex < lzLayout.Grid.View.Columns.Count
             If mzHeader.HasAppearance Then
                 Dim lzAppearance As Appearance = mzHeader.Appearance
@@ -190,6 +191,7 @@ Namespace Win.UltraWinGrid
             lzCombo.ValueType = mzView.ValueType
             Dim lintIndex As Integer = mzView.Index
             lzGridView.Columns.RemoveAt(lintIndex)
+            lzCombo.DisplayIndex = lintIndex
             lzGridView.Columns.Insert(lintIndex, lzCombo)
             mzView = lzCombo
             ApplyToView()
@@ -322,6 +324,7 @@ Namespace Win.UltraWinGrid
                 Dim lintTarget As Integer = Math.Max(0, Math.Min(value, lzColumns.Count - 1))
                 If lzView.Index = lintTarget Then Return
                 lzColumns.Remove(lzView)
+                lzView.DisplayIndex = lintTarget
                 lzColumns.Insert(lintTarget, lzView)
             End Set
         End Property

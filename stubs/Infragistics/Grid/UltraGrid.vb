@@ -25,6 +25,7 @@ Namespace Win.UltraWinGrid
         Private mstrDataMember As String = ""
         Private WithEvents mzDataView As DataView
         Private mzRowList As List(Of UltraGridRow)
+        Private mzIndexMap As Dictionary(Of Object, Integer)
         Private mzElement As UIElement
         Private mintInit As Integer
         Private mblnUpdating As Boolean
@@ -232,10 +233,13 @@ Namespace Win.UltraWinGrid
         ''' <summary>Grid index of a row's data object, or -1 when it is filtered out.</summary>
         Friend Function ViewIndexOf(ByVal roKey As Object) As Integer
             If TypeOf roKey Is DataGridViewRow Then Return DirectCast(roKey, DataGridViewRow).Index
+            Dim lintIndex As Integer
+            If mzIndexMap IsNot Nothing AndAlso mzIndexMap.TryGetValue(roKey, lintIndex) AndAlso lintIndex < View.Rows.Count AndAlso KeyOf(View.Rows(lintIndex)) Is roKey Then Return lintIndex
+            mzIndexMap = New Dictionary(Of Object, Integer)
             For Each lzViewRow As DataGridViewRow In View.Rows
-                If KeyOf(lzViewRow) Is roKey Then Return lzViewRow.Index
+                mzIndexMap(KeyOf(lzViewRow)) = lzViewRow.Index
             Next
-            Return -1
+            Return If(mzIndexMap.TryGetValue(roKey, lintIndex), lintIndex, -1)
         End Function
 
         ''' <summary>All rows: the shown ones in display order, then those the filters hide.</summary>
@@ -261,6 +265,7 @@ Namespace Win.UltraWinGrid
         ''' <summary>Drops the cached row order and hit-test elements after the rows change.</summary>
         Friend Sub RowsChanged()
             mzRowList = Nothing
+            mzIndexMap = Nothing
             mzElement = Nothing
             UpdateFooter()
         End Sub
@@ -407,7 +412,8 @@ Namespace Win.UltraWinGrid
             Dim lzCell As UltraGridCell = CellFor(e.RowIndex, e.ColumnIndex)
             If lzCell Is Nothing Then Return
             Dim lstrNew As String = If(e.FormattedValue Is Nothing, "", e.FormattedValue.ToString)
-            If lstrNew = lzCell.Text Then Return
+            Dim loShown As Object = View.Rows(e.RowIndex).Cells(e.ColumnIndex).FormattedValue
+            If lstrNew = If(loShown Is Nothing, "", loShown.ToString) Then Return
             Dim loNew As Object = lzCell.Column.ConvertValue(If(TypeOf e.FormattedValue Is String, lzCell.Column.ParseText(lstrNew), e.FormattedValue))
             If RaiseBeforeCellUpdate(lzCell, loNew) Then
                 RecordChange(lzCell, lzCell.Value, loNew)
@@ -627,7 +633,8 @@ Namespace Win.UltraWinGrid
             Dim lblnActive As Boolean = lzColumn IsNot Nothing AndAlso lzColumn.Band.ColumnFilters(lzColumn).FilterConditions.Count > 0
             Dim lzRect As Rectangle = FilterGlyphRect(e.CellBounds)
             Dim lzPoints As Point() = {New Point(lzRect.Left + 2, lzRect.Top + 5), New Point(lzRect.Right - 2, lzRect.Top + 5), New Point(lzRect.Left + lzRect.Width \ 2, lzRect.Bottom - 4)}
-            e.Graphics.FillPolygon(If(lblnActive, Brushes.DarkGreen, SystemBrushes.ControlDarkDark), lzPoints)
+            e.Graphics.FillPolygon(If(lblnActive, Brushes.RoyalBlue, SystemBrushes.ControlDarkDark), lzPoints)
+            If lblnActive Then e.Graphics.DrawPolygon(Pens.White, lzPoints)
             e.Handled = True
         End Sub
 
@@ -679,7 +686,7 @@ Namespace Win.UltraWinGrid
             If lzCell IsNot Nothing Then RaiseEvent DoubleClickCell(Me, New DoubleClickCellEventArgs(lzCell))
         End Sub
 
-        Private Sub View_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles View.Sorted, View.Scroll, View.ColumnWidthChanged, View.RowHeightChanged, View.ColumnDisplayIndexChanged, View.SizeChanged
+        Private Sub View_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles View.Sorted, View.Scroll, View.ColumnWidthChanged, View.RowHeightChanged, View.ColumnDisplayIndexChanged, View.SizeChanged, View.ColumnStateChanged
             RowsChanged()
         End Sub
 
