@@ -424,7 +424,16 @@ Partial Public Class Form_Admin_FormDisplayItem
     ''' buttons; Custom Action and Related Items IDs are typed into the name box.
     ''' </summary>
     Private Sub PopulateFieldName_FLD_VLK_CA_RI(ByVal rstrObjectID As String)
-        PopulateFieldName_FLD_VLK_CA_RI(rstrObjectID, CType(FormDisplayItem.GetDisplayItemType(rstrObjectID), eFormDisplayItemType))
+        Select Case FormDisplayItem.DisplayItemTypeOf(rstrObjectID)
+            Case FormDisplayItem.DisplayItemType.ValidLinkField
+                PopulateFieldName_FLD_VLK_CA_RI(rstrObjectID, eFormDisplayItemType.ValidLink)
+            Case FormDisplayItem.DisplayItemType.CustomAction
+                PopulateFieldName_FLD_VLK_CA_RI(rstrObjectID, eFormDisplayItemType.CustomAction)
+            Case FormDisplayItem.DisplayItemType.RelatedItems
+                PopulateFieldName_FLD_VLK_CA_RI(rstrObjectID, eFormDisplayItemType.RelatedItems)
+            Case Else
+                PopulateFieldName_FLD_VLK_CA_RI(rstrObjectID, eFormDisplayItemType.Field)
+        End Select
     End Sub
 
     Private Sub PopulateFieldName_FLD_VLK_CA_RI(ByVal rstrObjectID As String, ByVal reType As eFormDisplayItemType)

@@ -37,7 +37,7 @@ Partial Public Class Form_Admin_FormDisplayItem
       eUpdate
    End Enum
    ''' <summary>
-   ''' Same order as FormDisplayItem.eFormDisplayItemType, which tells the type from an ID.
+   ''' The kinds of item this form edits; FormDisplayItem.DisplayItemTypeOf tells them from an ID.
    ''' </summary>
    Public Enum eFormDisplayItemType
       Field

@@ -21,6 +21,8 @@ Namespace Win.UltraWinEditors
         ''' <summary>Puts the inner control first in Controls and routes its input to this control.</summary>
         Protected Sub AttachInner()
             InnerControl.Dock = DockStyle.Fill
+            ' Set before Add: an inner NumericUpDown would otherwise read its colour from this control, which reads it back (Mono).
+            InnerControl.ForeColor = SystemColors.WindowText
             Controls.Add(InnerControl)
             ForwardInput(InnerControl, Me)
             AddHandler InnerControl.TextChanged, Sub(s, e) OnTextChanged(e)
