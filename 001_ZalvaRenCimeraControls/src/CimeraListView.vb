@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 Option Infer Off
 Imports System.ComponentModel
-Imports ZalvaRen.Cimera.CommonFunctions
+Imports ZalvaRen.Cimera.Controls.CimeraCommonFunctions
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.UI
 

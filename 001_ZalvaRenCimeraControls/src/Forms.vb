@@ -272,29 +272,29 @@ Public Class LinkControlContextMenu
 	Public Sub New()
 		MyBase.New()
 
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Display"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Explore"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Update"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Delete"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Promote"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Version Pedigree"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("History"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Print"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Print all"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Report"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Report all"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("List"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("List all"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("-")) 'LIST SEPARATOR
-		MenuItems.Add(New System.Windows.Forms.MenuItem("List related Items"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("List Versions of Stem"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("List all Versions"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Display Stem"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("-"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("Copy to Clipboard"))
-		MenuItems.Add(New System.Windows.Forms.MenuItem("-")) 'CUSTOM SEPARATOR
+		Items.Add(New ToolStripMenuItem("Display"))
+		Items.Add(New ToolStripMenuItem("Explore"))
+		Items.Add(New ToolStripMenuItem("Update"))
+		Items.Add(New ToolStripMenuItem("Delete"))
+		Items.Add(New ToolStripMenuItem("Promote"))
+		Items.Add(New ToolStripMenuItem("Version Pedigree"))
+		Items.Add(New ToolStripMenuItem("History"))
+		Items.Add(New ToolStripMenuItem("Print"))
+		Items.Add(New ToolStripMenuItem("Print all"))
+		Items.Add(New ToolStripMenuItem("Report"))
+		Items.Add(New ToolStripMenuItem("Report all"))
+		Items.Add(New ToolStripMenuItem("List"))
+		Items.Add(New ToolStripMenuItem("List all"))
+		Items.Add(New ToolStripSeparator) 'LIST SEPARATOR
+		Items.Add(New ToolStripMenuItem("List related Items"))
+		Items.Add(New ToolStripMenuItem("List Versions of Stem"))
+		Items.Add(New ToolStripMenuItem("List all Versions"))
+		Items.Add(New ToolStripMenuItem("Display Stem"))
+		Items.Add(New ToolStripSeparator)
+		Items.Add(New ToolStripMenuItem("Copy to Clipboard"))
+		Items.Add(New ToolStripSeparator) 'CUSTOM SEPARATOR
 
-		' DefaultItem is an index into MenuItems, so Display (index 0) is the default action.
+		' DefaultItem is an index into Items, so Display (index 0) is the default action.
 		DefaultItem = CInt(MenuItemEntry.ITEM_DISPLAYITEM)
 
 	End Sub
@@ -326,10 +326,10 @@ Public Class LinkControlContextMenu
 			SelectedItems.Add(DirectCast(zListItem.Tag, CimeraObject))
 		Next
 
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_DISPLAYITEM)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_EXPLOREITEM)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_UPDATEITEM)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_DELETEITEM)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_DISPLAYITEM)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_EXPLOREITEM)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_UPDATEITEM)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_DELETEITEM)).Visible = True
 
 		' Each of these loops shows its item if any one selected link matches, so a mixed
 		' selection shows the union. Selecting one "CIS:" link and one "CIV:" link shows
@@ -338,7 +338,7 @@ Public Class LinkControlContextMenu
 		For Each rzSelectedCILink In rzSelectedListviewItems
 			' Promote is shown unless every selected target ID starts with "CIS:".
 			If Not DirectCast(rzSelectedCILink.Tag, CILink).TargetObjectID.StartsWith("CIS:") Then
-				MenuItems.Item(CInt(MenuItemEntry.ITEM_PROMOTEITEM)).Visible = True
+				Items.Item(CInt(MenuItemEntry.ITEM_PROMOTEITEM)).Visible = True
 			End If
 		Next
 
@@ -347,54 +347,54 @@ Public Class LinkControlContextMenu
 			' prefix does not show it.
 			If DirectCast(rzSelectedCILink.Tag, CILink).TargetObjectID.StartsWith("CIS:") _
 			Or DirectCast(rzSelectedCILink.Tag, CILink).TargetObjectID.StartsWith("CIV:") Then
-				MenuItems.Item(CInt(MenuItemEntry.ITEM_VERSIONPEDIGREE)).Visible = True
+				Items.Item(CInt(MenuItemEntry.ITEM_VERSIONPEDIGREE)).Visible = True
 			End If
 		Next
 
 		For Each zSelectedLink In rzSelectedListviewItems
 			If DirectCast(zSelectedLink.Tag, CILink).TargetObjectID.StartsWith("CIV:") Then
-				MenuItems.Item(CInt(MenuItemEntry.ITEM_DISPLAYSTEM)).Visible = True
+				Items.Item(CInt(MenuItemEntry.ITEM_DISPLAYSTEM)).Visible = True
 			End If
 		Next
 
 		For Each zSelectedLink In rzSelectedListviewItems
 			If DirectCast(zSelectedLink.Tag, CILink).TargetObjectID.StartsWith("CIS:") Then
-				MenuItems.Item(CInt(MenuItemEntry.ITEM_LISTVERSIONSOFSTEM)).Visible = True
+				Items.Item(CInt(MenuItemEntry.ITEM_LISTVERSIONSOFSTEM)).Visible = True
 			End If
 		Next
 
 		For Each zSelectedLink In rzSelectedListviewItems
 			If DirectCast(zSelectedLink.Tag, CILink).TargetObjectID.StartsWith("CIV:") Then
-				MenuItems.Item(CInt(MenuItemEntry.ITEM_LISTALLVERSIONS)).Visible = True
+				Items.Item(CInt(MenuItemEntry.ITEM_LISTALLVERSIONS)).Visible = True
 			End If
 		Next
 
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_HISTORYITEM)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_PRINTITEMS)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_PRINTITEMSALL)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_REPORTITEMS)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_REPORTITEMSALL)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_LISTITEMS)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_LISTITEMSALL)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_LISTSEPARATOR)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_LISTITEMSRELATED)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR)).Visible = True
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARD)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_HISTORYITEM)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_PRINTITEMS)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_PRINTITEMSALL)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_REPORTITEMS)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_REPORTITEMSALL)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_LISTITEMS)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_LISTITEMSALL)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_LISTSEPARATOR)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_LISTITEMSRELATED)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR)).Visible = True
+		Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARD)).Visible = True
 
 		' This block must stay after the loops above, because they can set Promote to visible.
 		' Moving it earlier would let a guest see Promote again.
 		If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.eGuest Then
-			MenuItems.Item(CInt(MenuItemEntry.ITEM_UPDATEITEM)).Visible = False
-			MenuItems.Item(CInt(MenuItemEntry.ITEM_DELETEITEM)).Visible = False
-			MenuItems.Item(CInt(MenuItemEntry.ITEM_PROMOTEITEM)).Visible = False
+			Items.Item(CInt(MenuItemEntry.ITEM_UPDATEITEM)).Visible = False
+			Items.Item(CInt(MenuItemEntry.ITEM_DELETEITEM)).Visible = False
+			Items.Item(CInt(MenuItemEntry.ITEM_PROMOTEITEM)).Visible = False
 
-			MenuItems.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR)).Visible = False
-			MenuItems.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARD)).Visible = False
+			Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR)).Visible = False
+			Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARD)).Visible = False
 
 		End If
 
 		' The custom separator is shown only when AddCustomItemsToMenu returns True.
-		MenuItems.Item(CInt(MenuItemEntry.ITEM_CUSTOM_SEP)).Visible = Me.AddCustomItemsToMenu()
+		Items.Item(CInt(MenuItemEntry.ITEM_CUSTOM_SEP)).Visible = Me.AddCustomItemsToMenu()
 
 
 	End Sub

@@ -1,3 +1,4 @@
+Imports ZalvaRen.Cimera.Common
 Imports System.ComponentModel
 Imports Infragistics.Win.UltraWinSpellChecker
 
