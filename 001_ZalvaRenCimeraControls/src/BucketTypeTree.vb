@@ -187,22 +187,22 @@ Public Class BucketTypeTree
     End Sub
     Public Shadows Property ContextMenu() As CimeraTreeViewContextMenu
         Get
-            Return tvwBucketsTypes.ContextMenu
+            Return tvwBucketsTypes.ContextMenuStrip
         End Get
         Set(ByVal Value As CimeraTreeViewContextMenu)
             ' The handler is removed from the tree's current menu before it is replaced, because
             ' Me.ContextMenu reads that menu.
             If Value Is Nothing Then
                 If Me.ContextMenu IsNot Nothing Then
-                    RemoveHandler Me.ContextMenu.Popup, AddressOf ContextMenuPopup
+                    RemoveHandler Me.ContextMenu.Opening, AddressOf ContextMenuPopup
                 End If
             Else
-                AddHandler Value.Popup, AddressOf ContextMenuPopup
+                AddHandler Value.Opening, AddressOf ContextMenuPopup
             End If
-            tvwBucketsTypes.ContextMenu = Value
+            tvwBucketsTypes.ContextMenuStrip = Value
         End Set
     End Property
-    Private Sub ContextMenuPopup(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ContextMenuPopup(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Dim zPoint_Mouse As Point
         Dim zNode As Infragistics.Win.UltraWinTree.UltraTreeNode
 
