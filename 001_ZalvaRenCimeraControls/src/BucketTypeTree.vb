@@ -247,7 +247,7 @@ Public Class BucketTypeTree
 
         ' Only bucket additions change the tree. A new type shows up only when a bucket that lists
         ' it is added or changed.
-        If reAction = ObjectAction.Add Then
+        If reAction = ObjectAction.Create Then
             If rstrObjID.StartsWith("BKT:") Then
                 ' adding bucket, let's see if we need to put it on the screen.
                 If (Not mblnFiltered) OrElse (mzSelectedBucketObjIDs.Contains(rstrObjID)) Then

@@ -113,7 +113,7 @@ Public Class CIExplorer
                 Exit Sub
             End If
 
-            If reAction = ObjectAction.objDelete Then
+            If reAction = ObjectAction.Delete Then
                 If rstrObjID = mstrLastSelectedType OrElse rstrObjID = mstrLastSelectedBucket Then
                     Me.ShowNothingSelected()
                     Exit Sub
@@ -122,7 +122,7 @@ Public Class CIExplorer
 
             ' AndAlso keeps the cast to Bucket limited to changes of the selected bucket. If that
             ' bucket no longer lists the shown type, the panel is cleared.
-            If reAction = ObjectAction.objChange AndAlso rstrObjID = mstrLastSelectedBucket AndAlso Not CType(rzAffectedObject, Bucket).ValidItemTypes.Contains(mstrLastSelectedType) Then
+            If reAction = ObjectAction.Update AndAlso rstrObjID = mstrLastSelectedBucket AndAlso Not CType(rzAffectedObject, Bucket).ValidItemTypes.Contains(mstrLastSelectedType) Then
                 Me.ShowNothingSelected()
                 Exit Sub
             End If

@@ -105,7 +105,7 @@ Partial Public Class CacheObjectListView
         Dim oCacheObject As CacheObject
 
         Select Case reAction
-            Case ObjectAction.Add
+            Case ObjectAction.Create
                 oCacheObject = CType(rzAffectedObject, CacheObject)
                 Me.AddItem(BuildListViewItem(oCacheObject), oCacheObject.ObjectID)
             Case ObjectAction.Update

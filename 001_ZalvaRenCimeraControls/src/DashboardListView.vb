@@ -101,13 +101,13 @@ Public Class DashboardListView
         ' Delete needs only the id.
         If rstrObjID.IsCimeraObjectType(CimeraObjectType.Dashboard) Then
             Select Case reAction
-                Case ObjectAction.eCreate
+                Case ObjectAction.Create
                     lzDashboard = rzAffectedObject
                     Me.AddItem(BuildListViewItem(lzDashboard), lzDashboard.ObjectID)
-                Case ObjectAction.eUpdate
+                Case ObjectAction.Update
                     lzDashboard = rzAffectedObject
                     Me.UpdateItem(lzDashboard.ObjectID, BuildListViewItem(lzDashboard))
-                Case ObjectAction.eDelete
+                Case ObjectAction.Delete
                     RemoveItem(rstrObjID)
             End Select
         End If

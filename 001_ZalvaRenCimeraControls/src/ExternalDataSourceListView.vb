@@ -100,11 +100,11 @@ Public Class ExternalDataSourceListView
         ' Delete uses only the ID.
         If rstrObjID.StartsWith("EXT:") Then
             Select Case reAction
-                Case ObjectAction.Add
+                Case ObjectAction.Create
                     Dim rzDataSource As ZalvaRen.Cimera.Common.ExternalDataSource
                     rzDataSource = CType(rzAffectedObject, Common.ExternalDataSource)
                     AddItem(BuildListViewItem(rzDataSource), rzDataSource.ObjectID)
-                Case ObjectAction.Modify
+                Case ObjectAction.Update
                     Dim rzDataSource As ZalvaRen.Cimera.Common.ExternalDataSource
                     Dim rzLVItem As ListViewItem
                     rzDataSource = CType(rzAffectedObject, Common.ExternalDataSource)

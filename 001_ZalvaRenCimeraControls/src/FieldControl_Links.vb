@@ -429,7 +429,7 @@ Public Class FieldControl_Links
         'so for E check to see if present and add if not!
 
         Select Case reAction
-            Case ObjectAction.Add
+            Case ObjectAction.Create
 
 
                 'add links OUT from object which has been created

@@ -97,7 +97,7 @@ Public Class Form_Admin_SelectBKT
         ' selected below.
         mlvwBuckets.UpdateHandler(reAction, rstrObjID, rzAffectedObject)
         If CacheBase.IsBucket(rstrObjID) = True Then
-            If reAction = ObjectAction.Add Then
+            If reAction = ObjectAction.Create Then
                 ' Any added bucket is selected and OK gets focus, so the user can accept it at
                 ' once.
                 mlvwBuckets.SelectBuckets(gzSession.Cache.Buckets.GetBucketsFromBucketIDs(New KeyList(rstrObjID)))

@@ -159,7 +159,7 @@ Public Class Form_Admin_SelectLNK
     If ZalvaRen.Cimera.Common.CacheBase.IsLink(rstrObjID) = True Then
       Select Case reAction
 
-        Case ObjectAction.Add
+        Case ObjectAction.Create
 
           ' Only an added link that passes the same filter is shown and selected; other actions go
           ' to the list unfiltered.

@@ -81,7 +81,7 @@ Public Class Form_Admin_SelectTYP
         ' selected below.
         mlvwItemTypes.UpdateHandler(reAction, rstrObjID, rzAffectedObject)
         If CacheBase.IsItemType(rstrObjID) Then
-            If reAction = Common.ObjectAction.Change Then
+            If reAction = Common.ObjectAction.Update Then
                 Me.mlvwItemTypes.SelectItemTypes(gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(New KeyList(rstrObjID), ItemTypes.eRawOrBuilt.BuiltType))
                 Me.cmdOK.Focus()
             End If

@@ -250,10 +250,10 @@ Public Class Form_Admin_Status
         Select Case meMode
             Case Mode.eAdd, Mode.eClone
                 iRC = gzSession.CreateCacheObject(zStatusAfter, Nothing, zErrorInfo)
-                eAction = ObjectAction.eObjectCreated
+                eAction = ObjectAction.Create
             Case Mode.eUpdate
                 iRC = gzSession.UpdateCacheObject(zStatusAfter, Nothing, zErrorInfo)
-                eAction = ObjectAction.eObjectUpdated
+                eAction = ObjectAction.Update
         End Select
 
         ' Errors are shown whenever RC is above 0, but only iRC above 4 counts as a failed save.

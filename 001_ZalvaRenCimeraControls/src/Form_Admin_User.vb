@@ -495,7 +495,7 @@ Public Class Form_Admin_User
         End If
 
         If meMode = Mode.Update AndAlso Not blnUserChanged Then
-            CascadeObjectUpdate(ObjectAction.eDOAUpdate, zUser.ObjectID, zUser)
+            CascadeObjectUpdate(ObjectAction.Update, zUser.ObjectID, zUser)
         End If
 
         ' Tells Form_Closing that closing needs no unsaved-changes prompt.

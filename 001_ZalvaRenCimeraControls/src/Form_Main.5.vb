@@ -148,12 +148,12 @@ Partial Public Class Form_Main
                 ' A Modify removes the old entry and then re-adds it only if it is still visible.
                 ' An item that lost visibility drops out, and one that kept it is replaced rather
                 ' than listed beside the old one.
-                If reAction = ObjectAction.Delete OrElse reAction = ObjectAction.Modify Then
+                If reAction = ObjectAction.Delete OrElse reAction = ObjectAction.Update Then
                     If mzPublishableItems.Exists(rstrObjID) Then
                         mzPublishableItems.Remove(rstrObjID)
                     End If
                 End If
-                If reAction = ObjectAction.Create OrElse reAction = ObjectAction.Modify Then
+                If reAction = ObjectAction.Create OrElse reAction = ObjectAction.Update Then
                     Dim lzPublishableItem As PublishableItem = rzCimeraObject
                     ' Visibility is checked against the current user and the keys of the workflow
                     ' groups that user belongs to.

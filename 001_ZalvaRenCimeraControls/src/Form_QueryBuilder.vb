@@ -400,7 +400,7 @@ Public Class Form_QueryBuilder
             Call CIQueryEditor.QuerySaved()
             mstrInitialName = lstrName
             ' Tells every registered handler that the query changed.
-            Call CascadeObjectUpdate(ObjectAction.oUpdated, mzQuery.ObjectID, mzQuery)
+            Call CascadeObjectUpdate(ObjectAction.Update, mzQuery.ObjectID, mzQuery)
             MsgBox("Query Saved", MsgBoxStyle.Information)
         Catch ex As Exception
             Call Form_ErrorDisplay.Display(CimeraGUIError.CIG057(ex))
@@ -428,10 +428,10 @@ Public Class Form_QueryBuilder
         If Me.QueryResults.LiveObjects Is Nothing Then Exit Sub
 
         'Ignore super updates (they are only relevent to CIExplorer)
-        If reAction = ObjectAction.oSuperUpdated AndAlso Not CIObject.IsVersion(rstrObjID) Then Exit Sub
+        If reAction = ObjectAction.SuperUpdate AndAlso Not CIObject.IsVersion(rstrObjID) Then Exit Sub
 
         'Refresh so if the changed items display as expected
-        If reAction = ObjectAction.oCreated Then
+        If reAction = ObjectAction.Create Then
             ' New objects cannot be checked against the current results, so the results control
             ' screens them itself.
             Call Me.QueryResults.ScreenedUpdateHandler(reAction, rstrObjID, Nothing)

@@ -509,7 +509,7 @@ Public Class Form_QueryCQL
             mstrInitialCQL = txtCQL.Text.Trim
 
             ' Tells other registered update handlers about the saved query.
-            CascadeObjectUpdate(ObjectAction.Capture, mzQuery.ObjectID, mzQuery)
+            CascadeObjectUpdate(ObjectAction.Update, mzQuery.ObjectID, mzQuery)
 
             MsgBox("Query Saved", MsgBoxStyle.Information)
 
@@ -1348,13 +1348,13 @@ Public Class Form_QueryCQL
 
         End If
 
-        If reAction = ObjectAction.Purge AndAlso CIObject.IsVersion(rstrObjID) = False Then
+        If reAction = ObjectAction.SuperUpdate AndAlso CIObject.IsVersion(rstrObjID) = False Then
 
             Exit Sub
 
         End If
 
-        If reAction = ObjectAction.Stub Then
+        If reAction = ObjectAction.Create Then
 
             QueryResults.ScreenedUpdateHandler(reAction, rstrObjID, Nothing)
 

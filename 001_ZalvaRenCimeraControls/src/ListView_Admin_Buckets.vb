@@ -201,7 +201,7 @@ Public Class ListView_Admin_Buckets
         If CacheBase.IsBucket(rstrObjID) Then
 
             Select Case reAction
-                Case ObjectAction.Add
+                Case ObjectAction.Create
 
                     ' A non-Bucket affected object makes CType throw InvalidCastException.
                     rzBucket = CType(rzAffectedObject, Bucket)

@@ -368,7 +368,7 @@ Public Class ListView_Admin_Groups
         If CacheBase.IsGroup(rstrObjID) Then ' is group
 
             Select Case reAction
-                Case ObjectAction.Add
+                Case ObjectAction.Create
 
                     ' Add and Update cast the affected object to Group. A new row is built the
                     ' same way as in LoadList and keyed by ObjectID.

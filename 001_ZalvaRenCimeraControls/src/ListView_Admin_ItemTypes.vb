@@ -349,11 +349,11 @@ Public Class ListView_Admin_ItemTypes
     ' Notifications for objects that are not item types are ignored.
     If ZalvaRen.Cimera.Common.CacheBase.IsItemType(rstrObjID) Then
       Select Case reAction
-        Case ObjectAction.eAdd
+        Case ObjectAction.Create
           ' The type is read from the session cache, so the cache must already hold the change.
           Dim gzItemType As ItemType = CimeraGlobal.gzSession.Cache.CITypes.Item(rstrObjID)
           AddItem(gzItemType)
-        Case ObjectAction.eUpdate
+        Case ObjectAction.Update
           Dim gzItemType As ItemType = CimeraGlobal.gzSession.Cache.CITypes.Item(rstrObjID)
           UpdateItem(gzItemType)
           ' Descendant rows are rebuilt as well, from their built form, because a change to this
@@ -366,7 +366,7 @@ Public Class ListView_Admin_ItemTypes
               UpdateItem(lzItemType)
             End If
           Next
-        Case ObjectAction.eDelete
+        Case ObjectAction.Delete
           ' Delete needs only the ID; no cache lookup is made.
           MyBase.RemoveItem(rstrObjID)
       End Select

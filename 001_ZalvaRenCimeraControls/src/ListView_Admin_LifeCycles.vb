@@ -196,7 +196,7 @@ Partial Public Class ListView_Admin_LifeCycles
 
       Select Case reAction
 
-        Case ObjectAction.Add
+        Case ObjectAction.Create
           ' Add and Update need rzAffectedObject to be a LifeCycle. Delete uses only rstrObjID.
           Dim oLifeCycle As LifeCycle = CType(rzAffectedObject, LifeCycle)
           AddItem(BuildListViewItem(oLifeCycle), oLifeCycle.ObjectID)

@@ -166,15 +166,15 @@ Public Class ListView_Admin_Roles
             Return
         Else
             Select Case reAction
-                Case Common.ObjectAction.Add
+                Case Common.ObjectAction.Create
                     With DirectCast(rzAffectedObject, Common.Role)
                         AddItem(BuildListViewItem(DirectCast(rzAffectedObject, Common.Role)), .ObjectID)
                     End With
-                Case Common.ObjectAction.Replace
+                Case Common.ObjectAction.Update
                     With DirectCast(rzAffectedObject, Common.Role)
                         UpdateItem(.ObjectID, BuildListViewItem(DirectCast(rzAffectedObject, Common.Role)))
                     End With
-                Case Common.ObjectAction.Remove
+                Case Common.ObjectAction.Delete
                     RemoveItem(rstrObjID)
             End Select
         End If

@@ -152,18 +152,18 @@ Public Class ListView_Admin_Users
         If CacheBase.IsUser(rstrObjID) = True Then
 
             Select Case reAction
-                Case ObjectAction.CreatedAction
+                Case ObjectAction.Create
                     With CType(rzAffectedObject, User)
                         AddItem(BuildListViewItem(CType(CType(rzAffectedObject, User), User)), .ObjectID)
                     End With
 
-                Case ObjectAction.ModifiedAction
+                Case ObjectAction.Update
                     With CType(rzAffectedObject, User)
                         ' 1. Update the row in my listview
                         UpdateItem(.ObjectID, BuildListViewItem(CType(rzAffectedObject, User)))
                     End With
 
-                Case ObjectAction.DeletedAction
+                Case ObjectAction.Delete
                     RemoveItem(rstrObjID)
 
             End Select

@@ -213,18 +213,18 @@ Implements IUpdateHandler
         If CacheBase.IsLink(rstrObjID) Then
 
             Select Case reAction
-                Case ObjectAction.obAdd
+                Case ObjectAction.Create
                     'We need to add the Link item.
                     zLnk = CType(rzAffectedObject, Link)
                     AddItem(BuildListViewItem(rzLink:=zLnk), zLnk.ObjectID)
 
-                Case ObjectAction.obUpdate
+                Case ObjectAction.Update
                     'We need to update the Link item.
                     zLnk = CType(rzAffectedObject, Link)
                     UpdateItem(zLnk.ObjectID, BuildListViewItem(rzLink:=zLnk))
 
                 ' A delete uses only the ID, so rzAffectedObject is not cast here.
-                Case ObjectAction.obDelete
+                Case ObjectAction.Delete
                     'We need to remove the Link item.
                     RemoveItem(rstrObjID)
 

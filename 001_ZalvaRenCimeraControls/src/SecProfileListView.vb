@@ -108,7 +108,7 @@ Public Class SecProfileListView
 
             Select Case reAction
 
-                Case Common.ObjectAction.ADD
+                Case Common.ObjectAction.Create
                     Dim zProfile As ResourceAccessProfile = CType(rzAffectedObject, ResourceAccessProfile)
                     AddItem(BuildListViewItem(zProfile), zProfile.ObjectID)
 

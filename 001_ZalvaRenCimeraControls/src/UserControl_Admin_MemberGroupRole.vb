@@ -249,7 +249,7 @@ Public Class UserControl_Admin_MemberGroupRole
 
         ' Respond to changes to User, Group and Role objects by reloading the control
         If CacheBase.IsUser(rstrObjID) OrElse CacheBase.IsGroup(rstrObjID) OrElse CacheBase.IsRole(rstrObjID) Then
-            If reAction = ObjectAction.Removed Then
+            If reAction = ObjectAction.Delete Then
                 If meMemberType = eMemberType.User Then
                     If CacheBase.IsUser(rstrObjID) Then
                         ' Clearing also empties mstrMemberID, so later events reload nothing until
@@ -265,9 +265,9 @@ Public Class UserControl_Admin_MemberGroupRole
                         Populate(mstrMemberID)
                     End If
                 End If
-            ElseIf reAction = ObjectAction.Updated Then
+            ElseIf reAction = ObjectAction.Update Then
                 Populate(mstrMemberID)
-            ElseIf reAction = ObjectAction.Inserted Then
+            ElseIf reAction = ObjectAction.Create Then
                 If meMemberType = eMemberType.Group Then
                     If CacheBase.IsGroup(rstrObjID) Then
                         ' A newly inserted group becomes the shown member.

@@ -98,7 +98,7 @@ Public Class UserControl_Admin_Role_Summary
             ElseIf reAction = ObjectAction.Create Then
                 ' A newly created role becomes the shown one.
                 Populate(rzAffectedObject.ObjectID)
-            ElseIf reAction = ObjectAction.Modify Then
+            ElseIf reAction = ObjectAction.Update Then
                 ' cached rep may have changed, so just refresh.
                 Populate(mstrRoleID)
 			End If

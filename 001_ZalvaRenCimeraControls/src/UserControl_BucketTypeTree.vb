@@ -206,7 +206,7 @@ Partial Public Class UserControl_BucketTypeTree
                 ' changed, and the loop then ends.
                 If rstrObjID.StartsWith("BKT:") Then
                     If DirectCast(lzBucketNode.Tag, Bucket).ObjectID = rstrObjID Then
-                        If reAction = ObjectAction.Destroy Then
+                        If reAction = ObjectAction.Delete Then
                             'destruction of the bucket
                             lzBucketNode.Remove()
                             ' The method returns right after Remove, so the enumeration never
@@ -262,7 +262,7 @@ Partial Public Class UserControl_BucketTypeTree
                         ' One type can sit under several buckets, so every bucket node is scanned
                         ' and every matching child is updated or removed.
                         If DirectCast(lzTypeNode.Tag, ItemType).ObjectID = rstrObjID Then
-                            If reAction = ObjectAction.Destroy Then
+                            If reAction = ObjectAction.Delete Then
                                 'deletion of the type
                                 lzTypeNode.Remove()
                             Else

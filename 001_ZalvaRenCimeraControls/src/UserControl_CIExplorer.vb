@@ -104,7 +104,7 @@ Public Class UserControl_CiExplorer
 		If mzCIControl Is Nothing Then Return
 		If mzCIControl Is lblNothingSelected Then Return
 
-		If reAction = ObjectAction.DeleteObject Then
+		If reAction = ObjectAction.Delete Then
 			If rstrObjID = mstrLastSelectedType OrElse rstrObjID = mstrLastSelectedBucket Then
 				ShowNothingSelected()
 				Exit Sub
@@ -113,7 +113,7 @@ Public Class UserControl_CiExplorer
 
 		' If an updated bucket no longer allows the shown type, the view falls back to the
 		' placeholder.
-		If reAction = ObjectAction.UpdateObject AndAlso rstrObjID = mstrLastSelectedBucket Then
+		If reAction = ObjectAction.Update AndAlso rstrObjID = mstrLastSelectedBucket Then
 			If Not CType(rzAffectedObject, Bucket).ValidItemTypes.Contains(mstrLastSelectedType) Then
 				ShowNothingSelected()
 				Exit Sub

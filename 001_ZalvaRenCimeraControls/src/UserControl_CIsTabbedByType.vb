@@ -323,10 +323,10 @@ Public Class UserControl_CIsTabbedByType
 
         ' An edit to an object that isn't in the list is treated as an add,
         ' unless the object is a version whose stem is in the list.
-        If reAction = ObjectAction.Edit AndAlso Not mzCIObjects.Exists(rstrObjID) Then
+        If reAction = ObjectAction.Update AndAlso Not mzCIObjects.Exists(rstrObjID) Then
             If Not TypeOf rzAffectedCI Is CIVersion OrElse _
                 Not mzCIObjects.Exists(CType(rzAffectedCI, CIVersion).CIStem) Then
-                reAction = ObjectAction.Add
+                reAction = ObjectAction.Create
             End If
         End If
 
@@ -343,11 +343,11 @@ Public Class UserControl_CIsTabbedByType
                         Me.DeleteTabIfNoLongerNeeded(New TabKey(lzCIObject.ObjType, lzCIObject.CIType))
                     End If
                 End If
-            Case ObjectAction.Add
+            Case ObjectAction.Create
                 ' First check that this is a version and the first version of a stem that we previously only had the stem of
                 If TypeOf rzAffectedCI Is CIVersion AndAlso Not mzCIObjects.Exists(rstrObjID) _
                     AndAlso mzCIObjects.Exists(CType(rzAffectedCI, CIVersion).CIStem) Then
-                    CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Add, rstrObjID, rzAffectedCI)
+                    CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Create, rstrObjID, rzAffectedCI)
                     Exit Sub
                 Else
                     ' Add the item to the list
@@ -367,25 +367,25 @@ Public Class UserControl_CIsTabbedByType
                             Dim lzTab As Infragistics.Win.UltraWinTabControl.UltraTab = Me.TypesTab.SelectedTab
                             If lzTab.Tag Is Nothing Then
                                 ' showing everything, so update this display
-                                CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Add, rstrObjID, rzAffectedCI)
+                                CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Create, rstrObjID, rzAffectedCI)
                             Else
                                 ' if found this tab's key,
                                 Dim lzKey As TabKey = CType(lzTab.Tag, TabKey)
                                 If rzAffectedCI.CIType = lzKey.ItemTypeObjectID AndAlso rzAffectedCI.ObjType = lzKey.CIObjType Then
-                                    CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Add, rstrObjID, rzAffectedCI)
+                                    CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Create, rstrObjID, rzAffectedCI)
                                 End If
                             End If
                         End If
                     Else
                         ' Update the display if control is showing all items
-                        CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Add, rstrObjID, rzAffectedCI)
+                        CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Create, rstrObjID, rzAffectedCI)
                     End If
                 End If
-            Case ObjectAction.Edit
+            Case ObjectAction.Update
                 ' First check that this is a version and the first version of a stem that we previously only had the stem of
                 If TypeOf rzAffectedCI Is CIVersion AndAlso Not mzCIObjects.Exists(rstrObjID) _
                     AndAlso mzCIObjects.Exists(CType(rzAffectedCI, CIVersion).CIStem) Then
-                    CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Edit, rstrObjID, rzAffectedCI)
+                    CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Update, rstrObjID, rzAffectedCI)
                     Exit Sub
                 Else
                     ' Update the item
@@ -395,18 +395,18 @@ Public Class UserControl_CIsTabbedByType
                     ' This branches on the category, not on IsUsingTabs, so a Common-category list
                     ' forwards every edit unfiltered.
                     If mzTypeCategory = CategoryType.Common Then
-                        CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Edit, rstrObjID, rzAffectedCI)
+                        CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Update, rstrObjID, rzAffectedCI)
                     Else
                         ' Find the selected tab
                         Dim lzTab As Infragistics.Win.UltraWinTabControl.UltraTab = Me.TypesTab.SelectedTab
                         If lzTab.Tag Is Nothing Then
                             ' showing everything, so update this display
-                            CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Edit, rstrObjID, rzAffectedCI)
+                            CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Update, rstrObjID, rzAffectedCI)
                         Else
                             ' if found this tab's key, 
                             Dim lzKey As TabKey = CType(lzTab.Tag, TabKey)
                             If rzAffectedCI.CIType = lzKey.ItemTypeObjectID AndAlso rzAffectedCI.ObjType = lzKey.CIObjType Then
-                                CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Edit, rstrObjID, rzAffectedCI)
+                                CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Update, rstrObjID, rzAffectedCI)
                             End If
                         End If
                     End If

@@ -218,12 +218,12 @@ Public Class UserControl_ShortcutBar : Implements IUpdateHandler
     ''' </summary>
     Public Sub UpdateHandler(reAction As Common.ObjectAction, rstrObjID As String, rzAffectedObject As Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
         If rstrObjID.IsCimeraObjectType(Common.CimeraObjectType.Query) OrElse rstrObjID.IsCimeraObjectType(Common.CimeraObjectType.Dashboard) Then
-            If reAction = Common.ObjectAction.Deleted OrElse reAction = Common.ObjectAction.Updated Then
+            If reAction = Common.ObjectAction.Delete OrElse reAction = Common.ObjectAction.Update Then
                 'if it has changed (it is about to be deleted or it has been updated, remove it from the explorer bar)
                 Call Remove(rstrObjID)
             End If
 
-            If reAction = Common.ObjectAction.Created OrElse reAction = Common.ObjectAction.Updated Then
+            If reAction = Common.ObjectAction.Create OrElse reAction = Common.ObjectAction.Update Then
                 'if it is about to be created or it already exists and has been updated, add it to the bar
                 Dim lPublishableItem As Common.PublishableItem = rzAffectedObject
                 ' Re-added only if the current user may see it, so an update that hides it just

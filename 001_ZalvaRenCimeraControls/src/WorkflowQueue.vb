@@ -185,7 +185,7 @@ Public Class WorkflowQueue
         Dim lblnObjectNowBelongs As Boolean = False
 
         ' A deletion never qualifies, so it only removes the item if it is shown.
-        If reAction <> CimeraCommon.ObjectAction.eDeletion Then
+        If reAction <> CimeraCommon.ObjectAction.Delete Then
             'Check if the status is a Workflow status
             Dim lzCI As CIObject = CType(rzAffectedObject, CIObject)
             If lzCI.Fields.Exists("FLD:O$CISTATUS") Then
@@ -232,13 +232,13 @@ Public Class WorkflowQueue
         ' is ignored.
         If lblnObjectIsCurrentlyInScreen Then
             If lblnObjectNowBelongs Then
-                Me.QueueResults.ScreenedUpdateHandler(CimeraCommon.ObjectAction.eModification, rstrObjID, CType(rzAffectedObject, CIObject))
+                Me.QueueResults.ScreenedUpdateHandler(CimeraCommon.ObjectAction.Update, rstrObjID, CType(rzAffectedObject, CIObject))
             Else
-                Me.QueueResults.ScreenedUpdateHandler(CimeraCommon.ObjectAction.eDeletion, rstrObjID, CType(rzAffectedObject, CIObject))
+                Me.QueueResults.ScreenedUpdateHandler(CimeraCommon.ObjectAction.Delete, rstrObjID, CType(rzAffectedObject, CIObject))
             End If
         Else
             If lblnObjectNowBelongs Then
-                Me.QueueResults.ScreenedUpdateHandler(CimeraCommon.ObjectAction.eAddition, rstrObjID, CType(rzAffectedObject, CIObject))
+                Me.QueueResults.ScreenedUpdateHandler(CimeraCommon.ObjectAction.Create, rstrObjID, CType(rzAffectedObject, CIObject))
             End If
         End If
 

@@ -221,7 +221,7 @@ Public Class listview_admin_ItemIntegrityErrors
 
             Select Case reAction
 
-                Case Common.ObjectAction.Add
+                Case Common.ObjectAction.Create
 
                     ' Error rows come only from Load, so an added item gets no row until the
                     ' next Load.

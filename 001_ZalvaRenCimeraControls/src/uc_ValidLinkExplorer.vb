@@ -130,7 +130,7 @@ Public Class uc_ValidLinkExplorer
         Select Case rstrObjID.GetCimeraObjectTypeFromObjectId
             Case CimeraObjectType.CimeraItemType
                 Select Case reAction
-                    Case ObjectAction.Add
+                    Case ObjectAction.Create
                         Dim lItemType As ItemType = rzCimeraObject
                         Dim lItemTypeKey As New ItemTypeKey(lItemType.ObjectID, False) ' Base Itemtype
                         cboItemTypes.Items.Add(lItemTypeKey, lItemType.Name)

@@ -825,13 +825,13 @@ Public Class uc_ValidLinkExplorerCanvas
 				Draw(mItemTypeKey)
 			Case CimeraObjectType.ValidLink
 				Select Case reAction
-					Case ObjectAction.Added
+					Case ObjectAction.Create
 						Dim zValidLink As ValidLink = rzCimeraObject
 						' Only a new rule naming the current type on either side can add a box.
 						If zValidLink.GetAllTypeKeysParts1And2.Contains(mItemTypeKey) Then
 							Draw(mItemTypeKey)
 						End If
-					Case ObjectAction.Changed
+					Case ObjectAction.Update
 						' Every connector Tag holds a ValidLink, set in Draw.
 						For Each zLineWithText As LineWithText In mValidLinkConnectors
 							Dim zValidLink As ValidLink = zLineWithText.Tag
@@ -849,7 +849,7 @@ Public Class uc_ValidLinkExplorerCanvas
 							Draw(mItemTypeKey)
 						End If
 
-					Case ObjectAction.Removed
+					Case ObjectAction.Delete
 						For Each zLineWithText As LineWithText In mValidLinkConnectors
 							Dim zValidLink As ValidLink = zLineWithText.Tag
 							If zValidLink.ObjectID = rstrObjID Then
