@@ -5,7 +5,7 @@ Imports ZalvaRen.Cimera.Common
 ''' and override records. The own collections are what gets edited and exported.
 ''' </summary>
 Public Class FieldsAndFormItems
-  Public ObjectType As ge_BasicObjectType = ge_BasicObjectType.ge_OBJECTTYPE_FIELD
+  Public ObjectType As ge_BasicObjectType = ge_BasicObjectType.CIObject
   Public ObjectId As String      'This will be something like TYP:xxxx, SUB:xxxx, VRS: etc.
   Public InheritedFieldDefs As New ZalvaRen.Cimera.Common.FieldDefCollection
   Public FieldDefs As New ZalvaRen.Cimera.Common.FieldDefCollection
@@ -45,7 +45,7 @@ Public Class FieldsAndFormItems
     If rVersionFields = True Then
       ' Version objects draw on the CIV collections of parents and child; all other item types use
       ' the CI collections.
-      Me.ObjectType = ge_BasicObjectType.ge_OBJECTTYPE_FIELD_VER
+      Me.ObjectType = ge_BasicObjectType.CIVersion
     End If
     ' Order matters. Parents are loaded first and the child second, and override checking runs
     ' last so it sees the child's own rules, sections and items. Checking earlier would add
@@ -60,7 +60,7 @@ Public Class FieldsAndFormItems
   ''' <param name="rLink"></param>
   ''' <remarks></remarks>
   Public Sub New(ByVal rLink As Link)
-    Me.ObjectType = CType(ge_BasicObjectType.ge_OBJECTTYPE_FIELD_LNK, ge_BasicObjectType)
+    Me.ObjectType = CType(ge_BasicObjectType.RelationshipType, ge_BasicObjectType)
     Me.ObjectId = rLink.ObjectID
     'If the Link is not the root LNK:$ROOT then initialize the InheritedFields with all of the Root fields, Rules, Sections and FDIs (copy from this.
     If rLink.ObjectID <> "LNK:$ROOT" Then
@@ -90,7 +90,7 @@ Public Class FieldsAndFormItems
   ''' <param name="rRawChildItemType">Item Type to copy item/version items from</param>
   ''' <remarks></remarks>
   Private Sub AddChildItem(ByVal rRawChildItemType As ItemType)
-    If Me.ObjectType = ge_BasicObjectType.ge_OBJECTTYPE_FIELD_VER Then
+    If Me.ObjectType = ge_BasicObjectType.CIVersion Then
       AddChild(rRawChildItemType.CIVFields, rRawChildItemType.CIVFieldRules, rRawChildItemType.CIVSections, rRawChildItemType.CIVDisplayItems)
     Else
       AddChild(rRawChildItemType.CIFields, rRawChildItemType.CIFieldRules, rRawChildItemType.CISections, rRawChildItemType.CIDisplayItems)
@@ -157,7 +157,7 @@ Public Class FieldsAndFormItems
     'Add ContainerTypeIds and the SupplementalTypeIds to an array
     If rContainerTypeId = "" Then
       If Me.ObjectId <> "TYP:$ROOT" Then
-        If Me.ObjectType = ge_BasicObjectType.ge_OBJECTTYPE_FIELD_VER Then
+        If Me.ObjectType = ge_BasicObjectType.CIVersion Then
           rTypesToInspect.Insert(0, "TYP:$VER")
         Else
           rTypesToInspect.Insert(0, "TYP:$NONVER")
@@ -171,7 +171,7 @@ Public Class FieldsAndFormItems
     ' When no merged type comes back, the inherited collections keep whatever they held before:
     ' empty for a new object, the previous parents' entries when called from SetParents.
     If rMergedType IsNot Nothing Then
-      If Me.ObjectType = ge_BasicObjectType.ge_OBJECTTYPE_FIELD_VER Then
+      If Me.ObjectType = ge_BasicObjectType.CIVersion Then
         Me.InheritedFieldDefs = rMergedType.CIVFields.Clone
         Me.InheritedFieldRules = rMergedType.CIVFieldRules.Clone
         Me.InheritedSections = rMergedType.CIVSections.Clone

@@ -295,13 +295,13 @@ Public Class Form_ImportLinks
             ' Ver1 only exists in the result when GetBasicObjectType1 returned VersionType while
             ' the SQL was built, so this test must stay identical to the one in
             ' GetConnectionStringAndSQL or reading the column throws.
-            If GetBasicObjectType1() = ge_BasicObjectType.VersionType Then
+            If GetBasicObjectType1() = ge_BasicObjectType.CIVersion Then
                 ' The hyphen is added even when the version cell is null, giving e.g. "Server-",
                 ' which matches no version and is listed as not found.
                 strCIName1 = strCIName1 & "-"
                 If Not IsDBNull(drRow.Item(mcstrVer1)) Then strCIName1 = strCIName1 & drRow.Item(mcstrVer1)
             End If
-            If GetBasicObjectType2() = ge_BasicObjectType.VersionType Then
+            If GetBasicObjectType2() = ge_BasicObjectType.CIVersion Then
                 strCIName2 = strCIName2 & "-"
                 If Not IsDBNull(drRow.Item(mcstrVer2)) Then strCIName2 = strCIName2 & drRow.Item(mcstrVer2)
             End If
@@ -381,9 +381,9 @@ Public Class Form_ImportLinks
 
         ' For versions the stem names are fetched first, through a StemType call, so each version
         ' can be keyed by its stem's name rather than by its stem reference.
-        If reBasicObjectType = ge_BasicObjectType.VersionType Then
+        If reBasicObjectType = ge_BasicObjectType.CIVersion Then
             'Get a collection of all the Item Type 1 - CINames keyed on Object ID
-            intRC = GetAllItemsOfType(rstrItemTypeID, ge_BasicObjectType.StemType, zCINamesCKeyedOnObjID1, Nothing, rzErr)
+            intRC = GetAllItemsOfType(rstrItemTypeID, ge_BasicObjectType.CIObject, zCINamesCKeyedOnObjID1, Nothing, rzErr)
             'Note: “CI/VL already exists — the activity being imported already exists in Cimera. Ignore.” should be OK rather prevent procedure from running
             If intRC > 4 Then
                 Return intRC
@@ -394,7 +394,7 @@ Public Class Form_ImportLinks
         'Collect every Item that is of the Item Type specified
         Dim zCondition As New QueryCondition("FLD:O$CITYPE", QueryCondition.QueryOperator.eEqualTo, rstrItemTypeID)
         Dim zQuery As CIQuery = Nothing
-        If reBasicObjectType = ge_BasicObjectType.StemType Then
+        If reBasicObjectType = ge_BasicObjectType.CIObject Then
             ' Stems are fetched with all properties; versions need only IDs and names plus the
             ' stem reference used to compose their key.
             zQuery = New CIQuery(CIObject.CIObjectType.CIStemObject, ge_CIDetail.eAllProperties, ge_CIDetail.eNone, ge_CIDetail.eNone, zCondition, False, False, Nothing, False)
@@ -414,7 +414,7 @@ Public Class Form_ImportLinks
         rzObjIDsKeyedOnCIName = New KeyedCollection
 
         For Each zLiveObject As LiveObject In zColl
-            If reBasicObjectType = ge_BasicObjectType.StemType Then
+            If reBasicObjectType = ge_BasicObjectType.CIObject Then
                 Dim rzCIStem As CIStem = zLiveObject
                 rzCINamesKeyedOnObjID.Add(rzCIStem.CIName, rzCIStem.ObjectID)
                 rzObjIDsKeyedOnCIName.Add(rzCIStem.ObjectID, rzCIStem.CIName)
@@ -592,11 +592,11 @@ Public Class Form_ImportLinks
         ' Name and Ver for both items and worksheet Sheet2 this builds: SELECT Name as [Item1] ,
         ' Ver as [Ver1] , Name as [Item2] , Ver as [Ver2] FROM [Sheet2$].
         Dim strSQL As String = "SELECT " & txtCI1.Text & " as [Item1] "
-        If GetBasicObjectType1() = ge_BasicObjectType.VersionType Then
+        If GetBasicObjectType1() = ge_BasicObjectType.CIVersion Then
             strSQL = strSQL & " , " & txtVersion1.Text & " as [Ver1]"
         End If
         strSQL = strSQL & " , " & txtCI2.Text & " as [Item2] "
-        If GetBasicObjectType2() = ge_BasicObjectType.VersionType Then
+        If GetBasicObjectType2() = ge_BasicObjectType.CIVersion Then
             strSQL = strSQL & " , " & txtVersion2.Text & " as [Ver2]"
         End If
         ' Excel worksheets are addressed as tables by appending "$" to the sheet name.
@@ -696,16 +696,16 @@ Public Class Form_ImportLinks
         ' VersionType needs both a versionable Item Type and a checked Version box; it decides the
         ' SQL columns, how names are composed and which items are fetched.
         If GetItemType1.IsVersionable AndAlso chkVersion1.CheckState = CheckState.Checked Then
-            Return ge_BasicObjectType.VersionType
+            Return ge_BasicObjectType.CIVersion
         Else
-            Return ge_BasicObjectType.StemType
+            Return ge_BasicObjectType.CIObject
         End If
     End Function
     Private Function GetBasicObjectType2() As ge_BasicObjectType
         If GetItemType2.IsVersionable AndAlso chkVersion2.CheckState = CheckState.Checked Then
-            Return ge_BasicObjectType.VersionType
+            Return ge_BasicObjectType.CIVersion
         Else
-            Return ge_BasicObjectType.StemType
+            Return ge_BasicObjectType.CIObject
         End If
     End Function
 

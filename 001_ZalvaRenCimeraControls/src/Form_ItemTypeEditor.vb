@@ -166,7 +166,7 @@ Public Class Form_ItemTypeEditor
         'is referenced. If not then add a default FDI so that it it shown in the Form Layouter.
         'Do the same for each Field.
 
-        Dim zv As KeyList = CimeraGlobal.gzSession.Cache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes(rItemType.ObjectID, ge_BasicObjectType.Item, CimeraGlobal.gzSession.Cache, False)
+        Dim zv As KeyList = CimeraGlobal.gzSession.Cache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes(rItemType.ObjectID, ge_BasicObjectType.CIObject, CimeraGlobal.gzSession.Cache, False)
 
         ' Valid link keys are used as display item ids, so links and fields share one key space in
         ' CIDisplayItems.
@@ -184,7 +184,7 @@ Public Class Form_ItemTypeEditor
 
         If rItemType.IsVersionable Then
 
-            zv = CimeraGlobal.gzSession.Cache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes(rItemType.ObjectID, ge_BasicObjectType.Version, CimeraGlobal.gzSession.Cache, False)
+            zv = CimeraGlobal.gzSession.Cache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes(rItemType.ObjectID, ge_BasicObjectType.CIVersion, CimeraGlobal.gzSession.Cache, False)
 
             For Each strVLK As String In zv
                 If Not rItemType.CIVDisplayItems.Exists(strVLK) Then

@@ -862,12 +862,12 @@ Public Class Form_Query
                 ' Part 1 matches use the forward text and list the Part 2 types. Part 2 matches
                 ' use the backward text and list the Part 1 types, except for OneToN_OnePart1
                 ' links.
-                If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.Item).Contains(zParentIDs) Then
+                If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.CIObject).Contains(zParentIDs) Then
                     strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).ForwardText
                     objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part2).ToString)
                 End If
                 If objValidLink.Type <> ValidLink.LinkType.OneToN_OnePart1 AndAlso _
-                objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.Item).Contains(zParentIDs) Then
+                objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.CIObject).Contains(zParentIDs) Then
                     strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).BackwardText
                     objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part1).ToString)
                 End If
@@ -901,12 +901,12 @@ Public Class Form_Query
                 objStrings.Clear()
                 For Each objValidLink As ValidLink In gzSession.Cache.ValidLinks
                     Dim strLinkText As String = ""
-                    If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.ItemVersion).Contains(zParentIDs) Then
+                    If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.CIVersion).Contains(zParentIDs) Then
                         strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).ForwardText
                         objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part2).ToString)
                     End If
                     If objValidLink.Type <> ValidLink.LinkType.OneToN_OnePart1 AndAlso _
-                    objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.ItemVersion).Contains(zParentIDs) Then
+                    objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.CIVersion).Contains(zParentIDs) Then
                         strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).BackwardText
                         objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part1).ToString)
                     End If

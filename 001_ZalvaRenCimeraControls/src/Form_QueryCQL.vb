@@ -691,14 +691,14 @@ Public Class Form_QueryCQL
         Dim lzLinkInfo As New Strings
         For Each lzVl As ValidLink In gzSession.Cache.ValidLinks
 
-            If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.Item).Contains(llstrAllTypeIDs) Then
+            If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIObject).Contains(llstrAllTypeIDs) Then
 
                 Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).ForwardText
                 lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part2).ToString)
 
             End If
 
-            If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.Item).Contains(llstrAllTypeIDs) Then
+            If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIObject).Contains(llstrAllTypeIDs) Then
 
                 Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).BackwardText
                 lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part1).ToString)
@@ -751,14 +751,14 @@ Public Class Form_QueryCQL
             lzLinkInfo = New Strings
             For Each lzVl As ValidLink In gzSession.Cache.ValidLinks
 
-                If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.Version).Contains(llstrAllTypeIDs) Then
+                If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIVersion).Contains(llstrAllTypeIDs) Then
 
                     Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).ForwardText
                     lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part2).ToString)
 
                 End If
 
-                If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.Version).Contains(llstrAllTypeIDs) Then
+                If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIVersion).Contains(llstrAllTypeIDs) Then
 
                     Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).BackwardText
                     lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part1).ToString)

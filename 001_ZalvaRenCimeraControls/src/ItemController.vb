@@ -93,7 +93,7 @@ Public Class ItemController
 
             mDisplayItems = mItemType.CIDisplayItems
             ' Links are valid when they reference this item type or any of its ancestors.
-            mValidLinkKeys = gzSession.Cache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes(gzSession.Cache.CITypes.GetAncestors(mItemType.ObjectID), Common.ge_BasicObjectType.CI, gzSession.Cache, False)
+            mValidLinkKeys = gzSession.Cache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes(gzSession.Cache.CITypes.GetAncestors(mItemType.ObjectID), Common.ge_BasicObjectType.CIObject, gzSession.Cache, False)
 
         Else
             mCIType = Common.CIObject.CIObjectType.Version

@@ -34,9 +34,9 @@ Public Class PropertyManager_Field
             Dim lDefinedOn As String = ""
             ' Any object type other than ItemType and ItemTypeVersion is looked up as a link.
             Select Case rInfo.ObjectType
-                Case ge_BasicObjectType.ItemType
+                Case ge_BasicObjectType.CIObject
                     lDefinedOn = CimeraGlobal.gzSession.Cache.CITypes.GetItemTypeUsingFieldDefId(mField.ID, Nothing).Name
-                Case ge_BasicObjectType.ItemTypeVersion
+                Case ge_BasicObjectType.CIVersion
                     lDefinedOn = CimeraGlobal.gzSession.Cache.CITypes.GetItemTypeVersionUsingFieldDefId(mField.ID, Nothing).Name
                 Case Else
                     lDefinedOn = CimeraGlobal.gzSession.Cache.Links.GetLinkUsingFieldDefId(mField.ID, Nothing).Name

@@ -126,7 +126,7 @@ Public Class UserControl_ItemDisplayStandard
     If rzCI.ObjType = CIObject.CIObjectType.RelationshipInstance Then
       zReportOther = gzSession.Cache.CITypes(rzCI.CIType).GetTYP_VLK_Pairs_WithControlFormatSetting(ge_BasicObjectType.RelationshipType, FormDisplayItem.ControlFormatSettings_ValidLink.ReportOther)
     Else
-      zReportOther = gzSession.Cache.CITypes(rzCI.CIType).GetTYP_VLK_Pairs_WithControlFormatSetting(ge_BasicObjectType.CIType, FormDisplayItem.ControlFormatSettings_ValidLink.ReportOther)
+      zReportOther = gzSession.Cache.CITypes(rzCI.CIType).GetTYP_VLK_Pairs_WithControlFormatSetting(ge_BasicObjectType.CIObject, FormDisplayItem.ControlFormatSettings_ValidLink.ReportOther)
     End If
 
     Dim zOtherCIIDs As New KeyList
