@@ -1,0 +1,15 @@
+''' <summary>
+''' The gap between sections within a form area of the layout editor. A dragged item can be dropped on it, and
+''' it is highlighted while the item is over it.
+''' </summary>
+Public Class uc_SeparatorSection
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Public Sub SetDropHighlight(ByVal rblnHighlight As Boolean)
+        BackColor = If(rblnHighlight, Color.Red, Color.Transparent)
+    End Sub
+
+End Class
