@@ -26,6 +26,12 @@ Public Class UserControl_QueryResults
     Private mzItemType As ItemType
     Private mblnVersions As Boolean
     Private mdtResults As DataTable
+    ''' <summary>
+    ''' The results the chart is still to be drawn from: items (mzChartItems) or a table; the chart
+    ''' is drawn when it is first shown.
+    ''' </summary>
+    Private mblnChartPending As Boolean
+    Private mzChartItems As LiveObjects
     Private WithEvents mzUltraGrid As UltraGrid
 
     Public Sub New()
@@ -117,6 +123,23 @@ Public Class UserControl_QueryResults
         ucGrid.Visible = Not lblnChart
         cmdGridView.Checked = Not lblnChart
         cmdChartView.Checked = lblnChart
+        If lblnChart AndAlso mblnChartPending Then
+            mblnChartPending = False
+            If mzChartItems IsNot Nothing Then
+                ResultsChart.LoadData(mzChartItems, ResultsChart.GetConfig)
+            ElseIf mdtResults IsNot Nothing Then
+                ResultsChart.LoadData(mdtResults, ResultsChart.GetConfig)
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Marks the chart to be drawn from new results, at once when it is the view shown.
+    ''' </summary>
+    Private Sub SetChartData(ByVal rzItems As LiveObjects)
+        mzChartItems = rzItems
+        mblnChartPending = True
+        If meCurrentView = UserQuery.ViewType.Chart Then ShowCurrentView()
     End Sub
 
     Private Sub cmdGridView_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdGridView.Click
@@ -130,6 +153,8 @@ Public Class UserControl_QueryResults
     Public Sub Clear()
         mdtResults = Nothing
         mzItemType = Nothing
+        mzChartItems = Nothing
+        mblnChartPending = False
         mstrResolvedQueryString = ""
         ucGrid.UltraGrid.DataSource = Nothing
         lblCount.Text = ""
@@ -243,7 +268,7 @@ Public Class UserControl_QueryResults
 
             ShowTable(BuildItemTable(lzCIs))
             ResultsChart.CIQuery = rzCIQuery
-            ResultsChart.LoadData(lzCIs, ResultsChart.GetConfig)
+            SetChartData(lzCIs)
             Return lintRC
         Finally
             SetCursorNotBusy()
@@ -277,7 +302,7 @@ Public Class UserControl_QueryResults
             Dim ldtTable As DataTable = If(lzResults Is Nothing OrElse lzResults.Tables.Count = 0, New DataTable, lzResults.Tables(0))
             ShowTable(ldtTable)
             ResultsChart.CIQuery = Nothing
-            ResultsChart.LoadData(ldtTable, ResultsChart.GetConfig)
+            SetChartData(Nothing)
             Return lintRC
         Finally
             SetCursorNotBusy()
