@@ -187,22 +187,22 @@ Public Class BucketTypeTree
     End Sub
     Public Shadows Property ContextMenu() As CimeraTreeViewContextMenu
         Get
-            Return tvwBucketsTypes.ContextMenu
+            Return tvwBucketsTypes.ContextMenuStrip
         End Get
         Set(ByVal Value As CimeraTreeViewContextMenu)
             ' The handler is removed from the tree's current menu before it is replaced, because
             ' Me.ContextMenu reads that menu.
             If Value Is Nothing Then
                 If Me.ContextMenu IsNot Nothing Then
-                    RemoveHandler Me.ContextMenu.Popup, AddressOf ContextMenuPopup
+                    RemoveHandler Me.ContextMenu.Opening, AddressOf ContextMenuPopup
                 End If
             Else
-                AddHandler Value.Popup, AddressOf ContextMenuPopup
+                AddHandler Value.Opening, AddressOf ContextMenuPopup
             End If
-            tvwBucketsTypes.ContextMenu = Value
+            tvwBucketsTypes.ContextMenuStrip = Value
         End Set
     End Property
-    Private Sub ContextMenuPopup(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ContextMenuPopup(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Dim zPoint_Mouse As Point
         Dim zNode As Infragistics.Win.UltraWinTree.UltraTreeNode
 
@@ -247,7 +247,7 @@ Public Class BucketTypeTree
 
         ' Only bucket additions change the tree. A new type shows up only when a bucket that lists
         ' it is added or changed.
-        If reAction = ObjectAction.Add Then
+        If reAction = ObjectAction.Create Then
             If rstrObjID.StartsWith("BKT:") Then
                 ' adding bucket, let's see if we need to put it on the screen.
                 If (Not mblnFiltered) OrElse (mzSelectedBucketObjIDs.Contains(rstrObjID)) Then

@@ -453,11 +453,6 @@ Partial Public Class Form_Admin_FieldDef
         Return txtComments.Text.Trim(" "c)
     End Function
 
-    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Close()
-        Me.Dispose()
-    End Sub
-
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim rzFieldDef As FieldDef
         Dim rblnError As Boolean
@@ -945,7 +940,7 @@ Partial Public Class Form_Admin_FieldDef
     ''' This form registers itself in gzUpdateHandlers during Initialise. Notifications arrive here
     ''' but are ignored.
     ''' </summary>
-    Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As ZalvaRen.Cimera.Common.CimeraObject) Implements ZalvaRen.Cimera.Common.IUpdateHandler.UpdateHandler
+    Public Sub UpdateHandler(ByVal reAction As ZalvaRen.Cimera.Common.ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As ZalvaRen.Cimera.Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
 
         ' this window doesn't actually respond to changes in the FieldDef
     End Sub

@@ -509,7 +509,7 @@ Public Class Form_QueryCQL
             mstrInitialCQL = txtCQL.Text.Trim
 
             ' Tells other registered update handlers about the saved query.
-            CascadeObjectUpdate(ObjectAction.Capture, mzQuery.ObjectID, mzQuery)
+            CascadeObjectUpdate(ObjectAction.Update, mzQuery.ObjectID, mzQuery)
 
             MsgBox("Query Saved", MsgBoxStyle.Information)
 
@@ -691,14 +691,14 @@ Public Class Form_QueryCQL
         Dim lzLinkInfo As New Strings
         For Each lzVl As ValidLink In gzSession.Cache.ValidLinks
 
-            If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.Item).Contains(llstrAllTypeIDs) Then
+            If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIObject).Contains(llstrAllTypeIDs) Then
 
                 Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).ForwardText
                 lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part2).ToString)
 
             End If
 
-            If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.Item).Contains(llstrAllTypeIDs) Then
+            If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIObject).Contains(llstrAllTypeIDs) Then
 
                 Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).BackwardText
                 lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part1).ToString)
@@ -751,14 +751,14 @@ Public Class Form_QueryCQL
             lzLinkInfo = New Strings
             For Each lzVl As ValidLink In gzSession.Cache.ValidLinks
 
-                If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.Version).Contains(llstrAllTypeIDs) Then
+                If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIVersion).Contains(llstrAllTypeIDs) Then
 
                     Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).ForwardText
                     lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part2).ToString)
 
                 End If
 
-                If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.Version).Contains(llstrAllTypeIDs) Then
+                If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIVersion).Contains(llstrAllTypeIDs) Then
 
                     Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).BackwardText
                     lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part1).ToString)
@@ -1334,7 +1334,7 @@ Public Class Form_QueryCQL
     ''' on only for versions. A Stub is always passed, with no object. Other actions are passed when
     ''' the item is in the results, or when it is a version whose stem item is.
     ''' </summary>
-    Public Sub UpdateHandler(ByVal reAction As Common.ObjectAction, ByVal rstrObjID As String, ByVal rzCimeraObject As Common.CimeraObject) Implements Common.IUpdateHandler.UpdateHandler
+    Public Sub UpdateHandler(ByVal reAction As Common.ObjectAction, ByVal rstrObjID As String, ByVal rzCimeraObject As Common.CimeraObject) Implements IUpdateHandler.UpdateHandler
 
         If CIObject.IsCI(rstrObjID) = False Then
 
@@ -1348,13 +1348,13 @@ Public Class Form_QueryCQL
 
         End If
 
-        If reAction = ObjectAction.Purge AndAlso CIObject.IsVersion(rstrObjID) = False Then
+        If reAction = ObjectAction.SuperUpdate AndAlso CIObject.IsVersion(rstrObjID) = False Then
 
             Exit Sub
 
         End If
 
-        If reAction = ObjectAction.Stub Then
+        If reAction = ObjectAction.Create Then
 
             QueryResults.ScreenedUpdateHandler(reAction, rstrObjID, Nothing)
 
