@@ -24,6 +24,7 @@ Public Class ServerTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mzServer.Stop(New ErrorInfo)
+        CimeraServerSettings.ServerDir = Nothing
         Directory.Delete(mstrDir, True)
     End Sub
 
@@ -93,6 +94,16 @@ Public Class ServerTests
         Dim lzUnknown As New ErrorInfo
         Assert.Null(Logon("NOBODY", "admin", lzUnknown))
         Assert.Equal("CIS041E", lzUnknown.Errors(0).MessageID)
+
+        ' The Windows account logs on as the Cimera user of the same userid, with the key SSPI.
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzWindowsUser As New User("", Environment.UserName.ToUpper, "", "", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Update(lzAdmin, New ServerRequest_CreateUser(lzWindowsUser, New MemberPrivileges, "unused", lzAdmin.SessionKey), lzErr)
+        Dim lstrSessionID As String = "", lzDb As CimeraDb = Nothing, lzUser As User = Nothing, lzPrivs As MemberPrivileges = Nothing
+        Dim lzRead As ReadPermittedBucketsAndItemTypes = Nothing, lzStatus As CimeraStatus = Nothing
+        Assert.Equal(RC_OK, mzServer.Security_LogonAuthenticatedUser("CIMERA", lstrSessionID, lzDb, lzUser, lzPrivs, lzRead, lzStatus, lzErr))
+        Assert.Equal(Environment.UserName.ToUpper, lzUser.Userid)
+        Assert.Equal(RC_OK, Query(New SecurityToken(lstrSessionID, "SSPI"), New ServerRequest_GetSecProfiles, lzErr))
     End Sub
 
     <Fact>
@@ -135,6 +146,7 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
         Assert.Equal(2, lzHistory.Results.Count)
         Dim lzChange As FieldAction = lzHistory.Results(2).Actions(0).FieldActions(0)
+        Assert.Equal("Name", lzChange.FieldName)
         Assert.Equal("alpha", lzChange.OldValue)
         Assert.Equal("beta", lzChange.NewValue)
 
@@ -182,9 +194,10 @@ Public Class ServerTests
         lzHost.LinkSets(lzKey).CILinks.Add(New CILink("", ge_CILinkDetail.Standard, lzKey, lzHost.ObjectID, lzDisk.ObjectID, "", ""))
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzHost), lzErr))
 
-        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full)
+        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full, True)
         Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr))
         Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
+        Assert.True(lzRead.LinkedItems.Exists(lzHost.ObjectID))
 
         Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_SECONDARYOBJID2, QueryCondition.QueryOperator.Equals, lzDisk.ObjectID)))
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
@@ -286,6 +299,32 @@ Public Class ServerTests
             Assert.Equal("hello", New StreamReader(lzFile.FileByteStream).ReadToEnd)
         End Using
         Assert.Throws(Of UnauthorizedAccessException)(Function() New FileDownloadServer().DownloadFile(New DownloadRequest(Path.Combine(mstrDir, "CimeraDB.config"))))
+    End Sub
+
+    ''' <summary>
+    ''' A database of CimeraDB.config that cannot be served (here the installer's Access form) is
+    ''' a warning; the others are served.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseThatCannotStartIsLeftOutWithAWarning()
+        mzServer.Stop(New ErrorInfo)
+        CimeraServerSettings.ServerDir = Path.Combine(mstrDir, "second")
+        Directory.CreateDirectory(CimeraServerSettings.ServerDir)
+        File.WriteAllText(CimeraServerSettings.ConfigFilePath, "<Databases>" &
+            "<Database ID=""OLD"" DBType=""JET"" ConnectionType=""OLEDB"" ConnectionString=""Provider=Microsoft.Jet.OLEDB.4.0; Data Source=old.mdb"" ItemLibrary=""old"" />" &
+            "<Database ID=""NEW"" DBType=""SQLite"" ConnectionString=""Data Source=new.db"" ItemLibrary=""library"" /></Databases>")
+        Dim lzServer As New UpdateServer(True, False)
+        Dim lzErr As New ErrorInfo
+        Try
+            Assert.Equal(RC_WARNING, lzServer.Start(lzErr))
+            Assert.Equal("CIS010W", lzErr.Errors(0).MessageID)
+            Dim lzDbs As CimeraDbCollection = Nothing
+            lzServer.GetDBList(lzDbs, "", lzErr)
+            Assert.Equal(1, lzDbs.Count)
+            Assert.NotNull(lzDbs.Find("NEW"))
+        Finally
+            lzServer.Stop(lzErr)
+        End Try
     End Sub
 
     Private Class VetoExits
