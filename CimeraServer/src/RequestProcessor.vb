@@ -17,6 +17,7 @@ Partial Public Class RequestProcessor
     Private mzObjectBucket As LiveObjects
     Private mzReadPermitted As ReadPermittedBucketsAndItemTypes
     Private mblnUpdateServer As Boolean
+    Private mzItemTypes As ItemTypes
 #End Region
 
     Public Sub New(ByVal rzSession As ServerSession)
@@ -74,7 +75,8 @@ Partial Public Class RequestProcessor
                 ElseIf Not ProcessItemRequest(lzRequest, rzErr) _
                 AndAlso Not ProcessCacheRequest(lzRequest, rzErr) _
                 AndAlso Not ProcessStoredObjectRequest(lzRequest, rzErr) _
-                AndAlso Not ProcessOtherRequest(lzRequest, rzErr) Then
+                AndAlso Not ProcessOtherRequest(lzRequest, rzErr) _
+                AndAlso Not ProcessServiceRequest(lzRequest, rzErr) Then
                     rzErr.AddError(CimeraServerError.CIS070(lzRequest.GetType.Name, If(mblnUpdateServer, "Update Server", "Query Server")))
                 End If
             Catch ex As Exception

@@ -53,17 +53,13 @@ Namespace Win
         Private mzBackColor2 As Color = Color.Empty
         Private mzBackColorDisabled As Color = Color.Empty
         Private mzForeColor As Color = Color.Empty
-        Private mzForeColorDisabled As Color = Color.Empty
         Private mzBorderColor As Color = Color.Empty
         Private moImage As Object
         Private meTextHAlign As HAlign = HAlign.Default
         Private meTextVAlign As VAlign = VAlign.Default
         Private WithEvents mzFontData As New FontData
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = Nothing)
             Key = rstrKey
         End Sub
 
@@ -103,7 +99,6 @@ Namespace Win
         Public Property ThemedElementAlpha As Alpha
         Public Property BackGradientStyle As GradientStyle
         Public Property BackGradientAlignment As GradientAlignment
-        Public Property ImageBackgroundAlpha As Alpha
 
         Public Overrides Property ForeColor As Color
             Get
@@ -111,16 +106,6 @@ Namespace Win
             End Get
             Set(ByVal value As Color)
                 mzForeColor = value
-                OnChanged()
-            End Set
-        End Property
-
-        Public Property ForeColorDisabled As Color
-            Get
-                Return mzForeColorDisabled
-            End Get
-            Set(ByVal value As Color)
-                mzForeColorDisabled = value
                 OnChanged()
             End Set
         End Property
@@ -202,12 +187,15 @@ Namespace Win
             BackColor = Color.Empty
         End Sub
 
+        Public Sub ResetBackColor2()
+            BackColor2 = Color.Empty
+        End Sub
+
         Public Sub Reset()
             mzBackColor = Color.Empty
             mzBackColor2 = Color.Empty
             mzBackColorDisabled = Color.Empty
             mzForeColor = Color.Empty
-            mzForeColorDisabled = Color.Empty
             mzBorderColor = Color.Empty
             moImage = Nothing
             meTextHAlign = HAlign.Default

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Ready-made item queries.
+''' Queries the clients build from a few values.
 ''' </summary>
 Public NotInheritable Class QueryLibrary
 
@@ -7,11 +7,10 @@ Public NotInheritable Class QueryLibrary
     End Sub
 
     ''' <summary>
-    ''' The listed items (non-versionable items and versions) in summary detail, final states
-    ''' included: what the Cimera clipboard holds.
+    ''' The items, stems and versions whose object IDs are listed.
     ''' </summary>
     Public Shared Function BuildQuery_ItemsFromIDs_PLPLPL(ByVal rzObjectIDs As KeyList) As CIQuery
-        Return New CIQuery(CIObject.CIObjectType.NonVersionable Or CIObject.CIObjectType.Version, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
+        Return New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Standard, ge_CIDetail.Standard, ge_CIDetail.Summary,
                            New QueryCondition(CIObject.FLD_OBJID, QueryCondition.QueryOperator.IsAnyOf, rzObjectIDs))
     End Function
 
