@@ -10,10 +10,7 @@ Namespace Win
 
         Public Event ListChanged As EventHandler
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal rstrKey As String)
+        Public Sub New(Optional ByVal rstrKey As String = Nothing)
             Key = rstrKey
         End Sub
 
@@ -63,14 +60,7 @@ Namespace Win
         Private mstrDisplayText As String
         Private mzAppearance As Appearance
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal roDataValue As Object)
-            moDataValue = roDataValue
-        End Sub
-
-        Public Sub New(ByVal roDataValue As Object, ByVal rstrDisplayText As String)
+        Public Sub New(Optional ByVal roDataValue As Object = Nothing, Optional ByVal rstrDisplayText As String = Nothing)
             moDataValue = roDataValue
             mstrDisplayText = rstrDisplayText
         End Sub
@@ -176,9 +166,16 @@ Namespace Win
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
-        Public Sub Insert(ByVal riIndex As Integer, ByVal rzItem As ValueListItem)
-            mzList.Insert(riIndex, rzItem)
+        Public Function Insert(ByVal riIndex As Integer, ByVal roDataValue As Object, ByVal rstrDisplayText As String) As ValueListItem
+            Dim lzItem As New ValueListItem(roDataValue, rstrDisplayText)
+            mzList.Insert(riIndex, lzItem)
+            Sort()
             RaiseEvent Changed(Me, EventArgs.Empty)
+            Return lzItem
+        End Function
+
+        Public Sub Remove(ByVal riIndex As Integer)
+            RemoveAt(riIndex)
         End Sub
 
         Public Sub Remove(ByVal rzItem As ValueListItem)
