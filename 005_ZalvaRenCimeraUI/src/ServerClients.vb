@@ -13,7 +13,7 @@ Public Module ServerProxy
     ''' channel is unsecured and the userid/password logon does the checking. Streamed bindings
     ''' carry the file upload and download services.
     ''' </summary>
-    Public Function GetBinding(ByVal rblnUseWindowsAuthentication As Boolean, ByVal rblnStreamed As Boolean) As NetTcpBinding
+    Public Function GetBinding(ByVal rblnUseWindowsAuthentication As Boolean, ByVal rblnStreamed As Boolean) As Channels.Binding
         Dim zBinding As New NetTcpBinding(If(rblnUseWindowsAuthentication, SecurityMode.Transport, SecurityMode.None))
         If rblnUseWindowsAuthentication Then zBinding.Security.Transport.ClientCredentialType = TcpClientCredentialType.Windows
         zBinding.MaxReceivedMessageSize = Integer.MaxValue
@@ -22,7 +22,11 @@ Public Module ServerProxy
         zBinding.SendTimeout = TimeSpan.FromMinutes(10)
         zBinding.ReceiveTimeout = TimeSpan.FromMinutes(10)
         If rblnStreamed Then zBinding.TransferMode = TransferMode.Streamed
-        Return zBinding
+        ' Mono's transaction flow channel leaves an ambient transaction on the thread that opens it,
+        ' which a later database connection there would join; no transaction flows, so it is left out.
+        Dim zCustom As New Channels.CustomBinding(zBinding)
+        zCustom.Elements.Remove(zCustom.Elements.Find(Of Channels.TransactionFlowBindingElement)())
+        Return zCustom
     End Function
 
     Friend Function GetClient(Of TClient As {ClientBase(Of TContract)}, TContract As Class)(ByRef rzProxy As TContract, ByVal rstrUri As String, ByVal rblnUseWindowsAuthentication As Boolean,

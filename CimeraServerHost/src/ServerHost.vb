@@ -7,7 +7,8 @@ Imports ZalvaRen.Cimera.Server
 ''' <summary>
 ''' Serves the Cimera servers over WCF net.tcp at the paths the client session builds. One update
 ''' server is started for the databases of CimeraDB.config; the query and file servers reach the
-''' same databases through it. Each service is one AddService line in Start.
+''' same databases through it; the indexing and reporting servers work beside it. Each service is
+''' one AddService line in Start.
 ''' </summary>
 Public Class ServerHost
 
@@ -19,6 +20,8 @@ Public Class ServerHost
     Private mintReportingServerPort As Integer
     Private mblnUseWindowsAuthentication As Boolean
     Private mzUpdateServer As UpdateServer
+    Private mzIndexingServer As IndexingServer
+    Private mzReportingServer As ReportingServer
     Private ReadOnly mzHosts As New List(Of ServiceHost)
     Private ReadOnly mzSharedPorts As New Dictionary(Of Integer, PortSharing)
     Private ReadOnly mzLog As IO.TextWriter
@@ -62,9 +65,13 @@ Public Class ServerHost
             mblnUseWindowsAuthentication = False
         End If
         mzUpdateServer = New UpdateServer(False, mblnUseWindowsAuthentication)
+        mzIndexingServer = New IndexingServer(mzUpdateServer)
+        mzReportingServer = New ReportingServer(mzUpdateServer)
         Dim eRC As Integer = mzUpdateServer.Start(rzErr)
+        If eRC <= RC_WARNING Then eRC = Math.Max(eRC, mzIndexingServer.Start(rzErr))
+        If eRC <= RC_WARNING Then eRC = Math.Max(eRC, mzReportingServer.Start(rzErr))
         If eRC > RC_WARNING Then
-            mzUpdateServer = Nothing
+            [Stop]()
             Return eRC
         End If
         Log("Databases from " & CimeraServerSettings.ConfigFilePath)
@@ -73,11 +80,9 @@ Public Class ServerHost
             AddService(GetType(IUploadFiles), New FileUploadServer, mintUpdateServerPort, "/CimeraServerStream", True)
             AddService(GetType(IQueryServer), New QueryServer, mintQueryServerPort, "/CimeraQueryServer", False)
             AddService(GetType(IDownloadFiles), New FileDownloadServer, mintQueryServerPort, "/CimeraQueryServerStream", True)
-            ' Not written yet; once a server class exists its line replaces its entry here, e.g.
-            ' AddService(GetType(IIndexingServer), New IndexingServer(mzUpdateServer), mintIndexingServerPort, "/CimeraIndexingServer", False)
-            NotServed("Indexing Server", mintIndexingServerPort, "/CimeraIndexingServer")
-            NotServed("Index Query Server", mintIndexingServerPort, "/CimeraIndexQueryServer")
-            NotServed("Reporting Server", mintReportingServerPort, "/CimeraReportingServer")
+            AddService(GetType(IIndexingServer), mzIndexingServer, mintIndexingServerPort, "/CimeraIndexingServer", False)
+            AddService(GetType(IIndexQueryServer), New IndexQueryServer, mintIndexingServerPort, "/CimeraIndexQueryServer", False)
+            AddService(GetType(IReportingServer), mzReportingServer, mintReportingServerPort, "/CimeraReportingServer", False)
             For Each lzSharing As PortSharing In mzSharedPorts.Values
                 lzSharing.Start()
             Next
@@ -98,16 +103,18 @@ Public Class ServerHost
         mzSharedPorts.Clear()
         For Each lzHost As ServiceHost In mzHosts
             If lzHost.State = CommunicationState.Opened Then
-                OnOwnThread(AddressOf lzHost.Close)
+                lzHost.Close()
             Else
                 lzHost.Abort()
             End If
         Next
         mzHosts.Clear()
-        If mzUpdateServer IsNot Nothing Then
-            mzUpdateServer.Stop(New ErrorInfo)
-            mzUpdateServer = Nothing
-        End If
+        If mzReportingServer IsNot Nothing Then mzReportingServer.Stop(New ErrorInfo)
+        If mzIndexingServer IsNot Nothing Then mzIndexingServer.Stop(New ErrorInfo)
+        If mzUpdateServer IsNot Nothing Then mzUpdateServer.Stop(New ErrorInfo)
+        mzReportingServer = Nothing
+        mzIndexingServer = Nothing
+        mzUpdateServer = Nothing
     End Sub
 
     Private Sub AddService(ByVal rzContract As Type, ByVal rzServer As Object, ByVal rintPort As Integer, ByVal rstrPath As String, ByVal rblnStreamed As Boolean)
@@ -124,38 +131,15 @@ Public Class ServerHost
         lzBehavior.IncludeExceptionDetailInFaults = True
         lzHost.AddServiceEndpoint(rzContract, GetBinding(mblnUseWindowsAuthentication, rblnStreamed), New Uri(lstrUri), lzListenUri)
         mzHosts.Add(lzHost)
-        OnOwnThread(AddressOf lzHost.Open)
+        lzHost.Open()
         Log("Serving " & rzContract.Name & " at " & lstrUri)
-    End Sub
-
-    ''' <summary>
-    ''' Mono's WCF leaves an ambient transaction scope on the thread that opens a service host, and
-    ''' a database connection opened later on that thread then fails; so hosts are opened and
-    ''' closed on a thread of their own.
-    ''' </summary>
-    Private Shared Sub OnOwnThread(ByVal rzAction As System.Action)
-        Dim lzError As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
-        Dim lzThread As New Threading.Thread(Sub()
-                                                 Try
-                                                     rzAction()
-                                                 Catch ex As Exception
-                                                     lzError = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
-                                                 End Try
-                                             End Sub)
-        lzThread.Start()
-        lzThread.Join()
-        If lzError IsNot Nothing Then lzError.Throw()
-    End Sub
-
-    Private Sub NotServed(ByVal rstrServer As String, ByVal rintPort As Integer, ByVal rstrPath As String)
-        Log("Not serving " & rstrPath & " on port " & rintPort & ": the " & rstrServer & " is not written yet")
     End Sub
 
     ''' <summary>
     ''' The binding the client proxies use: no transport security unless Windows authentication is
     ''' on; the file services stream their content.
     ''' </summary>
-    Public Shared Function GetBinding(ByVal rblnUseWindowsAuthentication As Boolean, ByVal rblnStreamed As Boolean) As NetTcpBinding
+    Public Shared Function GetBinding(ByVal rblnUseWindowsAuthentication As Boolean, ByVal rblnStreamed As Boolean) As Channels.Binding
         Dim lzBinding As New NetTcpBinding(If(rblnUseWindowsAuthentication, SecurityMode.Transport, SecurityMode.None))
         If rblnUseWindowsAuthentication Then lzBinding.Security.Transport.ClientCredentialType = TcpClientCredentialType.Windows
         lzBinding.MaxReceivedMessageSize = Integer.MaxValue
@@ -164,7 +148,11 @@ Public Class ServerHost
         lzBinding.SendTimeout = TimeSpan.FromMinutes(10)
         lzBinding.ReceiveTimeout = TimeSpan.FromMinutes(10)
         If rblnStreamed Then lzBinding.TransferMode = TransferMode.Streamed
-        Return lzBinding
+        ' Mono's transaction flow channel leaves an ambient transaction on the thread that opens it,
+        ' which a later database connection there would join; no transaction flows, so it is left out.
+        Dim lzCustom As New Channels.CustomBinding(lzBinding)
+        lzCustom.Elements.Remove(lzCustom.Elements.Find(Of Channels.TransactionFlowBindingElement)())
+        Return lzCustom
     End Function
 
     Private Sub Log(ByVal rstrText As String)
