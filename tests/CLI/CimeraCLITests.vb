@@ -1,0 +1,80 @@
+Imports System.IO
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Server
+Imports ZalvaRen.Cimera.UI
+
+''' <summary>
+''' 008: CimeraCLI in LOCAL mode against a fresh starter database in a folder of its own.
+''' </summary>
+<Collection("CimeraServer")>
+Public Class CimeraCLITests
+    Implements IDisposable
+
+    Private ReadOnly mstrDir As String = Path.Combine(Path.GetTempPath, "CimeraCLITests", Guid.NewGuid.ToString("N"))
+
+    Public Sub New()
+        CimeraServerSettings.ServerDir = mstrDir
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CimeraServerSettings.ServerDir = Nothing
+        Directory.Delete(mstrDir, True)
+    End Sub
+
+    ''' <summary>
+    ''' Runs CimeraCLI's Main in this process, catching what it writes to the console.
+    ''' </summary>
+    Private Function RunCLI(ByRef rstrOut As String, ByRef rstrErr As String, ByVal ParamArray rstrArgs() As String) As Integer
+        Dim lzOut As New StringWriter, lzErr As New StringWriter
+        Dim lzOldOut As TextWriter = Console.Out, lzOldErr As TextWriter = Console.Error
+        Console.SetOut(lzOut)
+        Console.SetError(lzErr)
+        Try
+            Return Cimera_CLI.CimeraCLI.Main(rstrArgs)
+        Finally
+            Console.SetOut(lzOldOut)
+            Console.SetError(lzOldErr)
+            rstrOut = lzOut.ToString
+            rstrErr = lzErr.ToString
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub FindQueryPrintsTheItemsAndWritesThemAsCSV()
+        ' An item of the starter type Server, made through the session as the GUI makes it.
+        Dim lzSession As New Session, lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.True(lzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(lzSession.Logon("CIMERA", "ADMIN", "admin", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
+        Assert.True(lzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr) <= RC_WARNING, lzErr.ToString)
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "svr""one")
+        Assert.True(lzSession.CreateCI(lzCI, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        lzSession.Disconnect()
+
+        Dim lstrOut As String = "", lstrErr As String = "", lstrCSV As String = Path.Combine(mstrDir, "out.csv")
+        Assert.Equal(0, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "-userid:ADMIN", "-password:admin", "find server", "find server >> " & lstrCSV))
+        Assert.Contains("svr""one", lstrOut)
+        Dim lstrLines() As String = File.ReadAllLines(lstrCSV)
+        Assert.Equal(2, lstrLines.Length)
+        ' The starter type has no form fields, so only the item's own column.
+        Assert.Equal("CI", lstrLines(0))
+        ' Values are quoted, with their quotes doubled.
+        Assert.StartsWith("""", lstrLines(1))
+        Assert.Contains("svr""""one", lstrLines(1))
+    End Sub
+
+    <Fact>
+    Public Sub SyntaxErrorAndMissingUseridEndWithCode8()
+        Dim lstrOut As String = "", lstrErr As String = ""
+        Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "-userid:ADMIN", "-password:admin", "find server where"))
+        Assert.Contains("(position 18)", lstrErr)
+        Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-mode:local", "-bogus:1", "-serverport:abc", "find server"))
+        Assert.Contains("Invalid value 'local' for 'mode'", lstrErr)
+        Assert.Contains("Invalid argument '-bogus:1'", lstrErr)
+        Assert.Contains("Invalid value 'abc' for 'serverport'", lstrErr)
+        ' The rejected -mode:local leaves the default SERVER, which needs a server name.
+        Assert.Contains("No value for 'Server' supplied", lstrErr)
+        Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "find server"))
+        Assert.Contains("No value for 'UserID' supplied", lstrErr)
+    End Sub
+
+End Class
