@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.IO
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Server
@@ -75,6 +76,41 @@ Public Class CimeraCLITests
         Assert.Contains("No value for 'Server' supplied", lstrErr)
         Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "find server"))
         Assert.Contains("No value for 'UserID' supplied", lstrErr)
+    End Sub
+
+    ''' <summary>
+    ''' Runs a copy of CimeraCLI.exe with its own CimeraCLI.exe.config (the rest of the program is
+    ''' found beside the tests) and gives back what it wrote to the error stream.
+    ''' </summary>
+    Private Function RunCLIWithConfig(ByVal rstrAppSettings As String, ByRef rstrErr As String, ByVal rstrArgs As String) As Integer
+        Dim lstrBin As String = AppDomain.CurrentDomain.BaseDirectory
+        Directory.CreateDirectory(mstrDir)
+        File.Copy(Path.Combine(lstrBin, "CimeraCLI.exe"), Path.Combine(mstrDir, "CimeraCLI.exe"), True)
+        File.WriteAllText(Path.Combine(mstrDir, "CimeraCLI.exe.config"), "<configuration><appSettings>" & rstrAppSettings & "</appSettings></configuration>")
+        Dim lzStart As New ProcessStartInfo("mono", """" & Path.Combine(mstrDir, "CimeraCLI.exe") & """ " & rstrArgs)
+        lzStart.UseShellExecute = False
+        lzStart.RedirectStandardError = True
+        lzStart.RedirectStandardOutput = True
+        lzStart.EnvironmentVariables("MONO_PATH") = lstrBin
+        Using lzProcess As Process = Process.Start(lzStart)
+            lzProcess.StandardOutput.ReadToEnd()
+            rstrErr = lzProcess.StandardError.ReadToEnd()
+            lzProcess.WaitForExit()
+            Return lzProcess.ExitCode
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DefaultsThenConfigThenArguments()
+        Dim lstrErr As String = ""
+        Const cstrConfig As String = "<add key='Mode' value='REMOTE'/><add key='Server' value='h'/><add key='QueryServer' value='h'/><add key='UseProxy' value='TRUE'/>"
+        ' UseProxy TRUE from the config beats the default FALSE; the invalid Mode keeps SERVER.
+        Assert.Equal(8, RunCLIWithConfig(cstrConfig, lstrErr, "find"))
+        Assert.Contains("Invalid value 'REMOTE' for 'Mode' in App Config file", lstrErr)
+        Assert.Contains("No value for 'ProxyServer' supplied", lstrErr)
+        ' Arguments beat the config.
+        Assert.Equal(8, RunCLIWithConfig(cstrConfig, lstrErr, "-useproxy:FALSE -queryserver: find"))
+        Assert.Contains("No value for 'QueryServer' supplied", lstrErr)
     End Sub
 
 End Class
