@@ -58,7 +58,7 @@ Public Class ReadOnlyRemoteFile : Implements IDisposable
 
 #Region " IDisposable Members "
   Sub Dispose() Implements IDisposable.Dispose
-    TryCast(miReadOnlyRemoteFile, IDisposable)?.Dispose()
+    miReadOnlyRemoteFile.Dispose()
     miReadOnlyRemoteFile = Nothing
   End Sub
 #End Region
@@ -108,7 +108,7 @@ Public Class NewRemoteFile : Implements IDisposable
     RaiseEvent FileTransferProgress(strMsg, 100)
     miNewRemoteFile.Save()
     ' Clearing the field makes a later Dispose call do nothing.
-    TryCast(miNewRemoteFile, IDisposable)?.Dispose()
+    miNewRemoteFile.Dispose()
     miNewRemoteFile = Nothing
     RaiseEvent FileTransferProgress(strMsg, Integer.MaxValue)
   End Sub
@@ -117,7 +117,7 @@ Public Class NewRemoteFile : Implements IDisposable
 #Region " IDisposable Members "
   Public Sub Dispose() Implements IDisposable.Dispose
     If (miNewRemoteFile IsNot Nothing) Then
-      TryCast(miNewRemoteFile, IDisposable)?.Dispose()
+      miNewRemoteFile.Dispose()
       miNewRemoteFile = Nothing
     End If
   End Sub

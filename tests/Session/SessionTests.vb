@@ -45,4 +45,29 @@ Public Class SessionTests
         lzDb.Disconnect(lzErr)
     End Sub
 
+    <Fact>
+    Public Sub RemoteFileClassesCopyAFileDownAndUp()
+        Directory.CreateDirectory(mstrDir)
+        Dim lstrServerFile As String = Path.Combine(mstrDir, "server.bin"), lstrLocal As String = Path.Combine(mstrDir, "local.bin")
+        Dim lbytData(70000) As Byte
+        Dim lzRandom As New Random(1)
+        lzRandom.NextBytes(lbytData)
+        File.WriteAllBytes(lstrServerFile, lbytData)
+        File.SetLastWriteTimeUtc(lstrServerFile, New Date(2020, 1, 2, 3, 4, 5, DateTimeKind.Utc))
+
+        ' Down in chunks, keeping the server file's time.
+        Using lzDown As New ZalvaRen.Cimera.UI.ReadOnlyRemoteFile(New ZalvaRen.Cimera.Server.ReadOnlyRemoteFile(lstrServerFile))
+            lzDown.Save(lstrLocal)
+        End Using
+        Assert.Equal(lbytData, File.ReadAllBytes(lstrLocal))
+        Assert.Equal(New Date(2020, 1, 2, 3, 4, 5, DateTimeKind.Utc), File.GetLastWriteTimeUtc(lstrLocal))
+
+        ' Up in chunks to a new server file.
+        Dim lstrUploaded As String = Path.Combine(mstrDir, "Item Library", "up.bin")
+        Using lzStream As New FileStream(lstrLocal, FileMode.Open, FileAccess.Read), lzUp As New ZalvaRen.Cimera.UI.NewRemoteFile(New NewRemoteFileWriter(lstrUploaded))
+            lzUp.Save(lzStream, lstrLocal)
+        End Using
+        Assert.Equal(lbytData, File.ReadAllBytes(lstrUploaded))
+    End Sub
+
 End Class
