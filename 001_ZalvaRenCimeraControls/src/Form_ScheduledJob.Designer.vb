@@ -235,7 +235,7 @@ Partial Class Form_ScheduledJob
         Me.lblMinutes.Location = New System.Drawing.Point(12, 479)
         Me.lblMinutes.Name = "lblMinutes"
         Me.lblMinutes.Size = New System.Drawing.Size(120, 18)
-        Me.lblMinutes.Text = "Every N minutes (0 = once)"
+        Me.lblMinutes.Text = "Repeat (minutes)"
         Me.numMinutes.Location = New System.Drawing.Point(136, 476)
         Me.numMinutes.Name = "numMinutes"
         Me.numMinutes.Size = New System.Drawing.Size(332, 20)
