@@ -1,6 +1,10 @@
 Public Class BetterToolStrip
     Inherits ToolStrip
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
 #Region "Windows Overrides"
     ''' <summary>
     ''' Focusing before base handling lets the first click on an unfocused strip act at once.
