@@ -110,6 +110,11 @@ Namespace Win
             If roA.GetType IsNot roB.GetType AndAlso (TypeOf roA Is String OrElse TypeOf roB Is String OrElse TypeOf roA Is [Enum] OrElse TypeOf roB Is [Enum]) Then
                 Return String.Equals(roA.ToString, roB.ToString)
             End If
+            ' Numbers of different types match by value (a Short -1 item is found by an Integer -1).
+            Dim leCodeA As TypeCode = Type.GetTypeCode(roA.GetType), leCodeB As TypeCode = Type.GetTypeCode(roB.GetType)
+            If leCodeA >= TypeCode.SByte AndAlso leCodeA <= TypeCode.Decimal AndAlso leCodeB >= TypeCode.SByte AndAlso leCodeB <= TypeCode.Decimal Then
+                Return Convert.ToDecimal(roA) = Convert.ToDecimal(roB)
+            End If
             Return False
         End Function
     End Class
