@@ -451,7 +451,7 @@ Partial Public Class CIListViewContextMenu
             ' The viewer restrictions run after every step above so they override anything turned
             ' on earlier, and must stay last. Because they sit inside this Else, they do not run
             ' for the link and create screens handled above, nor after the ObjectSpec early exit.
-            If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.viewer Then
+            If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.[ReadOnly] Then
                 Items(CIListViewContextMenu.MenuItemEntry.ITEM_BULKUPDATE_SUBMENU).Visible = False
                 Items(CIListViewContextMenu.MenuItemEntry.ITEM_CREATE_SEP).Visible = False
                 Items(CIListViewContextMenu.MenuItemEntry.ITEM_CREATECI).Visible = False

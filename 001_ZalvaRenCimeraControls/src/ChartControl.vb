@@ -325,7 +325,7 @@ Public Class ChartControl
 
         ' Sorting has to happen before the loop, because the selected indexes below are positions
         ' in the sorted list.
-        rcolColumnDesc.SortByKey(KeyedCollection.ge_CollectionKeyType.ValueKey, False)
+        rcolColumnDesc.SortByKey(KeyedCollection.ge_CollectionKeyType.Value, False)
 
         Dim intItemCount As Int32
         For intItemCount = 1 To rcolColumnDesc.Count

@@ -166,7 +166,7 @@ Public Class ConfigExplorerContextMenu
                 ' This runs after every entry above has been set, so it hides write and clipboard
                 ' entries that were just shown. Moving it earlier would let those lines show them
                 ' again. The custom submenu is not affected.
-                If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.Read Then
+                If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.[ReadOnly] Then
                     Items.Item(MenuItemEntry.ITEM_UPDATE_CI).Visible = False
                     Items.Item(MenuItemEntry.ITEM_DELETE_CI).Visible = False
                     Items.Item(MenuItemEntry.ITEM_PROMOTE_CI).Visible = False

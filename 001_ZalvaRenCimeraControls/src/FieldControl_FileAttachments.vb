@@ -284,7 +284,7 @@ Public Class FieldControl_FileAttachments
                     If lzEntry.FileSize = lzInfo.Length Then
                         ' A second match on path, size and last-write time (in UTC, compared as
                         ' text) also counts as already attached.
-                        If lzEntry.LastUpdated.ToString = New CimeraDateTime(lzInfo.LastWriteTimeUtc, CimeraDateTime.TimeZoneMode.eTimeZone_UTC).ToString Then
+                        If lzEntry.LastUpdated.ToString = New CimeraDateTime(lzInfo.LastWriteTimeUtc, CimeraDateTime.TimeZoneMode.Utc).ToString Then
                             lblnAlreadyAttached = True
                             Exit For
                         End If
@@ -298,7 +298,7 @@ Public Class FieldControl_FileAttachments
         End If
 
         Dim lzInfoWithAttr As New IO.FileInfo(rstrPath)
-        Dim lzLastModified As New CimeraDateTime(lzInfoWithAttr.LastWriteTimeUtc, CimeraDateTime.TimeZoneMode.eTimeZone_UTC)
+        Dim lzLastModified As New CimeraDateTime(lzInfoWithAttr.LastWriteTimeUtc, CimeraDateTime.TimeZoneMode.Utc)
         ' Name is the bare file name, while both the ID and FilePath hold the full path until the
         ' entry is stored.
         Dim lzEntryWithAttr As New FileAttachmentsEntry(lstrFilename, rstrPath, rstrPath, lzInfoWithAttr.Length, lzLastModified)
@@ -344,7 +344,7 @@ Public Class FieldControl_FileAttachments
         ' Set values
         lzNewItem.Tag = rzFileAttachment
         ' LastUpdated is held in UTC and shown in local time.
-        lzNewItem.SubItems.Add(rzFileAttachment.LastUpdated.ToDateAndTime(CimeraDateTime.TimeZoneMode.eTimeZone_Local).ToString)
+        lzNewItem.SubItems.Add(rzFileAttachment.LastUpdated.ToDateAndTime(CimeraDateTime.TimeZoneMode.Local).ToString)
 
         'Size Column
         Dim lstrSize As String = ""

@@ -82,7 +82,7 @@ Public Class Form_Admin_SelectTYP
         mlvwItemTypes.UpdateHandler(reAction, rstrObjID, rzAffectedObject)
         If CacheBase.IsItemType(rstrObjID) Then
             If reAction = Common.ObjectAction.Update Then
-                Me.mlvwItemTypes.SelectItemTypes(gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(New KeyList(rstrObjID), ItemTypes.eRawOrBuilt.BuiltType))
+                Me.mlvwItemTypes.SelectItemTypes(gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(New KeyList(rstrObjID), ItemTypes.eRawOrBuilt.eBuilt))
                 Me.cmdOK.Focus()
             End If
         End If

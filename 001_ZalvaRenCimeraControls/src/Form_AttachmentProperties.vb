@@ -28,7 +28,7 @@ Public Class Form_AttachmentProperties
         LoadLocationAndSize()
 
         txtFileName.Text = rzAttachment.Name
-        txtLastUpdated.Text = rzAttachment.LastUpdated.ToDateAndTime(CimeraDateTime.TimeZoneMode.LocalTime).ToString()
+        txtLastUpdated.Text = rzAttachment.LastUpdated.ToDateAndTime(CimeraDateTime.TimeZoneMode.Local).ToString()
 
         ' Comparisons are strict, so a size exactly on a boundary drops a unit: 1,024 bytes shows
         ' as "1,024 bytes", and 1,048,576 as "1,024.00 KB". For example, 1,572,864 bytes shows

@@ -309,7 +309,7 @@ Public Class Form_DisplayItem
                 mnuApply.Visible = False
                 ' Only items, never relationships, can be reopened for editing from Display mode,
                 ' and only by users whose access level is not None.
-                If TypeOf mzLiveObject Is CIObject AndAlso gzSession.User.AccessLevel <> User.eAccessLevel.None Then
+                If TypeOf mzLiveObject Is CIObject AndAlso gzSession.User.AccessLevel <> User.eAccessLevel.NoAccess Then
                     mnuEdit.Visible = True
                 Else
                     mnuEdit.Visible = False
@@ -795,7 +795,7 @@ Public Class Form_DisplayItem
             ' "Server" & "CI:1" and "Server" & "CI:2".
             lzObjects.Add(rzLiveObjects.GetLiveObject(lnIdx), rzLiveObjects.GetLiveObject(lnIdx).ToString() & rzLiveObjects.GetLiveObject(lnIdx).ObjectID)
         Next
-        lzObjects.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.ktText, False)
+        lzObjects.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Key, False)
 
         lnTotalNoOfItems = lzObjects.Count
         For lnIdx = 1 To lnTotalNoOfItems

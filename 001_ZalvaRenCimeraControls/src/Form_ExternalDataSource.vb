@@ -129,10 +129,10 @@ Public Class Form_ExternalDataSource
                 txtName.Text = rzDataSource.Name
                 txtDesc.Text = rzDataSource.Description
                 ' Last Run Date
-                If rzDataSource.LastSuccessfulRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.eIsUTC) = Nothing Then
+                If rzDataSource.LastSuccessfulRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.Utc) = Nothing Then
                     DateTimeLastRun.Value = Nothing
                 Else
-                    DateTimeLastRun.Value = rzDataSource.LastSuccessfulRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.eIsUTC)
+                    DateTimeLastRun.Value = rzDataSource.LastSuccessfulRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.Utc)
                 End If
                 ' Data Source Type and Options
                 cboDataSrcType.Value = CType(rzDataSource.Type, Integer)
@@ -385,9 +385,9 @@ Public Class Form_ExternalDataSource
     ''' </summary>
     Private Function GetLastRunUTC() As CimeraDateTime
         If DateTimeLastRun.Value Is Nothing Then
-            Return New CimeraDateTime(Nothing, CimeraDateTime.TimeZoneMode.eIsUTC)
+            Return New CimeraDateTime(Nothing, CimeraDateTime.TimeZoneMode.Utc)
         Else
-            Return New CimeraDateTime(CType(DateTimeLastRun.Value, Date), CimeraDateTime.TimeZoneMode.eIsUTC)
+            Return New CimeraDateTime(CType(DateTimeLastRun.Value, Date), CimeraDateTime.TimeZoneMode.Utc)
         End If
     End Function
 

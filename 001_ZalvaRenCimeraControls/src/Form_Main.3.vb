@@ -103,7 +103,7 @@ Partial Public Class Form_Main
 
         'Show the logged on user in the status bar
         StatusUser.Text = "User: " & gzSession.User.ToString
-        If gzSession.User.AccessLevel = User.eAccessLevel.eReadOnly Then
+        If gzSession.User.AccessLevel = User.eAccessLevel.[ReadOnly] Then
             StatusUser.Text += " - Read only"
         End If
         StatusUser.ToolTipText = "Userid: " & gzSession.User.Userid & vbCrLf & "Name: " & gzSession.User.FullName & vbCrLf & "Administrator? " & CBool(gzSession.User.IsAdministrator).ToString
@@ -152,7 +152,7 @@ Partial Public Class Form_Main
                 Form_ErrorDisplay.Display(CimeraGUIError.CIG075(lzPlugIn.Classname, ex))
             End Try
         Next
-        lzCategories.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.eKeyAsString, False)
+        lzCategories.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Key, False)
         StatusBarIcon.Text = "CIMERA: " & CimeraGlobal.gzSession.CimeraDb.DBID & vbCrLf & "Right click for options"
 
         Dim lzStandardContextMenu As New CimeraContextMenu
@@ -449,7 +449,7 @@ Partial Public Class Form_Main
     Private Sub GetAndLoadPublishableItems()
         Dim lzErrorInfo As New ErrorInfo
         Dim lzWorkflowGroups As New KeyList(gzSession.GetWorkflowGroupsIBelongTo.Keys)
-        Dim lzResult As Integer = gzSession.GetVisiblePublishableItems(PublishableItemTypeFlags.eQuery Or PublishableItemTypeFlags.eChart, gzSession.User.ObjectID, lzWorkflowGroups, mzPublishableItems, lzErrorInfo)
+        Dim lzResult As Integer = gzSession.GetVisiblePublishableItems(PublishableItemTypeFlags.Query Or PublishableItemTypeFlags.Dashboard, gzSession.User.ObjectID, lzWorkflowGroups, mzPublishableItems, lzErrorInfo)
         If lzResult > CimeraError.eErrorCode.None Then
             Form_ErrorDisplay.Display(lzErrorInfo)
         End If

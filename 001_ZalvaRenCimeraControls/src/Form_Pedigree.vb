@@ -147,7 +147,7 @@ Public Partial Class Form_Pedigree
       lzSortedCIVs.Add(lzCIVersions.GetLiveObject(lintCount), CType(lzCIVersions.GetLiveObject(lintCount), CIVersion).CIVersionName)
     Next
 
-    lzSortedCIVs.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Alphanumeric, False)
+    lzSortedCIVs.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Key, False)
 
     ' This is replaced on every draw, so UpdateHandler always checks against the versions last
     ' drawn.

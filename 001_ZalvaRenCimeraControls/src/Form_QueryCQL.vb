@@ -805,7 +805,7 @@ Public Class Form_QueryCQL
 
         Next
 
-        GetSortedBucketListHTML.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.FieldValue, False)
+        GetSortedBucketListHTML.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Value, False)
 
     End Function
 
@@ -818,7 +818,7 @@ Public Class Form_QueryCQL
 
         Next
 
-        GetSortedStatusListHTML.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.FieldValue, False)
+        GetSortedStatusListHTML.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Value, False)
 
     End Function
 

@@ -383,7 +383,7 @@ Public Class LinkControlContextMenu
 
 		' This block must stay after the loops above, because they can set Promote to visible.
 		' Moving it earlier would let a guest see Promote again.
-		If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.eGuest Then
+		If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.[ReadOnly] Then
 			Items.Item(CInt(MenuItemEntry.ITEM_UPDATEITEM)).Visible = False
 			Items.Item(CInt(MenuItemEntry.ITEM_DELETEITEM)).Visible = False
 			Items.Item(CInt(MenuItemEntry.ITEM_PROMOTEITEM)).Visible = False

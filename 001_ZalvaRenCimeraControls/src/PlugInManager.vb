@@ -95,7 +95,7 @@ Public Class PlugInManager
                     ' no fixed order.
                     zSortedList.Add(zPlugIn, zPlugIn.GetDescription & Guid.NewGuid.ToString)
                 Next
-                zSortedList.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.[String], False)
+                zSortedList.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Key, False)
                 ' This order is the order in which every Call* method below runs the hooks.
                 For Each zPlugIn In zSortedList
                     mzPlugIns.Add(DirectCast(zPlugIn, CimeraPlugIn))

@@ -89,11 +89,11 @@ Public Class UserControl_Admin_ItemType_Summary
                 End If
                 Dim zAncestors As KeyList
                 zAncestors = gzSession.Cache.CITypes.GetAncestorsExclusive(zItemType.ObjectID)
-                zParentItemTypes = gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(zAncestors, ItemTypes.eRawOrBuilt.Built)
+                zParentItemTypes = gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(zAncestors, ItemTypes.eRawOrBuilt.eBuilt)
 
                 Dim zDescendents As KeyList
                 zDescendents = gzSession.Cache.CITypes.GetDescendentsExclusive(zItemType.ObjectID)
-                zChildItemTypes = gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(zDescendents, ItemTypes.eRawOrBuilt.Built)
+                zChildItemTypes = gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(zDescendents, ItemTypes.eRawOrBuilt.eBuilt)
 
                 zVLKs = gzSession.Cache.ValidLinks.GetAllValidLinksReferencingItemType(zItemType.ObjectID)
 

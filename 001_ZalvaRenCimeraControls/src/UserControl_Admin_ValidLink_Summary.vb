@@ -75,7 +75,7 @@ Public Class UserControl_Admin_ValidLink_Summary
                 lstrItemTypeIDs = lzValidLink.GetAllTypeIDsParts1and2()
                 ' The type IDs from parts 1 and 2 cover both ends of the valid link, and they are
                 ' resolved as Built item types, not Raw ones.
-                lcolItemTypes = CimeraGlobal.gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(lstrItemTypeIDs, ItemTypes.eRawOrBuilt.Built)
+                lcolItemTypes = CimeraGlobal.gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(lstrItemTypeIDs, ItemTypes.eRawOrBuilt.eBuilt)
 
             End If
 

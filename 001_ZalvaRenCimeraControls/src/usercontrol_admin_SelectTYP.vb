@@ -61,7 +61,7 @@ Public Class usercontrol_admin_SelectTYP
         Dim lzSTC As New Common.ItemTypeCollection
         Dim lzCTC As New Common.ItemTypeCollection
 
-        lzSTC = CimeraGlobal.gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(mzItemTypeIDs_Selected, Common.ItemTypes.eRawOrBuilt.Built)
+        lzSTC = CimeraGlobal.gzSession.Cache.CITypes.GetItemTypesFromItemTypeIDs(mzItemTypeIDs_Selected, Common.ItemTypes.eRawOrBuilt.eBuilt)
         lzCTC = CimeraGlobal.gzSession.Cache.CITypes.GetItemTypesByCategory(meItemTypeCategory, mzItemTypeIDs_Selected, _
                                                                             CimeraGlobal.gzSession.Cache)
 
