@@ -503,7 +503,7 @@ Partial Public Class CIListViewContextMenu
 
         For Each objValidLink As ValidLink In CimeraGlobal.gzSession.Cache.ValidLinks
             Dim objLink As Link = CimeraGlobal.gzSession.Cache.Links(objValidLink.LinkObjectID)
-            If objLink.Type = Link.LinkType.Hierarchy Then
+            If objLink.Type = Link.LinkType.ParentChild Then
                 For Each objValidTypeCriteria As ValidTypeCriteria In objValidLink.Part1.ValidLinkTypes
                     If objValidTypeCriteria.CIObjType = rzCI.ObjType Then
                         If cilAllCIsTypeIsAnAncestorOf.Contains(objValidTypeCriteria.CITypeID) Then

@@ -1487,7 +1487,7 @@ Public Class Form_Admin_Reports
             End Select
 
             ' if Ancestor/Descendant then switch parents and children
-            If rzVLKLine.Link.Type = Link.LinkType.Heirarchical Then
+            If rzVLKLine.Link.Type = Link.LinkType.ParentChild Then
                 ' This runs after the direction is chosen. Hierarchical links therefore join the
                 ' first view on SourceId and the second on TargetId in both directions.
                 lstrTable1FK = "SourceId"

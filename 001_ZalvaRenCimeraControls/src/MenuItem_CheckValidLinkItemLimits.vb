@@ -24,7 +24,7 @@ Public Class MenuItem_CheckValidLinkItemLimits
                         Dim zValidLink As Common.ValidLink = DirectCast(zCacheObject, Common.ValidLink)
                         ' A parent-child valid link gets one ":N" key. Other link types get
                         ' both an ":F" key and an ":R" key.
-                        If zValidLink.Type = Common.ValidLink.LinkType.eParentChild Then
+                        If zValidLink.Type = Common.ValidLink.LinkType.Owner Then
                             zVLCheck.Add(zValidLink.ObjectID & ":N")
                         Else
                             zVLCheck.Add(zValidLink.ObjectID & ":F")

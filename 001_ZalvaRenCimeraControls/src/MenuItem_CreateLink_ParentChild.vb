@@ -13,6 +13,6 @@ Public Class MenuItem_CreateLink_ParentChild
         ' The selection is ignored. The editor opens in create mode on a parent-child link
         ' named "New Link" with empty string fields.
         Form_LinkEditor.Display(New Common.Link("", "New Link", "", "", "", _
-            Common.Link.LinkType.eParentChild, 0), DisplayMode.Create)
+            Common.Link.LinkType.ParentChild, 0), DisplayMode.Create)
     End Sub
 End Class

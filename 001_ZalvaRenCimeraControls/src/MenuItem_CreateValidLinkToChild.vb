@@ -15,7 +15,7 @@ Public Class MenuItem_CreateValidLinkToChild
         Dim zResult As DialogResult = Form_Admin_SelectLNK.DisplayModal(Nothing, False, _
             "Select Link for new Valid Link", _
             "Select a Link for this Valid Link or create a new one", _
-            Common.Link.LinkType.eParentChild, _
+            Common.Link.LinkType.ParentChild, _
             zLinkSelectedCollection)
 
         If zResult = DialogResult.OK Then
@@ -42,7 +42,7 @@ Public Class MenuItem_CreateValidLinkToChild
                 Dim zChildItemTypePart As Common.ValidLinkPart = GetValidLinkPartItemType(Me.SourceItemTypeKey)
                 Form_ValidLinkEditor.Display(New Common.ValidLink("", "New Valid Link", "", _
                                                                   zLinkSelected.ObjectID, _
-                                                                  Common.ValidLink.LinkType.eNormal, _
+                                                                  Common.ValidLink.LinkType.Normal, _
                                                                   False, _
                                                                   Common.CIObject.CIObjectType.eNone, _
                                                                   "", zChildItemTypePart, _

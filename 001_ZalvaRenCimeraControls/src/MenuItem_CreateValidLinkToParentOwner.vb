@@ -15,7 +15,7 @@ Public Class MenuItem_CreateValidLinkToParentOwner
         Dim zResult As DialogResult = Form_Admin_SelectLNK.DisplayModal(Nothing, False, _
             "Select Link for new Valid Link", _
             "Select a Link for this Valid Link or create a new one", _
-            Common.Link.LinkType.eParentChild, _
+            Common.Link.LinkType.ParentChild, _
             zLinkSelectedCollection)
 
         If zResult = DialogResult.OK Then
@@ -46,7 +46,7 @@ Public Class MenuItem_CreateValidLinkToParentOwner
                 zChildItemTypePart.ListLink = True
                 Form_ValidLinkEditor.Display(New Common.ValidLink("", "New Valid Link", "", _
                                                                   zLinkSelected.ObjectID, _
-                                                                  Common.ValidLink.LinkType.eOwner, _
+                                                                  Common.ValidLink.LinkType.Owner, _
                                                                   False, _
                                                                   Common.CIObject.CIObjectType.eNone, _
                                                                   "", zParentItemTypePart, _

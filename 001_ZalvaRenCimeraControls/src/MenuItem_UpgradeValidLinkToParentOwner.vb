@@ -45,7 +45,7 @@ Public Class MenuItem_UpgradeValidLinkToParentOwner
 			End If
 
 			' The type is set only after every check has passed.
-			lzVL.Type = ValidLink.LinkType.ParentOwner
+			lzVL.Type = ValidLink.LinkType.Owner
 
 			' A new ErrorInfo, so errors from saving are not mixed with those from the check.
 			lzErrorInfo = New ErrorInfo

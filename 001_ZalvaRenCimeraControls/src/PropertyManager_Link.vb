@@ -18,7 +18,7 @@ Public Class PropertyManager_Link
         ' The text rows are read-only in Display mode and editable in the other modes.
         PropertyGroup.Properties.Add(New PropString("Name", mLink.Name, "", Mode = controls.DisplayMode.Display, HelpTextElement.LNK_Name, AddressOf NameChanged, 50, Nothing))
         PropertyGroup.Properties.Add(New PropString("Description", mLink.Description, "", Mode = controls.DisplayMode.Display, HelpTextElement.LNK_Description, AddressOf DescriptionChanged, 250, Nothing))
-        PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of Link.LinkType)("Type", mLink.Type, Link.LinkType.Ownership, True, HelpTextElement.LNK_LinkType, AddressOf LinkTypeChanged))
+        PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of Link.LinkType)("Type", mLink.Type, Link.LinkType.ParentChild, True, HelpTextElement.LNK_LinkType, AddressOf LinkTypeChanged))
         PropertyGroup.Properties.Add(New PropString("Forward Text", mLink.ForwardText, "", Mode = controls.DisplayMode.Display, HelpTextElement.LNK_ForwardText, AddressOf ForwardTextChanged, 255, Nothing))
         PropertyGroup.Properties.Add(New PropString("Backward Text", mLink.BackwardText, "", Mode = controls.DisplayMode.Display, HelpTextElement.LNK_BackwardText, AddressOf BackwardTextChanged, 255, Nothing))
         If Mode = DisplayMode.Update Then
