@@ -39,7 +39,7 @@ Public Class Form_Actions
         Dim lzActionsForm As New Form_Actions
 
         Dim lzCondition1 As QueryCondition
-        lzCondition1 = New QueryCondition("FLD:A$ACTPRIMARYOBJID", QueryCondition.QueryOperator.eEqualTo, rstrObjID)
+        lzCondition1 = New QueryCondition("FLD:A$ACTPRIMARYOBJID", QueryCondition.QueryOperator.Equals, rstrObjID)
         Dim lzPrimaryOR As QueryOR
         lzPrimaryOR = New QueryOR(lzCondition1)
 
@@ -49,11 +49,11 @@ Public Class Form_Actions
             ' link's history holds only entries where it is primary.
             Case "CI", "CIS", "CIV", "GRP", "ROL", "USR"
                 Dim lsecondaryCondition1 As QueryCondition
-                lsecondaryCondition1 = New QueryCondition("FLD:A$ACTSECONDARYOBJID1", QueryCondition.QueryOperator.eEqualTo, rstrObjID)
+                lsecondaryCondition1 = New QueryCondition("FLD:A$ACTSECONDARYOBJID1", QueryCondition.QueryOperator.Equals, rstrObjID)
                 lzPrimaryOR.QueryBlocks.Add(lsecondaryCondition1)
 
                 Dim lsecondaryCondition2 As QueryCondition
-                lsecondaryCondition2 = New QueryCondition("FLD:A$ACTSECONDARYOBJID2", QueryCondition.QueryOperator.eEqualTo, rstrObjID)
+                lsecondaryCondition2 = New QueryCondition("FLD:A$ACTSECONDARYOBJID2", QueryCondition.QueryOperator.Equals, rstrObjID)
                 lzPrimaryOR.QueryBlocks.Add(lsecondaryCondition2)
         End Select
 

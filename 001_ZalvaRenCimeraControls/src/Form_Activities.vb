@@ -73,11 +73,11 @@ Public Class Form_Activities
             ' The "ME" token from the callers is replaced with the current user's object ID in the
             ' joined text, and the list is rebuilt from that text.
             lzUserIDs = New Strings((rzUserIDs.ToString.Replace("ME", CimeraGlobal.gzSession.User.ObjectID)))
-            lzQuery_User = New QueryCondition("FLD:A$ACVUSER", QueryCondition.QueryOperator.IsOneOf, lzUserIDs)
+            lzQuery_User = New QueryCondition("FLD:A$ACVUSER", QueryCondition.QueryOperator.IsAnyOf, lzUserIDs)
         End If
 
         ' The start is taken as local time before it is turned into the query's date text.
-        lzQuery_Date = New QueryCondition("FLD:A$ACVDATETIME", QueryCondition.QueryOperator.IsEqualToOrMoreRecentThan, New CimeraDateTime(rdtmSinceWhen, CimeraDateTime.TimeZoneMode.Local).ToString)
+        lzQuery_Date = New QueryCondition("FLD:A$ACVDATETIME", QueryCondition.QueryOperator.GreaterThanOrEquals, New CimeraDateTime(rdtmSinceWhen, CimeraDateTime.TimeZoneMode.Local).ToString)
 
         lzQuery_Type = New QueryCondition("FLD:I$ACVTYPE", QueryCondition.QueryOperator.IsNoneOf)
         ' Log-on entries are excluded so this list shows only the actions users performed. The
@@ -97,7 +97,7 @@ Public Class Form_Activities
         lzActivityQuery.AddValue(Activity.ActivityTypeToInteger(Activity.ActivityType.LoggedOn).ToString)
         lzQuery.QueryBlocks.Add(lzActivityQuery)
         ' Looks back 999 days from now, in local time.
-        Dim lzDateQuery As New QueryCondition("FLD:A$ACVDATETIME", QueryCondition.QueryOperator.IsEqualToOrMoreRecentThan, (New Common.CimeraDateTime(Now, CimeraDateTime.TimeZoneMode.Local)).Subtract(New TimeSpan(999, 0, 0, 0)).ToString)
+        Dim lzDateQuery As New QueryCondition("FLD:A$ACVDATETIME", QueryCondition.QueryOperator.GreaterThanOrEquals, (New Common.CimeraDateTime(Now, CimeraDateTime.TimeZoneMode.Local)).Subtract(New TimeSpan(999, 0, 0, 0)).ToString)
 
         lzQuery.QueryBlocks.Add(lzDateQuery)
 

@@ -8,7 +8,7 @@ Public Class Form_Activity
 
 
     ' CIMERA ENHANCEMENT - Use QueryTransactionLog
-    Dim lzQueryCondition As New Common.QueryCondition("FLD:A$ACVID", Common.QueryCondition.QueryOperator.EqualTo, rstrActivityID)
+    Dim lzQueryCondition As New Common.QueryCondition("FLD:A$ACVID", Common.QueryCondition.QueryOperator.Equals, rstrActivityID)
     Dim lzQuery As New Common.TransactionLogQuery(True, lzQueryCondition)
     Dim lzResults As Common.ActivityCollection = Nothing
 

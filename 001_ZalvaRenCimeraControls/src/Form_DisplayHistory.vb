@@ -48,7 +48,7 @@ Public Class Form_DisplayHistory
         Dim rzForm_DisplayHistory As New Form_DisplayHistory
 
         ' Build a query to get all the history for the input object
-        Dim rzQueryCondition As New QueryCondition("FLD:A$ACTPRIMARYOBJID", QueryCondition.QueryOperator.EqualTo, rstrObjID)
+        Dim rzQueryCondition As New QueryCondition("FLD:A$ACTPRIMARYOBJID", QueryCondition.QueryOperator.Equals, rstrObjID)
         ' We may as well add an OR query too, since active links have their object ids stuffed in the secondary object
         ' ids. If the object is some other object type, the link situation will never apply so it can be excluded from the query
         ' conditions.
@@ -61,10 +61,10 @@ Public Class Form_DisplayHistory
         ' the primary id alone.
         If rstrObjectType = "CI" OrElse rstrObjectType = "CIS" OrElse rstrObjectType = "CIV" OrElse rstrObjectType = "GRP" OrElse rstrObjectType = "ROL" OrElse rstrObjectType = "USR" Then
 
-            Dim rzQueryConditionOR1 As New QueryCondition("FLD:A$ACTSECONDARYOBJID1", QueryCondition.QueryOperator.EqualTo, rstrObjID)
+            Dim rzQueryConditionOR1 As New QueryCondition("FLD:A$ACTSECONDARYOBJID1", QueryCondition.QueryOperator.Equals, rstrObjID)
             rzQueryOR.QueryBlocks.Add(rzQueryConditionOR1)
 
-            Dim rzQueryConditionOR2 As New QueryCondition("FLD:A$ACTSECONDARYOBJID2", QueryCondition.QueryOperator.EqualTo, rstrObjID)
+            Dim rzQueryConditionOR2 As New QueryCondition("FLD:A$ACTSECONDARYOBJID2", QueryCondition.QueryOperator.Equals, rstrObjID)
             rzQueryOR.QueryBlocks.Add(rzQueryConditionOR2)
         End If
 

@@ -751,7 +751,7 @@ Public Class Form_DisplayItem
         'first get the CIs as a group (than repeatedly calling get for each item)
 
         If rzCIObjIDs.GetSubset_StartsWith("CI").Count > 0 Then
-            Dim lzQC As New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.isIn, rzCIObjIDs)
+            Dim lzQC As New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.IsAnyOf, rzCIObjIDs)
             Dim lzCIQuery As New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.ciFields, ge_CIDetail.ciFields, ge_CIDetail.ciNone, lzQC, False, False, Nothing, False)
             lnRC = gzSession.Query(lzCIQuery, lzLiveObjects, lzError)
             If lnRC > 0 Then

@@ -392,7 +392,7 @@ Public Class Form_ImportLinks
 
 
         'Collect every Item that is of the Item Type specified
-        Dim zCondition As New QueryCondition("FLD:O$CITYPE", QueryCondition.QueryOperator.eEqualTo, rstrItemTypeID)
+        Dim zCondition As New QueryCondition("FLD:O$CITYPE", QueryCondition.QueryOperator.Equals, rstrItemTypeID)
         Dim zQuery As CIQuery = Nothing
         If reBasicObjectType = ge_BasicObjectType.CIObject Then
             ' Stems are fetched with all properties; versions need only IDs and names plus the

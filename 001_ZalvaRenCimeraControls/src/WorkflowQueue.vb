@@ -82,7 +82,7 @@ Public Class WorkflowQueue
 
         Dim lzAssigneeQuery As QueryCondition
         If Me.meMode = Mode.eUser Then
-            lzAssigneeQuery = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.qoINCLUDES)
+            lzAssigneeQuery = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.IsAnyOf)
             For Each lzItem As Infragistics.Win.ValueListItem In Me.cboGroups.Items
                 Dim lzGroup As Group = CType(lzItem.DataValue, Group)
                 ' User mode asks for every group the user belongs to, one value per group. For
@@ -97,7 +97,7 @@ Public Class WorkflowQueue
                 ' "G1/%" matches items held by the group itself and by any member of it.
                 lzAssigneeQuery.AddValue(CType(Me.cboGroups.SelectedItem.DataValue, Group).ObjectID & "/%")
             Else
-                lzAssigneeQuery = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.qoEQUALS)
+                lzAssigneeQuery = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.Equals)
                 ' "G1/" matches only items assigned to the group with no individual after the
                 ' slash.
                 lzAssigneeQuery.AddValue(CType(Me.cboGroups.SelectedItem.DataValue, Group).ObjectID & "/")
@@ -106,7 +106,7 @@ Public Class WorkflowQueue
         End If
 
         'work out all the possible workflow status values
-        Dim lzStatusQuery As New QueryCondition("FLD:O$CISTATUS", QueryCondition.QueryOperator.qoINCLUDES)
+        Dim lzStatusQuery As New QueryCondition("FLD:O$CISTATUS", QueryCondition.QueryOperator.IsAnyOf)
         For Each lzStatus As Status In CimeraGlobal.gzSession.Cache.Statuses
             If lzStatus.IsWorkFlow Then
                 lzStatusQuery.AddValue(lzStatus.ObjectID)
