@@ -110,7 +110,7 @@ Public Class ConfigExplorerNode_Item
 
 		' Version nodes are added before the link nodes, so they are listed first.
 		Select Case ItemObjSpec.ObjectID.GetCimeraObjectTypeFromObjectId
-			Case CimeraObjectType.CIWithVersionCapability
+			Case CimeraObjectType.CIStem
 				Me.Nodes.Add(New ConfigExplorerNode_Versions(Key, ItemObjSpec.ObjectID, Treeview))
 			Case CimeraObjectType.CIVersion
 				Me.Nodes.Add(New ConfigExplorerNode_VersionOf(Key, ItemObjSpec.ObjectID, Treeview))

@@ -130,7 +130,7 @@ Public Class ConfigExplorerContextMenu
                     Items.Item(MenuItemEntry.ITEM_PROMOTE_CI).Visible = True
                 End If
                 ' Show Version Pedigree and the Create a CI Version option
-                If lzItemNode.ItemObjSpec.ObjectID.GetCimeraObjectTypeFromObjectId() <> CimeraObjectType.Item Then
+                If lzItemNode.ItemObjSpec.ObjectID.GetCimeraObjectTypeFromObjectId() <> CimeraObjectType.CI Then
                     Items.Item(MenuItemEntry.ITEM_PEDIGREE).Visible = True
                     Items.Item(MenuItemEntry.ITEM_CREATECIV).Visible = True
                 End If

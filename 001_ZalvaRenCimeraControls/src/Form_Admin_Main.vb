@@ -322,7 +322,7 @@ Public Class Form_Admin_Main
     ''' </summary>
     Public Sub UpdateHandler(ByVal reAction As ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
         ' Cache updated.
-        If StringExtensions.GetCimeraObjectTypeFromObjectId(rstrObjID) = CimeraObjectType.CimeraUser Then
+        If StringExtensions.GetCimeraObjectTypeFromObjectId(rstrObjID) = CimeraObjectType.User Then
             ' This does nothing for non-administrators, because the method checks
             ' lblUserLicences.Enabled.
             UpdateLicensedUserCount()

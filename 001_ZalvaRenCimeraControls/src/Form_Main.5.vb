@@ -141,7 +141,7 @@ Partial Public Class Form_Main
     ''' </summary>
     Public Sub UpdateHandler(reAction As ObjectAction, rstrObjID As String, rzCimeraObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
         ' When starred or unstarred ICategories or IWorkFlowGroup change, update the list of Publishable items
-        If rstrObjID.IsCimeraObjectType(CimeraObjectType.ICategory) OrElse rstrObjID.IsCimeraObjectType(CimeraObjectType.IWorkflowGroup) Then
+        If rstrObjID.IsCimeraObjectType(CimeraObjectType.PublishableItem) OrElse rstrObjID.IsCimeraObjectType(CimeraObjectType.PublishableItem) Then
             ' Any failure while refreshing the publishable list is swallowed here, so the panels
             ' below still receive the update.
             Try

@@ -41,13 +41,13 @@ Public Class MenuItem_Clone
                 Case CimeraObjectType.Link
                     If Not CimeraGlobal.gzSession.Cache.Links.Exists(lstrObjectID) Then Exit Sub
                     Form_LinkEditor.Display(CimeraGlobal.gzSession.Cache.Links(lstrObjectID).CreateClone, DisplayMode.Create)
-                Case CimeraObjectType.LinkValidation
+                Case CimeraObjectType.ValidLink
                     If Not CimeraGlobal.gzSession.Cache.ValidLinks.Exists(lstrObjectID) Then Exit Sub
                     Form_ValidLinkEditor.Display(CimeraGlobal.gzSession.Cache.ValidLinks(lstrObjectID).CreateClone, DisplayMode.Create)
-                Case CimeraObjectType.Item_Type
+                Case CimeraObjectType.ItemType
                     If Not CimeraGlobal.gzSession.Cache.CITypes.RawItemTypes.Exists(lstrObjectID) Then Exit Sub
                     Form_ItemTypeEditor.Display(CimeraGlobal.gzSession.Cache.CITypes.RawItemTypes(lstrObjectID).CreateClone, DisplayMode.Create)
-                Case CimeraObjectType.Permset
+                Case CimeraObjectType.SecurityProfile
                     Form_SecurityProfile.Display(lstrObjectID, Form_SecurityProfile.Mode.eClone)
                 ' Any other object type opens in the XML editor in Create mode, starting from its
                 ' ObjectID.

@@ -41,7 +41,7 @@ Public Class MenuItem_CreateCopiedCI
 			Select Case lzItem.CimeraObjectType
 				' Only CI and BO items are copied; other types are skipped silently but still
 				' count toward the ten-item threshold above.
-				Case Common.CimeraObjectType.eCI, Common.CimeraObjectType.eBO
+				Case Common.CimeraObjectType.CI, Common.CimeraObjectType.CIStem
 					CreateCopiedCI(lzItem.ObjectID, New ContextList(New Context(Me)))
 				Case Else
 			End Select

@@ -40,33 +40,33 @@ Public Class MenuItem_DisplayItem
 			' prefix. Each selected item opens its own window.
 			Select Case lzItem.CimeraObjectType
 				' BO, CI and CIV items all open through DisplayCI.
-				Case CimeraObjectType.eBO, CimeraObjectType.eCI, CimeraObjectType.eCIV
+				Case CimeraObjectType.CIStem, CimeraObjectType.CI, CimeraObjectType.CIVersion
 					DisplayCI(lstrItemID, New ContextList(New Context(Me)))
-				Case CimeraObjectType.eUser
+				Case CimeraObjectType.User
 					Form_Admin_User.Display(lstrItemID, Form_Admin_User.Mode.Display)
-				Case CimeraObjectType.eGroup
+				Case CimeraObjectType.Group
 					Form_Admin_Group.Display(lstrItemID, Form_Admin_Group.Mode.eDisplay)
-				Case CimeraObjectType.eRole
+				Case CimeraObjectType.Role
 					Form_Admin_Role.Display(lstrItemID, Form_Admin_Role.Mode.eDisplay)
-				Case CimeraObjectType.eBucket
+				Case CimeraObjectType.Bucket
 					Form_Admin_Bucket.Display(lstrItemID, Form_Admin_Bucket.Mode.eDisplay)
-				Case CimeraObjectType.eStatus
+				Case CimeraObjectType.Status
 					Form_StatusEditor.Display(lstrItemID, DisplayMode.Display)
-				Case CimeraObjectType.eLifeCycle
+				Case CimeraObjectType.LifeCycle
 					Form_LifecycleEditor.Display(lstrItemID, DisplayMode.Display)
-				Case CimeraObjectType.eValidLink
+				Case CimeraObjectType.ValidLink
 					Form_ValidLinkEditor.Display(lstrItemID, DisplayMode.Display)
-				Case CimeraObjectType.eItemType
+				Case CimeraObjectType.ItemType
 					Form_ItemTypeEditor.Display(lstrItemID, DisplayMode.Display)
-				Case CimeraObjectType.eLink
+				Case CimeraObjectType.Link
 					Form_LinkEditor.Display(lstrItemID, DisplayMode.Display)
-				Case CimeraObjectType.eExternalDataSource
+				Case CimeraObjectType.ExternalDataSource
 					Form_ExternalDataSource.Display(lstrItemID, Form_ExternalDataSource.Mode.eDisplay)
-				Case CimeraObjectType.eScheduledTask
+				Case CimeraObjectType.ScheduledJob
 					Form_ScheduledJob.Display(lstrItemID, Form_ScheduledJob.Mode.eDisplay)
-				Case CimeraObjectType.eSecurityProfile
+				Case CimeraObjectType.SecurityProfile
 					Form_SecurityProfile.Display(lstrItemID, Form_SecurityProfile.Mode.eDisplay)
-				Case CimeraObjectType.eQuery
+				Case CimeraObjectType.Query
 					' Queries pass the object itself, cast to UserQuery, rather than its ID.
 					' They open in Edit mode instead of Display mode.
 					Form_Query.Display(CType(lzItem, UserQuery), PublishableItemDisplayMode.Edit)

@@ -182,11 +182,11 @@ Public Class MenuItem_UpdateItem
 
                     ' Folders, types and objects share one editor, with this menu item passed
                     ' as the context.
-                    Case CimeraObjectType.CIFolder
+                    Case CimeraObjectType.CI
                         UpdateCI(zKey, New ContextList(New Context(Me)))
-                    Case CimeraObjectType.CIType
+                    Case CimeraObjectType.CIStem
                         UpdateCI(zKey, New ContextList(New Context(Me)))
-                    Case CimeraObjectType.CIObject
+                    Case CimeraObjectType.CIVersion
                         UpdateCI(zKey, New ContextList(New Context(Me)))
                     Case CimeraObjectType.User
                         Form_Admin_User.Display(zKey, Form_Admin_User.Mode.Update)
@@ -196,13 +196,13 @@ Public Class MenuItem_UpdateItem
                         Form_Admin_Role.Display(zKey, Form_Admin_Role.Mode.eUpdate)
                     Case CimeraObjectType.Bucket
                         Form_Admin_Bucket.Display(zKey, Form_Admin_Bucket.Mode.eUpdate)
-                    Case CimeraObjectType.StatusType                 ' BUG 4515
+                    Case CimeraObjectType.Status                 ' BUG 4515
                         Form_StatusEditor.Display(zKey, DisplayMode.Update)
-                    Case CimeraObjectType.LifecycleType
+                    Case CimeraObjectType.LifeCycle
                         Form_LifecycleEditor.Display(zKey, DisplayMode.Update)
-                    Case CimeraObjectType.LinkType
+                    Case CimeraObjectType.Link
                         Form_LinkEditor.Display(zKey, DisplayMode.Update)
-                    Case CimeraObjectType.ValidLinkType
+                    Case CimeraObjectType.ValidLink
                         Form_ValidLinkEditor.Display(zKey, DisplayMode.Update)
                     Case CimeraObjectType.ItemType
                         Form_ItemTypeEditor.Display(zKey, DisplayMode.Update)            ' 5117

@@ -42,7 +42,7 @@ Public Class MenuItem_DisplayPedigree : Inherits Controls.CimeraMenuItem
             Select Case lzLiveObject.ObjectID.GetCimeraObjectTypeFromObjectId
                 Case CimeraObjectType.CI
                     CimeraCommonFunctions.DisplayVersionPedigree(lzLiveObject.ObjectID, String.Empty)
-                Case CimeraObjectType.Version
+                Case CimeraObjectType.CIVersion
                     If TypeOf (lzLiveObject) Is CIVersion Then
                         CimeraCommonFunctions.DisplayVersionPedigree(DirectCast(lzLiveObject, CIVersion).CIStem, lzLiveObject.ObjectID)
                     ElseIf TypeOf (lzLiveObject) Is ObjectSpec Then

@@ -142,7 +142,7 @@ Public Class uc_ItemTypeHierarchy
     ''' Any change to a CI type rebuilds the view and then reselects by id.
     ''' </summary>
     Public Sub UpdateHandler(ByVal reAction As ObjectAction, ByVal rstrObjID As String, ByVal rzCimeraObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
-        If rstrObjID.GetCimeraObjectTypeFromObjectId = CimeraObjectType.ciType Then
+        If rstrObjID.GetCimeraObjectTypeFromObjectId = CimeraObjectType.ItemType Then
             Draw()
             If mSelectedItemTypeControl IsNot Nothing Then
                 ShowSelected(mSelectedItemTypeControl.ItemTypeId)

@@ -128,7 +128,7 @@ Public Class uc_ValidLinkExplorer
     End Sub
     Public Sub UpdateHandler(reAction As ObjectAction, rstrObjID As String, rzCimeraObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
         Select Case rstrObjID.GetCimeraObjectTypeFromObjectId
-            Case CimeraObjectType.CimeraItemType
+            Case CimeraObjectType.ItemType
                 Select Case reAction
                     Case ObjectAction.Create
                         Dim lItemType As ItemType = rzCimeraObject
