@@ -354,15 +354,15 @@ Partial Public Class CIListViewContextMenu
                             strFirstCIType = ""
                         End If
                         ' A single version anywhere in the selection removes Owner bulk update.
-                        If objCI.ObjType = CIObject.CIObjectType.CIVersion Then bolIsBulkUpdatePossible_Owner = False
+                        If objCI.ObjType = CIObject.CIObjectType.Version Then bolIsBulkUpdatePossible_Owner = False
                         If bolIsBulkUpdatePossible_Assignee Then
                             ' Assignee bulk update stays possible only while every item's type
                             ' defines FLD:O$CIASSIGNEE on the field set for its kind: version
                             ' fields for versions, CI fields for CIs. A stem passes neither test,
                             ' so one stem turns it off. Example: two CIs of a type with the field
                             ' plus one stem gives no Assignee entry.
-                            If Not (objCI.ObjType = CIObject.CIObjectType.CIVersion AndAlso CimeraGlobal.gzSession.Cache.CITypes(objCI.CIType).CIVFields.Exists("FLD:O$CIASSIGNEE")) Then
-                                If Not (objCI.ObjType = CIObject.CIObjectType.CI AndAlso CimeraGlobal.gzSession.Cache.CITypes(objCI.CIType).CIFields.Exists("FLD:O$CIASSIGNEE")) Then
+                            If Not (objCI.ObjType = CIObject.CIObjectType.Version AndAlso CimeraGlobal.gzSession.Cache.CITypes(objCI.CIType).CIVFields.Exists("FLD:O$CIASSIGNEE")) Then
+                                If Not (objCI.ObjType = CIObject.CIObjectType.NonVersionable AndAlso CimeraGlobal.gzSession.Cache.CITypes(objCI.CIType).CIFields.Exists("FLD:O$CIASSIGNEE")) Then
                                     bolIsBulkUpdatePossible_Assignee = False
                                 End If
                             End If
@@ -373,16 +373,16 @@ Partial Public Class CIListViewContextMenu
                 ' Copy needs a selection wholly of stems or wholly of CIs, and is never offered on
                 ' the create screen.
                 If rzParentComponent <> CIListViewContextMenu.ParentComponent.FormDisplayItem_CICreate AndAlso _
-                    (enuFirstCIType = CIObject.CIObjectType.CIStem OrElse enuFirstCIType = CIObject.CIObjectType.CI) Then
+                    (enuFirstCIType = CIObject.CIObjectType.Stem OrElse enuFirstCIType = CIObject.CIObjectType.NonVersionable) Then
                     Me.Items(CIListViewContextMenu.MenuItemEntry.ITEM_CREATECOPIEDCI).Visible = True
                 End If
-                If enuFirstCIType = CIObject.CIObjectType.CIVersion Then
+                If enuFirstCIType = CIObject.CIObjectType.Version Then
                     Items(CIListViewContextMenu.MenuItemEntry.ITEM_DISPLAYSTEM).Visible = True
                 End If
-                If enuFirstCIType = CIObject.CIObjectType.CIStem Then
+                If enuFirstCIType = CIObject.CIObjectType.Stem Then
                     Items(CIListViewContextMenu.MenuItemEntry.ITEM_DISPLAYVERSIONSOFSTEM).Visible = True
                 End If
-                If enuFirstCIType = CIObject.CIObjectType.CIStem OrElse enuFirstCIType = CIObject.CIObjectType.CIVersion Then
+                If enuFirstCIType = CIObject.CIObjectType.Stem OrElse enuFirstCIType = CIObject.CIObjectType.Version Then
                     AmendCreateNewVersionText()
                     Items(CIListViewContextMenu.MenuItemEntry.ITEM_CREATEVERSION).Visible = True
                 End If
@@ -393,7 +393,7 @@ Partial Public Class CIListViewContextMenu
                 If rzParentComponent = CIListViewContextMenu.ParentComponent.FormDisplayItem_CIDisplay OrElse _
                     rzParentComponent = 0 Then
                     'Only if we are in Display CI form, or the List context menu, allow a promote directly from the menu
-                    If enuFirstCIType = CIObject.CIObjectType.CI OrElse enuFirstCIType = CIObject.CIObjectType.CIVersion Then
+                    If enuFirstCIType = CIObject.CIObjectType.NonVersionable OrElse enuFirstCIType = CIObject.CIObjectType.Version Then
                         ' The promote submenu is loaded for one item. Several items get the bulk
                         ' promote entry only when they share a type, and mixed types get neither.
                         If Me.SelectedItems.Count = 1 Then
@@ -414,7 +414,7 @@ Partial Public Class CIListViewContextMenu
                         .DropDownItems.ClearAndDispose()
                         'Add sub-menus for Bulk Update, if appropriate.
 
-                        If Not strFirstCIType = "" AndAlso Not ((enuFirstCIType And CIObjectType.Both) = 0) Then
+                        If Not strFirstCIType = "" AndAlso Not ((enuFirstCIType And CIObjectType.StemAndVersion) = 0) Then
                             ' With only one bucket for the type there is nowhere to move the
                             ' items, so no Bucket entry is offered.
                             If (CimeraGlobal.gzSession.Cache.Buckets.GetAllBucketsForType(strFirstCIType).Count > 1) Then
@@ -440,7 +440,7 @@ Partial Public Class CIListViewContextMenu
                     End With
                 End If
 
-                If enuFirstCIType = CIObject.CIObjectType.CIStem OrElse enuFirstCIType = CIObject.CIObjectType.CIVersion Then
+                If enuFirstCIType = CIObject.CIObjectType.Stem OrElse enuFirstCIType = CIObject.CIObjectType.Version Then
                     Items(CIListViewContextMenu.MenuItemEntry.ITEM_PEDIGREE).Visible = True
                 End If
 
@@ -508,11 +508,11 @@ Partial Public Class CIListViewContextMenu
                     If objValidTypeCriteria.CIObjType = rzCI.ObjType Then
                         If cilAllCIsTypeIsAnAncestorOf.Contains(objValidTypeCriteria.CITypeID) Then
                             'Current CI is of an appropriate type for Part 1 of the link
-                            If rzCI.ObjType = CIObject.CIObjectType.CIStem OrElse objValidTypeCriteria.ValidStatusList.Count = 0 OrElse objValidTypeCriteria.ValidStatusList.Contains(strCIStatus) Then
+                            If rzCI.ObjType = CIObject.CIObjectType.Stem OrElse objValidTypeCriteria.ValidStatusList.Count = 0 OrElse objValidTypeCriteria.ValidStatusList.Contains(strCIStatus) Then
                                 For Each objValidTypeCriteria2 As ValidTypeCriteria In objValidLink.Part2.ValidLinkTypes
                                     ' Part 2 criteria for versions are skipped, so only CIs or
                                     ' stems are offered here.
-                                    If objValidTypeCriteria2.CIObjType <> CIObject.CIObjectType.CIVersion Then
+                                    If objValidTypeCriteria2.CIObjType <> CIObject.CIObjectType.Version Then
                                         Dim cisTypeAndDescendents As Strings = CimeraGlobal.gzSession.Cache.CITypes.GetDescendents(objValidTypeCriteria2.CITypeID)
                                         For Each strTypeID As String In cisTypeAndDescendents
                                             Dim objItemType As ItemType = CimeraGlobal.gzSession.Cache.CITypes(strTypeID)
@@ -523,7 +523,7 @@ Partial Public Class CIListViewContextMenu
                                                     Dim strRelationshipDisplayItemKey As String = New ValidLinkKey(objValidLink.ObjectID, ValidLink.Direction.Forward).ToString
                                                     Dim strRelationshipLabel As String = ""
                                                     Dim objCIType As ItemType = CimeraGlobal.gzSession.Cache.CITypes(rzCI.CIType)
-                                                    If rzCI.ObjType = CIObject.CIObjectType.CIVersion Then
+                                                    If rzCI.ObjType = CIObject.CIObjectType.Version Then
                                                         If objCIType.CIVDisplayItems.Exists(strRelationshipDisplayItemKey) Then
                                                             strRelationshipLabel = objCIType.CIVDisplayItems(strRelationshipDisplayItemKey).LabelText
                                                         End If

@@ -1473,14 +1473,14 @@ Public Class Form_Admin_Reports
             ' Only stem and version get a label. Other object types leave the label empty in the
             ' header comment of the query.
             Select Case lzTable1ObjType
-                Case CIObject.CIObjectType.CIStem
+                Case CIObject.CIObjectType.Stem
                     lstrTable1Type = " (Stem)"
                 Case CIObject.CIObjectType.Version
                     lstrTable1Type = " (Version)"
             End Select
 
             Select Case lzTable2ObjType
-                Case CIObject.CIObjectType.CIStem
+                Case CIObject.CIObjectType.Stem
                     lstrTable2Type = " (Stem)"
                 Case CIObject.CIObjectType.Version
                     lstrTable2Type = " (Version)"
@@ -1517,7 +1517,7 @@ Public Class Form_Admin_Reports
                     Return "Version"
                 Case CIObject.CIObjectType.CI
                     Return "CI"
-                Case CIObject.CIObjectType.CIStem
+                Case CIObject.CIObjectType.Stem
                     Return "CIStem"
                 Case Else
                     Throw New ArgumentException("Invalid argument value: " & CInt(rzObjectType.CIObjType), "rzObjectType.CIObjType")

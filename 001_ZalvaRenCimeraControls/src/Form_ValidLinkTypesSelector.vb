@@ -289,7 +289,7 @@ Public Class Form_ValidLinkTypesSelector
         ' A version key maps to StemOrVersion, a stem of a versionable type to Stem, and anything
         ' else to NonVersionable.
         If ItemTypeKey.IsVersion Then
-          ValidTypeCriteria = New ValidTypeCriteria(CIObject.CIObjectType.StemOrVersion, ItemTypeKey.ItemTypeId, New KeyList())
+          ValidTypeCriteria = New ValidTypeCriteria(CIObject.CIObjectType.StemAndVersion, ItemTypeKey.ItemTypeId, New KeyList())
         Else
           If CimeraGlobal.gzSession.Cache.CITypes.Item(ItemTypeKey.ItemTypeId).IsVersionable Then
             ValidTypeCriteria = New ValidTypeCriteria(CIObject.CIObjectType.Stem, ItemTypeKey.ItemTypeId, New KeyList())

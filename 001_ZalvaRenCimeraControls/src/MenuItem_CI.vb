@@ -147,8 +147,8 @@ Public Class ObjectSpecContextMenu
                 If zAssignCI Then
                     ' zAssignCI stays True only if every item is a CIV whose type has the
                     ' assignee CIV field or a CI whose type has the assignee CI field.
-                    If zObjectSpec.ObjType <> CIObject.CIObjectType.CIV OrElse Not gzSession.Cache.CITypes(zObjectSpec.CIType).CIVFields.Exists("FLD:O$CIASSIGNEE") Then
-                        If zObjectSpec.ObjType <> CIObject.CIObjectType.CI OrElse Not gzSession.Cache.CITypes(zObjectSpec.CIType).CIFields.Exists("FLD:O$CIASSIGNEE") Then
+                    If zObjectSpec.ObjType <> CIObject.CIObjectType.Version OrElse Not gzSession.Cache.CITypes(zObjectSpec.CIType).CIVFields.Exists("FLD:O$CIASSIGNEE") Then
+                        If zObjectSpec.ObjType <> CIObject.CIObjectType.NonVersionable OrElse Not gzSession.Cache.CITypes(zObjectSpec.CIType).CIFields.Exists("FLD:O$CIASSIGNEE") Then
                             zAssignCI = False
                         End If
                     End If
@@ -157,13 +157,13 @@ Public Class ObjectSpecContextMenu
 
         End If
 
-        If zObjectType = CIObject.CIObjectType.CIV Then
+        If zObjectType = CIObject.CIObjectType.Version Then
             Me.Items(MenuItemEntry.ITEM_DISPLAYSTEM).Visible = True
         End If
         If zObjectType = CIObject.CIObjectType.Stem Then
             Me.Items(MenuItemEntry.ITEM_DISPLAYVERSIONSOFSTEM).Visible = True
         End If
-        If zObjectType = CIObject.CIObjectType.CI OrElse zObjectType = CIObject.CIObjectType.CIV Then
+        If zObjectType = CIObject.CIObjectType.NonVersionable OrElse zObjectType = CIObject.CIObjectType.Version Then
             If Me.SelectedItems.Count = 1 Then
                 Me.Items(MenuItemEntry.ITEM_PROMOTE_SINGLE).Visible = True
 
@@ -186,7 +186,7 @@ Public Class ObjectSpecContextMenu
         Me.Items(MenuItemEntry.ITEM_CLIPBOARD_SEP).Visible = True
         Me.Items(MenuItemEntry.ITEM_COPYTOCLIPBOARD).Visible = True
 
-        If zObjectType = CIObject.CIObjectType.Stem OrElse zObjectType = CIObject.CIObjectType.CIV Then
+        If zObjectType = CIObject.CIObjectType.Stem OrElse zObjectType = CIObject.CIObjectType.Version Then
             Me.Items(MenuItemEntry.ITEM_PEDIGREE).Visible = True
         End If
 

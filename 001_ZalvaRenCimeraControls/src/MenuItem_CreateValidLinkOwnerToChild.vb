@@ -45,7 +45,7 @@ Public Class MenuItem_CreateValidLinkOwnerToChild
                                                                   zLinkSelected.ObjectID, _
                                                                   Common.ValidLink.LinkType.Owner, _
                                                                   False, _
-                                                                  Common.CIObject.CIObjectType.eNone, _
+                                                                  Common.CIObject.CIObjectType.None, _
                                                                   "", zChildItemTypePart, _
                                                                   zParentItemTypePart, _
                                                                   0), _

@@ -44,7 +44,7 @@ Public Class MenuItem_CreateValidLinkToChild
                                                                   zLinkSelected.ObjectID, _
                                                                   Common.ValidLink.LinkType.Normal, _
                                                                   False, _
-                                                                  Common.CIObject.CIObjectType.eNone, _
+                                                                  Common.CIObject.CIObjectType.None, _
                                                                   "", zChildItemTypePart, _
                                                                   zParentItemTypePart, _
                                                                   0), _

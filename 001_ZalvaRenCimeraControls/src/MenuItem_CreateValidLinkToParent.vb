@@ -44,7 +44,7 @@ Public Class MenuItem_CreateValidLinkToParent
                                                                   zLinkSelected.ObjectID, _
                                                                   Common.ValidLink.LinkType.Normal, _
                                                                   False, _
-                                                                  Common.CIObject.CIObjectType.eNone, _
+                                                                  Common.CIObject.CIObjectType.None, _
                                                                   "", zParentItemTypePart, _
                                                                   zChildItemTypePart, _
                                                                   0), _

@@ -48,7 +48,7 @@ Public Class MenuItem_CreateValidLinkToParentOwner
                                                                   zLinkSelected.ObjectID, _
                                                                   Common.ValidLink.LinkType.Owner, _
                                                                   False, _
-                                                                  Common.CIObject.CIObjectType.eNone, _
+                                                                  Common.CIObject.CIObjectType.None, _
                                                                   "", zParentItemTypePart, _
                                                                   zChildItemTypePart, _
                                                                   0), _
