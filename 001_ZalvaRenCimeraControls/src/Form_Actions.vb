@@ -22,7 +22,7 @@ Public Class Form_Actions
         Dim lzLiveObjects1 As LiveObjects = Nothing
         Select Case lstrCode
             Case "CIV", "CI", "CIS"
-                lintResult = CimeraGlobal.gzSession.GetCI(rstrObjID, lzCIObject1, lzError, ge_CIDetail.eAllBusinessFields, False, True, lzLiveObjects1)
+                lintResult = CimeraGlobal.gzSession.GetCI(rstrObjID, lzCIObject1, lzError, ge_CIDetail.AllFields, False, True, lzLiveObjects1)
 
                 ' Results 1 to 4 only show the error and still open the window; higher results
                 ' abort.

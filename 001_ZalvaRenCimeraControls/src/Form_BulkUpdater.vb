@@ -297,7 +297,7 @@ Public Class Form_BulkUpdater
                 lintResult = CimeraGlobal.gzSession.GetCIForUpdate(DirectCast(lzItem.Tag, CIObject).ObjectID, _
                                                                    lzCI, _
                                                                    lzErrorInfo, _
-                                                                   ge_CIDetail.FieldConfiguration, _
+                                                                   ge_CIDetail.Standard, _
                                                                    False, _
                                                                    True, _
                                                                    Nothing)

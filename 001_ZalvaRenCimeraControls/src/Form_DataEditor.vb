@@ -632,7 +632,7 @@ Public Class Form_DataEditor
 		Dim zCIO As CIObject = Nothing
 
 		Dim zErrorInfo As New ErrorInfo
-		Dim iRC = gzSession.GetCIForUpdate(strCIObjId, zCIO, zErrorInfo, ge_CIDetail.zgcd_Minimal, False, True, Nothing)
+		Dim iRC = gzSession.GetCIForUpdate(strCIObjId, zCIO, zErrorInfo, ge_CIDetail.Minimum, False, True, Nothing)
 		' Any nonzero return shows the error, but only an ErrorInfo RC above 4 abandons the row.
 		' Lower levels carry on to the update.
 		If iRC > 0 Then

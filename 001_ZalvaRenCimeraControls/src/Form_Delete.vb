@@ -43,7 +43,7 @@ Public Class Form_Delete
 
         Dim lzErr As New ErrorInfo
         'Get CI
-        Dim lintRC As Integer = gzSession.GetCI(rstrCIObjID, mzCI, lzErr, ge_CIDetail.WithLinksTo, False, True, Nothing)
+        Dim lintRC As Integer = gzSession.GetCI(rstrCIObjID, mzCI, lzErr, ge_CIDetail.WithLinks, False, True, Nothing)
         ' Codes 1 to 4 are shown to the user but still let the dialog open. Only codes above 4
         ' stop it.
         If lintRC > 0 Then Form_ErrorDisplay.Display(lzErr)
@@ -79,7 +79,7 @@ Public Class Form_Delete
             If TypeOf rzCimeraObjects(1) Is ObjectSpec Then
                 Dim lzErr As New ErrorInfo
                 'Get CI
-                Dim lintRC As Integer = gzSession.GetCI(rzCimeraObjects(1).ObjectID, mzCI, lzErr, ge_CIDetail.WithLinksTo, False, True, Nothing)
+                Dim lintRC As Integer = gzSession.GetCI(rzCimeraObjects(1).ObjectID, mzCI, lzErr, ge_CIDetail.WithLinks, False, True, Nothing)
                 If lzErr.RC > 0 Then Form_ErrorDisplay.Display(lzErr)
                 If lintRC > 4 Then Return 8
             Else

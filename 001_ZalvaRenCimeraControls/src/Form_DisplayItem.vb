@@ -103,9 +103,9 @@ Public Class Form_DisplayItem
         If lstrPrefix = "CI" OrElse lstrPrefix = "CIS" OrElse lstrPrefix = "CIV" Then
             lzCIObj = Nothing
             If reMode = DisplayMode.Display Then
-                lnRC = gzSession.GetCI(rstrObjID, lzCIObj, lzError, ge_CIDetail.ciFields, True, True, rzLinkedItems)
+                lnRC = gzSession.GetCI(rstrObjID, lzCIObj, lzError, ge_CIDetail.AllFields, True, True, rzLinkedItems)
             Else
-                lnRC = gzSession.GetCIForUpdate(rstrObjID, lzCIObj, lzError, ge_CIDetail.ciFields, True, True, rzLinkedItems)
+                lnRC = gzSession.GetCIForUpdate(rstrObjID, lzCIObj, lzError, ge_CIDetail.AllFields, True, True, rzLinkedItems)
             End If
             If lzError.RC > 0 Then Form_ErrorDisplay.Display(lzError)
             ' Return codes follow the 0 / 4 / 8 convention used throughout: up to 4 is a warning
@@ -752,7 +752,7 @@ Public Class Form_DisplayItem
 
         If rzCIObjIDs.GetSubset_StartsWith("CI").Count > 0 Then
             Dim lzQC As New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.IsAnyOf, rzCIObjIDs)
-            Dim lzCIQuery As New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.ciFields, ge_CIDetail.ciFields, ge_CIDetail.ciNone, lzQC, False, False, Nothing, False)
+            Dim lzCIQuery As New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.AllFields, ge_CIDetail.AllFields, ge_CIDetail.None, lzQC, False, False, Nothing, False)
             lnRC = gzSession.Query(lzCIQuery, lzLiveObjects, lzError)
             If lnRC > 0 Then
                 Form_ErrorDisplay.Display(lzError)

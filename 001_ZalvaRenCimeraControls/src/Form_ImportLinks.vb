@@ -397,9 +397,9 @@ Public Class Form_ImportLinks
         If reBasicObjectType = ge_BasicObjectType.CIObject Then
             ' Stems are fetched with all properties; versions need only IDs and names plus the
             ' stem reference used to compose their key.
-            zQuery = New CIQuery(CIObject.CIObjectType.Stem, ge_CIDetail.eAllProperties, ge_CIDetail.eNone, ge_CIDetail.eNone, zCondition, False, False, Nothing, False)
+            zQuery = New CIQuery(CIObject.CIObjectType.Stem, ge_CIDetail.AllFields, ge_CIDetail.None, ge_CIDetail.None, zCondition, False, False, Nothing, False)
         Else
-            zQuery = New CIQuery(CIObject.CIObjectType.Version, ge_CIDetail.eObjectIDAndName, ge_CIDetail.eObjectIDAndName, ge_CIDetail.eCITypeIDAndName, zCondition, False, False, Nothing, False)
+            zQuery = New CIQuery(CIObject.CIObjectType.Version, ge_CIDetail.Minimum, ge_CIDetail.Minimum, ge_CIDetail.Minimum, zCondition, False, False, Nothing, False)
         End If
 
         Dim zColl As LiveObjects = Nothing

@@ -46,7 +46,7 @@ Public Class Form_Promote
 
             ' Call to UI layer to get the current version of the CI
             Dim lintReturn As Integer = CimeraGlobal.gzSession.GetCIForUpdate(rstrItemObjID, lzCurrentCI,
-                    lzErrorInfo, ge_CIDetail.ReturnFull, False, True, Nothing)
+                    lzErrorInfo, ge_CIDetail.Full, False, True, Nothing)
             ' Any positive code has error details to show, even when the dialog continues.
             If lintReturn > 0 Then
                 Form_ErrorDisplay.Display(lzErrorInfo)
@@ -235,7 +235,7 @@ Public Class Form_Promote
                     ' GetCIForUpdate refills mzPromoteCI, so the chosen status must be applied
                     ' again before the editor opens.
                     lintReturn = CimeraGlobal.gzSession.GetCIForUpdate(mzPromoteCI.ObjectID, mzPromoteCI,
-                                                                       lzErrorInfo, ge_CIDetail.ReturnViewCI, True, True, lzLocks)
+                                                                       lzErrorInfo, ge_CIDetail.Standard, True, True, lzLocks)
                     If lintReturn > 0 Then
                         If lintReturn > 4 Then
                             lzErrorInfo.AddError(CimeraGUIError.CIG084)

@@ -363,7 +363,7 @@ Public Class ItemController
 
         Dim zQuery As New Common.CIQuery(
             Common.CIObject.CIObjectType.Stem,
-            Common.ge_CIDetail.All,
+            Common.ge_CIDetail.Full,
             Common.ge_CIDetail.None,
             Common.ge_CIDetail.None,
             zQB, False, False, Nothing, False)

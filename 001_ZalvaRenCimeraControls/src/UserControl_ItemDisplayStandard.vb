@@ -145,7 +145,7 @@ Public Class UserControl_ItemDisplayStandard
     If sdi.Additions.Count = 0 Then
       Return 0
     Else
-      Dim intResult As Integer = gzSession.GetItems(sdi.Additions.ToKeylist, ge_CIDetail.BasicPlus, ge_CIDetail.BasicPlus, ge_CIDetail.BasicWithLinks, zLinkedItems, Nothing, rzErr)
+      Dim intResult As Integer = gzSession.GetItems(sdi.Additions.ToKeylist, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.WithLinks, zLinkedItems, Nothing, rzErr)
       If intResult > ErrorInfo.ERR_LIVELEVEL_NONE Then
         Form_ErrorDisplay.Display(rzErr)
         ' Below ERR_DIALOG, whatever was fetched is still merged into rzLinkedItems.

@@ -122,7 +122,7 @@ Public Class WorkflowQueue
 
             'Don't show ALL fields
             Dim lzAND As New QueryAND(New QueryBlock() {lzAssigneeQuery, lzStatusQuery})
-            Dim lzQuery As New CIQuery(CimeraCommon.CIObject.CIObjectType.eCI, lintIconIndex, lintIconIndex, CimeraCommon.ge_CIDetail.eBasicFieldsOnly, lzAND, False, False, Nothing, False)
+            Dim lzQuery As New CIQuery(CimeraCommon.CIObject.CIObjectType.eCI, lintIconIndex, lintIconIndex, CimeraCommon.ge_CIDetail.Summary, lzAND, False, False, Nothing, False)
             Dim lzErr As New CimeraCommon.ErrorInfo
 
             CimeraGlobal.gzSession.Query(lzQuery, lzCIs, lzErr)

@@ -119,9 +119,9 @@ Public Class Form_Admin_Mickey
             Common.QueryCondition.QueryOperator.Equals, rstrItemTypeID)
         Dim rzCIQuery As New Common.CIQuery(
             Common.CIObject.CIObjectType.CI,
-            Common.ge_CIDetail.cige_NOLIST,
-            Common.ge_CIDetail.cige_NOLIST,
-            Common.ge_CIDetail.cige_SUMMARY,
+            Common.ge_CIDetail.None,
+            Common.ge_CIDetail.None,
+            Common.ge_CIDetail.Summary,
             rzQCI, False, False, Nothing, False)
         rintRC = gzSession.Query(rzCIQuery, rzCIs, rzErr)
         ' Return codes between cintMAX_RC_OK and cintMAX_RC_SAVEWARNING show the error but fall
