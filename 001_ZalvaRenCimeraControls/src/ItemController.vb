@@ -351,7 +351,7 @@ Public Class ItemController
 
         ' An object id searches the id field, and anything else searches the name. Both
         ' searches are limited to this item type.
-        If Common.StringExtensions.GetCimeraObjectTypeFromObjectId(rStemIdOrName) = Common.CimeraObjectType.TO_CI Then
+        If Common.StringExtensions.GetCimeraObjectTypeFromObjectId(rStemIdOrName) = Common.CimeraObjectType.CI Then
             'We have an object id
             zQC = New Common.QueryCondition("FLD:A$CIOBJID", Common.QueryCondition.QueryOperator.Equals, rStemIdOrName)
         Else
@@ -363,7 +363,7 @@ Public Class ItemController
 
         Dim zQuery As New Common.CIQuery(
             Common.CIObject.CIObjectType.Stem,
-            Common.ge_CIDetail.All,
+            Common.ge_CIDetail.Full,
             Common.ge_CIDetail.None,
             Common.ge_CIDetail.None,
             zQB, False, False, Nothing, False)
