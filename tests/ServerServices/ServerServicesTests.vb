@@ -44,6 +44,7 @@ Public Class ServerServicesTests
         mzIndexing.Stop(New ErrorInfo)
         mzServer.Stop(New ErrorInfo)
         ServerServicesSettings.SMTPServer = ""
+        CimeraServerSettings.ServerDir = Nothing
         Directory.Delete(mstrDir, True)
     End Sub
 
