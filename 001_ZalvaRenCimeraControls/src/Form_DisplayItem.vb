@@ -103,9 +103,9 @@ Public Class Form_DisplayItem
         If lstrPrefix = "CI" OrElse lstrPrefix = "CIS" OrElse lstrPrefix = "CIV" Then
             lzCIObj = Nothing
             If reMode = DisplayMode.Display Then
-                lnRC = gzSession.GetCI(rstrObjID, lzCIObj, lzError, ge_CIDetail.ciFields, True, True, rzLinkedItems)
+                lnRC = gzSession.GetCI(rstrObjID, lzCIObj, lzError, ge_CIDetail.AllFields, True, True, rzLinkedItems)
             Else
-                lnRC = gzSession.GetCIForUpdate(rstrObjID, lzCIObj, lzError, ge_CIDetail.ciFields, True, True, rzLinkedItems)
+                lnRC = gzSession.GetCIForUpdate(rstrObjID, lzCIObj, lzError, ge_CIDetail.AllFields, True, True, rzLinkedItems)
             End If
             If lzError.RC > 0 Then Form_ErrorDisplay.Display(lzError)
             ' Return codes follow the 0 / 4 / 8 convention used throughout: up to 4 is a warning
@@ -309,7 +309,7 @@ Public Class Form_DisplayItem
                 mnuApply.Visible = False
                 ' Only items, never relationships, can be reopened for editing from Display mode,
                 ' and only by users whose access level is not None.
-                If TypeOf mzLiveObject Is CIObject AndAlso gzSession.User.AccessLevel <> User.eAccessLevel.None Then
+                If TypeOf mzLiveObject Is CIObject AndAlso gzSession.User.AccessLevel <> User.eAccessLevel.NoAccess Then
                     mnuEdit.Visible = True
                 Else
                     mnuEdit.Visible = False
@@ -751,8 +751,8 @@ Public Class Form_DisplayItem
         'first get the CIs as a group (than repeatedly calling get for each item)
 
         If rzCIObjIDs.GetSubset_StartsWith("CI").Count > 0 Then
-            Dim lzQC As New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.isIn, rzCIObjIDs)
-            Dim lzCIQuery As New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.ciFields, ge_CIDetail.ciFields, ge_CIDetail.ciNone, lzQC, False, False, Nothing, False)
+            Dim lzQC As New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.IsAnyOf, rzCIObjIDs)
+            Dim lzCIQuery As New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.AllFields, ge_CIDetail.AllFields, ge_CIDetail.None, lzQC, False, False, Nothing, False)
             lnRC = gzSession.Query(lzCIQuery, lzLiveObjects, lzError)
             If lnRC > 0 Then
                 Form_ErrorDisplay.Display(lzError)
@@ -795,7 +795,7 @@ Public Class Form_DisplayItem
             ' "Server" & "CI:1" and "Server" & "CI:2".
             lzObjects.Add(rzLiveObjects.GetLiveObject(lnIdx), rzLiveObjects.GetLiveObject(lnIdx).ToString() & rzLiveObjects.GetLiveObject(lnIdx).ObjectID)
         Next
-        lzObjects.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.ktText, False)
+        lzObjects.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Key, False)
 
         lnTotalNoOfItems = lzObjects.Count
         For lnIdx = 1 To lnTotalNoOfItems
