@@ -12,6 +12,7 @@ Public Class CimeraCLITests
     Implements IDisposable
 
     Private ReadOnly mstrDir As String = Path.Combine(Path.GetTempPath, "CimeraCLITests", Guid.NewGuid.ToString("N"))
+    Private mstrInput As String = ""
 
     Public Sub New()
         CimeraServerSettings.ServerDir = mstrDir
@@ -27,14 +28,16 @@ Public Class CimeraCLITests
     ''' </summary>
     Private Function RunCLI(ByRef rstrOut As String, ByRef rstrErr As String, ByVal ParamArray rstrArgs() As String) As Integer
         Dim lzOut As New StringWriter, lzErr As New StringWriter
-        Dim lzOldOut As TextWriter = Console.Out, lzOldErr As TextWriter = Console.Error
+        Dim lzOldOut As TextWriter = Console.Out, lzOldErr As TextWriter = Console.Error, lzOldIn As TextReader = Console.In
         Console.SetOut(lzOut)
         Console.SetError(lzErr)
+        Console.SetIn(New StringReader(mstrInput))
         Try
             Return Cimera_CLI.CimeraCLI.Main(rstrArgs)
         Finally
             Console.SetOut(lzOldOut)
             Console.SetError(lzOldErr)
+            Console.SetIn(lzOldIn)
             rstrOut = lzOut.ToString
             rstrErr = lzErr.ToString
         End Try
@@ -76,6 +79,18 @@ Public Class CimeraCLITests
         Assert.Contains("No value for 'Server' supplied", lstrErr)
         Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "find server"))
         Assert.Contains("No value for 'UserID' supplied", lstrErr)
+    End Sub
+
+    <Fact>
+    Public Sub InteractiveModePromptsRetriesThePasswordAndRunsQueriesUntilQuit()
+        Dim lstrOut As String = "", lstrErr As String = ""
+        mstrInput = "ADMIN" & vbLf & "wrong" & vbLf & "admin" & vbLf & "find server" & vbLf & "find server where" & vbLf & "q" & vbLf & "find server" & vbLf
+        ' The exit code is that of the last query run before quit.
+        Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-i", "-mode:LOCAL"))
+        Assert.Contains("UserID (String)", lstrOut)
+        Assert.Contains("CIU041E", lstrErr)
+        Assert.Contains("Logged in", lstrOut)
+        Assert.Contains("(position 18)", lstrErr)
     End Sub
 
     ''' <summary>
