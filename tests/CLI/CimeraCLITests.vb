@@ -24,7 +24,7 @@ Public Class CimeraCLITests
     End Sub
 
     ''' <summary>
-    ''' Runs CimeraCLI's Main in this process, catching what it writes to the console.
+    ''' Runs CimeraCLI's Main in this process with mstrInput as its keyboard, catching what it writes.
     ''' </summary>
     Private Function RunCLI(ByRef rstrOut As String, ByRef rstrErr As String, ByVal ParamArray rstrArgs() As String) As Integer
         Dim lzOut As New StringWriter, lzErr As New StringWriter
