@@ -70,4 +70,39 @@ Public Class SessionTests
         Assert.Equal(lbytData, File.ReadAllBytes(lstrUploaded))
     End Sub
 
+    <Fact>
+    Public Sub JobsAndExtractDatabaseThroughTheSession()
+        Dim lzSession As New Session, lzErr As New ErrorInfo
+        Assert.True(lzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(lzSession.Logon("CIMERA", "ADMIN", "admin", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
+        Try
+            Dim lzJob As New ScheduledJob("", "Extract", "", JobScheduler.JOB_REPORTING, "", ScheduledJob.JobStatus.Enabled, Nothing, 0)
+            Assert.True(lzSession.CreateScheduledJob(lzJob, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+            Assert.Equal(RC_OK, lzSession.RunScheduledJob(lzJob.ObjectID, lzErr))
+            ' The run is done when its log is there.
+            Dim lzLogs As Strings = Nothing
+            For lintTry As Integer = 1 To 100
+                lzSession.GetScheduledJobLogsList(lzJob.ObjectID, lzLogs, lzErr)
+                If lzLogs IsNot Nothing AndAlso lzLogs.Count > 0 Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Single(lzLogs)
+            Dim lzJobs As ScheduledJobCollection = Nothing, lzQueued As KeyList = Nothing, lzRunning As KeyList = Nothing
+            Dim leStatus As CimeraServiceStatus = CimeraServiceStatus.Unknown
+            Assert.True(lzSession.GetScheduledJobs(lzJobs, lzQueued, lzRunning, leStatus, lzErr) <= RC_WARNING, lzErr.ToString)
+            Assert.Equal(1, lzJobs.Count)
+            Assert.NotNull(lzQueued)
+            Assert.NotEqual(CimeraServiceStatus.Unknown, leStatus)
+
+            ' The extract calls take an ErrorInfo that is still Nothing, as the admin form passes it.
+            Dim lstrLog As String = Nothing, lzNoErr As ErrorInfo = Nothing, lzSchema As DBSchema = Nothing
+            Assert.Equal(RC_OK, lzSession.ExtractDatabase_ApplyUpdates("", lstrLog, lzNoErr))
+            Assert.Contains("items written", lstrLog)
+            Assert.Equal(RC_OK, lzSession.ExtractDatabase_GetDBSchemaFromExtractDB("", lzSchema, lzNoErr))
+            Assert.NotEmpty(lzSchema.Tables)
+        Finally
+            lzSession.Disconnect()
+        End Try
+    End Sub
+
 End Class
