@@ -105,4 +105,25 @@ Public Class SessionTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ItemLibraryMemberGoesUpOnceAndComesDown()
+        Dim lzSession As New Session, lzErr As New ErrorInfo
+        Assert.True(lzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(lzSession.Logon("CIMERA", "ADMIN", "admin", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
+        Try
+            Dim lstrFile As String = Path.Combine(mstrDir, "note.txt"), lstrCopy As String = Path.Combine(mstrDir, "copy.txt")
+            File.WriteAllText(lstrFile, "hello")
+            Dim lzILM As New LocalILMManager(lzSession), lstrMember As String = "", lstrAgain As String = ""
+            Assert.Equal(RC_OK, lzILM.CreateItemLibraryMember(lstrFile, lstrMember, lzErr))
+            Assert.EndsWith(" note.txt", lstrMember)
+            ' An unchanged file is not sent again.
+            Assert.Equal(RC_OK, lzILM.CreateItemLibraryMember(lstrFile, lstrAgain, lzErr))
+            Assert.Equal(lstrMember, lstrAgain)
+            Assert.Equal(RC_OK, lzSession.GetItemLibraryMember("note.txt", "FIL:" & lstrMember, lstrCopy, lzErr))
+            Assert.Equal("hello", File.ReadAllText(lstrCopy))
+        Finally
+            lzSession.Disconnect()
+        End Try
+    End Sub
+
 End Class
