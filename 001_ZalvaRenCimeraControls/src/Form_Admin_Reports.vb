@@ -1473,21 +1473,21 @@ Public Class Form_Admin_Reports
             ' Only stem and version get a label. Other object types leave the label empty in the
             ' header comment of the query.
             Select Case lzTable1ObjType
-                Case CIObject.CIObjectType.CIStem
+                Case CIObject.CIObjectType.Stem
                     lstrTable1Type = " (Stem)"
                 Case CIObject.CIObjectType.Version
                     lstrTable1Type = " (Version)"
             End Select
 
             Select Case lzTable2ObjType
-                Case CIObject.CIObjectType.CIStem
+                Case CIObject.CIObjectType.Stem
                     lstrTable2Type = " (Stem)"
                 Case CIObject.CIObjectType.Version
                     lstrTable2Type = " (Version)"
             End Select
 
             ' if Ancestor/Descendant then switch parents and children
-            If rzVLKLine.Link.Type = Link.LinkType.Heirarchical Then
+            If rzVLKLine.Link.Type = Link.LinkType.ParentChild Then
                 ' This runs after the direction is chosen. Hierarchical links therefore join the
                 ' first view on SourceId and the second on TargetId in both directions.
                 lstrTable1FK = "SourceId"
@@ -1517,7 +1517,7 @@ Public Class Form_Admin_Reports
                     Return "Version"
                 Case CIObject.CIObjectType.CI
                     Return "CI"
-                Case CIObject.CIObjectType.CIStem
+                Case CIObject.CIObjectType.Stem
                     Return "CIStem"
                 Case Else
                     Throw New ArgumentException("Invalid argument value: " & CInt(rzObjectType.CIObjType), "rzObjectType.CIObjType")
