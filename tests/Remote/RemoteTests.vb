@@ -1,5 +1,4 @@
 Imports System.IO
-Imports ZalvaRen.Cimera
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Server
 Imports ZalvaRen.Cimera.ServerHost
@@ -29,6 +28,7 @@ Public Class RemoteTests
         mzSession.Disconnect()
         mzHost.Stop()
         Directory.Delete(mstrDir, True)
+        CimeraServerSettings.ServerDir = Nothing
     End Sub
 
     Private Sub ConnectAndLogon()
@@ -38,28 +38,27 @@ Public Class RemoteTests
     End Sub
 
     <Fact>
-    Public Sub LogsOnByPasswordAndQueriesOverNetTcp()
+    Public Sub LogsOnByPasswordCreatesAndQueriesOverNetTcp()
         ConnectAndLogon()
         ' No Windows credentials on this runtime: the probe ended in the userid/password path.
         Assert.False(mzSession.UseWindowsAuthentication)
-        Dim lzErr As New ErrorInfo, lzResults As LiveObjects = Nothing
-        Assert.True(mzSession.Query(CQLParser.Parse("FIND Server", mzSession.Cache).Query, lzResults, lzErr) <= RC_WARNING, lzErr.ToString)
-        Assert.NotNull(lzResults)
+        Dim lzErr As New ErrorInfo, lzNew As CIObject = Nothing, lzResults As LiveObjects = Nothing
+        Assert.Equal(RC_OK, mzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzNew, lzErr))
+        lzNew.Fields.SetValue(CIObject.FLD_NAME, "remote")
+        Assert.True(mzSession.ProcessUpdateServerRequests(New ServerRequests(New ServerRequest_CreateCI(lzNew)), Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(mzSession.Query(CQLParser.Parse("FIND Server WHERE name = 'remote'", mzSession.Cache).Query, lzResults, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Single(lzResults)
     End Sub
 
     <Fact>
-    Public Sub FileGoesUpToTheItemLibraryAndComesDown()
+    Public Sub AttachmentGoesUpAndComesDownThroughTheFileServices()
         ConnectAndLogon()
-        Dim lstrName As String = Guid.NewGuid.ToString & " note.txt"
-        Dim lzUpload As IUploadFiles = Nothing, lzErr As New ErrorInfo
-        Assert.Equal(RC_OK, FileUploadServerClient.GetClient(lzUpload, "net.tcp://127.0.0.1:" & mintUpdatePort & "/CimeraServerStream", False, Nothing, lzErr))
-        Using lzContent As New MemoryStream(Text.Encoding.UTF8.GetBytes("attached"))
-            lzUpload.UploadFile(New Server.NewRemoteFile(Path.Combine(mzSession.CimeraDb.GetItemLibrary, lstrName), lzContent, Date.UtcNow))
-        End Using
-        CloseProxy(lzUpload)
-        Dim lstrTarget As String = Path.Combine(mstrDir, "down.txt")
-        Assert.True(mzSession.GetItemLibraryMember("note.txt", "FIL:" & lstrName, lstrTarget, lzErr) <= RC_WARNING, lzErr.ToString)
-        Assert.Equal("attached", File.ReadAllText(lstrTarget))
+        Dim lstrFile As String = Path.Combine(mstrDir, "note.txt"), lstrCopy As String = Path.Combine(mstrDir, "copy.txt")
+        File.WriteAllText(lstrFile, "attached")
+        Dim lzErr As New ErrorInfo, lstrMember As String = ""
+        Assert.Equal(RC_OK, New LocalILMManager(mzSession).CreateItemLibraryMember(lstrFile, lstrMember, lzErr))
+        Assert.Equal(RC_OK, mzSession.GetItemLibraryMember("note.txt", "FIL:" & lstrMember, lstrCopy, lzErr))
+        Assert.Equal("attached", File.ReadAllText(lstrCopy))
     End Sub
 
     <Fact>

@@ -4,7 +4,7 @@
 ''' </summary>
 <Serializable()>
 Public Class LiveObjects
-    Implements ICimeraSerializable, IEnumerable
+    Implements ICimeraSerializable, IEnumerable, Runtime.Serialization.ISerializable
 
     Private ReadOnly mzList As New List(Of LiveObject)
     Private ReadOnly mzByID As New Dictionary(Of String, LiveObject)(StringComparer.OrdinalIgnoreCase)
@@ -16,6 +16,17 @@ Public Class LiveObjects
         For lintSlot As Integer = 0 To rzSO.Count - 1
             Add(LiveObject.FromSO(rzSO.GetSO(lintSlot)))
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Over WCF the objects travel as their serialized string, as the other server types do.
+    ''' </summary>
+    Protected Sub New(ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext)
+        Me.New(New SerializedObject(info.GetString("BASE")))
+    End Sub
+
+    Public Sub GetObjectData(ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext) Implements Runtime.Serialization.ISerializable.GetObjectData
+        info.AddValue("BASE", Me.SerializeObject.ToString, GetType(String))
     End Sub
 
     Public ReadOnly Property Count As Integer
