@@ -128,7 +128,6 @@ Public Class ServerHost
         Dim lzBehavior As ServiceBehaviorAttribute = lzHost.Description.Behaviors.Find(Of ServiceBehaviorAttribute)()
         lzBehavior.InstanceContextMode = InstanceContextMode.Single
         lzBehavior.ConcurrencyMode = ConcurrencyMode.Multiple
-        lzBehavior.IncludeExceptionDetailInFaults = True
         lzHost.AddServiceEndpoint(rzContract, GetBinding(mblnUseWindowsAuthentication, rblnStreamed), New Uri(lstrUri), lzListenUri)
         mzHosts.Add(lzHost)
         lzHost.Open()
@@ -139,7 +138,7 @@ Public Class ServerHost
     ''' The binding the client proxies use: no transport security unless Windows authentication is
     ''' on; the file services stream their content.
     ''' </summary>
-    Public Shared Function GetBinding(ByVal rblnUseWindowsAuthentication As Boolean, ByVal rblnStreamed As Boolean) As Channels.Binding
+    Private Shared Function GetBinding(ByVal rblnUseWindowsAuthentication As Boolean, ByVal rblnStreamed As Boolean) As Channels.Binding
         Dim lzBinding As New NetTcpBinding(If(rblnUseWindowsAuthentication, SecurityMode.Transport, SecurityMode.None))
         If rblnUseWindowsAuthentication Then lzBinding.Security.Transport.ClientCredentialType = TcpClientCredentialType.Windows
         lzBinding.MaxReceivedMessageSize = Integer.MaxValue
