@@ -750,6 +750,71 @@ Public Module CimeraCommonFunctions
 
 #End Region
 
+#Region " Charts "
+
+    ''' <summary>
+    ''' One row per object, with the object ID in the first column and one column per field the
+    ''' objects hold (named by the field ID, which rzColumnDesc holds under the field's name as key).
+    ''' Values are shown by name when rblnResolveValues; dates are cut down to the day, week
+    ''' (yyyy-Www), month or year they fall in, so equal periods group together.
+    ''' </summary>
+    Public Function LiveObjectsToDataTable(ByVal rzLiveObjects As LiveObjects, ByVal rzCache As ZalvaRen.Cimera.UI.LocalCache, ByRef rdtTable As DataTable,
+                                           ByRef rzColumnsInfo As KeyedCollection, ByRef rzColumnDesc As KeyedCollection,
+                                           ByVal rblnResolveValues As Boolean, ByVal rePeriod As eDateGroupingPeriod) As Integer
+        rdtTable = New DataTable("LiveObjects")
+        rdtTable.Columns.Add(CIObject.FLD_OBJID, GetType(String))
+        rzColumnDesc.AddReplace(CIObject.FLD_OBJID, "ID")
+        rzColumnsInfo.AddReplace(CIObject.FLD_OBJID, CIObject.FLD_OBJID)
+        If rzLiveObjects Is Nothing Then Return RC_OK
+
+        For Each lzObject As LiveObject In rzLiveObjects
+            Dim lzRow As DataRow = rdtTable.NewRow
+            lzRow(CIObject.FLD_OBJID) = lzObject.ObjectID
+            For Each lzField As FieldData In lzObject.Fields
+                Dim lstrFieldID As String = lzField.FieldObjectID
+                If lstrFieldID = CIObject.FLD_OBJID Then Continue For
+                If Not rdtTable.Columns.Contains(lstrFieldID) Then
+                    rdtTable.Columns.Add(lstrFieldID, GetType(String))
+                    Dim lstrDesc As String = rzCache.ToString(lstrFieldID)
+                    If rzColumnDesc.Exists(lstrDesc) Then lstrDesc &= " [" & lstrFieldID & "]"
+                    rzColumnDesc.AddReplace(lstrFieldID, lstrDesc)
+                    rzColumnsInfo.AddReplace(lstrFieldID, lstrFieldID)
+                End If
+                Dim lstrPeriod As String = DatePeriod(lzField.Value, rePeriod)
+                If lstrPeriod IsNot Nothing Then
+                    lzRow(lstrFieldID) = lstrPeriod
+                ElseIf rblnResolveValues Then
+                    lzRow(lstrFieldID) = lzObject.GetValue(LiveObject.Format.Display, rzCache, rzCache.GetGeneralObjectCache, lstrFieldID)
+                Else
+                    lzRow(lstrFieldID) = lzField.Value
+                End If
+            Next
+            rdtTable.Rows.Add(lzRow)
+        Next
+        Return RC_OK
+    End Function
+
+    ''' <summary>The period a stored date (yyyy-MM-dd, with a UTC time or not) falls in; Nothing for other text.</summary>
+    Private Function DatePeriod(ByVal rstrValue As String, ByVal rePeriod As eDateGroupingPeriod) As String
+        Dim ldtmValue As DateTime
+        If rstrValue Is Nothing OrElse Not DateTime.TryParseExact(rstrValue, {"yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm:ss'Z'"},
+                                                                  Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, ldtmValue) Then Return Nothing
+        If rstrValue.Length > 10 Then ldtmValue = DateTime.SpecifyKind(ldtmValue, DateTimeKind.Utc).ToLocalTime
+        Select Case rePeriod
+            Case eDateGroupingPeriod.eDay
+                Return ldtmValue.ToString("yyyy-MM-dd")
+            Case eDateGroupingPeriod.eWeek
+                Dim lintWeek As Integer = Globalization.CultureInfo.InvariantCulture.Calendar.GetWeekOfYear(ldtmValue, Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
+                Return ldtmValue.Year & "-W" & lintWeek.ToString("00")
+            Case eDateGroupingPeriod.eMonth
+                Return ldtmValue.ToString("yyyy-MM")
+            Case Else
+                Return ldtmValue.ToString("yyyy")
+        End Select
+    End Function
+
+#End Region
+
 #Region " Users and jobs "
 
     Public Sub EnableUser(ByVal rstrUserObjID As String)
