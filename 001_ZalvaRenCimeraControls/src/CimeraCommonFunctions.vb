@@ -140,8 +140,7 @@ Public Module CimeraCommonFunctions
 
     ''' <summary>
     ''' Shows any object by its ID prefix: items and links in the item form, queries and dashboards
-    ''' as published items, activities, jobs, data sources and users in their own forms and other
-    ''' cache objects as XML.
+    ''' as published items, activities and users in their own forms, other cache objects as XML.
     ''' </summary>
     Public Sub DisplayCimeraObject(ByVal rstrObjID As String, ByVal rzContextList As ContextList)
         Select Case rstrObjID.Split(":"c)(0)
@@ -532,19 +531,20 @@ Public Module CimeraCommonFunctions
     End Function
 
     ''' <summary>
-    ''' The links of the item through the valid link key, read from the server; links to items in a
-    ''' final state only when rblnIgnoreItemsInFinalState is False.
+    ''' The links of the item through the valid link key, read from the server. With
+    ''' rblnIgnoreItemsInFinalState only links to items the server lists as not final are kept.
     ''' </summary>
     Public Function Get_CILinksForObjectIDAndValidLink(ByVal rstrObjID As String, ByVal rzValidLinkKey As ValidLinkKey, ByVal rblnIgnoreItemsInFinalState As Boolean,
                                                        ByRef rzCILinks As CILinkDataCollection, ByRef rzErr As ErrorInfo) As Integer
         Dim lzCI As CIObject = Nothing
-        Dim lintRC As Integer = gzSession.GetCI(rstrObjID, lzCI, rzErr, ge_CIDetail.WithLinks, True, rblnIgnoreItemsInFinalState, Nothing)
+        Dim lzLinkedItems As LiveObjects = Nothing
+        Dim lintRC As Integer = gzSession.GetCI(rstrObjID, lzCI, rzErr, ge_CIDetail.WithLinks, rblnIgnoreItemsInFinalState, rblnIgnoreItemsInFinalState, lzLinkedItems)
         If lintRC > RC_WARNING Then Return lintRC
-        If lzCI.LinkSets.Exists(rzValidLinkKey) Then
-            rzCILinks = lzCI.LinkSets(rzValidLinkKey).CILinks
-        Else
-            rzCILinks = New CILinkDataCollection
-        End If
+        rzCILinks = New CILinkDataCollection
+        If Not lzCI.LinkSets.Exists(rzValidLinkKey) Then Return lintRC
+        For Each lzData As CILinkData In lzCI.LinkSets(rzValidLinkKey).CILinks
+            If Not rblnIgnoreItemsInFinalState OrElse lzLinkedItems.Exists(lzData.CILink.TargetObjectID) Then rzCILinks.AddOriginal(lzData.CILink)
+        Next
         Return lintRC
     End Function
 
@@ -553,11 +553,16 @@ Public Module CimeraCommonFunctions
     ''' </summary>
     Public Function SortCILinkDataCollection(ByVal rzCILinks As CILinkDataCollection) As CILinkDataCollection
         Dim lzSorted As New CILinkDataCollection
-        For Each lzData As CILinkData In rzCILinks.OrderBy(Function(lzLink) gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetObjectSpec(lzLink.CILink.TargetObjectID).ToString), StringComparer.CurrentCultureIgnoreCase)
+        For Each lzData As CILinkData In rzCILinks.OrderBy(Function(lzLink) TargetName(lzLink.CILink), StringComparer.CurrentCultureIgnoreCase)
             lzSorted.AddOriginal(lzData.CILink)
             lzSorted(lzSorted.Count).ChangeType = lzData.ChangeType
         Next
         Return lzSorted
+    End Function
+
+    Private Function TargetName(ByVal rzCILink As CILink) As String
+        Dim lzSpec As ObjectSpec = gzSession.Cache.GetObjectSpec(rzCILink.TargetObjectID)
+        Return gzSession.Cache.ResolveObjectReferences(If(lzSpec Is Nothing, rzCILink.TargetObjectID, lzSpec.ToString))
     End Function
 
     ''' <summary>
@@ -605,7 +610,7 @@ Public Module CimeraCommonFunctions
         Dim lzErr As New ErrorInfo
         For Each lstrObjID As String In rzObjIDs
             Dim lzCI As CIObject = Nothing
-            If gzSession.GetCI(lstrObjID, lzCI, lzErr, ge_CIDetail.WithLinks, True, IsHideItemsInFinalState, Nothing) > RC_WARNING Then Continue For
+            If gzSession.GetCI(lstrObjID, lzCI, lzErr, ge_CIDetail.WithLinks, False, IsHideItemsInFinalState, Nothing) > RC_WARNING Then Continue For
             For Each lzLinkSet As LinkSet In lzCI.LinkSets
                 For Each lstrTargetID As String In lzLinkSet.GetTargetIds
                     lzRelated.AddIfNotPresent(lstrTargetID)
