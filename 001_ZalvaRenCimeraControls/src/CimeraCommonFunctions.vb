@@ -810,7 +810,11 @@ Public Module CimeraCommonFunctions
                 Return ldtmValue.ToString("yyyy-MM-dd")
             Case eDateGroupingPeriod.eWeek
                 Dim lintWeek As Integer = Globalization.CultureInfo.InvariantCulture.Calendar.GetWeekOfYear(ldtmValue, Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
-                Return ldtmValue.Year & "-W" & lintWeek.ToString("00")
+                ' Early January days can belong to the last week of the year before, late December days to week 1.
+                Dim lintYear As Integer = ldtmValue.Year
+                If lintWeek >= 52 AndAlso ldtmValue.Month = 1 Then lintYear -= 1
+                If lintWeek = 1 AndAlso ldtmValue.Month = 12 Then lintYear += 1
+                Return lintYear & "-W" & lintWeek.ToString("00")
             Case eDateGroupingPeriod.eMonth
                 Return ldtmValue.ToString("yyyy-MM")
             Case Else
