@@ -19,11 +19,12 @@ Public Class ServerTests
         CimeraServerSettings.ServerDir = mstrDir
         mzServer = New UpdateServer(True, False)
         Dim lzErr As New ErrorInfo
-        Assert.True(mzServer.Start(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(mzServer.Start(lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mzServer.Stop(New ErrorInfo)
+        CimeraServerSettings.ServerDir = Nothing
         Directory.Delete(mstrDir, True)
     End Sub
 
@@ -71,6 +72,15 @@ Public Class ServerTests
         Return lzCreate.CICreated
     End Function
 
+    ''' <summary>
+    ''' Creates the user JOE (password pw, no administration) and logs him on.
+    ''' </summary>
+    Private Function NewUser(ByVal rzAdmin As SecurityToken, ByVal rzErr As ErrorInfo) As SecurityToken
+        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Update(rzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", rzAdmin.SessionKey), rzErr)
+        Return Logon("joe", "pw", rzErr)
+    End Function
+
     <Fact>
     Public Sub StarterAdministratorLogsOnAndWrongPasswordIsRefused()
         Dim lzErr As New ErrorInfo
@@ -84,6 +94,16 @@ Public Class ServerTests
         Dim lzUnknown As New ErrorInfo
         Assert.Null(Logon("NOBODY", "admin", lzUnknown))
         Assert.Equal("CIS041E", lzUnknown.Errors(0).MessageID)
+
+        ' The Windows account logs on as the Cimera user of the same userid, with the key SSPI.
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzWindowsUser As New User("", Environment.UserName.ToUpper, "", "", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Update(lzAdmin, New ServerRequest_CreateUser(lzWindowsUser, New MemberPrivileges, "unused", lzAdmin.SessionKey), lzErr)
+        Dim lstrSessionID As String = "", lzDb As CimeraDb = Nothing, lzUser As User = Nothing, lzPrivs As MemberPrivileges = Nothing
+        Dim lzRead As ReadPermittedBucketsAndItemTypes = Nothing, lzStatus As CimeraStatus = Nothing
+        Assert.Equal(RC_OK, mzServer.Security_LogonAuthenticatedUser("CIMERA", lstrSessionID, lzDb, lzUser, lzPrivs, lzRead, lzStatus, lzErr))
+        Assert.Equal(Environment.UserName.ToUpper, lzUser.Userid)
+        Assert.Equal(RC_OK, Query(New SecurityToken(lstrSessionID, "SSPI"), New ServerRequest_GetSecProfiles, lzErr))
     End Sub
 
     <Fact>
@@ -92,8 +112,8 @@ Public Class ServerTests
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
         Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Disk", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0))
         Assert.Equal(RC_OK, Update(lzToken, lzType, lzErr))
-        Dim lzCache As CacheObjects = Nothing
-        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Dim lzCache As CacheObjects = Nothing, lintLevel As Integer
+        mzServer.GetEntireCache("CIMERA", lzCache, lintLevel, lzErr)
         Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.Name = "Disk")
         Assert.Contains(lzCache.OfType(Of ItemType), Function(rzType) rzType.ObjectID = ItemType.ROOT)
 
@@ -109,9 +129,16 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Update(lzToken, lzForUpdate, lzErr))
         lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "beta")
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
+        Dim lzBadStatus As New ErrorInfo
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_STATUS, "STA:RETIRED")
+        Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzBadStatus)
+        Assert.Equal("CIS061E", lzBadStatus.Errors(0).MessageID)
 
-        Dim lzQuery As New ServerRequest_Query(New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Summary, ge_CIDetail.Summary, ge_CIDetail.Summary,
-                                                           New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Equals, "beta"), False, False, Nothing, False), Nothing)
+        Dim lzClientCache As New CacheBase(Nothing)
+        For Each lzObject As CacheObject In lzCache
+            lzClientCache.AddCacheObject(lzObject)
+        Next
+        Dim lzQuery As New ServerRequest_Query(CQLParser.Parse("FIND Disk WHERE name = 'beta'", lzClientCache).Query, Nothing)
         Assert.Equal(RC_OK, Query(lzToken, lzQuery, lzErr))
         Assert.Equal(lstrID, lzQuery.Results.GetCIObject(1).ObjectID)
 
@@ -119,10 +146,18 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
         Assert.Equal(2, lzHistory.Results.Count)
         Dim lzChange As FieldAction = lzHistory.Results(2).Actions(0).FieldActions(0)
+        Assert.Equal("Name", lzChange.FieldName)
         Assert.Equal("alpha", lzChange.OldValue)
         Assert.Equal("beta", lzChange.NewValue)
 
+        Dim lzInUse As New ErrorInfo
+        Update(lzToken, New ServerRequest_DeleteCacheObject(lzType.NewCacheObject.ObjectID), lzInUse)
+        Assert.Equal("CIS061E", lzInUse.Errors(0).MessageID)
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCI(lstrID), lzErr))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_DeleteCacheObject(lzType.NewCacheObject.ObjectID), lzErr))
+        Dim lzChanged As CacheObjects = Nothing, lstrDeleted As String = Nothing
+        mzServer.GetCacheUpdates("CIMERA", lzChanged, lstrDeleted, lintLevel, lzErr)
+        Assert.Contains(lzType.NewCacheObject.ObjectID, New KeyList(lstrDeleted))
         Dim lzGone As New ErrorInfo
         Assert.True(Query(lzToken, New ServerRequest_GetReadOnlyCI(lstrID, ge_CIDetail.Summary), lzGone) > RC_WARNING)
         Assert.Equal("CIS060E", lzGone.Errors(0).MessageID)
@@ -133,9 +168,7 @@ Public Class ServerTests
         Dim lzErr As New ErrorInfo
         Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
         Dim lzItem As CIObject = NewItem(lzAdmin, "gamma", lzErr)
-        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
-        Assert.Equal(RC_OK, Update(lzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", lzAdmin.SessionKey), lzErr))
-        Dim lzJoe As SecurityToken = Logon("joe", "pw", lzErr)
+        Dim lzJoe As SecurityToken = NewUser(lzAdmin, lzErr)
         Assert.Equal(RC_OK, lzErr.RC)
 
         Dim lzRefused As New ErrorInfo
@@ -161,9 +194,10 @@ Public Class ServerTests
         lzHost.LinkSets(lzKey).CILinks.Add(New CILink("", ge_CILinkDetail.Standard, lzKey, lzHost.ObjectID, lzDisk.ObjectID, "", ""))
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzHost), lzErr))
 
-        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full)
+        Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full, True)
         Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr))
         Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
+        Assert.True(lzRead.LinkedItems.Exists(lzHost.ObjectID))
 
         Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_SECONDARYOBJID2, QueryCondition.QueryOperator.Equals, lzDisk.ObjectID)))
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
@@ -193,6 +227,67 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub NewVersionIsCreatedUnderItsStemAndADuplicateVersionNameIsRefused()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Application", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0))
+        Update(lzToken, lzType, lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
+        Update(lzToken, lzNew, lzErr)
+        Assert.IsType(Of CIStem)(lzNew.NewCI)
+        Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
+        Assert.Equal(RC_OK, Update(lzToken, lzStem, lzErr))
+
+        For lintTry As Integer = 1 To 2
+            Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
+            Assert.Equal(RC_OK, Update(lzToken, lzNewVersion, lzErr))
+            lzNewVersion.NewCIVersion.CIVersionName = "1.0"
+            Dim lzVersionErr As New ErrorInfo
+            Dim lzVersion As New ServerRequest_CreateCI(lzNewVersion.NewCIVersion)
+            Update(lzToken, lzVersion, lzVersionErr)
+            If lintTry = 1 Then
+                Assert.Equal(lzStem.CICreated.ObjectID, CType(lzVersion.CICreated, CIVersion).CIStem)
+            Else
+                Assert.Equal("CIS045E", lzVersionErr.Errors(0).MessageID)
+            End If
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ObjectSpecsFollowTheFormatOfTheirTypeWhenRefreshed()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzItem As CIObject = NewItem(lzToken, "web01", lzErr)
+        Dim lzCache As CacheObjects = Nothing
+        mzServer.GetEntireCache("CIMERA", lzCache, 0, lzErr)
+        Dim lzType As ItemType = lzCache.OfType(Of ItemType).First(Function(rzType) rzType.ObjectID = "TYP:SERVER")
+        lzType.CIObjectSpecFormat = "Server [FLD:A$CINAME]"
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCacheObject(lzType), lzErr))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateObjectSpecForItemsOfItemType("TYP:SERVER", True, True), lzErr))
+
+        Dim lzSpec As New ServerRequest_GetObjectSpec(lzItem.ObjectID)
+        Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
+        Assert.Equal("Server web01", lzSpec.ObjectSpec.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub QueryOfAnotherUserIsHiddenAndMustBeSavedAsNew()
+        Dim lzErr As New ErrorInfo
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzJoe As SecurityToken = NewUser(lzAdmin, lzErr)
+        Dim lzQuery As New UserQuery(New PublishingOptions("Mine", "", "", "USR:ADMIN", Nothing), UserQuery.QueryType.cql, "FIND Server", "", "", UserQuery.ViewType.Grid, Nothing)
+        Dim lzCreate As New ServerRequest_CreatePublishableItem(lzQuery)
+        Assert.Equal(RC_OK, Update(lzAdmin, lzCreate, lzErr))
+
+        Dim lzSaveAs As New ErrorInfo
+        Update(lzJoe, New ServerRequest_UpdatePublishableItem(lzCreate.PublishableItem), lzSaveAs)
+        Assert.Equal("CIS003E", lzSaveAs.Errors(0).MessageID)
+        Dim lzVisible As New ServerRequest_GetVisiblePublishableItems(PublishableItemTypeFlags.All, "USR:JOE", New KeyList)
+        Assert.Equal(RC_OK, Query(lzJoe, lzVisible, lzErr))
+        Assert.Equal(0, lzVisible.PublishableItems.Count)
+    End Sub
+
+    <Fact>
     Public Sub FileUploadedToTheItemLibraryDownloadsAndOtherPathsAreRefused()
         Dim lzDbs As CimeraDbCollection = Nothing
         mzServer.GetDBList(lzDbs, "", New ErrorInfo)
@@ -204,6 +299,32 @@ Public Class ServerTests
             Assert.Equal("hello", New StreamReader(lzFile.FileByteStream).ReadToEnd)
         End Using
         Assert.Throws(Of UnauthorizedAccessException)(Function() New FileDownloadServer().DownloadFile(New DownloadRequest(Path.Combine(mstrDir, "CimeraDB.config"))))
+    End Sub
+
+    ''' <summary>
+    ''' A database of CimeraDB.config that cannot be served (here the installer's Access form) is
+    ''' a warning; the others are served.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseThatCannotStartIsLeftOutWithAWarning()
+        mzServer.Stop(New ErrorInfo)
+        CimeraServerSettings.ServerDir = Path.Combine(mstrDir, "second")
+        Directory.CreateDirectory(CimeraServerSettings.ServerDir)
+        File.WriteAllText(CimeraServerSettings.ConfigFilePath, "<Databases>" &
+            "<Database ID=""OLD"" DBType=""JET"" ConnectionType=""OLEDB"" ConnectionString=""Provider=Microsoft.Jet.OLEDB.4.0; Data Source=old.mdb"" ItemLibrary=""old"" />" &
+            "<Database ID=""NEW"" DBType=""SQLite"" ConnectionString=""Data Source=new.db"" ItemLibrary=""library"" /></Databases>")
+        Dim lzServer As New UpdateServer(True, False)
+        Dim lzErr As New ErrorInfo
+        Try
+            Assert.Equal(RC_WARNING, lzServer.Start(lzErr))
+            Assert.Equal("CIS010W", lzErr.Errors(0).MessageID)
+            Dim lzDbs As CimeraDbCollection = Nothing
+            lzServer.GetDBList(lzDbs, "", lzErr)
+            Assert.Equal(1, lzDbs.Count)
+            Assert.NotNull(lzDbs.Find("NEW"))
+        Finally
+            lzServer.Stop(lzErr)
+        End Try
     End Sub
 
     Private Class VetoExits
@@ -234,4 +355,12 @@ Public Class ServerTests
         End Function
     End Class
 
+End Class
+
+''' <summary>
+''' Tests that start the in-process servers share their settings and databases, so they run one
+''' at a time and apart from the other tests. Such tests carry Collection("CimeraServer").
+''' </summary>
+<CollectionDefinition("CimeraServer", DisableParallelization:=True)>
+Public Class CimeraServerCollection
 End Class
