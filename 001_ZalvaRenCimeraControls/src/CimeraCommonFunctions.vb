@@ -112,15 +112,19 @@ Public Module CimeraCommonFunctions
     End Sub
 
     ''' <summary>
-    ''' Fetches an attachment from its item library into the local folder and opens it. Returns the
-    ''' session's code; the error is shown here.
+    ''' Fetches an attachment from its item library into a temp folder of its own, under the name
+    ''' it was attached with, and opens it. Returns the session's code; the error is shown here.
     ''' </summary>
     Public Function DisplayAttachment(ByVal rstrFileName As String, ByVal rstrItemLibraryID As String) As Integer
-        Dim lzErr As New ErrorInfo
-        Dim lstrLocalPath As String = ""
-        Dim lintRC As Integer = gzSession.GetItemLibraryMember(rstrFileName, rstrItemLibraryID, lstrLocalPath, lzErr)
-        If lintRC > RC_OK Then Form_ErrorDisplay.Display(lzErr)
-        If lintRC > RC_WARNING Then Return lintRC
+        Dim lstrDir As String = CreateCimeraTempDirectoryAndSubDir(Path.Combine("Attachments", rstrItemLibraryID.Replace(":"c, "_"c)))
+        Dim lstrLocalPath As String = Path.Combine(lstrDir, Path.GetFileName(rstrFileName))
+        Dim lintRC As Integer = RC_OK
+        If Not File.Exists(lstrLocalPath) Then
+            Dim lzErr As New ErrorInfo
+            lintRC = gzSession.GetItemLibraryMember(rstrFileName, rstrItemLibraryID, lstrLocalPath, lzErr)
+            If lintRC > RC_OK Then Form_ErrorDisplay.Display(lzErr)
+            If lintRC > RC_WARNING Then Return lintRC
+        End If
         CimeraOpenFile(lstrLocalPath)
         Return lintRC
     End Function
