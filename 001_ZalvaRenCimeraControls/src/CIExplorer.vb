@@ -71,7 +71,7 @@ Public Class CIExplorer
                 ' must be cleared first.
                 zList.ClearFilter()
 
-                zList.Initialise(DisplayMode.eCIsAndVersions, ActionMode.eDisplay, rzSelectedCIType.ObjectID, rzSelectedBucket.ObjectID, CimeraGlobal.IsHideItemsInFinalState)
+                zList.Initialise(DisplayMode.CIsAndVersions, ActionMode.Display, rzSelectedCIType.ObjectID, rzSelectedBucket.ObjectID, CimeraGlobal.IsHideItemsInFinalState)
 
                 pnlCIArea.Controls.Remove(lblRetrieving)
                 pnlCIArea.Controls.Add(zList)
@@ -95,7 +95,7 @@ Public Class CIExplorer
             zQuery.Dock = DockStyle.Fill
             pnlCIArea.Controls.Add(zQuery)
             mzCIControl = zQuery
-            zQuery.Initialise(DisplayMode.eSearch, rzSelectedBucket.ObjectID, rzSelectedCIType.ObjectID, ActionMode.eChange, True, Nothing, Nothing, CimeraGlobal.IsHideItemsInFinalState)
+            zQuery.Initialise(DisplayMode.CISearch, rzSelectedBucket.ObjectID, rzSelectedCIType.ObjectID, ActionMode.OpenOnly, True, Nothing, Nothing, CimeraGlobal.IsHideItemsInFinalState)
 
         End If
 
@@ -173,6 +173,6 @@ Public Class CIExplorer
         'This will display the standard form to the user. This non-privileged query will also respect the QueryForms.xml file, but
         'obviously doesn't set privileges.
 
-        Form_Query.Display(rstrTypeObjID, rstrBucketObjID, CIObject.CIObjectType.otQueryBlock, rzExistingQuery).Location = Me.Location
+        Form_Query.Display(rstrTypeObjID, rstrBucketObjID, CIObject.CIObjectType.NonVersionable, rzExistingQuery).Location = Me.Location
     End Sub
 End Class

@@ -103,7 +103,7 @@ Partial Class form_admin_ExtractDatabase
         Me.lblHeading.Dock = System.Windows.Forms.DockStyle.Top
         Me.lblHeading.Location = New System.Drawing.Point(0, 0)
         Me.lblHeading.Name = "lblHeading"
-        Me.lblHeading.Padding = New System.Drawing.Size(4, 4)
+        Me.lblHeading.Padding = New System.Windows.Forms.Padding(4)
         Me.lblHeading.Size = New System.Drawing.Size(582, 72)
         Me.lblHeading.TabIndex = 14
         Me.lblHeading.Text = "UltraLabel1"

@@ -583,7 +583,18 @@ Public Class ChartControl
         SummarizeData_LoadChart()
     End Sub
     Private Sub NewWindow()
-        Form_Chart.Display(LiveObjects, CIQuery, ChartConfig.TitleTop, CType(cboGroupByField1.SelectedItem.DataValue, String), CType(cboGroupByField2.SelectedItem.DataValue, String), CType(cboChartType.SelectedItem.DataValue, ChartConfigure.eChartType))
+        Dim leType As ChartUserConfig.ChartType
+        Select Case CType(cboChartType.SelectedItem.DataValue, ChartConfigure.eChartType)
+            Case ChartConfigure.eChartType.BarChart : leType = ChartUserConfig.ChartType.Bar
+            Case ChartConfigure.eChartType.BarChartStack : leType = ChartUserConfig.ChartType.StackedBar
+            Case ChartConfigure.eChartType.ColumnChart : leType = ChartUserConfig.ChartType.Column
+            Case ChartConfigure.eChartType.ColumnChartStack : leType = ChartUserConfig.ChartType.StackedColumn
+            Case ChartConfigure.eChartType.PieChart : leType = ChartUserConfig.ChartType.Pie
+            Case ChartConfigure.eChartType.LineChart : leType = ChartUserConfig.ChartType.Line
+        End Select
+        ' eDateGroupingPeriod counts from eDay = 0, ChartUserConfig's from Day = 1.
+        Form_Chart.Display(LiveObjects, CIQuery, ChartConfig.TitleTop, New ChartUserConfig(CType(cboGroupByField1.SelectedItem.DataValue, String), CType(cboGroupByField2.SelectedItem.DataValue, String), leType,
+                           ChartUserConfig.ChartDataFormat.NumCIs, CType(DateGroupingPeriod + 1, ChartUserConfig.DateGroupingPeriod), 0, 0, 0, 0))
     End Sub
     Private Sub PrintChart()
         Try

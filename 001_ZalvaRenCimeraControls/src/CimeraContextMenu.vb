@@ -129,11 +129,11 @@ Public Class CimeraContextMenu
                     rzQuery = CType(rzPublishableItem, UserQuery)
                     Dim rzSym As QuerySymbolic
                     For Each rzSym In rzQuery.Symbolics
-                        If rzSym.Type = QuerySymbolic.SymbolicType.tSelect OrElse rzSym.Type = QuerySymbolic.SymbolicType.tSelectVersion Then
+                        If rzSym.Type = QuerySymbolic.SymbolicType.Item OrElse rzSym.Type = QuerySymbolic.SymbolicType.ItemVersion Then
                             If rzSym.IsContextMenuEnabled Then
                                 ' tSelect queries are offered for at most one selected object;
                                 ' tSelectVersion queries for any number.
-                                If rzSym.Type <> QuerySymbolic.SymbolicType.tSelect OrElse rzSelectedObjects.Count <= 1 Then
+                                If rzSym.Type <> QuerySymbolic.SymbolicType.Item OrElse rzSelectedObjects.Count <= 1 Then
                                     ' Version queries apply only to Version objects, and other
                                     ' queries only to objects that are not versions.
                                     If Not (rzSym.IsSelectVersion AndAlso lintObjectTypeId <> CIObject.CIObjectType.Version) Then

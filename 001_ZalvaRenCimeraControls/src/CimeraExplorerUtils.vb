@@ -213,10 +213,8 @@ Public Class ConfigExplorerNode_Link
 								Dim strValue As String = ""
 								Select Case zFieldDef.Type
 
-									Case FieldDef.FieldType.CIObjectReference
+									Case FieldDef.FieldType.CIObject
 										strValue = gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetCimeraObject(zCILinkField.Value).ToString)
-									' Activity references never add text to the label.
-									Case FieldDef.FieldType.ActivityReference
 									Case Else
 										' check if we need to display the field
 										If zLink.DisplayItems.Exists(zCILinkField.FieldObjectID) Then

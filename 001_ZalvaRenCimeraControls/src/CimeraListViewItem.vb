@@ -90,9 +90,9 @@ Public Class CimeraColumnCollection
                 Add(rstrTitle, rzFieldDef.ID, CimeraColumnHeader.ColumnFormat.eInteger)
             Case Else
                 Select Case rzFieldDef.Type
-                    Case Cimera.Common.FieldDef.FieldType.eDate
+                    Case Cimera.Common.FieldDef.FieldType.Date
                         Add(rstrTitle, rzFieldDef.ID, CimeraColumnHeader.ColumnFormat.eDate)
-                    Case Cimera.Common.FieldDef.FieldType.eDateTime
+                    Case Cimera.Common.FieldDef.FieldType.DateTime
                         Add(rstrTitle, rzFieldDef.ID, CimeraColumnHeader.ColumnFormat.eDateTime)
                     Case Else
                         Add(rstrTitle, rzFieldDef.ID, CimeraColumnHeader.ColumnFormat.eAlpha)
@@ -150,22 +150,22 @@ Public Class CimeraColumnHeader
     End Property
 
     ''' <summary>
-    ''' eAlpha maps to eString. A format with no case here throws, so any new ColumnFormat
+    ''' eAlpha maps to AlphaNumeric, both number formats to Numeric. A format with no case here throws, so any new ColumnFormat
     ''' member needs its own case.
     ''' </summary>
     Public Function GetEquivalentFieldDefType() As Common.FieldDef.FieldType
 
         Select Case meFormat
             Case ColumnFormat.eAlpha
-                GetEquivalentFieldDefType = Common.FieldDef.FieldType.eString
+                GetEquivalentFieldDefType = Common.FieldDef.FieldType.AlphaNumeric
             Case ColumnFormat.eInteger
-                GetEquivalentFieldDefType = Common.FieldDef.FieldType.eInteger
+                GetEquivalentFieldDefType = Common.FieldDef.FieldType.Numeric
             Case ColumnFormat.eFloat
-                GetEquivalentFieldDefType = Common.FieldDef.FieldType.eFloat
+                GetEquivalentFieldDefType = Common.FieldDef.FieldType.Numeric
             Case ColumnFormat.eDate
-                GetEquivalentFieldDefType = Common.FieldDef.FieldType.eDate
+                GetEquivalentFieldDefType = Common.FieldDef.FieldType.Date
             Case ColumnFormat.eDateTime
-                GetEquivalentFieldDefType = Common.FieldDef.FieldType.eDateTime
+                GetEquivalentFieldDefType = Common.FieldDef.FieldType.DateTime
             Case Else
                 Throw New Common.UnexpectedEnumValueException(Of ColumnFormat)(meFormat)
         End Select

@@ -86,7 +86,7 @@ Public Class ComboBoxWithHistory
 			Items.Remove(rzItem)
 
 			' Re-add it at the top of the list
-			Items.Insert(0, rzItem)
+			Items.Insert(0, rzItem.DataValue, rzItem.DisplayText)
 
 		End If
 

@@ -126,7 +126,7 @@ Public Class ConfigExplorerContextMenu
                 Items.Item(MenuItemEntry.ITEM_UPDATE_CI).Visible = True
                 Items.Item(MenuItemEntry.ITEM_DELETE_CI).Visible = True
                 ' Promote CI
-                If lzItemNode.ItemObjSpec.ObjectID.GetCimeraObjectTypeFromObjectId() <> CimeraObjectType.Client Then
+                If lzItemNode.ItemObjSpec.ObjectID.GetCimeraObjectTypeFromObjectId() <> CimeraObjectType.Unknown Then
                     Items.Item(MenuItemEntry.ITEM_PROMOTE_CI).Visible = True
                 End If
                 ' Show Version Pedigree and the Create a CI Version option

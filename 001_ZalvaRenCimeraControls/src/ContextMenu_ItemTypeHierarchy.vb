@@ -111,9 +111,9 @@ Public Class ContextMenu_ItemTypeHierarchy
             '
             Select Case mSelectedItemType.Category
                 ' A root-category type only offers the non-versionable root abstract entry.
-                Case ItemType.CategoryType.eCategoryRoot
+                Case ItemType.CategoryType.Root
                     Items(MenuItemEntry.ITEM_NewRootAbstractItemType).Visible = lIsAdmin
-                Case ItemType.CategoryType.eCategoryCreatable
+                Case ItemType.CategoryType.Creatable
                     ' A creatable type that is itself a root gets no new-child entries.
                     If Not rItemType.IsRoot Then
                         Items(MenuItemEntry.ITEM_NEWItemType_SEP).Visible = lIsAdmin  ' Subrootable

@@ -107,9 +107,9 @@ Public Class ContextMenu_Listview_ItemTypes
         ' Items that depend on category appear only for a single selection.
         With CType(SelectedItems(0), ItemType)
           Select Case .Category
-            Case ItemType.CategoryType.eRoot
+            Case ItemType.CategoryType.Root
               Items(ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_REFRESH_OBJECT_SPEC_AllItems).Visible = gbAdmin
-            Case ItemType.CategoryType.eVersion
+            Case ItemType.CategoryType.Creatable
               ' Only for non-root version-category types; IsVersionable decides whether the plain
               ' or the versionable new items are offered.
               If Not .IsRoot Then   'if this is version only show new root versionable

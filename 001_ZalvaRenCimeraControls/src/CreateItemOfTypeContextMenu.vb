@@ -45,7 +45,7 @@ Public Class CreateItemOfTypeContextMenu
 
     Protected Sub CreateItemOfType_MenuItem_CreateCI(sender As System.Object, e As System.EventArgs)
         Try
-            ZalvaRen.Cimera.CimeraCommonFunctions.CreateCI(mstrBucketID, mstrItemTypeID, New ContextList(New Context(Me)))
+            CimeraCommonFunctions.CreateCI(mstrBucketID, mstrItemTypeID, New ContextList(New Context(Me)))
         Catch lex As Exception
             ' Creation failures go to the error window rather than escaping the click handler.
             Form_ErrorDisplay.Display(CIM001(lex))

@@ -63,11 +63,11 @@ Public Class ExternalDataSourceListView
         rzLVItem.SubItems.Add(rzDataSource.Description)
         ' Shows the cached item type name when one exists, otherwise the raw ItemType value.
         If gzSession.Cache.CITypes.Exists(rzDataSource.ItemType) Then
-            rzLVItem.SubItems.Add(gzSession.Cache.CITypes.byID(rzDataSource.ItemType).Name)
+            rzLVItem.SubItems.Add(gzSession.Cache.CITypes(rzDataSource.ItemType).Name)
         Else
             rzLVItem.SubItems.Add(rzDataSource.ItemType)
         End If
-        rzLVItem.SubItems.Add(rzDataSource.LastSuccessfulRunUTC.ToDateAndTime(Common.CimeraDateTime.TimeZoneMode.UTC).ToString())
+        rzLVItem.SubItems.Add(New Common.CimeraDateTime(rzDataSource.LastSuccessfulRunUTC, Common.CimeraDateTime.TimeZoneMode.Utc).ToDateAndTime(Common.CimeraDateTime.TimeZoneMode.UTC).ToString())
         ' Only these three types add a DS Type cell. Any other type adds none, so the later
         ' cells shift one column left.
         Select Case rzDataSource.Type

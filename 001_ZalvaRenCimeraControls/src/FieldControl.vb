@@ -215,7 +215,7 @@ Public Class FieldControl
 
                 lReturn = lzCustomActionControl
 
-            Case FormDisplayItem.DisplayItemType.LiveObjectField
+            Case FormDisplayItem.DisplayItemType.Field
 
                 ' Process the FDI
 
@@ -369,7 +369,7 @@ Public Class FieldControl
         ' If the field is not present in the object then add it
         If Not lFieldData.Exists(mFdi.ObjectID) Then
             ' Add a skeleton field data
-            Dim lFld As New FieldData(mFdi.ObjectID, "", ge_AccessLevel.View, vbNullString)
+            Dim lFld As New FieldData(mFdi.ObjectID, "", ge_AccessLevel.eRead, vbNullString)
             ' When there is no object, this addition goes into the fresh empty collection from
             ' GetFields, which only this editor receives.
             lFieldData.Add(lFld)

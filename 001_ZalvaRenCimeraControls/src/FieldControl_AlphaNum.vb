@@ -43,7 +43,7 @@ Public Class FieldControl_AlphaNum
 
                 ' Determine initial attribute values
                 Select Case mzFieldDef.Type
-                    Case FieldDef.FieldType.mzString
+                    Case FieldDef.FieldType.AlphaNumeric
                         ' Set DisplayItem-derived attributes
                         Me.TextBox.Multiline = False
                         ' Spell checking is attached only to editable string fields; read-only
@@ -52,16 +52,13 @@ Public Class FieldControl_AlphaNum
                             ' Revision [5.1.8.4] Spell checker
                             Me.TextEditor.SpellChecker = mzSpellChecker
                         End If
-                    Case FieldDef.FieldType.mzMultilineString
+                    Case FieldDef.FieldType.LargeText
                         ' Revision [5.1.8.4] Spell checker
                         Me.TextBox.Multiline = True
                         If Me.IsReadOnly = False Then
                             ' Revision [5.1.8.4] Spell checker
                             Me.TextEditor.SpellChecker = mzSpellChecker
                         End If
-                    Case FieldDef.FieldType.mzObjRef, FieldDef.FieldType.mzEncrypted, FieldDef.FieldType.mzPassword
-                        Me.TextBox.Multiline = False
-                        Me.TextBox.Dock = DockStyle.Fill
                 End Select
                 Me.Width = lintControlWidth
                 Me.mzTooltip.SetToolTip(Me.TextBox, mzDisplayItem.HelpText)
@@ -71,7 +68,7 @@ Public Class FieldControl_AlphaNum
             Me.TextBox.AcceptsReturn = Me.TextBox.Multiline
 
             Select Case mzFieldDef.Type
-                Case FieldDef.FieldType.mzString
+                Case FieldDef.FieldType.AlphaNumeric
                     If mzFieldDef.TextLength > 0 Then
                         Me.TextBox.MaxLength = mzFieldDef.TextLength
                     Else
@@ -79,7 +76,7 @@ Public Class FieldControl_AlphaNum
                         ' multi-line strings with no length keep the editor's own limit.
                         Me.TextBox.MaxLength = 255
                     End If
-                Case FieldDef.FieldType.mzMultilineString
+                Case FieldDef.FieldType.LargeText
                     If mzFieldDef.TextLength > 0 Then
                         Me.TextBox.MaxLength = mzFieldDef.TextLength
                     End If
@@ -88,13 +85,6 @@ Public Class FieldControl_AlphaNum
             ' Set COMMON attributes
 
             SetDisplayValue()
-
-            ' Reference, encrypted and password values are shown in resolved or converted form, so
-            ' they are locked through the security flag; otherwise the Leave handler would store
-            ' the displayed text in place of the stored value.
-            If mzFieldDef.Type = FieldDef.FieldType.mzObjRef OrElse mzFieldDef.Type = FieldDef.FieldType.mzEncrypted OrElse mzFieldDef.Type = FieldDef.FieldType.mzPassword Then
-                mblnReadOnly_Security = True
-            End If
 
             ' A value changed before the control is built is validated now, so its message shows
             ' without waiting for the user to leave the field.
@@ -122,12 +112,6 @@ Public Class FieldControl_AlphaNum
             TextBox.Text = ""
         Else
             Select Case mzFieldDef.Type
-                Case FieldDef.FieldType.mzObjRef
-                    ' An empty stored value never reaches this lookup; a non-empty one is shown as
-                    ' the cache resolves it, not as stored.
-                    TextBox.Text = gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetObjectSpec(mzFieldData.Value).ToString)
-                Case FieldDef.FieldType.mzEncrypted, FieldDef.FieldType.mzPassword
-                    TextBox.Text = gzSession.Cache.ToString(mzFieldData.Value)
                     ' Standard
                 Case Else
                     TextBox.Text = mzFieldData.Value

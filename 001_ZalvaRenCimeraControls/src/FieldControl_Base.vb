@@ -108,9 +108,9 @@ Public Class FieldControl_Base
     'if the FieldControlMode is set to display then make the field readonly @ display
     mblnReadOnly_Display = (reFieldControlMode = FieldControlMode.Display)
 
-    ' Relies on FieldAccess ordering: every level up to and including victReadOnly counts as
+    ' Relies on ge_AccessLevel ordering: every level up to and including eRead counts as
     ' read-only.
-    mblnReadOnly_Security = mzFieldData.Access <= Common.FieldAccess.victReadOnly
+    mblnReadOnly_Security = mzFieldData.Access <= ge_AccessLevel.eRead
     mblnReadOnly_Conditional = False
     mblnReadOnly_Hidden = False
     mblnReadOnly_IsAggregate = mzFieldDef.IsAggregate
@@ -306,21 +306,6 @@ Public Class FieldControl_Base
       'Autocorrection
       TextAutoCorrect(e, rUltraTextEditor, "teh ", "the ")
 
-      ' GUID fields accept only hex digits, so separators such as "-" are rejected. Bitfield
-      ' fields accept only 0 and 1.
-      Select Case Me.mzFieldDef.Type
-        Case Common.FieldDef.FieldType.victGUID
-          If Not Char.IsDigit(lstrKey) AndAlso Not (lstrKey >= "A" AndAlso lstrKey <= "F") Then
-            e.Handled = True
-          End If
-        Case Common.FieldDef.FieldType.victBitfield
-          If lstrKey <> "0" Then
-            If lstrKey = "1" Then
-              Exit Sub
-            End If
-            e.Handled = True
-          End If
-      End Select
     End If
   End Sub
 

@@ -64,7 +64,7 @@ Partial Class FieldControl_DateTime
         Me.TimeEditor.Location = New System.Drawing.Point(128, 0)
         Me.TimeEditor.Name = "TimeEditor"
         Me.TimeEditor.NonAutoSizeHeight = 22
-        Me.TimeEditor.Padding = 2
+        Me.TimeEditor.Padding = New System.Windows.Forms.Padding(2)
         Me.TimeEditor.Size = New System.Drawing.Size(37, 24)
         Me.TimeEditor.TabIndex = 1
         Me.TimeEditor.Text = ":"
@@ -77,7 +77,7 @@ Partial Class FieldControl_DateTime
         Me.lblTime.Dock = System.Windows.Forms.DockStyle.Left
         Me.lblTime.Location = New System.Drawing.Point(88, 0)
         Me.lblTime.Name = "lblTime"
-        Me.lblTime.Padding = New System.Drawing.Size(3, 0)
+        Me.lblTime.Padding = New System.Windows.Forms.Padding(3, 0, 3, 0)
         Me.lblTime.Size = New System.Drawing.Size(40, 24)
         Me.lblTime.TabIndex = 2
         Me.lblTime.Text = "Time:"
@@ -101,7 +101,7 @@ Partial Class FieldControl_DateTime
         Me.lblNowSpacer.Dock = System.Windows.Forms.DockStyle.Left
         Me.lblNowSpacer.Location = New System.Drawing.Point(165, 0)
         Me.lblNowSpacer.Name = "lblNowSpacer"
-        Me.lblNowSpacer.Padding = New System.Drawing.Size(3, 0)
+        Me.lblNowSpacer.Padding = New System.Windows.Forms.Padding(3, 0, 3, 0)
         Me.lblNowSpacer.Size = New System.Drawing.Size(3, 24)
         Me.lblNowSpacer.TabIndex = 4
         '

@@ -14,9 +14,9 @@ Public Class FieldControl_DateTime
         ''' Mode is set by casting the field type, so Date, Time and DateTime must keep the same
         ''' numbers as the matching FieldDef.FieldType values.
         ''' </summary>
-        [Date] = 9
-        Time = 10
-        DateTime = 11
+        [Date] = 6
+        Time = 7
+        DateTime = 8
     End Enum
     Private mstrInitialValue As String
     Private mblnDropDown As Boolean = False

@@ -47,7 +47,7 @@ Public Class FieldControl_GroupUser
                 cmdMe.Text = "Me"
                 cmdMe.Width = 49
 
-                If mzFieldDef.Type = Common.FieldDef.FieldType.CIMERAUser Then
+                If mzFieldDef.Type = Common.FieldDef.FieldType.User Then
                     ' When editing, display full list of users
                     cmdMe.Width = (cmdMe.Width - 16)
                     With CimeraGlobal.gzSession.Cache
@@ -62,7 +62,7 @@ Public Class FieldControl_GroupUser
                         For Each zGroup As Common.Group In .Groups
                             If zGroup.IsWorkflow Then
                                 Dim dataValue As String = zGroup.ObjectID
-                                If mzFieldDef.Type = Common.FieldDef.FieldType.CIMERAGroupUser Then
+                                If mzFieldDef.Type = Common.FieldDef.FieldType.LinkTypeUser Then
                                     ' Gives group-only entries the pair shape, so a group ID "G"
                                     ' is stored as "G/".
                                     dataValue &= "/"
@@ -72,7 +72,7 @@ Public Class FieldControl_GroupUser
                         Next
                     End With
 
-                    If mzFieldDef.Type = Common.FieldDef.FieldType.CIMERAGroup Then
+                    If mzFieldDef.Type = Common.FieldDef.FieldType.Group Then
 
                         Dim zHomeGroups As New Common.KeyList
 
@@ -160,11 +160,11 @@ Public Class FieldControl_GroupUser
             ' Placeholders are matched ignoring case and replaced before the value is shown, so
             ' the list can select the real ID.
             Select Case mzFieldDef.Type
-                Case Common.FieldDef.FieldType.CIMERAGroup
+                Case Common.FieldDef.FieldType.Group
                     If mzFieldData.Value.Equals("[HOMEGROUP]", StringComparison.OrdinalIgnoreCase) = True Then
                         mzFieldData.Value = CimeraGlobal.HomeGroupId
                     End If
-                Case Common.FieldDef.FieldType.CIMERAUser
+                Case Common.FieldDef.FieldType.User
                     If mzFieldData.Value.Equals("[ME]", StringComparison.OrdinalIgnoreCase) = True Then
                         mzFieldData.Value = CimeraGlobal.gzSession.User.ObjectID
                     End If
@@ -177,7 +177,7 @@ Public Class FieldControl_GroupUser
                             ' empty when there is no home group.
                             mzFieldData.Value = String.Format("{0}/{1}", CimeraGlobal.HomeGroupId, CimeraGlobal.gzSession.User.ObjectID)
                         End If
-                    ElseIf mzFieldData.Value.Contains("[HOMEGROUP]", StringComparison.OrdinalIgnoreCase) Then
+                    ElseIf mzFieldData.Value.IndexOf("[HOMEGROUP]", StringComparison.OrdinalIgnoreCase) >= 0 Then
                         If CimeraGlobal.HomeGroupId = "" Then
                             mzFieldData.Value = ""
                         Else
@@ -401,11 +401,11 @@ Public Class FieldControl_GroupUser
     Private Sub cmdMe_Click(sender As Object, e As EventArgs) Handles cmdMe.Click
         Try
             Select Case mzFieldDef.Type
-                Case Common.FieldDef.FieldType.CIMERAGroup
+                Case Common.FieldDef.FieldType.Group
                     ' When there is no home group this passes "", which matches the blank entry
                     ' where it exists.
                     SelectItem(CimeraGlobal.HomeGroupId)
-                Case Common.FieldDef.FieldType.CIMERAUser
+                Case Common.FieldDef.FieldType.User
                     SelectItem(CimeraGlobal.gzSession.User.ObjectID)
                 Case Else
                     ' Builds the same "homeGroupID/userID" shape the pair items use.

@@ -98,7 +98,7 @@ Public Class FieldControl_LinkBase
         ' A missing linkset is created with view-only access, so the Item lookup below always
         ' succeeds and the control is then read-only.
         If Not lzLinkSets.Exists(rzValidLinkKey.ToString) Then
-            Dim lzLinkset As LinkSet = New LinkSet(rzValidLinkKey, ge_AccessLevel.access_level_view_only, False)
+            Dim lzLinkset As LinkSet = New LinkSet(rzValidLinkKey, ge_AccessLevel.eRead, False)
             lzLinkSets.Add(lzLinkset)
         End If
 
@@ -115,14 +115,14 @@ Public Class FieldControl_LinkBase
         SetFinalStateButtonText()
 
         ' Access at or below view-only forces read-only even in an edit mode.
-        If mzLinkset.AccessLevel <= ge_AccessLevel.access_level_view_only Then
+        If mzLinkset.AccessLevel <= ge_AccessLevel.eRead Then
             mblnReadOnly = True
         End If
 
         ' A read-only control writes view-only back to the linkset, so later access checks such as
         ' paste also refuse.
         If mblnReadOnly Then
-            mzLinkset.AccessLevel = ge_AccessLevel.access_level_view_only
+            mzLinkset.AccessLevel = ge_AccessLevel.eRead
         End If
 
         ' Only editable controls are mandatory, so a read-only control never blocks saving.
@@ -175,7 +175,7 @@ Public Class FieldControl_LinkBase
                 blnAllTargetIsNotCI = False
             Else
                 For Each rzVtc As ValidTypeCriteria In mzTargetValidLinkPart.ValidLinkTypes
-                    If rzVtc.CIObjType <> CIObject.CIObjectType.CI_StemOnly Then
+                    If rzVtc.CIObjType <> CIObject.CIObjectType.Stem Then
                         blnAllTargetIsNotCI = False
                         Exit For
                     End If
@@ -218,8 +218,8 @@ Public Class FieldControl_LinkBase
                 Dim rzTargetValidLinkPart As ValidLinkPart = mzValidLink.TargetPart(mzValidLinkKey.Direction)
                 ' From the child side of a parent-child link, only creating a new child remains.
                 ' Adding existing items and removing links are hidden.
-                If mzValidLink.Type = ValidLink.LinkType.ParentChild AndAlso _
-                   mzValidLinkKey.Direction = Common.ValidLink.Direction.ToSource Then
+                If mzValidLink.Type = ValidLink.LinkType.Owner AndAlso _
+                   mzValidLinkKey.Direction = Common.ValidLink.Direction.Backward Then
                     ' Cant create New Target so rename Add New  to Add New Child Item
                     ' And delete options - as the only thing you can do is remove the link to the parent
                     Me.AddNewButton.ToolTipText = "Create a new child item"
@@ -275,7 +275,7 @@ Public Class FieldControl_LinkBase
                         ' For a self link any source/target vtcs can link to any other so we take the single ValidTypeCriteria to be the source item type
                         Dim rzVTC_ItemType As ItemType = gzSession.Cache.CITypes.Item(mzCI.CIType)
                         Dim strItemText As String = rzVTC_ItemType.Name
-                        If mzValidLink.InterTypeObjType = CIObject.CIObjectType.CI_Version Then
+                        If mzValidLink.InterTypeObjType = CIObject.CIObjectType.Version Then
                             strItemText &= " version"
                         End If
 
@@ -283,7 +283,7 @@ Public Class FieldControl_LinkBase
                         rzAddButtonItems.Add(rzMenuItem)
 
                         ' CIObject.CIObjectType not valid for link items
-                        If mzValidLink.InterTypeObjType <> CIObject.CIObjectType.CI_Version AndAlso mzValidLink.MatchingField = "" Then
+                        If mzValidLink.InterTypeObjType <> CIObject.CIObjectType.Version AndAlso mzValidLink.MatchingField = "" Then
 
                             Dim rzVTC_AddNew As New ValidTypeCriteria(mzValidLink.InterTypeObjType, mzCI.CIType, New KeyList)
                             Dim rzMenuItemAddNew As ToolStripMenuItem = CreateAddNewMenuItem(rzVTC_AddNew, rzVTC_ItemType)
@@ -313,9 +313,9 @@ Public Class FieldControl_LinkBase
 
                                         Select Case rzVtc.CIObjType
                                             ' CIObject.CIObjectType not valid for link items
-                                            Case CIObject.CIObjectType.CI_Version
+                                            Case CIObject.CIObjectType.Version
                                                 strItemText &= " version"
-                                            Case CIObject.CIObjectType.CI_StemOnly
+                                            Case CIObject.CIObjectType.Stem
                                                 strItemText &= " stem"
                                         End Select
 
@@ -333,7 +333,7 @@ Public Class FieldControl_LinkBase
                                             ' Otherwise it is offered only when the lifecycle's
                                             ' initial status passes the criteria's status list; an
                                             ' empty list allows any status.
-                                            If rzVtcMenuItem.CIObjType <> CIObject.CIObjectType.CI_Version Then
+                                            If rzVtcMenuItem.CIObjType <> CIObject.CIObjectType.Version Then
                                                 Dim initialStatus As String = gzSession.Cache.LifeCycles.Item(rzItemType.LifeCycleObjectId).InitialStatusObjectId
                                                 If rzVtcMenuItem.ValidStatusList.Count = 0 OrElse rzVtcMenuItem.ValidStatusList.Contains(initialStatus) Then
                                                     Dim rzMenuItemAddNew As ToolStripMenuItem = CreateAddNewMenuItem(rzVtcMenuItem, rzItemType)
@@ -783,7 +783,7 @@ ExitSub:
             End If
 
 
-            If reObjectType = CIObject.CIObjectType.CI_Version Then
+            If reObjectType = CIObject.CIObjectType.Version Then
                 rzVersion_CriteriaRestriction = zAnd_CiTypeAndFields
                 reDisplayMode = Form_CISelect.DisplayMode.Version
                 ' For this valid link the version list is restricted to versions of the item named
@@ -822,16 +822,15 @@ ExitSub:
                 'Disabled buttons already tell the user that they cannot add
                 'more than the maximum link count.
                 Select Case rzVtc.CIObjType
-                    Case CIObject.CIObjectType.NonVersionable, CIObject.CIObjectType.CI_StemOnly
+                    Case CIObject.CIObjectType.NonVersionable, CIObject.CIObjectType.Stem
                         reDisplayMode = Form_CISelect.DisplayMode.CI
-                    Case CIObject.CIObjectType.CI_Version
+                    Case CIObject.CIObjectType.Version
                         reDisplayMode = Form_CISelect.DisplayMode.Version
                 End Select
 
             End If
 
-            ' NotSet is treated like a simple query.
-            If reListType = Form_CISelect.eListType.SimpleQuery OrElse reListType = Form_CISelect.eListType.NotSet Then
+            If reListType = Form_CISelect.eListType.SimpleQuery Then
 
                 Dim rzQueryCiType As New QueryCondition("FLD:O$CITYPE", QueryCondition.QueryOperator.IsAnyOf, strCItype)
                 Dim rzQueryStatus As QueryCondition = Nothing
@@ -843,7 +842,7 @@ ExitSub:
 
                 ' For versions the type condition limits the stem list and the status condition
                 ' limits the versions; both are shown in CIAndVersion mode.
-                If reObjectType = CIObject.CIObjectType.CI_Version Then
+                If reObjectType = CIObject.CIObjectType.Version Then
                     rzCI_CriteriaRestriction = rzQueryCiType
                     If Not rzQueryStatus Is Nothing Then
                         rzVersion_CriteriaRestriction = rzQueryStatus
@@ -876,7 +875,7 @@ ExitSub:
 
         ' Leave out any CIsl we have alreay created links to within the linkset but have not yet been saved
         ' Do not do this for changed links as they are just a revision of the saved link which could be kept being shown
-        Dim rz_NEWIds_NOT As KeyList = mzLinkset.CILinks.GetChangedLinks(CILinkData.LinkChange.Not_Changed).GetTargetObjectIds
+        Dim rz_NEWIds_NOT As KeyList = mzLinkset.CILinks.GetChangedLinks(CILinkData.LinkChange.NoChange).GetTargetObjectIds
         If mzCI.ObjectID <> "" Then rz_NEWIds_NOT.Add(mzCI.ObjectID)
 
         ' If any exist then add a part to our query which is ANDed with the already linked query if that exists to restrict the list further
@@ -895,7 +894,7 @@ ExitSub:
         ' Get any link additions we have not yet saved and then
         ' If any exist then we still want to show any items not yet added (but do not need to show do not show them if they have already been linked to)
 
-        Dim rz_CHANGENEW_IDs_IN As KeyList = mzLinkset.CILinks.GetChangedLinks(CILinkData.LinkChange.Changed_touched_Added).GetTargetObjectIds
+        Dim rz_CHANGENEW_IDs_IN As KeyList = mzLinkset.CILinks.GetChangedLinks(CILinkData.LinkChange.Added).GetTargetObjectIds
         ' Targets of links added but not yet saved are ORed back in, so they are still offered
         ' even when the saved-link or id exclusion above would drop them. The result is (NOT
         ' saved-linked AND NOT listed ids) OR added ids.
@@ -910,7 +909,7 @@ ExitSub:
 
 
         If Not zAnd_LinkedItems Is Nothing Then
-            If reObjectType = CIObject.CIObjectType.CI_Version Then
+            If reObjectType = CIObject.CIObjectType.Version Then
                 If rzVersion_CriteriaRestriction Is Nothing Then
                     rzVersion_CriteriaRestriction = zAnd_LinkedItems
                 Else
@@ -1002,7 +1001,7 @@ ExitSub:
                             Select Case rzCIObject.ObjType
                                 Case CIObject.CIObjectType.NonVersionable
                                     strCIStatus = CType(rzCIObject, NonVersionableCI).CIStatus
-                                Case CIObject.CIObjectType.CI_Version
+                                Case CIObject.CIObjectType.Version
                                     strCIStatus = CType(rzCIObject, CIVersion).CIStatus
                             End Select
                             If strCIStatus <> "" AndAlso Not rzTargetRequiredValidTypeCriteria.ValidStatusList.Contains(strCIStatus) Then
@@ -1015,7 +1014,7 @@ ExitSub:
 
             If rzBadReturnedSystemIds.Count > 0 Then
                 ' never found in system raise an error
-                rzTargetCIs.Remove(rzBadReturnedSystemIds)
+                rzTargetCIs.RemoveIfExists(rzBadReturnedSystemIds)
                 Form_ErrorDisplay.Display(CimeraGUIError.CIG073(rstrPluginValidLinkAddItemsListAllowed_ClassName, rzBadReturnedSystemIds))
             End If
             ' Items of the wrong type or status are always removed but only listed to the user in
@@ -1023,7 +1022,7 @@ ExitSub:
             If rzBadReturnedCIs.Count > 0 Then
                 ' Exists but not of the correct object/status
                 If gzSession.IsElevatedAdminMode Then Form_CIList.Display(rzTargetCIs.GetSubset(rzBadReturnedCIs), "The following Items were returned by the plugin but are the Valid Link criteria does not permit them to be linked to")
-                rzTargetCIs.Remove(rzBadReturnedCIs)
+                rzTargetCIs.RemoveIfExists(rzBadReturnedCIs)
             End If
 
             ' remove any already allocated CIs from our selected list
@@ -1046,7 +1045,7 @@ ExitSub:
         ' decides.
         If mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.OVERRIDE_ItemsInFinalsDisplay_Show) Then
             Return False
-        ElseIf mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.OVEERIDE_ItemsInFinalsDisplay_Hide) Then
+        ElseIf mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.OVERRIDE_ItemsInFinalsDisplay_Hide) Then
             Return True
         Else
             Return CimeraGlobal.IsHideItemsInFinalState
@@ -1057,10 +1056,10 @@ ExitSub:
         'Returns if you want to list all items of this type might not use
         ' This decides whether we show All and you can tick to hide final states or go straight to a Type only Query 
         If mstrPluginValidLinkAddItemsListAllowed_ClassName <> "" Then Return Form_CISelect.eListType.ListAllItems_TargetCIsSupplied
-        ' Do_Not_List_All_Items is checked before List_All_Avaialble_Items, so it wins when both
+        ' Do_Not_List_All_Items is checked before List_All_Available_Items, so it wins when both
         ' are set.
         Dim blnAlwaysQuery As Boolean = mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.Do_Not_List_All_Items)
-        Dim blnShowAllAvailable As Boolean = mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.List_All_Avaialble_Items)
+        Dim blnShowAllAvailable As Boolean = mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.List_All_Available_Items)
         If blnAlwaysQuery Then Return Form_CISelect.eListType.SimpleQuery
         If blnShowAllAvailable Then Return Form_CISelect.eListType.ListAllItems
         If Not gzSession.Cache.CITypes.Item(rstrTargetItemTypeID).IsListAllowed Then
@@ -1076,7 +1075,7 @@ ExitSub:
 
         ' Pasting needs create, update and delete access on the linkset as well as an editable
         ' control.
-        If mblnReadOnly OrElse mzLinkset.AccessLevel < ge_AccessLevel.access_level_create_update_and_delete Then Exit Sub
+        If mblnReadOnly OrElse mzLinkset.AccessLevel < ge_AccessLevel.eDelete Then Exit Sub
 
         ' If user is not allowed pasting then exit
         If mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.DoNot_Paste_Target) Then Exit Sub

@@ -44,7 +44,7 @@ Public Class FieldControl_Links
 
             ' Buttons are configured read-only when either the control is read-only or the linkset
             ' grants less than READWRITE.
-            ConfigureMenuButtons(mblnReadOnly OrElse mzLinkset.AccessLevel < AccessLevel.READWRITE)
+            ConfigureMenuButtons(mblnReadOnly OrElse mzLinkset.AccessLevel < ge_AccessLevel.eUpdate)
 
 
             If mzDisplayItem IsNot Nothing Then

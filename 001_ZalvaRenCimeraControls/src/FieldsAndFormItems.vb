@@ -166,7 +166,7 @@ Public Class FieldsAndFormItems
     Else
       rTypesToInspect.Add(rContainerTypeId)
     End If
-    rTypesToInspect.Add(rSupplementalTypeIds)
+    rTypesToInspect.AddRange(rSupplementalTypeIds)
     rMergedType = gzSession.Cache.CITypes.BuildMergedItemType(rTypesToInspect, Nothing)
     ' When no merged type comes back, the inherited collections keep whatever they held before:
     ' empty for a new object, the previous parents' entries when called from SetParents.
@@ -253,7 +253,7 @@ Public Class FieldsAndFormItems
           ' placeholder instead of creating another.
           If rCombinedSections.Count = 0 Then
             'Add a temporary section to the record and reference it.
-            Dim TemporarySection As New FormSection("TAB:$$TEMP", "TEMPORARY - REMOVE BEFORE SAVE", "", CType(1, FormDisplayItem.InheritableBoolean), CType(PreferredPositionEnum.isFirst, PreferredPositionEnum), CType(PositionNegotiationEnum.doNotMind, PositionNegotiationEnum), "", "", FormDisplayItem.InheritableBoolean.notSet, "", "This section has been created as a temporary placeholder for a display item that has had its section removed. You must move the display items from this section before trying to save the Item Type")
+            Dim TemporarySection As New FormSection("TAB:$$TEMP", "TEMPORARY - REMOVE BEFORE SAVE", "", CType(1, FormDisplayItem.InheritableBoolean), CType(PreferredPositionEnum.isFirst, PreferredPositionEnum), CType(PositionNegotiationEnum.doNotMind, PositionNegotiationEnum), "", "", FormDisplayItem.InheritableBoolean.Inherit, "", "This section has been created as a temporary placeholder for a display item that has had its section removed. You must move the display items from this section before trying to save the Item Type")
             Me.Sections.Add(TemporarySection)
             rCombinedSections.Add(TemporarySection)
           End If

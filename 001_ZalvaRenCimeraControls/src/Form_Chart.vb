@@ -89,7 +89,7 @@ Public Class Form_Chart
         ChartControl1.Options_Pin()
 
         ' Set the chart title
-        ChartControl1.Chart.Config.TitleTop = Text
+        ChartControl1.Chart.ChartConfig.TitleTop = Text
 
     End Sub
     Private Function Initialise(ByRef rzCIs As LiveObjects, _

@@ -195,6 +195,10 @@ Namespace Win.UltraWinEditors
             Return mzCombo.FindStringExact(rstrText)
         End Function
 
+        Public Overloads Sub [Select](ByVal riStart As Integer, ByVal riLength As Integer)
+            mzCombo.Select(riStart, riLength)
+        End Sub
+
         ''' <summary>Empties the edit portion: no item selected and no text.</summary>
         Public Sub Clear()
             mzCombo.SelectedIndex = -1
