@@ -71,7 +71,7 @@ Public Class CIExplorer
                 ' must be cleared first.
                 zList.ClearFilter()
 
-                zList.Initialise(DisplayMode.CIsAndVersions, ActionMode.Display, rzSelectedCIType.ObjectID, rzSelectedBucket.ObjectID, CimeraGlobal.IsHideItemsInFinalState)
+                zList.Initialise(UserControl_CIsAndVersions.DisplayMode.CIsAndVersions, ActionMode.Display, rzSelectedCIType.ObjectID, rzSelectedBucket.ObjectID, CimeraGlobal.IsHideItemsInFinalState)
 
                 pnlCIArea.Controls.Remove(lblRetrieving)
                 pnlCIArea.Controls.Add(zList)
@@ -95,7 +95,7 @@ Public Class CIExplorer
             zQuery.Dock = DockStyle.Fill
             pnlCIArea.Controls.Add(zQuery)
             mzCIControl = zQuery
-            zQuery.Initialise(DisplayMode.CISearch, rzSelectedBucket.ObjectID, rzSelectedCIType.ObjectID, ActionMode.OpenOnly, True, Nothing, Nothing, CimeraGlobal.IsHideItemsInFinalState)
+            zQuery.Initialise(UserControl_CIsAndVersions.DisplayMode.CISearch, rzSelectedBucket.ObjectID, rzSelectedCIType.ObjectID, ActionMode.OpenOnly, True, Nothing, Nothing, CimeraGlobal.IsHideItemsInFinalState)
 
         End If
 

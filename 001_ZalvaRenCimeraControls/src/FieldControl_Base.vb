@@ -110,7 +110,7 @@ Public Class FieldControl_Base
 
     ' Relies on ge_AccessLevel ordering: every level up to and including eRead counts as
     ' read-only.
-    mblnReadOnly_Security = mzFieldData.Access <= ge_AccessLevel.eRead
+    mblnReadOnly_Security = mzFieldData.Access <= Common.ge_AccessLevel.eRead
     mblnReadOnly_Conditional = False
     mblnReadOnly_Hidden = False
     mblnReadOnly_IsAggregate = mzFieldDef.IsAggregate

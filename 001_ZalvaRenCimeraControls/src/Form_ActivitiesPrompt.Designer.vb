@@ -96,7 +96,7 @@ Partial Class Form_ActivitiesPrompt
         Me.UltraLabel3.Appearance = Appearance1
         Me.UltraLabel3.Location = New System.Drawing.Point(0, 0)
         Me.UltraLabel3.Name = "UltraLabel3"
-        Me.UltraLabel3.Padding = New System.Drawing.Size(0, 4)
+        Me.UltraLabel3.Padding = New System.Windows.Forms.Padding(0, 4, 0, 4)
         Me.UltraLabel3.Size = New System.Drawing.Size(352, 74)
         Me.UltraLabel3.TabIndex = 7
         Me.UltraLabel3.Text = resources.GetString("UltraLabel3.Text")

@@ -108,16 +108,9 @@ Partial Public Class Form_Admin_FieldDef
             Dim rzFieldType As FieldDef.FieldType
             Dim rstrFieldTypeDescription As String
             For Each rzFieldType In [Enum].GetValues(GetType(FieldDef.FieldType))
-                ' These four types are never offered in the combo, so a new FieldDef cannot be
-                ' created with them.
-                If rzFieldType <> FieldDef.FieldType.eFieldUniqueRef And _
-                   rzFieldType <> FieldDef.FieldType.eUnknown And _
-                   rzFieldType <> FieldDef.FieldType.eChoiceListItem And _
-                   rzFieldType <> FieldDef.FieldType.eChoiceListRef Then
-                    ' TrimStart strips every leading 'e', e.g. eDateTime shows as "DateTime".
-                    rstrFieldTypeDescription = rzFieldType.ToString.TrimStart("e")
-                    cboFieldType.Items.Add(rzFieldType, rstrFieldTypeDescription)
-                End If
+                ' Every type is offered. TrimStart strips every leading 'e' of the enum name.
+                rstrFieldTypeDescription = rzFieldType.ToString.TrimStart("e"c)
+                cboFieldType.Items.Add(rzFieldType, rstrFieldTypeDescription)
             Next
 
             ' PopulateFieldType must run before PopulateRangeLow and SetTextLength. In add mode
@@ -144,7 +137,7 @@ Partial Public Class Form_Admin_FieldDef
                     txtDescription.Text = ""
                     ' The combo must hold a type before anything calls GetFieldType, which reads
                     ' SelectedItem in add mode.
-                    PopulateFieldType(FieldDef.FieldType.eString)
+                    PopulateFieldType(FieldDef.FieldType.AlphaNumeric)
                     PopulateAudit(True)
                     PopulateIsAggregate(False)
                     PopulateStoreInReportingDb(True)
@@ -611,15 +604,15 @@ Partial Public Class Form_Admin_FieldDef
             txtRangeHigh.Enabled = True
             txtRangeLow.Multiline = False
             Select Case GetFieldType()
-                Case FieldDef.FieldType.eDate, _
-                     FieldDef.FieldType.eDateTime
+                Case FieldDef.FieldType.Date, _
+                     FieldDef.FieldType.DateTime
                     lblRangeLow.Text = "Earliest date"
                     lblRangeHigh.Text = "Latest date"
-                Case FieldDef.FieldType.eTime
+                Case FieldDef.FieldType.Time
                     lblRangeLow.Text = "Earliest time"
                     lblRangeHigh.Text = "Latest time"
-                Case FieldDef.FieldType.eStringList, _
-                     FieldDef.FieldType.eChoiceList
+                Case FieldDef.FieldType.StandardSelectionList, _
+                     FieldDef.FieldType.BooleanOR
                     lblRangeLow.Text = "Valid Values"
                     txtRangeLow.Multiline = True
                     txtRangeLow.Height = 39
@@ -627,19 +620,19 @@ Partial Public Class Form_Admin_FieldDef
                     lblRangeHigh.Visible = False
                     txtRangeHigh.Visible = False
                     ' Choice lists keep the 39-pixel box; string lists get 70 pixels.
-                    If GetFieldType() = FieldDef.FieldType.eChoiceList Then
+                    If GetFieldType() = FieldDef.FieldType.BooleanOR Then
                         txtRangeLow.Height = 39
                     Else
                         txtRangeLow.Height = 70
                         lblRangeHigh.Visible = False
                         txtRangeHigh.Visible = False
                     End If
-                Case FieldDef.FieldType.eInteger, _
-                     FieldDef.FieldType.eNumeric
+                Case FieldDef.FieldType.Numeric, _
+                     FieldDef.FieldType.Currency
                     lblRangeLow.Text = "Lowest Value"
                     lblRangeHigh.Text = "Highest Value"
-                Case FieldDef.FieldType.eBinary, _
-                     FieldDef.FieldType.eHex
+                Case FieldDef.FieldType.Percentage, _
+                     FieldDef.FieldType.Measurement
                     lblRangeLow.Text = "Lowest Value"
                     lblRangeHigh.Text = "Highest Value"
                 Case Else
@@ -684,7 +677,7 @@ Partial Public Class Form_Admin_FieldDef
         rzFieldType = GetFieldType()
 
         Select Case rzFieldType
-            Case FieldDef.FieldType.eInteger
+            Case FieldDef.FieldType.Numeric
                 If lblRangeLow.Text = "" Then lblRangeLow.Text = "0"
                 If lblRangeHigh.Text = "" Then lblRangeHigh.Text = "999"
         End Select
@@ -870,17 +863,17 @@ Partial Public Class Form_Admin_FieldDef
         ' GetFieldType reads the combo in add mode, so the help follows the type currently
         ' selected.
         Select Case GetFieldType()
-            Case FieldDef.FieldType.eDate, _
-                 FieldDef.FieldType.eDateTime
+            Case FieldDef.FieldType.Date, _
+                 FieldDef.FieldType.DateTime
                 mzHelp.AddText(rstrHelpTextGEneric)
                 mzHelp.AddText("Date format is #EXdd/mm/yyyy#/EX.")
 
-            Case FieldDef.FieldType.eTime
+            Case FieldDef.FieldType.Time
                 mzHelp.AddText(rstrHelpTextGEneric)
                 mzHelp.AddText("Time format is #EXhh:mm#/EX or #EXhh:mm:ss#/EX")
 
-            Case FieldDef.FieldType.eStringList, _
-                 FieldDef.FieldType.eChoiceList
+            Case FieldDef.FieldType.StandardSelectionList, _
+                 FieldDef.FieldType.BooleanOR
 
                 ' Initialise again discards the generic heading added above, so list types show
                 ' only the valid-values help.
@@ -889,16 +882,11 @@ Partial Public Class Form_Admin_FieldDef
                 mzHelp.AddText("A list of valid values that the field can contain. The list can be 'restricted' so that only the specified values can be entered, or 'unrestricted' in which case these are just suggestions.")
                 mzHelp.AddText("Enter each value on a new line, or separated by commas.")
 
-            Case FieldDef.FieldType.eInteger, _
-                 FieldDef.FieldType.eNumeric
+            Case FieldDef.FieldType.Numeric, _
+                 FieldDef.FieldType.Currency, FieldDef.FieldType.Percentage, FieldDef.FieldType.Measurement
                 mzHelp.AddText(rstrHelpTextGEneric)
                 mzHelp.AddText("")
                 mzHelp.AddText("Note: for the digits to display correctly, even for a small value, it is necessary that the control is wide enough to display a value with the maximum number of digits.")
-
-            Case FieldDef.FieldType.eBinary, _
-                 FieldDef.FieldType.eHex
-                mzHelp.AddText(rstrHelpTextGEneric)
-                mzHelp.AddText("Binary and Hex min/max values as specified as integers")
 
             Case Else
                 mzHelp.AddText("Not applicable for fields of Type " & GetFieldType().ToString)

@@ -334,7 +334,7 @@ Public Class Form_Admin_GroupUser
                 If gzSession.GetUsersWithRoleOnGroup(lvwGroups.GetSelectedGroupIDs(0), _
                                                          lrUsers, lrError) > 4 Then
 
-                    Call New Form_ErrorDisplay(lrError)
+                    Form_ErrorDisplay.Display(lrError)
 
                     Exit Sub
 
@@ -419,7 +419,7 @@ Public Class Form_Admin_GroupUser
                 If gzSession.GetGroupsMemberHasRoleOn(lvwUsers.GetSelectedUserIDs(0), _
                                                       lrGroups, lrError) > 4 Then
 
-                    Call New Form_ErrorDisplay(lrError)
+                    Form_ErrorDisplay.Display(lrError)
 
                     Exit Sub
 

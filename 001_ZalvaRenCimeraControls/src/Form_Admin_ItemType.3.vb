@@ -202,7 +202,7 @@ Partial Public Class Form_Admin_ItemType
 
                 PopulateAutoGenPrefix_Local("")
                 PopulateLifecycle_Local("")
-                PopulateThresholds_Local(New Strings)
+                PopulateThresholds_Local(New ItemThresholds)
 
                 PopulateIsCreatable(True)   'Default to True (will be most common value).
                 PopulateIsVersionable(False)
@@ -538,7 +538,7 @@ Partial Public Class Form_Admin_ItemType
     Private Function GetParentObjIDs(ByVal rstrParent As String, ByVal rzAbstractParents As KeyList) As KeyList
         GetParentObjIDs = New KeyList
         If rstrParent <> "" Then GetParentObjIDs.Add(rstrParent)
-        If Not (rzAbstractParents Is Nothing) Then GetParentObjIDs.Add(rzAbstractParents)
+        If Not (rzAbstractParents Is Nothing) Then GetParentObjIDs.AddRange(rzAbstractParents)
     End Function
     Private Sub PopulateLifecycle_Local(ByVal rstrLifecycleID As String)
         PopulateLifecycle(txtLifecycle_Local, rstrLifecycleID)

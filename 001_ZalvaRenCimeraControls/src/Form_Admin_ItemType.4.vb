@@ -205,13 +205,13 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 
 #Region " Thresholds "
 
-	Private Sub PopulateThresholds_Local(ByVal rzThresholds As ZalvaRen.Cimera.Common.Strings)
+	Private Sub PopulateThresholds_Local(ByVal rzThresholds As ZalvaRen.Cimera.Common.ItemThresholds)
 
 		PopulateThresholds(rzThresholds, txtThresholds_Local)
 
 	End Sub
 
-	Private Sub PopulateThresholds_Inherited(ByVal rzThresholds As ZalvaRen.Cimera.Common.Strings)
+	Private Sub PopulateThresholds_Inherited(ByVal rzThresholds As ZalvaRen.Cimera.Common.ItemThresholds)
 
 		PopulateThresholds(rzThresholds, txtThresholds_Inherited)
 
@@ -224,7 +224,7 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 	End Sub
 
 	Private Sub PopulateThresholds( _
-		ByVal rzThresholds As ZalvaRen.Cimera.Common.Strings, _
+		ByVal rzThresholds As ZalvaRen.Cimera.Common.ItemThresholds, _
 		ByVal rtxtBox As Infragistics.Win.UltraWinEditors.UltraTextEditor)
 
 		rtxtBox.Text = rzThresholds.ToStringCRLF
@@ -404,7 +404,7 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 
 			Dim lzExpression As ExpressionEvaluator = New ExpressionEvaluator(gzSession.Cache.CimeraDb.WorkingCalendar)
 			Dim lstrError As String
-			lstrError = New ItemThresholds(lstrThreshold, Chr(3)).ValidateThresholds(lzExpression, lzItemTypeOnScreen)
+			lstrError = New ItemThresholds(lstrThreshold, Chr(3)).ValidateThresholds(lzExpression, lzItemTypeOnScreen.CIFields)
 			If lstrError <> "" Then
 				ErrorProvider1.SetError(txtThresholds_Local, lstrError)
 				lblnProcessError = True
@@ -815,7 +815,7 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 		lzItemTypes = New Common.ItemTypeCollection
 
 		If Form_Admin_SelectTYP.DisplayModal(lzOriginalSelection, _
-			ZalvaRen.Cimera.Common.ItemTypes.eItemTypeCategory.Content, _
+			ItemTypes.ItemTypeCategoryFlags.Root Or ItemTypes.ItemTypeCategoryFlags.Container Or ItemTypes.ItemTypeCategoryFlags.Creatable, _
 			False, _
 			"Select Parent Item Type", _
 			"Note: an Item Type can be used as a Parent only if it inherits (directly ot indirectly) from the Root Item Type.", _

@@ -57,7 +57,7 @@ Partial Public Class Form_Admin_ItemType
         rzSelItemTypes = New ItemTypeCollection
         ' The current abstract parents are passed in as the starting selection. Cancelling the
         ' dialog leaves them unchanged.
-        If Form_Admin_SelectTYPList.DisplayModal(GetAbstractItemTypeIDs, ItemTypes.eItemTypeCategory.AbstractParent, True, "Select Abstract Parent Item Types", rstrText, rzSelItemTypes) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        If Form_Admin_SelectTYPList.DisplayModal(GetAbstractItemTypeIDs, ItemTypes.ItemTypeCategoryFlags.Supplemental, True, "Select Abstract Parent Item Types", rstrText, rzSelItemTypes) <> Windows.Forms.DialogResult.OK Then Exit Sub
         'Type selected so confirm parent types
         If ConfirmParentItemTypeChange(GetParentItemTypeID(), GetAbstractItemTypeIDs, GetParentItemTypeID(), rzSelItemTypes.KeyList) = False Then Exit Sub
         ' The selection replaces the abstract parents as a whole, and only after the user accepts
@@ -215,7 +215,7 @@ Partial Public Class Form_Admin_ItemType
         rzSelItemTypes = New ItemTypeCollection
         ' The current reason item types are passed as the starting selection. Cancelling keeps
         ' them.
-        If Form_Admin_SelectTYPList.DisplayModal(GetReasonItemTypes, ItemTypes.eItemTypeCategory.ReasonObject, False, "Select the Item Types that can be used as a ""Reason"" for " & GetName(), rstrText, rzSelItemTypes) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        If Form_Admin_SelectTYPList.DisplayModal(GetReasonItemTypes, ItemTypes.ItemTypeCategoryFlags.Creatable, False, "Select the Item Types that can be used as a ""Reason"" for " & GetName(), rstrText, rzSelItemTypes) <> Windows.Forms.DialogResult.OK Then Exit Sub
         ' The selection replaces the list wholesale. No field comparison is needed here, unlike a
         ' change of parents.
         PopulateReasonItemTypes_Local(rzSelItemTypes.KeyList)

@@ -313,7 +313,7 @@ Partial Class Form_Admin_LifeCycle
         Me.lblLifecycleDesc.Dock = System.Windows.Forms.DockStyle.Top
         Me.lblLifecycleDesc.Location = New System.Drawing.Point(0, 0)
         Me.lblLifecycleDesc.Name = "lblLifecycleDesc"
-        Me.lblLifecycleDesc.Padding = New System.Drawing.Size(6, 6)
+        Me.lblLifecycleDesc.Padding = New System.Windows.Forms.Padding(6, 6, 6, 6)
         Me.lblLifecycleDesc.Size = New System.Drawing.Size(688, 48)
         Me.lblLifecycleDesc.TabIndex = 14
         Me.lblLifecycleDesc.Text = "lblLifecycleDesc"

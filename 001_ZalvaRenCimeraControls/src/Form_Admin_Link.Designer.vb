@@ -240,7 +240,7 @@ Partial Class Form_Admin_Link
         Me.lblLinkHeading.Dock = System.Windows.Forms.DockStyle.Top
         Me.lblLinkHeading.Location = New System.Drawing.Point(0, 0)
         Me.lblLinkHeading.Name = "lblLinkHeading"
-        Me.lblLinkHeading.Padding = New System.Drawing.Size(6, 3)
+        Me.lblLinkHeading.Padding = New System.Windows.Forms.Padding(6, 3, 6, 3)
         Me.lblLinkHeading.Size = New System.Drawing.Size(892, 48)
         Me.lblLinkHeading.TabIndex = 31
         Me.lblLinkHeading.Text = "Link Heading"
@@ -414,7 +414,7 @@ Partial Class Form_Admin_Link
         Me.lblHelpText.Dock = System.Windows.Forms.DockStyle.Right
         Me.lblHelpText.Location = New System.Drawing.Point(528, 0)
         Me.lblHelpText.Name = "lblHelpText"
-        Me.lblHelpText.Padding = New System.Drawing.Size(10, 10)
+        Me.lblHelpText.Padding = New System.Windows.Forms.Padding(10, 10, 10, 10)
         Me.lblHelpText.Size = New System.Drawing.Size(360, 192)
         Me.lblHelpText.TabIndex = 0
         Me.lblHelpText.Text = "UltraLabel1"

@@ -345,7 +345,7 @@ Public Class Form_Admin_Main
         ' The rows this query returns are never read. It runs for the call's effect, which the
         ' comment in Display describes as synchronizing the cache, and only its error count is
         ' used.
-        Dim rzQuery As CIQuery = New CIQuery(CIObject.CIObjectType.CimeraUser, ge_CIDetail.ID, ge_CIDetail.None, ge_CIDetail.None, New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.Equals, "dummy"), False, False, Nothing, False)
+        Dim rzQuery As CIQuery = New CIQuery(CIObject.CIObjectType.NonVersionable, ge_CIDetail.ID, ge_CIDetail.None, ge_CIDetail.None, New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.Equals, "dummy"), False, False, Nothing, False)
         Dim rzErr As New ErrorInfo
 
         ' A return above zero is treated as a failure, and the collected errors are shown instead

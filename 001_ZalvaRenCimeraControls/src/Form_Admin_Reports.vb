@@ -433,7 +433,7 @@ Public Class Form_Admin_Reports
                 zSectionRules.Add(lzSection.MandatoryExpressionUserReadable(rzItemType, gzSession.Cache))
             End If
 
-            For Each lzDisplayItem As FormDisplayItem In rzDisplayItems.Find(lzSection.ID)
+            For Each lzDisplayItem As FormDisplayItem In rzDisplayItems.GetSubset_InSection(lzSection.ID, eFDIFilterCriteria.All)
 
                 lintDisplayItemPos += 1
 
@@ -447,7 +447,7 @@ Public Class Form_Admin_Reports
                 rzRowData.FieldDefName = ""
 
                 ' For a link, the Range column shows each part as "Access | ListLink | Min / Max",
-                ' in the same layout as the column header. Part 1 is left out for FileToFile
+                ' in the same layout as the column header. Part 1 is left out for SelfField
                 ' links, and Part 2 appears only for Normal links.
                 If lzDisplayItem.DisplaysAValidLink Then
                     lstrFieldType = "Link"
@@ -458,7 +458,7 @@ Public Class Form_Admin_Reports
                     lzValidLink = gzSession.Cache.ValidLinks.Item(zValidLinkKey.ID)
 
                     lstrRangeValidLinks = ""
-                    If Not lzValidLink.Part1 Is Nothing AndAlso lzValidLink.Type <> ValidLink.LinkType.FileToFile Then
+                    If Not lzValidLink.Part1 Is Nothing AndAlso lzValidLink.Type <> ValidLink.LinkType.SelfField Then
                         lstrRangeValidLinks += "Part 1 : "
                         lstrRangeValidLinks &= lzValidLink.Part1.AccessRequired.ToString & " | "
                         lstrRangeValidLinks &= lzValidLink.Part1.ListLink.ToString & " | "
@@ -646,7 +646,7 @@ Public Class Form_Admin_Reports
 
                 zAdminReportSW.WriteLine(mstrVBTab1 & "CI Fields")
                 For Each lzSection As FormSection In zItemType.CISections
-                    For Each lzDisplayItem As FormDisplayItem In zItemType.CIDisplayItems.Find(lzSection.ID)
+                    For Each lzDisplayItem As FormDisplayItem In zItemType.CIDisplayItems.GetSubset_InSection(lzSection.ID, eFDIFilterCriteria.All)
 
                         Dim zFieldDefs As FieldDefCollection = zItemType.CIFields
 
@@ -682,7 +682,7 @@ Public Class Form_Admin_Reports
                 zAdminReportSW.WriteLine("")
                 zAdminReportSW.WriteLine(mstrVBTab1 & "Version Fields")
                 For Each lzSection As FormSection In zItemType.CIVSections
-                    For Each lzDisplayItem As FormDisplayItem In zItemType.CIVDisplayItems.Find(lzSection.ID)
+                    For Each lzDisplayItem As FormDisplayItem In zItemType.CIVDisplayItems.GetSubset_InSection(lzSection.ID, eFDIFilterCriteria.All)
 
                         Dim zFieldDefs As FieldDefCollection = zItemType.CIVFields
 
@@ -1511,11 +1511,9 @@ Public Class Form_Admin_Reports
         Private Function ValidTypeCriteriaObjectTypeToString(ByVal rzObjectType As ValidTypeCriteria) As String
 
             Select Case rzObjectType.CIObjType
-                Case CIObject.CIObjectType.Item
-                    Return "CI"
                 Case CIObject.CIObjectType.Version
                     Return "Version"
-                Case CIObject.CIObjectType.CI
+                Case CIObject.CIObjectType.NonVersionable
                     Return "CI"
                 Case CIObject.CIObjectType.Stem
                     Return "CIStem"

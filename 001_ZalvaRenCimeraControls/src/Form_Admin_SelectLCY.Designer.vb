@@ -101,7 +101,7 @@ Partial Class Form_Admin_SelectLCY
         Me.lblHeaderText.Dock = System.Windows.Forms.DockStyle.Top
         Me.lblHeaderText.Location = New System.Drawing.Point(0, 0)
         Me.lblHeaderText.Name = "lblHeaderText"
-        Me.lblHeaderText.Padding = New System.Drawing.Size(10, 0)
+        Me.lblHeaderText.Padding = New System.Windows.Forms.Padding(10, 0, 10, 0)
         Me.lblHeaderText.Size = New System.Drawing.Size(400, 37)
         Me.lblHeaderText.TabIndex = 4
         Me.lblHeaderText.Text = "lblHeader"

@@ -138,7 +138,7 @@ Public Class Form_Admin_SelectLCY
 
 	Private Sub cmdCreateLifecycle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCreateLifeCycle.Click
 		Try
-			Form_LifecycleEditor.Display(Nothing, DisplayMode.Create)
+			Form_LifecycleEditor.Display(CType(Nothing, LifeCycle), DisplayMode.Create)
 		Catch lex As Exception
 			Form_ErrorDisplay.Display(CimeraError.CIM001(lex))
 		End Try

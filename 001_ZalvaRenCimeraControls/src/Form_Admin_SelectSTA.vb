@@ -130,7 +130,7 @@ Public Class Form_Admin_SelectSTA
 
     Private Sub cmdCreateStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCreateStatus.Click
         Try
-            Form_StatusEditor.Display(Nothing, DisplayMode.Create)
+            Form_StatusEditor.Display(CType(Nothing, Status), DisplayMode.Create)
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))

@@ -227,7 +227,7 @@ Partial Class Form_Admin_Status
         Me.lblStatusDesc.Dock = System.Windows.Forms.DockStyle.Top
         Me.lblStatusDesc.Location = New System.Drawing.Point(0, 0)
         Me.lblStatusDesc.Name = "lblStatusDesc"
-        Me.lblStatusDesc.Padding = New System.Drawing.Size(6, 3)
+        Me.lblStatusDesc.Padding = New System.Windows.Forms.Padding(6, 3, 6, 3)
         Me.lblStatusDesc.Size = New System.Drawing.Size(576, 24)
         Me.lblStatusDesc.TabIndex = 16
         Me.lblStatusDesc.Text = "lblStatusDesc"

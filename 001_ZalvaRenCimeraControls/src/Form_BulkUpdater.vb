@@ -115,11 +115,11 @@ Public Class Form_BulkUpdater
                     mzReasonRule = mzItemType.ReasonRules.FindRule(CIObject.CIObjectType.Version, _
                                                                    Activity.ActivityType.Update)
                 Else
-                    mzReasonRule = mzItemType.ReasonRules.FindRule(CIObject.CIObjectType.Assignment, _
+                    mzReasonRule = mzItemType.ReasonRules.FindRule(CIObject.CIObjectType.Stem, _
                                                                    Activity.ActivityType.Update)
                 End If
             Else
-                mzReasonRule = mzItemType.ReasonRules.FindRule(CIObject.CIObjectType.Item, _
+                mzReasonRule = mzItemType.ReasonRules.FindRule(CIObject.CIObjectType.NonVersionable, _
                                                                Activity.ActivityType.Update)
             End If
 

@@ -53,7 +53,7 @@ Public Class Form_DashboardEditor
         ' Queries shared with the user's workflow groups or publishing groups are also visible,
         ' not just the user's own.
         Dim llstKeyList As KeyList : llstKeyList = New KeyList(CimeraGlobal.gzSession.GetWorkflowGroupsIBelongTo.KeyList)
-        llstKeyList.Add(CimeraGlobal.gzSession.GetGroupsICanPublishTo.KeyList)
+        llstKeyList.AddRange(CimeraGlobal.gzSession.GetGroupsICanPublishTo.KeyList)
 
         If (CimeraGlobal.gzSession.GetVisiblePublishableItems(PublishableItemTypeFlags.Query, _
                                                               CimeraGlobal.gzSession.User.ObjectID, _

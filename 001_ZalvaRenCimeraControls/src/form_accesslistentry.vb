@@ -56,7 +56,7 @@ Public Class Form_AccessListEntry
                 Me.cboRoleUser_User.Items.Add(zUser.ObjectID, zUser.ToString)
             Next
 
-            If rzOwningProfile.Class = ResourceAccessProfile.ProfileClass.ItemsResource Then
+            If rzOwningProfile.Class = ResourceAccessProfile.ProfileClass.ITEMS Then
 
                 Dim zITypeId As String = rzOwningProfile.ITEMSResourceMask.ItemTypeID
                 Dim zObjectType As Common.CimeraObjectType = rzOwningProfile.ITEMSResourceMask.ObjectType
@@ -180,7 +180,7 @@ Public Class Form_AccessListEntry
             Select Case zFieldDef.Type
                 ' Multi-reference fields go to both lists. A single UserReference goes only to the
                 ' role/user list, and a single GroupReference only to the group list.
-                Case Common.FieldDef.FieldType.GroupReference, Common.FieldDef.FieldType.UserReference, Common.FieldDef.FieldType.MultiGroupReference, Common.FieldDef.FieldType.MultiUserReference
+                Case Common.FieldDef.FieldType.Group, Common.FieldDef.FieldType.User, Common.FieldDef.FieldType.LinkTypeGroup, Common.FieldDef.FieldType.LinkTypeUser
 
                     Dim zItemName As String = ""
                     If rzItemType.CIDisplayItems.Exists(zFieldDef.ID) Then
@@ -201,10 +201,10 @@ Public Class Form_AccessListEntry
                     Else
                         zItemName = "Item: " & zItemName
                     End If
-                    If zFieldDef.Type <> Common.FieldDef.FieldType.UserReference Then
+                    If zFieldDef.Type <> Common.FieldDef.FieldType.User Then
                         Me.cboGroup_Fields.Items.Add(zFieldId, zItemName)
                     End If
-                    If zFieldDef.Type <> Common.FieldDef.FieldType.GroupReference Then
+                    If zFieldDef.Type <> Common.FieldDef.FieldType.Group Then
                         Me.cboRoleUser_Fields.Items.Add(zFieldId, zItemName)
                     End If
 
@@ -218,7 +218,7 @@ Public Class Form_AccessListEntry
             ' mask covers versions; for a parent it is when its type key is a version.
             For Each zFieldDef In rzItemType.CIVFields
                 Select Case zFieldDef.Type
-                    Case Common.FieldDef.FieldType.GroupReference, Common.FieldDef.FieldType.UserReference, Common.FieldDef.FieldType.MultiGroupReference, Common.FieldDef.FieldType.MultiUserReference
+                    Case Common.FieldDef.FieldType.Group, Common.FieldDef.FieldType.User, Common.FieldDef.FieldType.LinkTypeGroup, Common.FieldDef.FieldType.LinkTypeUser
 
                         Dim zItemName As String = ""
                         If rzItemType.CIVDisplayItems.Exists(zFieldDef.ID) Then
@@ -234,10 +234,10 @@ Public Class Form_AccessListEntry
                         Else
                             zItemName = "Version: " & zItemName
                         End If
-                        If zFieldDef.Type <> Common.FieldDef.FieldType.UserReference Then
+                        If zFieldDef.Type <> Common.FieldDef.FieldType.User Then
                             Me.cboGroup_Fields.Items.Add(zFieldId, zItemName)
                         End If
-                        If zFieldDef.Type <> Common.FieldDef.FieldType.GroupReference Then
+                        If zFieldDef.Type <> Common.FieldDef.FieldType.Group Then
                             Me.cboRoleUser_Fields.Items.Add(zFieldId, zItemName)
                         End If
                 End Select

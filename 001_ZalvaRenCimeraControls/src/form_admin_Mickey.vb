@@ -85,7 +85,7 @@ Public Class Form_Admin_Mickey
 
             ' Returning here still runs the Finally block, so the progress text and log display
             ' appear even when the query fails.
-            If rintRC > Common.Constants.cintMAX_RC_OK Then Return
+            If rintRC > Common.RC_OK Then Return
 
             ' LiveObjects is read with 1-based indexes, from 1 up to Count.
             For lintCI As Integer = 1 To rzCIs.Count
@@ -118,7 +118,7 @@ Public Class Form_Admin_Mickey
         Dim rzQCI As Common.QueryCondition = New ZalvaRen.Cimera.Common.QueryCondition("FLD:O$CITYPE",
             Common.QueryCondition.QueryOperator.Equals, rstrItemTypeID)
         Dim rzCIQuery As New Common.CIQuery(
-            Common.CIObject.CIObjectType.CI,
+            Common.CIObject.CIObjectType.NonVersionable,
             Common.ge_CIDetail.None,
             Common.ge_CIDetail.None,
             Common.ge_CIDetail.Summary,
@@ -126,9 +126,9 @@ Public Class Form_Admin_Mickey
         rintRC = gzSession.Query(rzCIQuery, rzCIs, rzErr)
         ' Return codes between cintMAX_RC_OK and cintMAX_RC_SAVEWARNING show the error but fall
         ' through to the Integer default of 0. The caller's check then treats them as success.
-        If rintRC > Common.Constants.cintMAX_RC_OK Then
+        If rintRC > Common.RC_OK Then
             Form_ErrorDisplay.Display(rzErr)
-            If rintRC > Common.Constants.cintMAX_RC_SAVEWARNING Then
+            If rintRC > Common.RC_WARNING Then
                 Return rintRC
             End If
         End If
@@ -141,9 +141,9 @@ Public Class Form_Admin_Mickey
 
         Dim rzError As New Common.ErrorInfo
         Dim rintRC As Integer = gzSession.GetNewCIVersion(rzFromCIObjectID, rzNewCIVersion, False, Nothing, rzError)
-        If rintRC > Common.Constants.cintMAX_RC_OK Then
+        If rintRC > Common.RC_OK Then
             Form_ErrorDisplay.Display(rzError)
-            If rintRC > Common.Constants.cintMAX_RC_SAVEWARNING Then
+            If rintRC > Common.RC_WARNING Then
                 Return rintRC
             End If
         End If
@@ -153,7 +153,7 @@ Public Class Form_Admin_Mickey
         rzNewCIVersion.CIVersionName = rstrNewVersionName
         Dim rzCI As Common.CIObject = rzNewCIVersion
         rintRC = gzSession.CreateCI(rzCI, Nothing, rzError)
-        If rintRC > Common.Constants.cintMAX_RC_OK Then
+        If rintRC > Common.RC_OK Then
             ' A failed create counts as a duplicate only when the second-to-last error has message
             ' CIS045E. The Count > 1 guard keeps that index in range. Duplicates are logged
             ' without the error dialog, so the run continues quietly past items that already have
@@ -165,7 +165,7 @@ Public Class Form_Admin_Mickey
                 mzLog.Add("    Error creating Version " & rstrNewVersionName & " " & _
                           "(created from " & rstrFromToString & ")")
                 Form_ErrorDisplay.Display(rzError)
-                If rintRC > Common.Constants.cintMAX_RC_SAVEWARNING Then
+                If rintRC > Common.RC_WARNING Then
                     Return rintRC
                 End If
             End If
@@ -191,7 +191,7 @@ Public Class Form_Admin_Mickey
         rzEmail.Bcc = "hidden.recipient@mail.example,hidden.recipient@mail.example"
         rzEmail.Body = "this is the email body text"
         Dim rintRC As Integer = gzSession.EmailCustomRequest(rzEmail, rzErr)
-        If rintRC > Common.Constants.cintMAX_RC_OK Then
+        If rintRC > Common.RC_OK Then
             Form_ErrorDisplay.Display(rzErr)
         End If
     End Sub
@@ -208,7 +208,7 @@ Public Class Form_Admin_Mickey
 
     Private Sub cmdAudit_Connections_Click(sender As Object, e As EventArgs) Handles cmdAudit_Connections.Click
 
-        Diary.Form_Activities.DisplayConnections()
+        Form_Activities.DisplayConnections()
 
     End Sub
 End Class
