@@ -33,8 +33,8 @@ Public Class Form_DataEditor
 
 		' The item type and object kind come from the object at index 1 and are used for every
 		' object in the set.
-		mzObjType = rzCimeraObjects(1).ObjType
-		Dim strCIType As String = rzCimeraObjects(1).CIType
+		mzObjType = CType(rzCimeraObjects(1), CIObject).ObjType
+		Dim strCIType As String = CType(rzCimeraObjects(1), CIObject).CIType
 		mzItemType = CimeraGlobal.gzSession.Cache.CITypes.Item(strCIType)
 
 		' Get list of group users to use when checking for valid user ids
@@ -51,7 +51,7 @@ Public Class Form_DataEditor
 		Dim zFieldDefs As FieldDefCollection = Nothing
 		Dim zDisplayItems As FormDisplayItemCollection = Nothing
 
-		If mzObjType = CIObject.CIObjectType.zopt_CIVariation Then
+		If mzObjType = CIObject.CIObjectType.Version Then
 			zFieldDefs = mzItemType.CIVFields
 			zDisplayItems = mzItemType.CIVDisplayItems
 		Else
@@ -64,39 +64,31 @@ Public Class Form_DataEditor
 		' Load required fields for editing.
 		' Editing required fields is not possible
 		For Each zFieldDef As FieldDef In zFieldDefs
-			' Required-format fields get no column at all, so they are never loaded, edited or
+			' Attachment fields get no column at all, so they are never loaded, edited or
 			' saved here.
-			If zFieldDef.Format <> FieldDef.FieldFormat.zField_Required Then
+			If zFieldDef.Format <> FieldDef.FieldFormat.aAttachments Then
 				Dim zColumnType As System.Type = Nothing
 				Select Case zFieldDef.Format
-					Case FieldDef.FieldFormat.zField_Date
+					Case FieldDef.FieldFormat.dDateTime
 						' Only true date types become DateTime columns. Other date-format fields
 						' stay text.
-						If zFieldDef.Type = FieldDef.FieldType.zcft_DATE _
-						 OrElse zFieldDef.Type = FieldDef.FieldType.zcft_DATEANDTIME _
-						 OrElse zFieldDef.Type = FieldDef.FieldType.zcft_TIME_OF_DAY Then
+						If zFieldDef.Type = FieldDef.FieldType.Date _
+						 OrElse zFieldDef.Type = FieldDef.FieldType.DateTime _
+						 OrElse zFieldDef.Type = FieldDef.FieldType.Time Then
 							zColumnType = GetType(System.DateTime)
 						Else
 							zColumnType = GetType(System.String)
 						End If
-					Case FieldDef.FieldFormat.zField_Text, FieldDef.FieldFormat.zField_Composite, FieldDef.FieldFormat.zField_Slider
+					Case FieldDef.FieldFormat.sText, FieldDef.FieldFormat.MultiLineText, FieldDef.FieldFormat.rReference, FieldDef.FieldFormat.hHistory, FieldDef.FieldFormat.lSelectionList
 						zColumnType = GetType(System.String)
-					Case FieldDef.FieldFormat.zField_Integer
+					Case FieldDef.FieldFormat.eInteger
 						zColumnType = GetType(System.Int64)
-					Case FieldDef.FieldFormat.zField_Number
+					Case FieldDef.FieldFormat.eFloat
 						zColumnType = GetType(System.Double)
-					Case FieldDef.FieldFormat.zField_Boolean
+					Case FieldDef.FieldFormat.bBoolean
 						' Booleans are held as the text "True"/"False" so they match the BOOLEAN
 						' pick list.
 						zColumnType = GetType(System.String)
-					Case FieldDef.FieldFormat.zField_DocumentAttachment
-						' Document Attachment
-					Case FieldDef.FieldFormat.zField_DocumentVersion
-						' Document Version
-					Case FieldDef.FieldFormat.zField_Address
-						' Address
-					Case FieldDef.FieldFormat.zfield_Multiline
-						' Multiline
 				End Select
 
 				' Add column to the table
@@ -117,23 +109,23 @@ Public Class Form_DataEditor
 				If zCIO.Fields.Exists(zDataColumn.ColumnName) Then
 					If zCIO.Fields(zDataColumn.ColumnName).Value <> "" Then
 						Select Case zFielDdef.Format
-							Case FieldDef.FieldFormat.zField_Boolean
+							Case FieldDef.FieldFormat.bBoolean
 								zData(index) = CBool(zCIO.Fields(zDataColumn.ColumnName).Value).ToString
-							Case FieldDef.FieldFormat.zField_Integer
+							Case FieldDef.FieldFormat.eInteger
 								zData(index) = CLng(zCIO.Fields(zDataColumn.ColumnName).Value)
-							Case FieldDef.FieldFormat.zField_Number
+							Case FieldDef.FieldFormat.eFloat
 								zData(index) = CDbl(zCIO.Fields(zDataColumn.ColumnName).Value)
-							Case FieldDef.FieldFormat.zField_Slider
+							Case FieldDef.FieldFormat.hHistory
 								zData(index) = FormDisplayItem.GetFieldValueFormatted_History(zCIO.Fields(zDataColumn.ColumnName).Value)
-							Case FieldDef.FieldFormat.zField_Composite
+							Case FieldDef.FieldFormat.rReference
 								zData(index) = gzSession.Cache.ToString(zCIO.Fields(zDataColumn.ColumnName).Value)
 							Case Else
 								Select Case zFielDdef.Type
-									Case FieldDef.FieldType.zcft_DATE, FieldDef.FieldType.zcft_TIME_OF_DAY
+									Case FieldDef.FieldType.Date, FieldDef.FieldType.Time
 										zData(index) = CDate(zCIO.Fields(zDataColumn.ColumnName).Value)
-									Case FieldDef.FieldType.zcft_DATEANDTIME
+									Case FieldDef.FieldType.DateTime
 										' Convert to a date
-										zData(index) = New CimeraDateTime(zCIO.Fields(zDataColumn.ColumnName).Value).ToDateAndTime(CimeraDateTime.TimeZoneMode.DateDefaulted)
+										zData(index) = New CimeraDateTime(zCIO.Fields(zDataColumn.ColumnName).Value).ToDateAndTime(CimeraDateTime.TimeZoneMode.Local)
 									Case Else
 										zData(index) = zCIO.Fields(zDataColumn.ColumnName).Value
 								End Select
@@ -175,43 +167,42 @@ Public Class Form_DataEditor
 
 			' Set date formatting
 			Select Case zFieldDef.Type
-				Case FieldDef.FieldType.zcft_DATEANDTIME
+				Case FieldDef.FieldType.DateTime
 					zColumn.Format = "G"
 					zColumn.MaskInput = "{date} {longtime}"
-				Case FieldDef.FieldType.zcft_TIME_OF_DAY
+				Case FieldDef.FieldType.Time
 					zColumn.Format = "T"
 					zColumn.MaskInput = "{longtime}"
-				Case FieldDef.FieldType.zcft_TEXT, FieldDef.FieldType.zcft_HTML
+				Case FieldDef.FieldType.LargeText
 					zColumn.CellMultiLine = DefaultableBoolean.True
 					zColumn.VertScrollBar = True
-				Case FieldDef.FieldType.zcft_RANGE, FieldDef.FieldType.zcft_STRINGS
+				Case FieldDef.FieldType.StandardSelectionList, FieldDef.FieldType.BooleanOR
 					' Each range or string-list field gets its own list, keyed by field ID. The
 					' leading empty entry lets the value be cleared.
 					Dim zValueItem As ValueList = Me.UltraGrid1.DisplayLayout.ValueLists.Add(zFieldDef.ID)
 					zValueItem.ValueListItems.Add("")
-					For Each zValue As String In CType(zFieldDef.GetRangeSelectionList, ArrayList)
+					For Each zValue As String In zFieldDef.GetRangeSelectionList
 						zValueItem.ValueListItems.Add(zValue)
 					Next
 					zColumn.ValueList = zValueItem
-				Case FieldDef.FieldType.zcft_BOOLEAN
+				Case FieldDef.FieldType.Boolean
 					zColumn.ValueList = GetValueList("BOOLEAN")
-				Case FieldDef.FieldType.zcft_STATUS_NAME
-					zColumn.ValueList = GetValueList("STATUS")
-				Case FieldDef.FieldType.zcft_BUCKET_ID
-					zColumn.ValueList = GetValueList("BUCKET")
-				Case FieldDef.FieldType.zcft_GROUP
+				Case FieldDef.FieldType.Group
 					zColumn.ValueList = GetValueList("GROUP")
-				Case FieldDef.FieldType.zcft_GROUPUSER
+				Case FieldDef.FieldType.LinkTypeUser
 					zColumn.ValueList = GetValueList("GROUPUSER")
-				Case FieldDef.FieldType.zcft_GROUPOPTUSER
+				Case FieldDef.FieldType.LinkTypeGroup
 					zColumn.ValueList = GetValueList("GROUPOPTUSER")
-				Case FieldDef.FieldType.zcft_USER
+				Case FieldDef.FieldType.User
 					zColumn.ValueList = GetValueList("USER")
+				Case Else
+					If zFieldDef.ID = CIObject.FLD_STATUS Then zColumn.ValueList = GetValueList("STATUS")
+					If zFieldDef.ID = CIObject.FLD_BUCKET Then zColumn.ValueList = GetValueList("BUCKET")
 			End Select
 
 			' Set readonly fields
 			Dim blnIsReadOnly As Boolean = False
-			If zFieldDef.Format = FieldDef.FieldFormat.zField_Required OrElse zFieldDef.Format = FieldDef.FieldFormat.zField_Slider Then
+			If zFieldDef.Format = FieldDef.FieldFormat.aAttachments OrElse zFieldDef.Format = FieldDef.FieldFormat.hHistory Then
 				blnIsReadOnly = True
 			Else
 				Select Case zFieldDef.ID
@@ -771,7 +762,7 @@ Public Class Form_DataEditor
 			' Composite columns are loaded as Cache.ToString of the stored value (see the load
 			' loop), so the saved original is passed through the same conversion before it goes
 			' back into the cell.
-			If Not TypeOf rzCell.Tag Is DBNull AndAlso CType(rzCell.Column.Tag, FieldDef).Format = FieldDef.FieldFormat.zField_Composite Then
+			If Not TypeOf rzCell.Tag Is DBNull AndAlso CType(rzCell.Column.Tag, FieldDef).Format = FieldDef.FieldFormat.rReference Then
 				rzCell.Value = gzSession.Cache.ToString(DirectCast(rzCell.Tag, String))
 			Else
 				rzCell.Value = rzCell.Tag
