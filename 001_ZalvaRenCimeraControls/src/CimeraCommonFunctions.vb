@@ -112,15 +112,19 @@ Public Module CimeraCommonFunctions
     End Sub
 
     ''' <summary>
-    ''' Fetches an attachment from its item library into the local folder and opens it. Returns the
-    ''' session's code; the error is shown here.
+    ''' Fetches an attachment from its item library into a temp folder of its own, under the name
+    ''' it was attached with, and opens it. Returns the session's code; the error is shown here.
     ''' </summary>
     Public Function DisplayAttachment(ByVal rstrFileName As String, ByVal rstrItemLibraryID As String) As Integer
-        Dim lzErr As New ErrorInfo
-        Dim lstrLocalPath As String = ""
-        Dim lintRC As Integer = gzSession.GetItemLibraryMember(rstrFileName, rstrItemLibraryID, lstrLocalPath, lzErr)
-        If lintRC > RC_OK Then Form_ErrorDisplay.Display(lzErr)
-        If lintRC > RC_WARNING Then Return lintRC
+        Dim lstrDir As String = CreateCimeraTempDirectoryAndSubDir(Path.Combine("Attachments", rstrItemLibraryID.Replace(":"c, "_"c)))
+        Dim lstrLocalPath As String = Path.Combine(lstrDir, Path.GetFileName(rstrFileName))
+        Dim lintRC As Integer = RC_OK
+        If Not File.Exists(lstrLocalPath) Then
+            Dim lzErr As New ErrorInfo
+            lintRC = gzSession.GetItemLibraryMember(rstrFileName, rstrItemLibraryID, lstrLocalPath, lzErr)
+            If lintRC > RC_OK Then Form_ErrorDisplay.Display(lzErr)
+            If lintRC > RC_WARNING Then Return lintRC
+        End If
         CimeraOpenFile(lstrLocalPath)
         Return lintRC
     End Function
@@ -140,8 +144,7 @@ Public Module CimeraCommonFunctions
 
     ''' <summary>
     ''' Shows any object by its ID prefix: items and links in the item form, queries and dashboards
-    ''' as published items, activities, jobs, data sources and users in their own forms and other
-    ''' cache objects as XML.
+    ''' as published items, activities and users in their own forms, other cache objects as XML.
     ''' </summary>
     Public Sub DisplayCimeraObject(ByVal rstrObjID As String, ByVal rzContextList As ContextList)
         Select Case rstrObjID.Split(":"c)(0)
@@ -532,19 +535,20 @@ Public Module CimeraCommonFunctions
     End Function
 
     ''' <summary>
-    ''' The links of the item through the valid link key, read from the server; links to items in a
-    ''' final state only when rblnIgnoreItemsInFinalState is False.
+    ''' The links of the item through the valid link key, read from the server. With
+    ''' rblnIgnoreItemsInFinalState only links to items the server lists as not final are kept.
     ''' </summary>
     Public Function Get_CILinksForObjectIDAndValidLink(ByVal rstrObjID As String, ByVal rzValidLinkKey As ValidLinkKey, ByVal rblnIgnoreItemsInFinalState As Boolean,
                                                        ByRef rzCILinks As CILinkDataCollection, ByRef rzErr As ErrorInfo) As Integer
         Dim lzCI As CIObject = Nothing
-        Dim lintRC As Integer = gzSession.GetCI(rstrObjID, lzCI, rzErr, ge_CIDetail.WithLinks, True, rblnIgnoreItemsInFinalState, Nothing)
+        Dim lzLinkedItems As LiveObjects = Nothing
+        Dim lintRC As Integer = gzSession.GetCI(rstrObjID, lzCI, rzErr, ge_CIDetail.WithLinks, rblnIgnoreItemsInFinalState, rblnIgnoreItemsInFinalState, lzLinkedItems)
         If lintRC > RC_WARNING Then Return lintRC
-        If lzCI.LinkSets.Exists(rzValidLinkKey) Then
-            rzCILinks = lzCI.LinkSets(rzValidLinkKey).CILinks
-        Else
-            rzCILinks = New CILinkDataCollection
-        End If
+        rzCILinks = New CILinkDataCollection
+        If Not lzCI.LinkSets.Exists(rzValidLinkKey) Then Return lintRC
+        For Each lzData As CILinkData In lzCI.LinkSets(rzValidLinkKey).CILinks
+            If Not rblnIgnoreItemsInFinalState OrElse lzLinkedItems.Exists(lzData.CILink.TargetObjectID) Then rzCILinks.AddOriginal(lzData.CILink)
+        Next
         Return lintRC
     End Function
 
@@ -553,11 +557,16 @@ Public Module CimeraCommonFunctions
     ''' </summary>
     Public Function SortCILinkDataCollection(ByVal rzCILinks As CILinkDataCollection) As CILinkDataCollection
         Dim lzSorted As New CILinkDataCollection
-        For Each lzData As CILinkData In rzCILinks.OrderBy(Function(lzLink) gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetObjectSpec(lzLink.CILink.TargetObjectID).ToString), StringComparer.CurrentCultureIgnoreCase)
+        For Each lzData As CILinkData In rzCILinks.OrderBy(Function(lzLink) TargetName(lzLink.CILink), StringComparer.CurrentCultureIgnoreCase)
             lzSorted.AddOriginal(lzData.CILink)
             lzSorted(lzSorted.Count).ChangeType = lzData.ChangeType
         Next
         Return lzSorted
+    End Function
+
+    Private Function TargetName(ByVal rzCILink As CILink) As String
+        Dim lzSpec As ObjectSpec = gzSession.Cache.GetObjectSpec(rzCILink.TargetObjectID)
+        Return gzSession.Cache.ResolveObjectReferences(If(lzSpec Is Nothing, rzCILink.TargetObjectID, lzSpec.ToString))
     End Function
 
     ''' <summary>
@@ -605,7 +614,7 @@ Public Module CimeraCommonFunctions
         Dim lzErr As New ErrorInfo
         For Each lstrObjID As String In rzObjIDs
             Dim lzCI As CIObject = Nothing
-            If gzSession.GetCI(lstrObjID, lzCI, lzErr, ge_CIDetail.WithLinks, True, IsHideItemsInFinalState, Nothing) > RC_WARNING Then Continue For
+            If gzSession.GetCI(lstrObjID, lzCI, lzErr, ge_CIDetail.WithLinks, False, IsHideItemsInFinalState, Nothing) > RC_WARNING Then Continue For
             For Each lzLinkSet As LinkSet In lzCI.LinkSets
                 For Each lstrTargetID As String In lzLinkSet.GetTargetIds
                     lzRelated.AddIfNotPresent(lstrTargetID)
@@ -747,6 +756,75 @@ Public Module CimeraCommonFunctions
                                    rzCondition, rblnActiveOnly OrElse IsHideItemsInFinalState)
         Form_CIList.Display(lzQuery, rstrTitle)
     End Sub
+
+#End Region
+
+#Region " Charts "
+
+    ''' <summary>
+    ''' One row per object, with the object ID in the first column and one column per field the
+    ''' objects hold (named by the field ID, which rzColumnDesc holds under the field's name as key).
+    ''' Values are shown by name when rblnResolveValues; dates are cut down to the day, week
+    ''' (yyyy-Www), month or year they fall in, so equal periods group together.
+    ''' </summary>
+    Public Function LiveObjectsToDataTable(ByVal rzLiveObjects As LiveObjects, ByVal rzCache As ZalvaRen.Cimera.UI.LocalCache, ByRef rdtTable As DataTable,
+                                           ByRef rzColumnsInfo As KeyedCollection, ByRef rzColumnDesc As KeyedCollection,
+                                           ByVal rblnResolveValues As Boolean, ByVal rePeriod As eDateGroupingPeriod) As Integer
+        rdtTable = New DataTable("LiveObjects")
+        rdtTable.Columns.Add(CIObject.FLD_OBJID, GetType(String))
+        rzColumnDesc.AddReplace(CIObject.FLD_OBJID, "ID")
+        rzColumnsInfo.AddReplace(CIObject.FLD_OBJID, CIObject.FLD_OBJID)
+        If rzLiveObjects Is Nothing Then Return RC_OK
+
+        For Each lzObject As LiveObject In rzLiveObjects
+            Dim lzRow As DataRow = rdtTable.NewRow
+            lzRow(CIObject.FLD_OBJID) = lzObject.ObjectID
+            For Each lzField As FieldData In lzObject.Fields
+                Dim lstrFieldID As String = lzField.FieldObjectID
+                If lstrFieldID = CIObject.FLD_OBJID Then Continue For
+                If Not rdtTable.Columns.Contains(lstrFieldID) Then
+                    rdtTable.Columns.Add(lstrFieldID, GetType(String))
+                    Dim lstrDesc As String = rzCache.ToString(lstrFieldID)
+                    If rzColumnDesc.Exists(lstrDesc) Then lstrDesc &= " [" & lstrFieldID & "]"
+                    rzColumnDesc.AddReplace(lstrFieldID, lstrDesc)
+                    rzColumnsInfo.AddReplace(lstrFieldID, lstrFieldID)
+                End If
+                Dim lstrPeriod As String = DatePeriod(lzField.Value, rePeriod)
+                If lstrPeriod IsNot Nothing Then
+                    lzRow(lstrFieldID) = lstrPeriod
+                ElseIf rblnResolveValues Then
+                    lzRow(lstrFieldID) = lzObject.GetValue(LiveObject.Format.Display, rzCache, rzCache.GetGeneralObjectCache, lstrFieldID)
+                Else
+                    lzRow(lstrFieldID) = lzField.Value
+                End If
+            Next
+            rdtTable.Rows.Add(lzRow)
+        Next
+        Return RC_OK
+    End Function
+
+    ''' <summary>The period a stored date (yyyy-MM-dd, with a UTC time or not) falls in; Nothing for other text.</summary>
+    Private Function DatePeriod(ByVal rstrValue As String, ByVal rePeriod As eDateGroupingPeriod) As String
+        Dim ldtmValue As DateTime
+        If rstrValue Is Nothing OrElse Not DateTime.TryParseExact(rstrValue, {"yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm:ss'Z'"},
+                                                                  Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, ldtmValue) Then Return Nothing
+        If rstrValue.Length > 10 Then ldtmValue = DateTime.SpecifyKind(ldtmValue, DateTimeKind.Utc).ToLocalTime
+        Select Case rePeriod
+            Case eDateGroupingPeriod.eDay
+                Return ldtmValue.ToString("yyyy-MM-dd")
+            Case eDateGroupingPeriod.eWeek
+                Dim lintWeek As Integer = Globalization.CultureInfo.InvariantCulture.Calendar.GetWeekOfYear(ldtmValue, Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
+                ' Early January days can belong to the last week of the year before, late December days to week 1.
+                Dim lintYear As Integer = ldtmValue.Year
+                If lintWeek >= 52 AndAlso ldtmValue.Month = 1 Then lintYear -= 1
+                If lintWeek = 1 AndAlso ldtmValue.Month = 12 Then lintYear += 1
+                Return lintYear & "-W" & lintWeek.ToString("00")
+            Case eDateGroupingPeriod.eMonth
+                Return ldtmValue.ToString("yyyy-MM")
+            Case Else
+                Return ldtmValue.ToString("yyyy")
+        End Select
+    End Function
 
 #End Region
 
