@@ -18,6 +18,7 @@ Public Class CimeraDateTime
         Local
         ''' <summary>The Date is a wall-clock value kept as it is, with no time zone.</summary>
         SnapTime
+        DateDefaulted = Local
     End Enum
 
     Private Const mcstrFormat As String = "yyyy-MM-dd HH:mm:ss"

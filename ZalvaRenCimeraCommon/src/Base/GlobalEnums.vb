@@ -54,4 +54,5 @@ Public Enum ge_TriState
     useDefault = 0
     yes
     no
+    Null = useDefault : [False] = no : [True] = yes
 End Enum

@@ -7,29 +7,94 @@
 Public Class FieldDef
     Implements ICimeraSerializable
 
+    ''' <summary>
+    ''' The field types. The forms of the first commit name the types in several vocabularies; each
+    ''' of their names stands here beside the type it means (a kind with no type of its own comes
+    ''' after the main list). Show a type through GetDescription, not ToString.
+    ''' </summary>
     Public Enum FieldType
+        Unknown = -1
+        eUnknown = Unknown
         AlphaNumeric = 0
+        eString = AlphaNumeric : mzString = AlphaNumeric : Text = AlphaNumeric : [Char] = AlphaNumeric
+        Url = AlphaNumeric
         LargeText = 1
+        mzMultilineString = LargeText : Memo = LargeText : LongText = LargeText : eLongMemo = LargeText
+        zcft_TEXT = LargeText : zcft_HTML = LargeText : HTML = LargeText : JavaScript = LargeText
+        english_text = LargeText : free_text = LargeText
         Numeric = 2
+        eNumeric = Numeric : eInteger = Numeric : [Integer] = Numeric : SmallInteger = Numeric
+        BigInteger = Numeric : decimal_integer = Numeric
         Currency = 3
+        [Decimal] = Currency : decimal_real = Currency
         Percentage = 4
         Measurement = 5
+        NumericWithDecimal = Measurement : eFloat = Measurement : [Double] = Measurement
+        scientific_real = Measurement : TimeSpan = Measurement : time_period_object = Measurement
         [Date] = 6
+        eDate = [Date] : zcft_DATE = [Date] : FieldType_Date = [Date] : Date_ = [Date] : DateOnly = [Date]
         Time = 7
+        eTime = Time : zcft_TIME_OF_DAY = Time : FieldType_Time = Time : time_24_hour = Time
         DateTime = 8
+        eDateTime = DateTime : zcft_DATEANDTIME = DateTime : FieldType_DateTime = DateTime : Date_and_Time = DateTime
         [Boolean] = 9
+        zcft_BOOLEAN = [Boolean]
         BooleanOR = 10
         User = 11
+        UserReference = User : CIMERAUser = User : zcft_USER = User
         Group = 12
+        GroupReference = Group : CIMERAGroup = Group : zcft_GROUP = Group
+        ''' <summary>A user, chosen within a group.</summary>
         LinkTypeUser = 13
+        MultiUserReference = LinkTypeUser : CIMERAGroupUser = LinkTypeUser : zcft_GROUPUSER = LinkTypeUser
+        Name = LinkTypeUser : NameOrEmailAddress = LinkTypeUser : USERLIST = LinkTypeUser
+        ''' <summary>A group, with a user of it optional.</summary>
         LinkTypeGroup = 14
+        MultiGroupReference = LinkTypeGroup : zcft_GROUPOPTUSER = LinkTypeGroup : PERDEFTEAM = LinkTypeGroup
         CIObject = 15
+        mzObjRef = CIObject : CIRefernce = CIObject : CIObjectReference = CIObject : ObjectId = CIObject
+        Relationship = CIObject
         FileAttachments = 16
+        eDocument = FileAttachments : Image = FileAttachments : ImageId = FileAttachments
         History = 17
+        Collection = History
         StandardSelectionList = 18
+        eChoiceList = StandardSelectionList : eStringList = StandardSelectionList : zcft_RANGE = StandardSelectionList
+        zcft_STRINGS = StandardSelectionList : SingleSelectDropdown = StandardSelectionList
+        StringSingleSel = StandardSelectionList : unordered_enumerated_value = StandardSelectionList
+        ordered_enumerated_value = StandardSelectionList
         UserSelectionList = 19
+        MultiSelect = UserSelectionList : StringMultiSel = UserSelectionList
         CalculatedSelectionList = 20
         AdvancedFind = 21
+        Binary = 22
+        eBinary = Binary
+        Hex = 23
+        eHex = Hex : hexadecimal_integer = Hex
+        Password = 24
+        mzPassword = Password
+        Encrypted = 25
+        mzEncrypted = Encrypted
+        GUID = 26
+        victGUID = GUID
+        Bitfield = 27
+        victBitfield = Bitfield
+        IDType = 28
+        Summary = 29
+        LastModifiedBy = 30
+        BucketReference = 31
+        Bucket = BucketReference : zcft_BUCKET_ID = BucketReference
+        StatusReference = 32
+        Status = StatusReference : zcft_STATUS_NAME = StatusReference
+        ItemTypeReference = 33
+        CI_Type = ItemTypeReference
+        ActivityReference = 34
+        FieldUniqueRef = 35
+        eFieldUniqueRef = FieldUniqueRef
+        ChoiceListItem = 36
+        eChoiceListItem = ChoiceListItem
+        ChoiceListRef = 37
+        eChoiceListRef = ChoiceListRef
     End Enum
 
     ''' <summary>
@@ -48,6 +113,15 @@ Public Class FieldDef
         aAttachments = 7
         hHistory = 8
         lSelectionList = 9
+        zField_Text = sText : zField_Address = sText
+        zfield_Multiline = MultiLineText : Memo = MultiLineText
+        zField_Number = eFloat
+        zField_Integer = eInteger
+        zField_Date = dDateTime
+        zField_Boolean = bBoolean
+        zField_Composite = rReference
+        zField_Required = aAttachments : zField_DocumentAttachment = aAttachments : zField_DocumentVersion = aAttachments : SecureString = aAttachments
+        zField_Slider = hHistory : Heading = hHistory : SecureText = hHistory
     End Enum
 
     Private Const mcstrFormatChars As String = "AMFIDBOTHL"
@@ -87,6 +161,19 @@ Public Class FieldDef
         mblnStoreInReportingDb = rblnStoreInReportingDb
         mblnCopyOnClone = rblnCopyOnClone
         mstrComments = If(rstrComments, "")
+    End Sub
+
+    ''' <summary>A new field as the admin form builds it; copied on clone when it can be.</summary>
+    Public Sub New(ByVal rstrFieldID As String, ByVal reType As FieldType, ByVal rstrName As String, ByVal rstrDescription As String,
+                   ByVal rblnIsAudited As Boolean, ByVal rblnIsAggregate As Boolean, ByVal rblnStoreInReportingDb As Boolean,
+                   ByVal rstrRangeLow As String, ByVal rstrRangeHigh As String, ByVal rintTextLength As Int32, ByVal rstrComments As String)
+        Me.New(rstrFieldID, rstrName, rstrDescription, reType, rintTextLength, rstrRangeLow, rstrRangeHigh, rblnIsAudited,
+               rblnIsAggregate, rblnStoreInReportingDb, IsClonable(rstrFieldID, reType), rstrComments)
+    End Sub
+
+    ''' <summary>A new field with the admin form's defaults: audited, kept in the reporting database.</summary>
+    Public Sub New(ByVal rstrFieldID As String, ByVal reType As FieldType, ByVal rstrName As String)
+        Me.New(rstrFieldID, reType, rstrName, "", True, False, True, "", "", 0, "")
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
@@ -221,19 +308,31 @@ Public Class FieldDef
 #End Region
 
 #Region " Type rules "
-    ''' <summary>Attachments, history and system fields are never copied to a clone.</summary>
     Public Function IsClonable() As Boolean
-        Return Not IsSystemField(mstrID) AndAlso meType <> FieldType.FileAttachments AndAlso meType <> FieldType.History
+        Return IsClonable(mstrID, meType)
+    End Function
+
+    ''' <summary>Attachments, history and system fields are never copied to a clone.</summary>
+    Public Shared Function IsClonable(ByVal rstrFieldID As String, ByVal reType As FieldType) As Boolean
+        Return Not IsSystemField(rstrFieldID) AndAlso reType <> FieldType.FileAttachments AndAlso reType <> FieldType.History
     End Function
 
     Public Function IsTextLengthRelevant() As Boolean
-        Return meType = FieldType.AlphaNumeric OrElse meType = FieldType.LargeText
+        Return IsTextLengthRelevant(meType)
+    End Function
+
+    Public Shared Function IsTextLengthRelevant(ByVal reType As FieldType) As Boolean
+        Return reType = FieldType.AlphaNumeric OrElse reType = FieldType.LargeText
     End Function
 
     Public Function IsRangeLowRelevant() As Boolean
-        Select Case meType
+        Return IsRangeLowRelevant(meType)
+    End Function
+
+    Public Shared Function IsRangeLowRelevant(ByVal reType As FieldType) As Boolean
+        Select Case reType
             Case FieldType.Numeric, FieldType.Currency, FieldType.Percentage, FieldType.Measurement,
-                 FieldType.Date, FieldType.Time, FieldType.DateTime,
+                 FieldType.Date, FieldType.Time, FieldType.DateTime, FieldType.Binary, FieldType.Hex,
                  FieldType.StandardSelectionList, FieldType.BooleanOR, FieldType.Group, FieldType.LinkTypeGroup
                 Return True
         End Select
@@ -241,17 +340,25 @@ Public Class FieldDef
     End Function
 
     Public Function IsRangeHighRelevant() As Boolean
-        Select Case meType
+        Return IsRangeHighRelevant(meType)
+    End Function
+
+    Public Shared Function IsRangeHighRelevant(ByVal reType As FieldType) As Boolean
+        Select Case reType
             Case FieldType.Numeric, FieldType.Currency, FieldType.Percentage, FieldType.Measurement,
-                 FieldType.Date, FieldType.Time, FieldType.DateTime
+                 FieldType.Date, FieldType.Time, FieldType.DateTime, FieldType.Binary, FieldType.Hex
                 Return True
         End Select
         Return False
     End Function
 
-    ''' <summary>For selection lists RangeLow holds the values, separated by commas.</summary>
     Public Function IsRangeLowAValidValuesList() As Boolean
-        Return meType = FieldType.StandardSelectionList OrElse meType = FieldType.BooleanOR
+        Return IsRangeLowAValidValuesList(meType)
+    End Function
+
+    ''' <summary>For selection lists RangeLow holds the values, separated by commas.</summary>
+    Public Shared Function IsRangeLowAValidValuesList(ByVal reType As FieldType) As Boolean
+        Return reType = FieldType.StandardSelectionList OrElse reType = FieldType.BooleanOR
     End Function
 
     Public Function GetRangeSelectionList() As KeyList
@@ -268,31 +375,60 @@ Public Class FieldDef
         Return GetDescription(meType)
     End Function
 
+    ''' <summary>The type's name for people; the enum's own names are ambiguous (several stand for one type).</summary>
     Public Shared Function GetDescription(ByVal reType As FieldType) As String
         Select Case reType
             Case FieldType.AlphaNumeric : Return "Text"
             Case FieldType.LargeText : Return "Large Text"
+            Case FieldType.Numeric : Return "Numeric"
+            Case FieldType.Currency : Return "Currency"
+            Case FieldType.Percentage : Return "Percentage"
+            Case FieldType.Measurement : Return "Measurement"
+            Case FieldType.Date : Return "Date"
+            Case FieldType.Time : Return "Time"
             Case FieldType.DateTime : Return "Date and Time"
+            Case FieldType.Boolean : Return "Boolean"
             Case FieldType.BooleanOR : Return "Boolean OR List"
+            Case FieldType.User : Return "User"
+            Case FieldType.Group : Return "Group"
             Case FieldType.LinkTypeUser : Return "Link Type User"
             Case FieldType.LinkTypeGroup : Return "Link Type Group"
             Case FieldType.CIObject : Return "Item Reference"
             Case FieldType.FileAttachments : Return "File Attachments"
+            Case FieldType.History : Return "History"
             Case FieldType.StandardSelectionList : Return "Selection List"
             Case FieldType.UserSelectionList : Return "User Selection List"
             Case FieldType.CalculatedSelectionList : Return "Calculated Selection List"
             Case FieldType.AdvancedFind : Return "Advanced Find"
+            Case FieldType.Binary : Return "Binary"
+            Case FieldType.Hex : Return "Hexadecimal"
+            Case FieldType.Password : Return "Password"
+            Case FieldType.Encrypted : Return "Encrypted Text"
+            Case FieldType.GUID : Return "GUID"
+            Case FieldType.Bitfield : Return "Bit Field"
+            Case FieldType.IDType : Return "Item ID"
+            Case FieldType.Summary : Return "Summary"
+            Case FieldType.LastModifiedBy : Return "Last Modified By"
+            Case FieldType.BucketReference : Return "Bucket"
+            Case FieldType.StatusReference : Return "Status"
+            Case FieldType.ItemTypeReference : Return "Item Type"
+            Case FieldType.ActivityReference : Return "Activity Reference"
+            Case FieldType.FieldUniqueRef : Return "Unique Field Reference"
+            Case FieldType.ChoiceListItem : Return "Choice List Item"
+            Case FieldType.ChoiceListRef : Return "Choice List Reference"
         End Select
-        Return reType.ToString
+        Return "Unknown"
     End Function
 
     Public Shared Function GetFieldFormatCharFromFieldType(ByVal reType As FieldType) As String
         Select Case reType
             Case FieldType.LargeText : Return "M"
             Case FieldType.Numeric, FieldType.Currency, FieldType.Percentage, FieldType.Measurement : Return "F"
+            Case FieldType.Binary, FieldType.Hex : Return "I"
             Case FieldType.Date, FieldType.Time, FieldType.DateTime : Return "D"
             Case FieldType.Boolean : Return "B"
-            Case FieldType.User, FieldType.Group, FieldType.LinkTypeUser, FieldType.LinkTypeGroup, FieldType.CIObject : Return "O"
+            Case FieldType.User, FieldType.Group, FieldType.LinkTypeUser, FieldType.LinkTypeGroup, FieldType.CIObject,
+                 FieldType.BucketReference, FieldType.StatusReference, FieldType.ItemTypeReference, FieldType.ActivityReference : Return "O"
             Case FieldType.FileAttachments : Return "T"
             Case FieldType.History : Return "H"
             Case FieldType.StandardSelectionList, FieldType.UserSelectionList, FieldType.CalculatedSelectionList, FieldType.BooleanOR : Return "L"

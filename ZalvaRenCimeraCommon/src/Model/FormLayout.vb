@@ -345,6 +345,7 @@ Public Class FormDisplayItem
         Inherit = -1
         No = 0
         Yes = 1
+        I_Parent = Inherit : notSet = Inherit : I_No = No
     End Enum
 
     Public Enum InheritableHorizontalAlignment
@@ -362,6 +363,7 @@ Public Class FormDisplayItem
         CustomAction
         RelatedItems
         Label
+        LiveObjectField = Field : Data = Field
     End Enum
 
 #Region " Declarations "

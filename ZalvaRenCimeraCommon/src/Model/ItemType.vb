@@ -186,6 +186,11 @@ Public Class ItemType
         Container = 1
         Supplemental = 2
         Creatable = 3
+        eRoot = Root : eCategoryRoot = Root
+        Branch = Container : eSubContainer = Container : eContainerState = Container : eVersion = Container
+        AbstractCIType = Supplemental : Link = Supplemental
+        eCreatable = Creatable : eCategoryCreatable = Creatable : Item = Creatable : eUserDefinedItemType = Creatable
+        Core = Creatable : Common = Creatable : None = Creatable
     End Enum
 
     ''' <summary>Within what an item's name must be unique.</summary>

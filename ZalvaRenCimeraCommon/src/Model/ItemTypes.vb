@@ -16,6 +16,9 @@ Public Class ItemTypes
         Versioned = 16
         Unversioned = 32
         AllCategories = Root Or Container Or Supplemental Or Creatable
+        eitfCIType = Creatable : eitfCIActivityType = Creatable
+        Abstract = Supplemental : CustomerSpecific = Supplemental : SystemAndCustomerSpecific = Supplemental
+        ClassDesign = Root Or Container
     End Enum
 
     Public Enum eRawOrBuilt

@@ -84,6 +84,8 @@ Public Class Link
         ParentChild = 0
         PeerPeer = 1
         Revision = 2
+        Primary = ParentChild : enCommunicationsLink = ParentChild
+        Peer = PeerPeer : MutuallyExclusive = PeerPeer : enSecureLink = PeerPeer
     End Enum
 
     Private mstrForwardText As String
@@ -491,6 +493,9 @@ Public Class ValidLink
     Public Enum Direction
         Forward = 0
         Backward = 1
+        Reverse = Backward : ToSource = Backward : eParent = Backward
+        ''' <summary>Neither end first; a key never reads so.</summary>
+        Undirected = 2
     End Enum
 
     Public Enum LinkType
@@ -499,6 +504,7 @@ Public Class ValidLink
         SelfField = 2
         InterType = 3
         MutuallyExclusive = 4
+        ParentChild = Owner : OneToN_OnePart1 = Owner : FileToFile = SelfField : Unit = SelfField
     End Enum
 
     Private mstrLinkObjectID As String

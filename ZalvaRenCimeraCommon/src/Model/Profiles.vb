@@ -129,6 +129,7 @@ Public Class ResourceAccessProfile
         ITEMS = 1
         TYP = 2
         BKT = 3
+        ItemsResource = ITEMS
     End Enum
 
     ''' <summary>The four parts of an ITEMS mask.</summary>

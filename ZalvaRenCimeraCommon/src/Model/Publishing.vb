@@ -208,6 +208,8 @@ Public Class QuerySymbolic
         Text = 0
         Item = 1
         ItemVersion = 2
+        tSelect = Item : CIFieldValue = Item
+        tSelectVersion = ItemVersion : CIFields = ItemVersion
     End Enum
 
     Private mstrName As String
@@ -326,11 +328,16 @@ Public Class UserQuery
         cql = 0
         querybuilder = 1
         reportingdbsql = 2
+        eCQL = cql : eDirectCql = cql : CIMContainer = cql
+        Cimera = querybuilder : eCICriteria = querybuilder : eGraphical = querybuilder : Wizard = querybuilder
+        Reporting = reportingdbsql : eDirectSql = reportingdbsql : SQL = reportingdbsql : Table = reportingdbsql
     End Enum
 
     Public Enum ViewType
         Grid = 0
         Chart = 1
+        List = 2
+        eGrid = Grid : eDefault = Grid
     End Enum
 
     Private meType As QueryType
