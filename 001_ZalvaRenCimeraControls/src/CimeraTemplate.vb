@@ -104,10 +104,10 @@ Public Class CimeraTemplate
                     Dim lzCIObjects As LiveObjects = Nothing            'We don't care about CIDs
                     ' Fetches both link ends at minimum detail so the template can fill fields
                     ' from them.
-                    lintRC = gzSession.GetItems(lzUIDs, geCIDetail_Minimum, geCIDetail_Minimum,
-                                                geVersionReturnLevel.Minimum, lzCIObjects, Nothing, rzErr)
-                    ' A code above cintRCOK skips the remaining objects.
-                    If lintRC > cintRCOK Then Return lintRC
+                    lintRC = gzSession.GetItems(lzUIDs, ge_CIDetail.Minimum, ge_CIDetail.Minimum,
+                                                ge_CIDetail.Minimum, lzCIObjects, Nothing, rzErr)
+                    ' A code above RC_OK skips the remaining objects.
+                    If lintRC > RC_OK Then Return lintRC
 
                     lhshData.Add("LINK", lzLink)
                     ' For undirected links SOURCE gets the stored target and TARGET the stored
@@ -126,7 +126,7 @@ Public Class CimeraTemplate
             End Select
             ' Keys passed are LINK, SOURCE and TARGET for links, and ITEM for anything else.
             lintRC = lzWordWriter.Write(mstrFilepath, lhshData, WordWriter.Action.Display, WordWriter.Options.None, "", rzErr)
-            If lintRC > cintRCOK Then Return lintRC
+            If lintRC > RC_OK Then Return lintRC
 
         Next
 
