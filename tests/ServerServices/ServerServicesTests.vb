@@ -4,9 +4,10 @@ Imports System.Net.Sockets
 Imports System.Data
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Server
+Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' The background services on a fresh starter database, through the in-process servers: the
+''' The background services through 005's Session in LOCAL mode, on a fresh starter database: the
 ''' full-text index, the reporting database, scheduled jobs and their logs, external data
 ''' sources through ODBC, and mail.
 ''' </summary>
@@ -14,65 +15,47 @@ Imports ZalvaRen.Cimera.Server
 Public Class ServerServicesTests
     Implements IDisposable
 
-    Private ReadOnly mzServer As UpdateServer
-    Private ReadOnly mzIndexing As IndexingServer
-    Private ReadOnly mzReporting As ReportingServer
-    Private ReadOnly mstrDir As String
-    Private ReadOnly mzToken As SecurityToken
+    Private ReadOnly mstrDir As String = Path.Combine(Path.GetTempPath, "CimeraServicesTests", Guid.NewGuid.ToString("N"))
+    Private ReadOnly mzSession As New Session
 
     Public Sub New()
-        mstrDir = Path.Combine(Path.GetTempPath, "CimeraServicesTests", Guid.NewGuid.ToString("N"))
         CimeraServerSettings.ServerDir = mstrDir
         ServerServicesSettings.PollPeriodMs = 600000
-        mzServer = New UpdateServer(True, False)
-        mzIndexing = New IndexingServer(mzServer)
-        mzReporting = New ReportingServer(mzServer)
         Dim lzErr As New ErrorInfo
-        Assert.True(mzServer.Start(lzErr) <= RC_WARNING, lzErr.ToString)
-        Assert.Equal(RC_OK, mzIndexing.Start(lzErr))
-        Assert.Equal(RC_OK, mzReporting.Start(lzErr))
-        Dim lstrChallenge As String = "", lstrAuthentication As String = ""
-        mzServer.Security_RequestLogon("CIMERA", "ADMIN", lstrChallenge, lstrAuthentication, lzErr)
-        Dim lstrParts() As String = SecurityServices.Decrypt(lstrAuthentication, SecurityServices.GetKeyFromPassword("admin")).Split("|"c)
-        mzServer.Security_AuthenticateLogon("CIMERA", lstrChallenge, SecurityServices.Encrypt(lstrParts(0), lstrParts(1)), Nothing, Nothing, Nothing, Nothing, Nothing, lzErr)
-        Assert.Equal(RC_OK, lzErr.RC)
-        mzToken = New SecurityToken(lstrChallenge, lstrParts(1))
+        Assert.True(mzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(mzSession.Logon("CIMERA", "ADMIN", "admin", "INMEMORY", lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        mzReporting.Stop(New ErrorInfo)
-        mzIndexing.Stop(New ErrorInfo)
-        mzServer.Stop(New ErrorInfo)
+        mzSession.Disconnect()
         ServerServicesSettings.SMTPServer = ""
         CimeraServerSettings.ServerDir = Nothing
         Directory.Delete(mstrDir, True)
     End Sub
 
-    Private Function Update(ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Integer
-        Return mzServer.ProcessRequests(mzToken, "CIMERA", New ServerRequests(rzRequest), Nothing, Nothing, Nothing, rzErr)
-    End Function
-
-    Private Function Db() As CimeraDb
-        Dim lzDbs As CimeraDbCollection = Nothing
-        mzServer.GetDBList(lzDbs, "", New ErrorInfo)
-        Return lzDbs.Find("CIMERA")
-    End Function
-
-    Private Function NewItem(ByVal rstrName As String) As CIObject
+    Private Function NewItem(ByVal rstrName As String, Optional ByVal rstrAttachments As String = Nothing) As CIObject
         Dim lzErr As New ErrorInfo
-        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
-        Update(lzNew, lzErr)
-        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
-        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
-        Assert.Equal(RC_OK, Update(lzCreate, lzErr))
-        Return lzCreate.CICreated
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, mzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
+        If rstrAttachments IsNot Nothing Then lzCI.Fields.SetValue("FLD:TDOCS", rstrAttachments)
+        Assert.Equal(RC_OK, mzSession.CreateCI(lzCI, Nothing, lzErr))
+        Return lzCI
     End Function
 
     Private Function FullText(ByVal rstrQuery As String) As IndexQueryPage
         Dim lzErr As New ErrorInfo
-        Dim lzRequest As New ServerRequest_IndexQuery(rstrQuery, 0, 10, Nothing)
-        Assert.Equal(RC_OK, New IndexQueryServer().ProcessRequests(mzToken, Db, New ServerRequests(lzRequest), Nothing, lzErr))
-        Return lzRequest.Results
+        Dim lzPage As IndexQueryPage = Nothing
+        Assert.Equal(RC_OK, mzSession.QueryFullTextIndex(rstrQuery, 0, 10, lzPage, lzErr))
+        Return lzPage
+    End Function
+
+    ''' <summary>Runs Reporting DB SQL as the query screen does; returns the first row.</summary>
+    Private Function ReportingRow(ByVal rstrSQL As String) As DataRow
+        Dim lzErr As New ErrorInfo
+        Dim lzResults As DataSet = Nothing
+        Assert.Equal(RC_OK, mzSession.TestExternalDataSource(ExternalDataSource.DataSourceType.SQLITE, mzSession.CimeraDb.ReportingDb.ConnectionString, rstrSQL, Nothing, 0, lzResults, lzErr))
+        Return lzResults.Tables(0).Rows(0)
     End Function
 
     <Fact>
@@ -89,63 +72,50 @@ Public Class ServerServicesTests
 
     <Fact>
     Public Sub FullTextQueryFindsTextAttachmentAndPreviewsIt()
-        Dim lstrLibrary As String = Path.Combine(mstrDir, "CIMERA", "Item Library")
-        File.WriteAllText(Path.Combine(lstrLibrary, "g1 notes.txt"), "Restart the spooler weekly." & vbLf & "Nothing else.")
+        File.WriteAllText(Path.Combine(mstrDir, "CIMERA", "Item Library", "g1 notes.txt"), "Restart the spooler weekly." & vbLf & "Nothing else.")
         Dim lzFiles As New FileAttachmentCollection
         lzFiles.Add(New FileAttachmentsEntry("notes.txt", "FIL:g1 notes.txt", "", 20, Nothing))
-        Dim lzErr As New ErrorInfo
-        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
-        Update(lzNew, lzErr)
-        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "Print host")
-        lzNew.NewCI.Fields.SetValue("FLD:TDOCS", lzFiles.SerializeData.ToString)
-        Assert.Equal(RC_OK, Update(New ServerRequest_CreateCI(lzNew.NewCI), lzErr))
+        NewItem("Print host", lzFiles.SerializeData.ToString)
 
         Dim lzMatch As IndexQueryFieldMatchAttachment = CType(FullText("spooler").Results(0).FieldMatches(0), IndexQueryFieldMatchAttachment)
         Assert.Equal("FIL:g1 notes.txt", lzMatch.Matches(0).ILMID)
-        Dim lzPreview As New ServerRequest_IndexQueryGetAttachmentPreview("spooler", lzMatch.Matches(0).ILMID)
-        Assert.Equal(RC_OK, New IndexQueryServer().ProcessRequests(mzToken, Db, New ServerRequests(lzPreview), Nothing, lzErr))
-        Assert.Equal("Restart the <B>spooler</B> weekly.<BR>Nothing else.", lzPreview.HighlitText)
+        Dim lstrPreview As String = Nothing, lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, mzSession.GetAttachmentPreview("spooler", lzMatch.Matches(0).ILMID, lstrPreview, lzErr))
+        Assert.Equal("Restart the <B>spooler</B> weekly.<BR>Nothing else.", lstrPreview)
     End Sub
 
     <Fact>
     Public Sub ReportingSqlReturnsTheItemsRowAfterUpdatesAreApplied()
         Dim lzErr As New ErrorInfo
         Dim lzItem As CIObject = NewItem("Reporting box")
-        Dim lzApply As New ServerRequest_ExtractDatabaseMaintenance("", ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.ApplyUpdates)
-        Assert.Equal(RC_OK, Update(lzApply, lzErr))
-        Assert.Contains("1 items written", lzApply.LogData)
-        Dim lzReportingDb As New DBAccessor(Db.ReportingDb, DBAccessor.ConnectionMode.Singleton)
-        Assert.Equal(RC_OK, lzReportingDb.Connect(lzErr))
-        Dim lzReader As IDataReader = Nothing
-        Assert.Equal(RC_OK, lzReportingDb.ExecuteQuery("SELECT V_SERVER.[Name], V_SERVER.[Object_ID] FROM V_SERVER", lzReader, False, "test", lzErr))
-        Assert.True(lzReader.Read())
-        Assert.Equal("Reporting box", lzReader.GetString(0))
-        Assert.Equal(lzItem.ObjectID, lzReader.GetString(1))
-        lzReader.Close()
-        lzReportingDb.Disconnect(lzErr)
-        Dim lzSchema As New ServerRequest_ExtractDatabaseMaintenance("", ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.GetSchemaFromExtractDatabase)
-        Assert.Equal(RC_OK, Update(lzSchema, lzErr))
-        Assert.Contains(New DBSchema(lzSchema.ExtractDBSchema).Tables, Function(lzTable) lzTable.Name = "V_SERVER" AndAlso lzTable.Kind = "VIEW")
+        Dim lstrLog As String = Nothing
+        Assert.Equal(RC_OK, mzSession.ExtractDatabase_ApplyUpdates("", lstrLog, lzErr))
+        Assert.Contains("1 items written", lstrLog)
+        Dim lzRow As DataRow = ReportingRow("SELECT V_SERVER.[Name], V_SERVER.[Object_ID] FROM V_SERVER")
+        Assert.Equal("Reporting box", lzRow(0))
+        Assert.Equal(lzItem.ObjectID, lzRow(1))
+        Dim lzSchema As DBSchema = Nothing
+        Assert.Equal(RC_OK, mzSession.ExtractDatabase_GetDBSchemaFromExtractDB("", lzSchema, lzErr))
+        Assert.Contains(lzSchema.Tables, Function(lzTable) lzTable.Name = "V_SERVER" AndAlso lzTable.Kind = "VIEW")
     End Sub
 
     <Fact>
     Public Sub JobRunAdHocWritesALogThatReadsBack()
         Dim lzErr As New ErrorInfo
-        Dim lzJob As New ServerRequest_CreateScheduledJob(New ScheduledJob("", "Nightly extract", "", JobScheduler.JOB_REPORTING, "", ScheduledJob.JobStatus.Enabled, Nothing, 0))
-        Assert.Equal(RC_OK, Update(lzJob, lzErr))
-        Dim lstrJobID As String = lzJob.ScheduledJob.ObjectID
-        Assert.Equal(RC_OK, Update(New ServerRequest_RunScheduledJob(lstrJobID), lzErr))
-        Dim lzLogs As Strings = WaitForLogs(lstrJobID)
+        Dim lzJob As New ScheduledJob("", "Nightly extract", "", JobScheduler.JOB_REPORTING, "", ScheduledJob.JobStatus.Enabled, Nothing, 0)
+        Assert.Equal(RC_OK, mzSession.CreateScheduledJob(lzJob, Nothing, lzErr))
+        Assert.Equal(RC_OK, mzSession.RunScheduledJob(lzJob.ObjectID, lzErr))
+        Dim lzLogs As Strings = WaitForLogs(lzJob.ObjectID)
         Assert.Single(lzLogs)
-        Dim lzData As New ServerRequest_GetScheduledJobLogData(lstrJobID, lzLogs(0))
-        Assert.Equal(RC_OK, Update(lzData, lzErr))
-        Assert.Contains("Nightly extract", lzData.LogFileData)
-        Assert.Contains("RC=0", lzData.LogFileData)
-        Assert.True(Update(New ServerRequest_GetScheduledJobLogData(lstrJobID, "../" & lzLogs(0)), New ErrorInfo) > RC_WARNING)
+        Dim lstrData As String = Nothing
+        Assert.Equal(RC_OK, mzSession.GetScheduledJobLogData(lzJob.ObjectID, lzLogs(0), lstrData, lzErr))
+        Assert.Contains("Nightly extract", lstrData)
+        Assert.Contains("RC=0", lstrData)
+        Assert.True(mzSession.GetScheduledJobLogData(lzJob.ObjectID, "../" & lzLogs(0), lstrData, New ErrorInfo) > RC_WARNING)
     End Sub
 
-    ''' <summary>Runs SQL on a SQLite file through Mono.Data.Sqlite; returns the first value.</summary>
-    Private Shared Function Sqlite(ByVal rstrFile As String, ByVal rstrSQL As String, ByVal ParamArray rzValues() As Object) As Object
+    ''' <summary>Runs SQL on a SQLite file through Mono.Data.Sqlite.</summary>
+    Private Shared Sub Sqlite(ByVal rstrFile As String, ByVal rstrSQL As String, ByVal ParamArray rzValues() As Object)
         Using lzConnection As Common.DbConnection = Common.DbProviderFactories.GetFactory("Mono.Data.Sqlite").CreateConnection()
             lzConnection.ConnectionString = "Data Source=" & rstrFile
             lzConnection.Open()
@@ -157,10 +127,10 @@ Public Class ServerServicesTests
                     lzParameter.Value = rzValues(lintIndex)
                     lzCmd.Parameters.Add(lzParameter)
                 Next
-                Return lzCmd.ExecuteScalar()
+                lzCmd.ExecuteNonQuery()
             End Using
         End Using
-    End Function
+    End Sub
 
     <Fact>
     Public Sub ReconcileThroughOdbcCreatesThenUpdatesItems()
@@ -169,22 +139,22 @@ Public Class ServerServicesTests
         Dim lzErr As New ErrorInfo
         Dim lzSource As New ExternalDataSource("", "Hosts", "", ExternalDataSource.DataSourceType.ODBC, "Driver=SQLite3;Database=" & lstrSource,
                                                "SELECT Name, Bucket, Owner FROM Hosts", "TYP:SERVER", ExternalDataSource.ReconcileOptions.eCreateNew, Nothing, 0, 0)
-        Assert.Equal(RC_OK, Update(New ServerRequest_CreateExternalDataSource(lzSource), lzErr))
-        Assert.Equal(RC_OK, Update(New ServerRequest_ReconcileExternalDataSource(lzSource.ObjectID), lzErr))
+        Assert.Equal(RC_OK, mzSession.CreateExternalDataSource(lzSource, Nothing, lzErr))
+        Assert.Equal(RC_OK, mzSession.ReconcileExternalDataSource(lzSource.ObjectID, Nothing, lzErr))
         Assert.Equal(2, FullText("odbc").TotalHits)
 
         Sqlite(lstrSource, "UPDATE Hosts SET Owner = @p0 WHERE Name = @p1", "USR:ADMIN", "odbc-one")
-        Assert.Equal(RC_OK, Update(New ServerRequest_ReconcileExternalDataSource(lzSource.ObjectID), lzErr))
+        Assert.Equal(RC_OK, mzSession.ReconcileExternalDataSource(lzSource.ObjectID, Nothing, lzErr))
         Assert.Equal(2, FullText("odbc").TotalHits)
-        Assert.Equal(RC_OK, Update(New ServerRequest_ExtractDatabaseMaintenance("", ServerRequest_ExtractDatabaseMaintenance.eExtractDataBaseAction.ApplyUpdates), lzErr))
-        Dim lstrReporting As String = CimeraDBConfig.DataSourceOf(Db.ReportingDb.ConnectionString)
-        Assert.Equal("ADMIN", Sqlite(lstrReporting, "SELECT [Owner_Userid] FROM V_SERVER WHERE [Name] = @p0", "odbc-one"))
-        Dim lzStored As New ServerRequest_GetExternalDataSource(lzSource.ObjectID)
-        Update(lzStored, lzErr)
-        Assert.NotEqual(Date.MinValue, lzStored.ExternalDataSource.LastSuccessfulRunUTC)
+        Dim lstrLog As String = Nothing
+        Assert.Equal(RC_OK, mzSession.ExtractDatabase_ApplyUpdates("", lstrLog, lzErr))
+        Assert.Equal("ADMIN", ReportingRow("SELECT [Owner_Userid] FROM V_SERVER WHERE [Name] = 'odbc-one'")(0))
+        Dim lzStored As ExternalDataSource = Nothing
+        Assert.Equal(RC_OK, mzSession.GetExternalDataSource(lzSource.ObjectID, lzStored, lzErr))
+        Assert.NotEqual(Date.MinValue, lzStored.LastSuccessfulRunUTC)
 
         Dim lzOleDb As New ErrorInfo
-        Assert.True(Update(New ServerRequest_TestExternalDataSourceConnection(ExternalDataSource.DataSourceType.OLEDB, "Provider=X"), lzOleDb) > RC_WARNING)
+        Assert.True(mzSession.TestExternalDataSourceConnection(ExternalDataSource.DataSourceType.OLEDB, "Provider=X", lzOleDb) > RC_WARNING)
         Assert.Equal("CIS110E", lzOleDb.Errors(0).MessageID)
     End Sub
 
@@ -192,7 +162,7 @@ Public Class ServerServicesTests
     Public Sub MailGoesOutThroughTheSmtpServerOfTheSetting()
         Dim lzMail As New CimeraMailMessage With {.From = "cimera@example.org", .To = "admin@example.org", .Subject = "Disk full", .Body = "Volume C"}
         Dim lzNoServer As New ErrorInfo
-        Assert.True(Update(New ServerRequest_EmailCustomRequest(lzMail), lzNoServer) > RC_WARNING)
+        Assert.True(mzSession.EmailCustomRequest(lzMail, lzNoServer) > RC_WARNING)
         Assert.Equal("CIS120E", lzNoServer.Errors(0).MessageID)
 
         Dim lzListener As New TcpListener(IPAddress.Loopback, 0)
@@ -202,7 +172,7 @@ Public Class ServerServicesTests
         lzSmtp.Start()
         ServerServicesSettings.SMTPServer = "127.0.0.1:" & CType(lzListener.LocalEndpoint, IPEndPoint).Port
         Dim lzErr As New ErrorInfo
-        Assert.Equal(RC_OK, Update(New ServerRequest_EmailCustomRequest(lzMail), lzErr))
+        Assert.Equal(RC_OK, mzSession.EmailCustomRequest(lzMail, lzErr))
         lzSmtp.Join(10000)
         lzListener.Stop()
         Assert.Contains("RCPT TO:<admin@example.org>", lstrReceived)
@@ -242,13 +212,13 @@ Public Class ServerServicesTests
     End Function
 
     Private Function WaitForLogs(ByVal rstrJobID As String) As Strings
-        Dim lzList As New ServerRequest_GetScheduledJobLogsList(rstrJobID)
+        Dim lzLogs As New Strings
         For lintTry As Integer = 1 To 100
-            Update(lzList, New ErrorInfo)
-            If lzList.LogFiles.Count > 0 Then Exit For
+            mzSession.GetScheduledJobLogsList(rstrJobID, lzLogs, New ErrorInfo)
+            If lzLogs.Count > 0 Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Return lzList.LogFiles
+        Return lzLogs
     End Function
 
     <Fact>
@@ -256,28 +226,25 @@ Public Class ServerServicesTests
         Dim lzErr As New ErrorInfo
         Dim lzDaily As New CalendarEntry_Daily With {.RunSunday = True, .RunMonday = True, .RunTuesday = True, .RunWednesday = True, .RunThursday = True,
                                                      .RunFriday = True, .RunSaturday = True, .StartTime = New CimeraTime(Date.Now.AddSeconds(2))}
-        Dim lzJob As New ServerRequest_CreateScheduledJob(New ScheduledJob("", "Index", "", JobScheduler.JOB_INDEX, "", ScheduledJob.JobStatus.Enabled, lzDaily, 0))
-        Assert.Equal(RC_OK, Update(lzJob, lzErr))
+        Dim lzJob As New ScheduledJob("", "Index", "", JobScheduler.JOB_INDEX, "", ScheduledJob.JobStatus.Enabled, lzDaily, 0)
+        Assert.Equal(RC_OK, mzSession.CreateScheduledJob(lzJob, Nothing, lzErr))
         ServerServicesSettings.PollPeriodMs = 300
-        Dim lzStart As New ServerRequest_ControlScheduler(ServerRequest_ControlScheduler.Action.Start)
-        Assert.Equal(RC_OK, Update(lzStart, lzErr))
-        Assert.Equal(CimeraServiceStatus.Running, lzStart.Status)
-        Dim lzLogs As Strings = WaitForLogs(lzJob.ScheduledJob.ObjectID)
-        Dim lzData As New ServerRequest_GetScheduledJobLogData(lzJob.ScheduledJob.ObjectID, lzLogs(0))
-        Update(lzData, lzErr)
-        Assert.Contains("(scheduled)", lzData.LogFileData)
+        Dim leStatus As CimeraServiceStatus
+        Assert.Equal(RC_OK, mzSession.StartScheduler(leStatus, lzErr))
+        Assert.Equal(CimeraServiceStatus.Running, leStatus)
+        Dim lzLogs As Strings = WaitForLogs(lzJob.ObjectID)
+        Dim lstrData As String = Nothing
+        Assert.Equal(RC_OK, mzSession.GetScheduledJobLogData(lzJob.ObjectID, lzLogs(0), lstrData, lzErr))
+        Assert.Contains("(scheduled)", lstrData)
 
         Dim lzInfo As CimeraSystemInfo = Nothing
-        mzServer.GetSystemInfo("CIMERA", lzInfo, lzErr)
-        mzIndexing.GetSystemInfo("CIMERA", lzInfo, lzErr)
-        mzReporting.GetSystemInfo("CIMERA", lzInfo, lzErr)
+        Assert.Equal(RC_OK, mzSession.GetSystemInfo(lzInfo, lzErr))
         Assert.Equal(CimeraServiceStatus.Running, lzInfo.SchedulerStatus)
         Assert.Equal("ADMIN", lzInfo.SchedulerConfig.Userid)
         Assert.Equal(CimeraServiceStatus.Running, lzInfo.IndexingManagerStatus)
         Assert.Equal(CimeraServiceStatus.Running, lzInfo.ReportingManagerStatus)
-        Assert.Equal(RC_OK, Update(New ServerRequest_ControlScheduler(ServerRequest_ControlScheduler.Action.Stop), lzErr))
-        Dim leStatus As CimeraServiceStatus
-        mzServer.GetSchedulerStatus("CIMERA", leStatus, lzErr)
+        Assert.Equal(RC_OK, mzSession.StopScheduler(leStatus, lzErr))
+        Assert.Equal(RC_OK, mzSession.GetSchedulerStatus(leStatus, lzErr))
         Assert.Equal(CimeraServiceStatus.Stopped, leStatus)
     End Sub
 

@@ -59,7 +59,9 @@ Partial Public Class RequestProcessor
                 End If
             Case TypeOf rzRequest Is ServerRequest_TestExternalDataSource
                 Dim lzRequest As ServerRequest_TestExternalDataSource = CType(rzRequest, ServerRequest_TestExternalDataSource)
-                If CheckAdministrator("test external data sources", "", rzErr) Then
+                ' The query screen runs Reporting DB SQL this way, for every user.
+                Dim lblnReportingDb As Boolean = mzManager.CimeraDb.IsReportingDbEnabled AndAlso lzRequest.ConnectionString = mzManager.CimeraDb.ReportingDb.ConnectionString
+                If lblnReportingDb OrElse CheckAdministrator("test external data sources", "", rzErr) Then
                     Dim ldtmLastRun As Date = If(lzRequest.LastSuccessfulRunUTC Is Nothing OrElse lzRequest.LastSuccessfulRunUTC.IsNull, Date.MinValue, lzRequest.LastSuccessfulRunUTC.ToDateAndTime)
                     Dim lzTable As DataTable = ReadSource(lzRequest.DataSourceType, lzRequest.ConnectionString, lzRequest.SQL, ldtmLastRun, lzRequest.TimeZoneIndex, rzErr)
                     If lzTable IsNot Nothing Then
