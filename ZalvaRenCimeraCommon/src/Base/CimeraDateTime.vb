@@ -112,6 +112,12 @@ Public Class CimeraDateTime
         Return New CimeraDateTime(mdtmValue.Subtract(rtsSpan), If(mblnIsUtc, TimeZoneMode.Utc, TimeZoneMode.SnapTime))
     End Function
 
+    ''' <summary>The value as a Date in UTC (Nothing when empty), for callers that keep a Date.</summary>
+    Public Shared Narrowing Operator CType(ByVal rzValue As CimeraDateTime) As Date
+        If rzValue Is Nothing Then Return Nothing
+        Return rzValue.ToDateAndTime(TimeZoneMode.Utc)
+    End Operator
+
     Public Overrides Function ToString() As String
         If mblnIsNull Then Return ""
         Return mdtmValue.ToString(mcstrFormat, CultureInfo.InvariantCulture) & If(mblnIsUtc, "Z", "")

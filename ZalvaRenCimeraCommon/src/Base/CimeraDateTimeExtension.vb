@@ -18,4 +18,10 @@ Public Module CimeraDateTimeExtension
         Return rzValue.StoredValue
     End Function
 
+    ''' <summary>A Date kept in UTC read in the given mode; Date.MinValue stays Nothing.</summary>
+    <Extension()>
+    Public Function ToDateAndTime(ByVal rdtmUtc As Date, ByVal reMode As CimeraDateTime.TimeZoneMode) As Date
+        Return New CimeraDateTime(rdtmUtc, CimeraDateTime.TimeZoneMode.Utc).ToDateAndTime(reMode)
+    End Function
+
 End Module

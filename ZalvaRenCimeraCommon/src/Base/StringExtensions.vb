@@ -46,4 +46,38 @@ Public Module StringExtensions
         Return lzSB.ToString
     End Function
 
+    ''' <summary>The text cut to at most rintMaxLength characters, the last three "..." when cut.</summary>
+    <Extension()>
+    Public Function TruncateWithEllipses(ByVal rstrText As String, ByVal rintMaxLength As Int32) As String
+        If rstrText Is Nothing OrElse rstrText.Length <= rintMaxLength Then Return rstrText
+        If rintMaxLength <= 3 Then Return rstrText.Substring(0, Math.Max(rintMaxLength, 0))
+        Return rstrText.Substring(0, rintMaxLength - 3) & "..."
+    End Function
+
+    <Extension()>
+    Public Function IsCimeraSystemObjectId(ByVal rstrObjectID As String) As Boolean
+        Return CimeraObject.IsCimeraSystemObjectId(rstrObjectID)
+    End Function
+
+    ''' <summary>"Yes" for True, blank for False, as the admin lists show flags.</summary>
+    <Extension()>
+    Public Function ToStringYesBlank(ByVal rblnValue As Boolean) As String
+        Return If(rblnValue, "Yes", "")
+    End Function
+
+    ''' <summary>The type's name for people (FieldDef.GetDescription).</summary>
+    <Extension()>
+    Public Function GetDescription(ByVal reType As FieldDef.FieldType) As String
+        Return FieldDef.GetDescription(reType)
+    End Function
+
+    <Extension()>
+    Public Function GetDescription(ByVal reType As QuerySymbolic.SymbolicType) As String
+        Select Case reType
+            Case QuerySymbolic.SymbolicType.Item : Return "Select Item"
+            Case QuerySymbolic.SymbolicType.ItemVersion : Return "Select Item Version"
+        End Select
+        Return "Text"
+    End Function
+
 End Module

@@ -10,4 +10,9 @@ Partial Public Class GeneralCimeraFunctions
         Return rzLiveObject.GetValue(LiveObject.Format.Display, rzCache, rzObjectSpecs, rstrFieldID)
     End Function
 
+    ''' <summary>True when A sorts after B (case ignored, as the lists sort their text).</summary>
+    Public Shared Function CompareStrings_Is_A_gt_B(ByVal rstrA As String, ByVal rstrB As String) As Boolean
+        Return String.Compare(rstrA, rstrB, StringComparison.CurrentCultureIgnoreCase) > 0
+    End Function
+
 End Class

@@ -178,41 +178,42 @@ Public Class CacheBase
         Return lzResult
     End Function
 
-    Public Function IsBucket(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedBuckets.Exists(rstrObjectID)
+    ''' <summary>What kind of object an ID names, told by its prefix (BKT: TYP: ...); a held copy is not needed.</summary>
+    Public Shared Function IsBucket(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.Bucket)
     End Function
 
-    Public Function IsItemType(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedTypes.Exists(rstrObjectID)
+    Public Shared Function IsItemType(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.ItemType)
     End Function
 
-    Public Function IsLink(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedLinks.Exists(rstrObjectID)
+    Public Shared Function IsLink(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.Link)
     End Function
 
-    ''' <summary>True for a held valid link, given as its ID or as a key ("VLK:n:F").</summary>
-    Public Function IsValidLink(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedValidLinks.Exists(ValidLink.ExtractIDfromValidLinkKey(rstrObjectID))
+    ''' <summary>True for a valid link ID or key ("VLK:n:F").</summary>
+    Public Shared Function IsValidLink(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.ValidLink)
     End Function
 
-    Public Function IsLifeCycle(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedLifeCycles.Exists(rstrObjectID)
+    Public Shared Function IsLifeCycle(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.LifeCycle)
     End Function
 
-    Public Function IsStatus(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedStatuses.Exists(rstrObjectID)
+    Public Shared Function IsStatus(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.Status)
     End Function
 
-    Public Function IsUser(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedUsers.Exists(rstrObjectID)
+    Public Shared Function IsUser(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.User)
     End Function
 
-    Public Function IsGroup(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedGroups.Exists(rstrObjectID)
+    Public Shared Function IsGroup(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.Group)
     End Function
 
-    Public Function IsRole(ByVal rstrObjectID As String) As Boolean
-        Return mzCachedRoles.Exists(rstrObjectID)
+    Public Shared Function IsRole(ByVal rstrObjectID As String) As Boolean
+        Return rstrObjectID.IsCimeraObjectType(CimeraObjectType.Role)
     End Function
 
     ''' <summary>Display item IDs: fields are FLD:, custom actions CA:, related-item lists RI:.</summary>
@@ -296,55 +297,55 @@ Public Class CacheBase
         Return mzObjectIdPattern.Replace(rstrText, Function(rzMatch As Match) ToString(rzMatch.Value))
     End Function
 
-    Public ReadOnly Property BucketDescription() As String
+    Public Shared ReadOnly Property BucketDescription() As String
         Get
             Return "A Bucket holds items; only the item types listed for it may be created in it."
         End Get
     End Property
 
-    Public ReadOnly Property CITypeDescription() As String
+    Public Shared ReadOnly Property CITypeDescription() As String
         Get
             Return "An Item Type defines the fields, form layout, lifecycle and rules of its items, and inherits those of its parent types."
         End Get
     End Property
 
-    Public ReadOnly Property LinkDescription() As String
+    Public Shared ReadOnly Property LinkDescription() As String
         Get
             Return "A Link is a kind of relationship between items, with a text for each direction and fields of its own."
         End Get
     End Property
 
-    Public ReadOnly Property ValidLinkDescription() As String
+    Public Shared ReadOnly Property ValidLinkDescription() As String
         Get
             Return "A Valid Link says which items may be related by a link and how many links each may have."
         End Get
     End Property
 
-    Public ReadOnly Property LifeCycleDescription() As String
+    Public Shared ReadOnly Property LifeCycleDescription() As String
         Get
             Return "A Lifecycle is the set of statuses an item passes through and the transitions allowed between them."
         End Get
     End Property
 
-    Public ReadOnly Property StatusDescription() As String
+    Public Shared ReadOnly Property StatusDescription() As String
         Get
             Return "A Status is a state an item can be in; final statuses end the item's lifecycle."
         End Get
     End Property
 
-    Public ReadOnly Property UserDescription() As String
+    Public Shared ReadOnly Property UserDescription() As String
         Get
             Return "A User is a person who may log on."
         End Get
     End Property
 
-    Public ReadOnly Property GroupDescription() As String
+    Public Shared ReadOnly Property GroupDescription() As String
         Get
             Return "A Group gathers users; members hold roles on the group."
         End Get
     End Property
 
-    Public ReadOnly Property RoleDescription() As String
+    Public Shared ReadOnly Property RoleDescription() As String
         Get
             Return "A Role is held by a member on a group; security profiles grant access to roles."
         End Get

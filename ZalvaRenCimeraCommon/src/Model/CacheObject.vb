@@ -177,6 +177,15 @@ Public MustInherit Class CacheObject
     Public Function Clone() As CacheObject
         Return GetCacheObject(Me.SerializeObject)
     End Function
+
+    ''' <summary>A copy to be saved as a new object: no ID, "Copy of" before the name, update level 0.</summary>
+    Public Function CreateClone() As CacheObject
+        Dim lzClone As CacheObject = Clone()
+        lzClone.SetObjectID("")
+        lzClone.Name = "Copy of " & Me.Name
+        lzClone.CacheUpdateLevel = 0
+        Return lzClone
+    End Function
 #End Region
 
 #Region " XML "

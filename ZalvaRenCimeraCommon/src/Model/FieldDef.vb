@@ -537,8 +537,8 @@ Public Class FieldDef
             Case "L"
                 If meType = FieldType.StandardSelectionList AndAlso Not GetRangeSelectionList.Contains(rstrValue) Then Return "'" & rstrValue & "' is not one of the values of '" & mstrName & "'."
             Case "O"
-                If rzCache IsNot Nothing AndAlso (meType = FieldType.User OrElse meType = FieldType.LinkTypeUser) AndAlso Not rzCache.IsUser(rstrValue) Then Return "'" & rstrValue & "' is not a user."
-                If rzCache IsNot Nothing AndAlso (meType = FieldType.Group OrElse meType = FieldType.LinkTypeGroup) AndAlso Not rzCache.IsGroup(rstrValue) Then Return "'" & rstrValue & "' is not a group."
+                If rzCache IsNot Nothing AndAlso (meType = FieldType.User OrElse meType = FieldType.LinkTypeUser) AndAlso Not rzCache.Users.Exists(rstrValue) Then Return "'" & rstrValue & "' is not a user."
+                If rzCache IsNot Nothing AndAlso (meType = FieldType.Group OrElse meType = FieldType.LinkTypeGroup) AndAlso Not rzCache.Groups.Exists(rstrValue) Then Return "'" & rstrValue & "' is not a group."
         End Select
         Return ""
     End Function

@@ -720,7 +720,7 @@ Public Class FormDisplayItem
 
     ''' <summary>Empty when every part of a valid-link format is an option or setting and the valid link exists.</summary>
     Public Shared Function ValidateControlFormat_ValidLink(ByVal rstrControlFormat As String, ByVal rzValidLinkKey As ValidLinkKey, ByVal rzCache As CacheBase) As String
-        If rzCache IsNot Nothing AndAlso Not rzCache.IsValidLink(rzValidLinkKey.Id) Then Return "Valid link " & rzValidLinkKey.Id & " does not exist."
+        If rzCache IsNot Nothing AndAlso Not rzCache.ValidLinks.Exists(rzValidLinkKey.Id) Then Return "Valid link " & rzValidLinkKey.Id & " does not exist."
         For Each lstrToken As String In ControlFormatTokens(rstrControlFormat)
             If Not ControlFormatSettings_ValidateOption(lstrToken) AndAlso Not ControlFormatSettings_ValidateGetValueSetting(lstrToken) Then
                 Return "Control Format value '" & lstrToken & "' is not a valid option or setting."

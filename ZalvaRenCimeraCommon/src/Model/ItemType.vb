@@ -164,6 +164,15 @@ Public Class ItemTypeKey
     Public Overrides Function ToString() As String
         Return mstrItemTypeId & If(mblnIsVersion, "/V", "")
     End Function
+    Public Overrides Function Equals(ByVal obj As Object) As Boolean
+        Dim lzOther As ItemTypeKey = TryCast(obj, ItemTypeKey)
+        Return lzOther IsNot Nothing AndAlso String.Equals(lzOther.ToString, Me.ToString, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    Public Overrides Function GetHashCode() As Integer
+        Return StringComparer.OrdinalIgnoreCase.GetHashCode(Me.ToString)
+    End Function
+
 
 End Class
 
@@ -586,7 +595,7 @@ Public Class ItemType
 #Region " Rules "
     ''' <summary>The statuses of the type's lifecycle, or none when it has no lifecycle.</summary>
     Public Function GetStatusesInLifecycle(ByVal rzCache As CacheBase) As StatusCollection
-        If mstrLifeCycleObjectId = "" OrElse Not rzCache.IsLifeCycle(mstrLifeCycleObjectId) Then Return New StatusCollection
+        If mstrLifeCycleObjectId = "" OrElse Not rzCache.LifeCycles.Exists(mstrLifeCycleObjectId) Then Return New StatusCollection
         Return rzCache.LifeCycles(mstrLifeCycleObjectId).GetAllStatuses(rzCache)
     End Function
 
@@ -685,7 +694,7 @@ Public Class ItemType
             If mstrContainerTypeObjId <> "" Then lzParents.Insert(0, mstrContainerTypeObjId)
             CacheValidation_Inheritance(rzCache, lzParents, mstrObjectID, mstrName, lzErr)
             If lzErr.RC > 0 Then lintRC = Math.Max(lintRC, rzErr.AddError(lzErr))
-            If mstrLifeCycleObjectId <> "" AndAlso Not rzCache.IsLifeCycle(mstrLifeCycleObjectId) Then
+            If mstrLifeCycleObjectId <> "" AndAlso Not rzCache.LifeCycles.Exists(mstrLifeCycleObjectId) Then
                 lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Item type '" & mstrName & "' uses lifecycle " & mstrLifeCycleObjectId & ", which does not exist.")))
             End If
         End If
@@ -736,6 +745,17 @@ Public Class ItemTypeCollection
             lzNames.Add(lzType.Name)
         Next
         Return lzNames
+    End Function
+
+
+    ''' <summary>The held types with the names, given separated by commas (unknown names are passed over).</summary>
+    Public Function FindByNames(ByVal rstrNames As String) As ItemTypeCollection
+        Dim lzResult As New ItemTypeCollection
+        For Each lstrName As String In New Strings(rstrNames)
+            Dim lzType As ItemType = FindByName(lstrName.Trim)
+            If lzType IsNot Nothing AndAlso Not lzResult.Exists(lzType.ObjectID) Then lzResult.Add(lzType)
+        Next
+        Return lzResult
     End Function
 
 End Class

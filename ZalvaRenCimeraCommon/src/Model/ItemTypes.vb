@@ -316,7 +316,7 @@ Public Class ItemTypes
         Dim lstrWhere As String = "Item type '" & rzType.Name & "' (" & rstrSide & "): "
         For Each lzItem As FormDisplayItem In rzItems
             If lzItem.DisplaysAField AndAlso Not rzFields.Exists(lzItem.ObjectID) Then rzErr.AddError(ModelError(lstrWhere & "display item " & lzItem.ObjectID & " shows a field the type does not have."))
-            If lzItem.DisplaysAValidLink AndAlso rzCache IsNot Nothing AndAlso Not rzCache.IsValidLink(lzItem.ObjectID) Then rzErr.AddError(ModelError(lstrWhere & "display item " & lzItem.ObjectID & " shows a valid link that does not exist."))
+            If lzItem.DisplaysAValidLink AndAlso rzCache IsNot Nothing AndAlso Not rzCache.ValidLinks.Exists(ValidLink.ExtractIDfromValidLinkKey(lzItem.ObjectID)) Then rzErr.AddError(ModelError(lstrWhere & "display item " & lzItem.ObjectID & " shows a valid link that does not exist."))
             If lzItem.SectionID <> FieldRule.INHERIT AndAlso Not rzSections.Exists(lzItem.SectionID) Then rzErr.AddError(ModelError(lstrWhere & "display item " & lzItem.ObjectID & " is in section " & lzItem.SectionID & ", which does not exist."))
         Next
         For Each lzRule As FieldRule In rzRules
@@ -377,5 +377,81 @@ Public Class ItemTypes
         Return lzResult
     End Function
 #End Region
+
+
+    ''' <summary>The section IDs of every raw type, item side and version side apart.</summary>
+    Public Class FormSectionIDs
+        Public ReadOnly ItemSectionIds As New KeyList
+        Public ReadOnly VersionSectionIds As New KeyList
+    End Class
+
+    ''' <summary>The raw type that defines an item field, or Nothing; types listed in rzExcludedIDs are passed over.</summary>
+    Public Function GetItemTypeUsingFieldDefId(ByVal rstrFieldID As String, ByVal rzExcludedIDs As KeyList) As ItemType
+        For Each lzType As ItemType In mzRaw
+            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
+            If lzType.CIFields.Exists(rstrFieldID) Then Return lzType
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetItemTypeVersionUsingFieldDefId(ByVal rstrFieldID As String, ByVal rzExcludedIDs As KeyList) As ItemType
+        For Each lzType As ItemType In mzRaw
+            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
+            If lzType.CIVFields.Exists(rstrFieldID) Then Return lzType
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetItemTypeUsingSectionId(ByVal rstrSectionID As String, ByVal rzExcludedIDs As KeyList) As ItemType
+        For Each lzType As ItemType In mzRaw
+            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
+            If lzType.CISections.Exists(rstrSectionID) Then Return lzType
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetItemTypeVersionUsingSectionId(ByVal rstrSectionID As String, ByVal rzExcludedIDs As KeyList) As ItemType
+        For Each lzType As ItemType In mzRaw
+            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
+            If lzType.CIVSections.Exists(rstrSectionID) Then Return lzType
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetFormSections_All(ByVal rzExcludedIDs As KeyList) As FormSectionIDs
+        Dim lzResult As New FormSectionIDs
+        For Each lzType As ItemType In mzRaw
+            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
+            For Each lstrID As String In lzType.CISections.KeyList
+                lzResult.ItemSectionIds.AddIfNotPresent(lstrID)
+            Next
+            For Each lstrID As String In lzType.CIVSections.KeyList
+                lzResult.VersionSectionIds.AddIfNotPresent(lstrID)
+            Next
+        Next
+        Return lzResult
+    End Function
+
+    ''' <summary>What the two roots hold together with the root of all types: the members every abstract type starts from.</summary>
+    Public Function CreateMergedROOT_NONVER_VER() As ItemType
+        Return BuildMergedItemType(New KeyList({ItemType.ROOT, ItemType.ROOT_UNVERSIONED, ItemType.ROOT_VERSIONED}), Nothing)
+    End Function
+
+    ''' <summary>
+    ''' The nearest type that all the types inherit from and that is itself a root inheritor; the
+    ''' root of all types when they share no nearer one.
+    ''' </summary>
+    Public Function GetAncestorID_Common_RootInheritor(ByVal rzItemTypeIDs As KeyList) As String
+        If rzItemTypeIDs Is Nothing OrElse rzItemTypeIDs.Count = 0 Then Return ItemType.ROOT
+        For Each lstrCandidate As String In GetAncestors(rzItemTypeIDs(0))
+            If Not IsRootInheritor(lstrCandidate) Then Continue For
+            Dim lblnShared As Boolean = True
+            For Each lstrID As String In rzItemTypeIDs
+                If Not GetAncestors(lstrID).Contains(lstrCandidate) Then lblnShared = False : Exit For
+            Next
+            If lblnShared Then Return lstrCandidate
+        Next
+        Return ItemType.ROOT
+    End Function
 
 End Class

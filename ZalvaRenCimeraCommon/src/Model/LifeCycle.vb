@@ -338,7 +338,7 @@ Public Class LifeCycle
         If mstrInitialStatusObjectId = "" Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Lifecycle '" & mstrName & "' has no initial status.")))
         If rzCache IsNot Nothing Then
             For Each lstrID As String In GetAllStatusIDs()
-                If Not rzCache.IsStatus(lstrID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Lifecycle '" & mstrName & "' uses status " & lstrID & ", which does not exist.")))
+                If Not rzCache.Statuses.Exists(lstrID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Lifecycle '" & mstrName & "' uses status " & lstrID & ", which does not exist.")))
             Next
         End If
         Return lintRC
@@ -367,6 +367,30 @@ Public Class LifeCycleCollection
 
     Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As LifeCycle
         Return New LifeCycle(rzSO)
+    End Function
+
+
+    Public Function GetLifeCyclesFromLifeCycleIDs(ByVal rzLifeCycleIDs As KeyList) As LifeCycleCollection
+        Dim lzResult As New LifeCycleCollection
+        For Each lstrID As String In If(rzLifeCycleIDs, New KeyList)
+            If Exists(lstrID) AndAlso Not lzResult.Exists(lstrID) Then lzResult.Add(Me.Item(lstrID))
+        Next
+        Return lzResult
+    End Function
+
+    Public Function FindByName(ByVal rstrName As String) As LifeCycle
+        For Each lzLifeCycle As LifeCycle In mzList
+            If String.Equals(lzLifeCycle.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzLifeCycle
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetAllLifeCyclesUsingStatus(ByVal rstrStatusObjectID As String) As LifeCycleCollection
+        Dim lzResult As New LifeCycleCollection
+        For Each lzLifeCycle As LifeCycle In mzList
+            If lzLifeCycle.GetAllStatusIDs.Contains(rstrStatusObjectID) Then lzResult.Add(lzLifeCycle)
+        Next
+        Return lzResult
     End Function
 
 End Class

@@ -36,7 +36,7 @@ Public Class Bucket
         Dim lintRC As Int32 = MyBase.CacheValidation(rzCache, rzUser, rzErr)
         If rzCache IsNot Nothing Then
             For Each lstrID As String In mzValidItemTypes
-                If Not rzCache.IsItemType(lstrID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Bucket '" & mstrName & "' lists item type " & lstrID & ", which does not exist.")))
+                If Not rzCache.CITypes.Exists(lstrID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Bucket '" & mstrName & "' lists item type " & lstrID & ", which does not exist.")))
             Next
         End If
         Return lintRC
@@ -65,6 +65,25 @@ Public Class BucketCollection
 
     Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As Bucket
         Return New Bucket(rzSO)
+    End Function
+
+
+    ''' <summary>The buckets in which items of the type may be created.</summary>
+    Public Function GetAllBucketsForType(ByVal rstrItemTypeObjectID As String) As BucketCollection
+        Dim lzResult As New BucketCollection
+        For Each lzBucket As Bucket In mzList
+            If lzBucket.IsTypeInBucket(rstrItemTypeObjectID) Then lzResult.Add(lzBucket)
+        Next
+        Return lzResult
+    End Function
+
+    ''' <summary>The held buckets among the IDs, in the IDs' order.</summary>
+    Public Function GetBucketsFromBucketIDs(ByVal rzBucketIDs As KeyList) As BucketCollection
+        Dim lzResult As New BucketCollection
+        For Each lstrID As String In If(rzBucketIDs, New KeyList)
+            If Exists(lstrID) AndAlso Not lzResult.Exists(lstrID) Then lzResult.Add(Me.Item(lstrID))
+        Next
+        Return lzResult
     End Function
 
 End Class
@@ -209,6 +228,12 @@ Public Class Link
                                     mzFields, mzFieldRules, mzSections, mzDisplayItems)
     End Function
 
+
+    ''' <summary>The text the link shows read in the given direction.</summary>
+    Public Function GetLinkText(ByVal reDirection As ValidLink.Direction) As String
+        Return If(reDirection = ValidLink.Direction.Backward, mstrBackwardText, mstrForwardText)
+    End Function
+
 End Class
 
 <Serializable()>
@@ -245,6 +270,51 @@ Public Class LinkCollection
         lzBuilt.Sections = ItemTypes.MergeSections(lzRoot.Sections, lzLink.Sections)
         lzBuilt.DisplayItems = ItemTypes.MergeDisplayItems(lzRoot.DisplayItems, lzLink.DisplayItems)
         Return lzBuilt
+    End Function
+
+
+    Public Function GetLinksFromLinkIDs(ByVal rzLinkIDs As KeyList) As LinkCollection
+        Dim lzResult As New LinkCollection
+        For Each lstrID As String In If(rzLinkIDs, New KeyList)
+            If Exists(lstrID) AndAlso Not lzResult.Exists(lstrID) Then lzResult.Add(Me.Item(lstrID))
+        Next
+        Return lzResult
+    End Function
+
+    Public Function FindByName(ByVal rstrName As String) As Link
+        For Each lzLink As Link In mzList
+            If String.Equals(lzLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzLink
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The link that defines the field, or Nothing; links listed in rzExcludedIDs are passed over.</summary>
+    Public Function GetLinkUsingFieldDefId(ByVal rstrFieldID As String, ByVal rzExcludedIDs As KeyList) As Link
+        For Each lzLink As Link In mzList
+            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzLink.ObjectID) Then Continue For
+            If lzLink.Fields.Exists(rstrFieldID) Then Return lzLink
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetLinkUsingSectionId(ByVal rstrSectionID As String, ByVal rzExcludedIDs As KeyList) As Link
+        For Each lzLink As Link In mzList
+            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzLink.ObjectID) Then Continue For
+            If lzLink.Sections.Exists(rstrSectionID) Then Return lzLink
+        Next
+        Return Nothing
+    End Function
+
+
+    ''' <summary>The section IDs of every link.</summary>
+    Public Function GetFormSections_All() As KeyList
+        Dim lzIDs As New KeyList
+        For Each lzLink As Link In mzList
+            For Each lstrID As String In lzLink.Sections.KeyList
+                lzIDs.AddIfNotPresent(lstrID)
+            Next
+        Next
+        Return lzIDs
     End Function
 
 End Class
@@ -336,6 +406,29 @@ Public Class ValidLinkTypes
         RemoveIfExists(rzCriteria.Key)
     End Sub
 
+
+    Public Function Clone() As ValidLinkTypes
+        Return New ValidLinkTypes(Me.SerializeObject)
+    End Function
+
+    ''' <summary>The first criteria that takes the kind of object and names one of the type IDs, or Nothing.</summary>
+    Public Function GetTypeCriteria(ByVal reObjType As CIObject.CIObjectType, ByVal rzItemTypeIDs As KeyList) As ValidTypeCriteria
+        For Each lzCriteria As ValidTypeCriteria In mzList
+            If (lzCriteria.CIObjType = CIObject.CIObjectType.None OrElse (lzCriteria.CIObjType And reObjType) <> 0) AndAlso rzItemTypeIDs.Contains(lzCriteria.CITypeID) Then Return lzCriteria
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The item types named, as keys: a criteria for versions gives the version key.</summary>
+    Public Function GetAllItemTypeKeys() As List(Of ItemTypeKey)
+        Dim lzKeys As New List(Of ItemTypeKey)
+        For Each lzCriteria As ValidTypeCriteria In mzList
+            Dim lzKey As New ItemTypeKey(lzCriteria.CITypeID, lzCriteria.CIObjType)
+            If Not lzKeys.Contains(lzKey) Then lzKeys.Add(lzKey)
+        Next
+        Return lzKeys
+    End Function
+
 End Class
 
 ''' <summary>
@@ -374,22 +467,31 @@ Public Class ValidLinkPart
         End Get
     End Property
 
-    Public ReadOnly Property MinLinks() As Int32
+    Public Property MinLinks() As Int32
         Get
             Return mintMinLinks
         End Get
+        Set(ByVal value As Int32)
+            mintMinLinks = value
+        End Set
     End Property
 
-    Public ReadOnly Property MaxLinks() As Int32
+    Public Property MaxLinks() As Int32
         Get
             Return mintMaxLinks
         End Get
+        Set(ByVal value As Int32)
+            mintMaxLinks = value
+        End Set
     End Property
 
-    Public ReadOnly Property ListLink() As Boolean
+    Public Property ListLink() As Boolean
         Get
             Return mblnListLink
         End Get
+        Set(ByVal value As Boolean)
+            mblnListLink = value
+        End Set
     End Property
 
     Public ReadOnly Property RevisionInheritLinks() As Boolean
@@ -709,9 +811,9 @@ Public Class ValidLink
     Public Overrides Function CacheValidation(ByVal rzCache As CacheBase, ByVal rzUser As User, ByRef rzErr As ErrorInfo) As Int32
         Dim lintRC As Int32 = MyBase.CacheValidation(rzCache, rzUser, rzErr)
         If rzCache IsNot Nothing Then
-            If Not rzCache.IsLink(mstrLinkObjectID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Valid link '" & mstrName & "' uses link " & mstrLinkObjectID & ", which does not exist.")))
+            If Not rzCache.Links.Exists(mstrLinkObjectID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Valid link '" & mstrName & "' uses link " & mstrLinkObjectID & ", which does not exist.")))
             For Each lstrID As String In GetAllTypeIDsParts1and2()
-                If Not rzCache.IsItemType(lstrID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Valid link '" & mstrName & "' uses item type " & lstrID & ", which does not exist.")))
+                If Not rzCache.CITypes.Exists(lstrID) Then lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError("Valid link '" & mstrName & "' uses item type " & lstrID & ", which does not exist.")))
             Next
         End If
         If mzPart1.MaxLinks > 0 AndAlso mzPart1.MinLinks > mzPart1.MaxLinks OrElse mzPart2.MaxLinks > 0 AndAlso mzPart2.MinLinks > mzPart2.MaxLinks Then
@@ -724,6 +826,16 @@ Public Class ValidLink
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, mstrLinkObjectID, meType, mblnMultipleLinks,
                                     meInterTypeObjType, mstrMatchingField, mzPart1, mzPart2)
+    End Function
+
+
+    ''' <summary>The item type keys both parts name.</summary>
+    Public Function GetAllTypeKeysParts1And2() As List(Of ItemTypeKey)
+        Dim lzKeys As List(Of ItemTypeKey) = mzPart1.ValidLinkTypes.GetAllItemTypeKeys
+        For Each lzKey As ItemTypeKey In mzPart2.ValidLinkTypes.GetAllItemTypeKeys
+            If Not lzKeys.Contains(lzKey) Then lzKeys.Add(lzKey)
+        Next
+        Return lzKeys
     End Function
 
 End Class
@@ -763,5 +875,119 @@ Public Class ValidLinkCollection
         Next
         Return lzKeys
     End Function
+
+
+    ''' <summary>
+    ''' As above, for one side (item or version) of the types; with rblnIncludeAncestors the types'
+    ''' ancestors count too.
+    ''' </summary>
+    Public Function GetAllValidLinksKeysReferencingItemTypes(ByVal rzItemTypeIDs As KeyList, ByVal reSide As ge_BasicObjectType, ByVal rzCache As CacheBase, ByVal rblnIncludeAncestors As Boolean) As KeyList
+        Dim lzIDs As KeyList = If(rblnIncludeAncestors, rzCache.CITypes.GetAncestors(rzItemTypeIDs), rzItemTypeIDs)
+        Dim lzKeys As New KeyList
+        For Each lzValidLink As ValidLink In mzList
+            If ContainsAny(lzValidLink.GetAllTypeIDsPart1(reSide), lzIDs) Then lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Forward))
+            If ContainsAny(lzValidLink.GetAllTypeIDsPart2(reSide), lzIDs) Then lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Backward))
+        Next
+        Return lzKeys
+    End Function
+
+    Public Function GetAllValidLinksKeysReferencingItemTypes(ByVal rstrItemTypeID As String, ByVal reSide As ge_BasicObjectType, ByVal rzCache As CacheBase, ByVal rblnIncludeAncestors As Boolean) As KeyList
+        Return GetAllValidLinksKeysReferencingItemTypes(New KeyList(rstrItemTypeID), reSide, rzCache, rblnIncludeAncestors)
+    End Function
+
+    ''' <summary>The keys, seen from type 1, of the valid links that join type 1 (or an ancestor) to type 2 (or an ancestor).</summary>
+    Public Function GetAllValidLinksKeysBetweenItemTypes(ByVal rstrItemTypeID1 As String, ByVal reSide1 As ge_BasicObjectType, ByVal rstrItemTypeID2 As String, ByVal reSide2 As ge_BasicObjectType, ByVal rzCache As CacheBase) As KeyList
+        Dim lzIDs1 As KeyList = rzCache.CITypes.GetAncestors(rstrItemTypeID1)
+        Dim lzIDs2 As KeyList = rzCache.CITypes.GetAncestors(rstrItemTypeID2)
+        Dim lzKeys As New KeyList
+        For Each lzValidLink As ValidLink In mzList
+            If ContainsAny(lzValidLink.GetAllTypeIDsPart1(reSide1), lzIDs1) AndAlso ContainsAny(lzValidLink.GetAllTypeIDsPart2(reSide2), lzIDs2) Then
+                lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Forward))
+            End If
+            If ContainsAny(lzValidLink.GetAllTypeIDsPart2(reSide1), lzIDs1) AndAlso ContainsAny(lzValidLink.GetAllTypeIDsPart1(reSide2), lzIDs2) Then
+                lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Backward))
+            End If
+        Next
+        Return lzKeys
+    End Function
+
+    ''' <summary>The owner valid link whose child end (Part2) takes the type or one of its ancestors, or Nothing.</summary>
+    Public Function FindOwningParentValidLinkForItemType(ByVal rstrItemTypeID As String, ByVal rzCache As CacheBase) As ValidLink
+        Dim lzIDs As KeyList = rzCache.CITypes.GetAncestors(rstrItemTypeID)
+        For Each lzValidLink As ValidLink In mzList
+            If lzValidLink.Type = ValidLink.LinkType.Owner AndAlso ContainsAny(ValidLink.GetTypeIDs(lzValidLink.Part2, Nothing), lzIDs) Then Return lzValidLink
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The valid links either part of which names the type.</summary>
+    Public Function GetAllValidLinksReferencingItemType(ByVal rstrItemTypeID As String) As ValidLinkCollection
+        Dim lzResult As New ValidLinkCollection
+        For Each lzValidLink As ValidLink In mzList
+            If lzValidLink.GetAllTypeIDsParts1and2.Contains(rstrItemTypeID) Then lzResult.Add(lzValidLink)
+        Next
+        Return lzResult
+    End Function
+
+    Public Function GetAllValidLinksUsingLink(ByVal rstrLinkObjectID As String) As ValidLinkCollection
+        Dim lzResult As New ValidLinkCollection
+        For Each lzValidLink As ValidLink In mzList
+            If String.Equals(lzValidLink.LinkObjectID, rstrLinkObjectID, StringComparison.OrdinalIgnoreCase) Then lzResult.Add(lzValidLink)
+        Next
+        Return lzResult
+    End Function
+
+    ''' <summary>The valid links a criteria of which lists the status.</summary>
+    Public Function GetAllValidLinksUsingStatus(ByVal rstrStatusObjectID As String) As ValidLinkCollection
+        Dim lzResult As New ValidLinkCollection
+        For Each lzValidLink As ValidLink In mzList
+            For Each lzCriteria As ValidTypeCriteria In lzValidLink.Part1.ValidLinkTypes.ToList.Concat(lzValidLink.Part2.ValidLinkTypes.ToList)
+                If lzCriteria.ValidStatusList.Contains(rstrStatusObjectID) Then
+                    lzResult.Add(lzValidLink)
+                    Exit For
+                End If
+            Next
+        Next
+        Return lzResult
+    End Function
+
+    ''' <summary>The valid link a key ("VLK:n:F") names and the direction it is read in, or Nothing.</summary>
+    Public Function GetValidLinkFromKey(ByVal rstrKey As String) As ValidLinkAndDirection
+        Dim lzValidLink As ValidLink = Me.Item(ValidLink.ExtractIDfromValidLinkKey(rstrKey))
+        If lzValidLink Is Nothing Then Return Nothing
+        Return New ValidLinkAndDirection(lzValidLink, ValidLink.ExtractDirectionfromValidLinkKey(rstrKey))
+    End Function
+
+    Private Shared Function ContainsAny(ByVal rzList As KeyList, ByVal rzIDs As KeyList) As Boolean
+        For Each lstrID As String In rzIDs
+            If rzList.Contains(lstrID) Then Return True
+        Next
+        Return False
+    End Function
+
+End Class
+
+''' <summary>A valid link and the direction a key reads it in.</summary>
+Public Class ValidLinkAndDirection
+
+    Private mzValidLink As ValidLink
+    Private meDirection As ValidLink.Direction
+
+    Public Sub New(ByVal rzValidLink As ValidLink, ByVal reDirection As ValidLink.Direction)
+        mzValidLink = rzValidLink
+        meDirection = reDirection
+    End Sub
+
+    Public ReadOnly Property ValidLink() As ValidLink
+        Get
+            Return mzValidLink
+        End Get
+    End Property
+
+    Public ReadOnly Property Direction() As ValidLink.Direction
+        Get
+            Return meDirection
+        End Get
+    End Property
 
 End Class

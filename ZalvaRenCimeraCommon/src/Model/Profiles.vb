@@ -267,7 +267,7 @@ Public Class ResourceAccessProfile
     Public Function IsITEMSStatusValid(ByVal rzCache As CacheBase) As Boolean
         Dim lzMask As ItemsMask = ITEMSResourceMask
         If lzMask.StatusID = "*" OrElse lzMask.StatusID = "**" Then Return True
-        If Not rzCache.CITypes.Exists(lzMask.ItemTypeID) Then Return rzCache.IsStatus(lzMask.StatusID)
+        If Not rzCache.CITypes.Exists(lzMask.ItemTypeID) Then Return rzCache.Statuses.Exists(lzMask.StatusID)
         Return rzCache.CITypes(lzMask.ItemTypeID).GetStatusesInLifecycle(rzCache).Exists(lzMask.StatusID)
     End Function
 

@@ -358,6 +358,20 @@ Public Class GroupCollection
         Return lzNames
     End Function
 
+
+    Public Function FindByName(ByVal rstrName As String) As Group
+        For Each lzGroup As Group In mzList
+            If String.Equals(lzGroup.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzGroup
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The group with the ID, else the group with the name, or Nothing.</summary>
+    Public Function FindByNameOrId(ByVal rstrNameOrID As String) As Group
+        If Exists(rstrNameOrID) Then Return Me.Item(rstrNameOrID)
+        Return FindByName(rstrNameOrID)
+    End Function
+
 End Class
 
 ''' <summary>A role a member can hold on a group (ROL:...); profiles grant access to group members.</summary>
@@ -400,6 +414,14 @@ Public Class RoleCollection
 
     Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As Role
         Return New Role(rzSO)
+    End Function
+
+
+    Public Function FindByName(ByVal rstrName As String) As Role
+        For Each lzRole As Role In mzList
+            If String.Equals(lzRole.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzRole
+        Next
+        Return Nothing
     End Function
 
 End Class
