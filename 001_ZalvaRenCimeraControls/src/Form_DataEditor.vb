@@ -116,7 +116,9 @@ Public Class Form_DataEditor
 							Case FieldDef.FieldFormat.eFloat
 								zData(index) = CDbl(zCIO.Fields(zDataColumn.ColumnName).Value)
 							Case FieldDef.FieldFormat.hHistory
-								zData(index) = FormDisplayItem.GetFieldValueFormatted_History(zCIO.Fields(zDataColumn.ColumnName).Value)
+								' Each entry as "date user: text", oldest first.
+								Dim lzHistory As New HistoryEntryList(zCIO.Fields(zDataColumn.ColumnName).Value)
+								zData(index) = String.Join(vbCrLf, Enumerable.Range(0, lzHistory.Count).Select(Function(lintEntry) lzHistory(lintEntry).OriginalTimestamp.ToDateAndTime(CimeraDateTime.TimeZoneMode.Local).ToString("yyyy-MM-dd HH:mm") & " " & lzHistory(lintEntry).OriginalUserName & ": " & lzHistory(lintEntry).Text))
 							Case FieldDef.FieldFormat.rReference
 								zData(index) = gzSession.Cache.ToString(zCIO.Fields(zDataColumn.ColumnName).Value)
 							Case Else
