@@ -59,6 +59,9 @@ Public Class FieldControl_AlphaNum
                             ' Revision [5.1.8.4] Spell checker
                             Me.TextEditor.SpellChecker = mzSpellChecker
                         End If
+                    Case FieldDef.FieldType.CIObject, FieldDef.FieldType.Encrypted, FieldDef.FieldType.Password
+                        Me.TextBox.Multiline = False
+                        Me.TextBox.Dock = DockStyle.Fill
                 End Select
                 Me.Width = lintControlWidth
                 Me.mzTooltip.SetToolTip(Me.TextBox, mzDisplayItem.HelpText)
@@ -86,6 +89,13 @@ Public Class FieldControl_AlphaNum
 
             SetDisplayValue()
 
+            ' Reference, encrypted and password values are shown in resolved or converted form, so
+            ' they are locked through the security flag; otherwise the Leave handler would store
+            ' the displayed text in place of the stored value.
+            If mzFieldDef.Type = FieldDef.FieldType.CIObject OrElse mzFieldDef.Type = FieldDef.FieldType.Encrypted OrElse mzFieldDef.Type = FieldDef.FieldType.Password Then
+                mblnReadOnly_Security = True
+            End If
+
             ' A value changed before the control is built is validated now, so its message shows
             ' without waiting for the user to leave the field.
             If mzFieldData.IsChanged() Then
@@ -112,6 +122,12 @@ Public Class FieldControl_AlphaNum
             TextBox.Text = ""
         Else
             Select Case mzFieldDef.Type
+                Case FieldDef.FieldType.CIObject
+                    ' An empty stored value never reaches this lookup; a non-empty one is shown as
+                    ' the cache resolves it, not as stored.
+                    TextBox.Text = gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetObjectSpec(mzFieldData.Value).ToString)
+                Case FieldDef.FieldType.Encrypted, FieldDef.FieldType.Password
+                    TextBox.Text = gzSession.Cache.ToString(mzFieldData.Value)
                     ' Standard
                 Case Else
                     TextBox.Text = mzFieldData.Value

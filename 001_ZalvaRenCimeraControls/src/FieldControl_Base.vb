@@ -306,6 +306,21 @@ Public Class FieldControl_Base
       'Autocorrection
       TextAutoCorrect(e, rUltraTextEditor, "teh ", "the ")
 
+      ' GUID fields accept only hex digits, so separators such as "-" are rejected. Bitfield
+      ' fields accept only 0 and 1.
+      Select Case Me.mzFieldDef.Type
+        Case Common.FieldDef.FieldType.GUID
+          If Not Char.IsDigit(lstrKey) AndAlso Not (lstrKey >= "A" AndAlso lstrKey <= "F") Then
+            e.Handled = True
+          End If
+        Case Common.FieldDef.FieldType.Bitfield
+          If lstrKey <> "0" Then
+            If lstrKey = "1" Then
+              Exit Sub
+            End If
+            e.Handled = True
+          End If
+      End Select
     End If
   End Sub
 
