@@ -18,6 +18,7 @@ Public Class CimeraDateTime
         Local
         ''' <summary>The Date is a wall-clock value kept as it is, with no time zone.</summary>
         SnapTime
+        DateDefaulted = Local
     End Enum
 
     Private Const mcstrFormat As String = "yyyy-MM-dd HH:mm:ss"
@@ -110,6 +111,12 @@ Public Class CimeraDateTime
         If mblnIsNull Then Return New CimeraDateTime("")
         Return New CimeraDateTime(mdtmValue.Subtract(rtsSpan), If(mblnIsUtc, TimeZoneMode.Utc, TimeZoneMode.SnapTime))
     End Function
+
+    ''' <summary>The value as a Date in UTC (Nothing when empty), for callers that keep a Date.</summary>
+    Public Shared Narrowing Operator CType(ByVal rzValue As CimeraDateTime) As Date
+        If rzValue Is Nothing Then Return Nothing
+        Return rzValue.ToDateAndTime(TimeZoneMode.Utc)
+    End Operator
 
     Public Overrides Function ToString() As String
         If mblnIsNull Then Return ""
