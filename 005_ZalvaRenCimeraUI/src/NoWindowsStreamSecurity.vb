@@ -27,6 +27,7 @@ Friend Class NoWindowsStreamSecurity
         Throw New ProtocolException("Windows authentication cannot be negotiated with " & rzChannel.RemoteAddress.Uri.ToString & " on this runtime")
     End Function
 
+    ' The check is made before a request goes out: the other members of the interfaces have nothing to do.
     Public Sub AfterReceiveReply(ByRef rzReply As Message, ByVal rzState As Object) Implements IClientMessageInspector.AfterReceiveReply
     End Sub
     Public Sub AddBindingParameters(ByVal rzEndpoint As ServiceEndpoint, ByVal rzParameters As BindingParameterCollection) Implements IEndpointBehavior.AddBindingParameters
