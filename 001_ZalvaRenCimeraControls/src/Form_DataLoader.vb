@@ -33,7 +33,7 @@ Public Class Form_DataLoader
 
         Dim nItemTypes As New Dictionary(Of String, String)
         For Each zType As Common.ItemType In gzSession.Cache.CITypes.BuiltItemTypes
-            If zType.Category = Common.ItemType.CategoryType.Item Then
+            If zType.Category = Common.ItemType.CategoryType.Creatable Then
                 nItemTypes.Add(zType.ObjectID, zType.Name)
                 ' A version entry's key is the ObjectID plus ":V", which CreateTemplateCsvFile
                 ' strips off again. Dictionary.Add throws if two item types share an ObjectID.
@@ -197,7 +197,7 @@ Public Class Form_DataLoader
         End If
 
         For Each nSection As Common.FormSection In nSections
-            For Each nDisplayItem As Common.FormDisplayItem In nDisplayItems.Find(nSection.ID)
+            For Each nDisplayItem As Common.FormDisplayItem In nDisplayItems.GetSubset_InSection(nSection.ID, eFDIFilterCriteria.All)
                 If nDisplayItem.DisplaysAField Then
                     ' These system fields are never included as template columns.
                     Select Case nDisplayItem.ObjectID
@@ -210,13 +210,13 @@ Public Class Form_DataLoader
                         Case Else
                             Dim nField As FieldDef
                             nField = nFields(nDisplayItem.ObjectID)
-                            ' Collection and Relationship fields get no column. Every other field
+                            ' Attachment and history fields get no column. Every other field
                             ' gets one entry in each of the three header rows, so the rows stay
                             ' aligned.
                             Select Case nField.Type
-                                Case FieldDef.FieldType.Collection
+                                Case FieldDef.FieldType.FileAttachments
                                     'Do Nothing
-                                Case FieldDef.FieldType.Relationship
+                                Case FieldDef.FieldType.History
                                     'Do Nothing
                                 Case Else
                                     nLine1.Add(nSection.Name)

@@ -900,7 +900,7 @@ Public Class Form_DisplayItem
                 If lzFormDisplayItem.SectionID = lzFormSection.ID AndAlso lzFormDisplayItem.GetDisplayItemType <> FormDisplayItem.DisplayItemType.Label Then
                     rzHTML.Append("<tr><td class=FieldName>" & lzFormDisplayItem.LabelText & "</td>")
                     rzHTML.Append("<td class=FieldData>")
-                    If lzFormDisplayItem.GetDisplayItemType = FormDisplayItem.DisplayItemType.Data Then
+                    If lzFormDisplayItem.GetDisplayItemType = FormDisplayItem.DisplayItemType.Field Then
                         'just a field (or 'subfield') so output the appropriate data (if not entered, ignore)
                         If lzFields.Exists(lzFormDisplayItem.ObjectID) Then
                             Dim lzFieldData As FieldData = lzFields.Item(lzFormDisplayItem.ObjectID)
@@ -908,7 +908,7 @@ Public Class Form_DisplayItem
                             ' cell.
                             If lzFieldData.Value <> "" Then
                                 Dim lzFieldDef = lzFieldDefs(lzFormDisplayItem.ObjectID)
-                                If lzFieldDef.Type = FieldDef.FieldType.CIRefernce Then
+                                If lzFieldDef.Type = FieldDef.FieldType.CIObject Then
                                     'built-in, not handled by the FormDisplayItem's GetFormattedHTML method (which should not deal with CimeraObject types
                                     rzHTML.Append(gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetCimeraObject(lzFieldData.Value).ToString))
                                 Else
@@ -928,7 +928,7 @@ Public Class Form_DisplayItem
                             For Each lzCILinkData As CILinkData In lzCILinks
 
                                 ' Links marked for deletion are left out of the printout.
-                                If lzCILinkData.ChangeType <> CILinkData.LinkChange.Delete Then
+                                If lzCILinkData.ChangeType <> CILinkData.LinkChange.Deleted Then
                                     PrintLink(rzHTML, lzCILinkData.CILink, lzLink)
                                 End If
                             Next
@@ -964,7 +964,7 @@ Public Class Form_DisplayItem
                     lzFieldsHTML.Append("<td class=LinkFieldData>")
 
                     Dim lzFieldDef As FieldDef = rzLink.Fields(lzFormDisplayItem.ObjectID)
-                    If lzFieldDef.Type = FieldDef.FieldType.CIRefernce Then
+                    If lzFieldDef.Type = FieldDef.FieldType.CIObject Then
                         'built-in, not handled by the FormDisplayItem's GetFormattedHTML method (which should not deal with CimeraObject types
                         lzFieldsHTML.Append(gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetCimeraObject(lzFieldData.Value).ToString))
                     Else

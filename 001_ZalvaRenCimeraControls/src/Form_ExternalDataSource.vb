@@ -106,7 +106,7 @@ Public Class Form_ExternalDataSource
             rzCIType = gzSession.Cache.CITypes(i)
             ' Only user-defined item types are offered. A stored type outside this set is added
             ' back further down.
-            If rzCIType.Category = ItemType.CategoryType.eUserDefinedItemType Then
+            If rzCIType.Category = ItemType.CategoryType.Creatable Then
                 cboItemType.Items.Add(rzCIType.ObjectID, rzCIType.Name)
             End If
         Next i
@@ -129,10 +129,10 @@ Public Class Form_ExternalDataSource
                 txtName.Text = rzDataSource.Name
                 txtDesc.Text = rzDataSource.Description
                 ' Last Run Date
-                If rzDataSource.LastSuccessfulRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.Utc) = Nothing Then
+                If rzDataSource.LastSuccessfulRunUTC = Nothing Then
                     DateTimeLastRun.Value = Nothing
                 Else
-                    DateTimeLastRun.Value = rzDataSource.LastSuccessfulRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.Utc)
+                    DateTimeLastRun.Value = rzDataSource.LastSuccessfulRunUTC
                 End If
                 ' Data Source Type and Options
                 cboDataSrcType.Value = CType(rzDataSource.Type, Integer)
@@ -325,7 +325,7 @@ Public Class Form_ExternalDataSource
                                                        rstrSQL, _
                                                        rstrItemType, _
                                                        reOptions, _
-                                                       rdtLastRunUTC, _
+                                                       rdtLastRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.Utc), _
                                                        riTimeZoneIndex, _
                                                        0)
             Else
@@ -338,7 +338,7 @@ Public Class Form_ExternalDataSource
                                                        rstrSQL, _
                                                        rstrItemType, _
                                                        reOptions, _
-                                                       rdtLastRunUTC, _
+                                                       rdtLastRunUTC.ToDateAndTime(CimeraDateTime.TimeZoneMode.Utc), _
                                                        riTimeZoneIndex, _
                                                        mzDataSource.UpdateLevel)
 
@@ -669,7 +669,7 @@ Public Class Form_ExternalDataSource
                 ' The section header starts with 40 spaces so its "--" note sits in the same
                 ' column as the field notes below it.
                 rstrSQL.AppendLine("".PadRight(40) & String.Format("-- Section {0}", rzSection.Name))
-                For Each rzItem In rzItemType.CIDisplayItems.Find(rzSection.ID)
+                For Each rzItem In rzItemType.CIDisplayItems.GetSubset_InSection(rzSection.ID, eFDIFilterCriteria.All)
                     If rzItem.DisplaysAField Then
                         Select Case rzItem.ObjectID
                             ' These fields are left out of the template. Every other field is
@@ -682,9 +682,9 @@ Public Class Form_ExternalDataSource
                             Case Else
                                 rzFld = rzItemType.CIFields(rzItem.ObjectID)
                                 Select Case rzFld.Type
-                                    ' Document and long memo fields get no template line.
-                                    Case FieldDef.FieldType.eDocument, _
-                                         FieldDef.FieldType.eLongMemo
+                                    ' Attachment and large text fields get no template line.
+                                    Case FieldDef.FieldType.FileAttachments, _
+                                         FieldDef.FieldType.LargeText
                                         ' Ignore
                                     Case Else
                                         Dim rstrLabel As String

@@ -49,7 +49,7 @@ Public Class Form_ImportLinks
         cboItemType2.Items.Clear()
         ' Both combos get the same list with the ObjectID as value, which GetItemType1 and
         ' GetItemType2 use to look the type up.
-        For Each oItemType As ItemType In gzSession.Cache.CITypes.GetItemTypesByCategory(ItemTypes.ItemTypeCategoryFlags.eitfCIType Or ItemTypes.ItemTypeCategoryFlags.eitfCIActivityType, Nothing, gzSession.Cache)
+        For Each oItemType As ItemType In gzSession.Cache.CITypes.GetItemTypesByCategory(ItemTypes.ItemTypeCategoryFlags.Creatable, Nothing, gzSession.Cache)
             cboItemType1.Items.Add(oItemType.ObjectID, oItemType.Name)
             cboItemType2.Items.Add(oItemType.ObjectID, oItemType.Name)
         Next
@@ -541,7 +541,7 @@ Public Class Form_ImportLinks
                 dbConnection.ConnectionString = strConnectionString
                 dbConnection.Open()
             Catch ex As Exception
-                Return rzErr.AddError(CimeraGUIError.CIG160(ExternalDataSource.DataSourceType.eExcelSpreadsheet, strConnectionString, ex))
+                Return rzErr.AddError(CimeraGUIError.CIG160(ExternalDataSource.DataSourceType.OLEDB, strConnectionString, ex))
             End Try
 
 

@@ -76,7 +76,7 @@ Public Class Form_ItemTypeEditor
         mOriginalRawItemType = rRawItemType
 
         'Make a copy that we can edit
-        mEditedRawItemType = mOriginalRawItemType.Clone
+        mEditedRawItemType = CType(mOriginalRawItemType.Clone, ItemType)
 
         'Set the window title
         SetTitle()
@@ -98,7 +98,7 @@ Public Class Form_ItemTypeEditor
                 ' Edit is offered only to administrators. For a system object id it is offered
                 ' only if the user is also the system user.
                 Me.mnuEdit.Visible = (CimeraGlobal.gzSession.User.IsAdministrator _
-                                      AndAlso (Not mOriginalRawItemType.ObjectID.IsCimeraSystemObjectId OrElse CimeraGlobal.gzSession.User.IsSystemUser))
+                                      AndAlso (Not mOriginalRawItemType.IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser))
 
         End Select
 
@@ -484,7 +484,7 @@ Public Class Form_ItemTypeEditor
                         For Each zBkt As Bucket In zs
 
                             'If the Bucket has not previously been added to then go and add it.
-                            Dim zBucket As Bucket = zBkt.Clone
+                            Dim zBucket As Bucket = CType(zBkt.Clone, Bucket)
                             zBucket.ValidItemTypes.AddIfNotPresent(zCacheObj.ObjectID)
 
                             Dim zzzErr As New ErrorInfo

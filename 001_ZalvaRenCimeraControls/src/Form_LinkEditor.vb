@@ -58,7 +58,7 @@ Public Class Form_LinkEditor
                 mnuSave.Visible = False
                 mnuApply.Visible = False
                 'Add in a check for whether is a system Object Id
-                mnuEdit.Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not Me.mOriginalLink.ObjectID.IsCimeraSystemObjectId OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+                mnuEdit.Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not Me.mOriginalLink.IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser)
 
             Case DisplayMode.Create, DisplayMode.Update
                 mnuSave.Visible = True
@@ -92,7 +92,7 @@ Public Class Form_LinkEditor
     Public Shared Sub EnsureItemTypeHasNoInvalidOverrides(rLink As Link, rzErr As Common.ErrorInfo)
         Dim lLink As Link
 
-        lLink = gzSession.Cache.Links.GetInheritedLink(rLink)
+        lLink = gzSession.Cache.Links.GetInheritedLink(rLink.ObjectID)
 
         ' Walks backwards because entries are removed inside the loop. The collections here are
         ' indexed from 1 to Count.

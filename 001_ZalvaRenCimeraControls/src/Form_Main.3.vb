@@ -257,15 +257,15 @@ Partial Public Class Form_Main
                             ' description.
                             lzName = lzName.Substring(0, 47) & Now.Millisecond.ToString
                         End If
-                        Dim lzUserQuery As UserQuery = Nothing
+                        Dim lzUserQuery As PublishableItem = Nothing
                         ' With no criteria object the query is stored as CQL text; otherwise its
                         ' criteria are serialized.
                         If lzNamedQuery.CIQuery Is Nothing Then
-                            lzUserQuery = New UserQuery(New PublishingOptions(lzName, "", lzDescription, CimeraGlobal.gzSession.User.ObjectID, Nothing), UserQuery.QueryType.eCQL, lzNamedQuery.CQL, New ChartUserConfig("", "", ChartUserConfig.ChartType.None, ChartUserConfig.ChartDataFormat.eAbsolute,
-                                                                                                                                               ChartUserConfig.DateGroupingPeriod.eNone, 0, 0, 0, 0), "", UserQuery.ViewType.eDefault)
+                            lzUserQuery = New UserQuery(New PublishingOptions(lzName, "", lzDescription, CimeraGlobal.gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, lzNamedQuery.CQL, New ChartUserConfig("", "", ChartUserConfig.ChartType.None, ChartUserConfig.ChartDataFormat.Absolute,
+                                                                                                                                               ChartUserConfig.DateGroupingPeriod.None, 0, 0, 0, 0), "", UserQuery.ViewType.Grid, Nothing)
                         Else
-                            lzUserQuery = New UserQuery(New PublishingOptions(lzName, "", lzDescription, CimeraGlobal.gzSession.User.ObjectID, Nothing), UserQuery.QueryType.eCICriteria, lzNamedQuery.CIQuery.SerializeObject.ToString, New ChartUserConfig("", "", ChartUserConfig.ChartType.None, ChartUserConfig.ChartDataFormat.eAbsolute,
-                                                                                                                                               ChartUserConfig.DateGroupingPeriod.eNone, 0, 0, 0, 0), "", UserQuery.ViewType.eDefault)
+                            lzUserQuery = New UserQuery(New PublishingOptions(lzName, "", lzDescription, CimeraGlobal.gzSession.User.ObjectID, Nothing), UserQuery.QueryType.querybuilder, lzNamedQuery.CIQuery.SerializeObject.ToString, New ChartUserConfig("", "", ChartUserConfig.ChartType.None, ChartUserConfig.ChartDataFormat.Absolute,
+                                                                                                                                               ChartUserConfig.DateGroupingPeriod.None, 0, 0, 0, 0), "", UserQuery.ViewType.Grid, Nothing)
 
                         End If
                         Dim lzErrorInfo As New ErrorInfo

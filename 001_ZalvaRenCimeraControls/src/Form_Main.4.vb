@@ -337,7 +337,7 @@ Partial Public Class Form_Main
         Try
             ' The query type chosen here sets which kind of query the editor creates. Standard,
             ' CIM container and reporting each have their own menu item.
-            Form_Query.Display(UserQuery.QueryType.Cimera)
+            Form_Query.Display(UserQuery.QueryType.querybuilder)
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
@@ -346,7 +346,7 @@ Partial Public Class Form_Main
 
     Private Sub Menu_Query_NewQueryCQL(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuery_NewQueryCQL.Click
         Try
-            Form_Query.Display(UserQuery.QueryType.CIMContainer)
+            Form_Query.Display(UserQuery.QueryType.cql)
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
@@ -355,7 +355,7 @@ Partial Public Class Form_Main
 
     Private Sub Menu_Query_NewQueryReporting(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuery_NewQueryReporting.Click
         Try
-            Form_Query.Display(UserQuery.QueryType.Reporting)
+            Form_Query.Display(UserQuery.QueryType.reportingdbsql)
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))

@@ -40,24 +40,9 @@ Public Class Form_NewField
         End If
 
         cboFieldType.Items.Clear()
-        cboFieldType.Items.Add(FieldDef.FieldType.Boolean, FieldDef.FieldType.Boolean.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Date, FieldDef.FieldType.Date.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Time, FieldDef.FieldType.Time.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.DateTime, FieldDef.FieldType.DateTime.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Decimal, FieldDef.FieldType.Decimal.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Double, FieldDef.FieldType.Double.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Integer, FieldDef.FieldType.Integer.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.ObjectId, FieldDef.FieldType.ObjectId.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.TimeSpan, FieldDef.FieldType.TimeSpan.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Text, FieldDef.FieldType.Text.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.ImageId, FieldDef.FieldType.ImageId.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Char, FieldDef.FieldType.Char.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Memo, FieldDef.FieldType.Memo.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Image, FieldDef.FieldType.Image.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.SmallInteger, FieldDef.FieldType.SmallInteger.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.BigInteger, FieldDef.FieldType.BigInteger.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.HTML, FieldDef.FieldType.HTML.GetDescription)
-        cboFieldType.Items.Add(FieldDef.FieldType.Url, FieldDef.FieldType.Url.GetDescription)
+        For Each leType As FieldDef.FieldType In [Enum].GetValues(GetType(FieldDef.FieldType))
+            cboFieldType.Items.Add(leType, FieldDef.GetDescription(leType))
+        Next
 
 
         ' Sorting is applied after all items are added and before the selection, so index 0 refers

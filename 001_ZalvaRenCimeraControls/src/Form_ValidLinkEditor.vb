@@ -52,7 +52,7 @@ Public Class Form_ValidLinkEditor
                 ' Only administrators may edit. System objects may be edited only by the system
                 ' user.
                 mnuEdit.Visible = gzSession.User.IsAdministrator _
-                                  AndAlso (Not mOriginalValidLink.ObjectID.IsCimeraSystemObjectId() _
+                                  AndAlso (Not mOriginalValidLink.IsSystem() _
                                            OrElse gzSession.User.IsSystemUser)
 
             Case DisplayMode.Update
