@@ -339,17 +339,17 @@ Public Class Form_Query
         Dim zBaseANDBlock As New QueryAND(zQueryRoot)
         If IsHideItemsInFinalState Then
             strStandardQueryTitle &= " (ignoring items in final state)"
-            zIsNotFinalState = New QueryCondition("FLD:O$CISTATUS", QueryCondition.QueryOperator.In, gzSession.Cache.Statuses.GetAllStatuses_FinalState(False).Keys)
+            zIsNotFinalState = New QueryCondition("FLD:O$CISTATUS", QueryCondition.QueryOperator.IsAnyOf, gzSession.Cache.Statuses.GetAllStatuses_FinalState(False))
             zBaseANDBlock.QueryBlocks.Add(zIsNotFinalState)
         End If
 
-        Dim zMyGroupsQuery As New QueryCondition("FLD:O$CIOWNER", QueryCondition.QueryOperator.In)
+        Dim zMyGroupsQuery As New QueryCondition("FLD:O$CIOWNER", QueryCondition.QueryOperator.IsAnyOf)
         For Each itmGroup As Group In myGroups
             ' One "groupId/userId" value per group, the combined group/user form used by owner and
             ' assignee fields. Three groups give three values in the IN list.
             zMyGroupsQuery.AddValue(itmGroup.ObjectID & "/" & gzSession.User.ObjectID)
         Next
-        Dim zMyGroupsAssigneeQuery As New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.In)
+        Dim zMyGroupsAssigneeQuery As New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.IsAnyOf)
         For Each itmGroup As Group In myGroups
             zMyGroupsAssigneeQuery.AddValue(itmGroup.ObjectID & "/" & gzSession.User.ObjectID)
         Next
@@ -367,8 +367,8 @@ Public Class Form_Query
         End Select
         zBaseANDBlock.QueryBlocks.Add(zOR)
 
-        Dim zQuery As New CIQuery(CIObject.CIObjectType.CICurrentVersion, ge_CIDetail.Standard, _
-                                  ge_CIDetail.Standard, ge_CIDetail.MinimumPlus, _
+        Dim zQuery As New CIQuery(CIObject.CIObjectType.NonVersionable Or CIObject.CIObjectType.Version, ge_CIDetail.Standard, _
+                                  ge_CIDetail.Standard, ge_CIDetail.Summary, _
                                   zBaseANDBlock, IsHideItemsInFinalState, _
                                   False, Nothing, False)
 
@@ -376,7 +376,7 @@ Public Class Form_Query
         ' once, showing a monthly doughnut chart of item status by default.
         Return Display(New UserQuery(New PublishingOptions(strStandardQueryTitle, "", "", "USR:$SYSTEM", Nothing), UserQuery.QueryType.querybuilder, zQuery.SerializeObject.ToString, _
             New ChartUserConfig("FLD:O$CISTATUS", "", ChartUserConfig.ChartType.Doughnut__Standard_, _
-                ChartUserConfig.ChartDataFormat.Absolute, ChartUserConfig.DateGroupingPeriod.Month, 0, 0, 0, 0), "", UserQuery.ViewType.chart), PublishableItemDisplayMode.Run)
+                ChartUserConfig.ChartDataFormat.Absolute, ChartUserConfig.DateGroupingPeriod.Month, 0, 0, 0, 0), "", UserQuery.ViewType.Chart, Nothing), PublishableItemDisplayMode.Run)
     End Function
 #End Region 'Initialise
 
@@ -575,7 +575,7 @@ Public Class Form_Query
                 ' stored as serialized CIQuery text without symbolics.
                 zQuery = New UserQuery(mzPublishingOptions, meQueryType, txtQuery.Text.Trim, QueryResults.ChartConfig, QueryResults.GridConfig, QueryResults.CurrentView, mzSymbolics)
             Case UserQuery.QueryType.querybuilder
-                zQuery = New UserQuery(mzPublishingOptions, meQueryType, QueryEditor.BuildQuery(False).SerializeObject().ToString, QueryResults.ChartConfig, QueryResults.GridConfig, QueryResults.CurrentView)
+                zQuery = New UserQuery(mzPublishingOptions, meQueryType, QueryEditor.BuildQuery(False).SerializeObject().ToString, QueryResults.ChartConfig, QueryResults.GridConfig, QueryResults.CurrentView, Nothing)
             Case UserQuery.QueryType.reportingdbsql
                 zQuery = New UserQuery(mzPublishingOptions, meQueryType, txtQuery.Text.Trim, QueryResults.ChartConfig, QueryResults.GridConfig, QueryResults.CurrentView, mzSymbolics)
             Case Else
@@ -841,8 +841,8 @@ Public Class Form_Query
             strHTML.Append("<td class=ColumnHeader>Format</td><td class=ColumnHeader>Description</td>")
             Dim zFieldKVPList As New StringCollection
             For Each zFieldDef As FieldDef In itmType.CIFields
-                ' Summary fields are not listed.
-                If zFieldDef.Type <> FieldDef.FieldType.Summary Then
+                ' The item ID field is not listed.
+                If zFieldDef.ID <> CIObject.FLD_OBJID Then
                     zFieldKVPList.Add(GetFieldHTML(zFieldDef, itmType.CIDisplayItems, itmType.CISections))
                 End If
             Next
@@ -860,14 +860,14 @@ Public Class Form_Query
             For Each objValidLink As ValidLink In gzSession.Cache.ValidLinks
                 Dim strLinkText As String = ""
                 ' Part 1 matches use the forward text and list the Part 2 types. Part 2 matches
-                ' use the backward text and list the Part 1 types, except for OneToN_OnePart1
+                ' use the backward text and list the Part 1 types, except for Owner
                 ' links.
-                If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.CIObject).Contains(zParentIDs) Then
+                If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.CIObject).Intersect(zParentIDs).Any Then
                     strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).ForwardText
                     objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part2).ToString)
                 End If
-                If objValidLink.Type <> ValidLink.LinkType.OneToN_OnePart1 AndAlso _
-                objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.CIObject).Contains(zParentIDs) Then
+                If objValidLink.Type <> ValidLink.LinkType.Owner AndAlso _
+                objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.CIObject).Intersect(zParentIDs).Any Then
                     strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).BackwardText
                     objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part1).ToString)
                 End If
@@ -886,9 +886,9 @@ Public Class Form_Query
                 strHTML.Append("<td class=ColumnHeader>Format</td><td class=ColumnHeader>Description</td>")
                 zFieldKVPList.Clear()
                 For Each zFieldDef As FieldDef In itmType.CIVFields
-                    ' Version summary fields are skipped, except FLD:A$CIVCIID, which is always
+                    ' The version's item ID field is skipped, except FLD:A$CIVCIID, which is always
                     ' listed.
-                    If zFieldDef.ID = "FLD:A$CIVCIID" OrElse zFieldDef.Type <> FieldDef.FieldType.Summary Then
+                    If zFieldDef.ID = "FLD:A$CIVCIID" OrElse zFieldDef.ID <> CIObject.FLD_OBJID Then
                         zFieldKVPList.Add(GetFieldHTML(zFieldDef, itmType.CIVDisplayItems, itmType.CIVSections))
                     End If
                 Next
@@ -901,12 +901,12 @@ Public Class Form_Query
                 objStrings.Clear()
                 For Each objValidLink As ValidLink In gzSession.Cache.ValidLinks
                     Dim strLinkText As String = ""
-                    If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.CIVersion).Contains(zParentIDs) Then
+                    If objValidLink.GetAllTypeIDsPart1(ge_BasicObjectType.CIVersion).Intersect(zParentIDs).Any Then
                         strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).ForwardText
                         objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part2).ToString)
                     End If
-                    If objValidLink.Type <> ValidLink.LinkType.OneToN_OnePart1 AndAlso _
-                    objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.CIVersion).Contains(zParentIDs) Then
+                    If objValidLink.Type <> ValidLink.LinkType.Owner AndAlso _
+                    objValidLink.GetAllTypeIDsPart2(ge_BasicObjectType.CIVersion).Intersect(zParentIDs).Any Then
                         strLinkText = gzSession.Cache.Links(objValidLink.LinkObjectID).BackwardText
                         objStrings.Add(BuildLinkedTypesText(strLinkText, objValidLink.Part1).ToString)
                     End If
@@ -971,7 +971,7 @@ Public Class Form_Query
         End If
         For Each objValidLinkType As ValidTypeCriteria In rzTargetLinkPart.ValidLinkTypes
             Dim blnVersion As Boolean = False
-            If (objValidLinkType.CIObjType And ValidTypeCriteria.ValidObjectTypes.CIVersion) = ValidTypeCriteria.ValidObjectTypes.CIVersion Then
+            If (objValidLinkType.CIObjType And CIObject.CIObjectType.Version) = CIObject.CIObjectType.Version Then
                 blnVersion = True
             End If
             strHTML.Append("<tr><td class=LinkName>" & rstrLinkText & "</td><td class=LinkTypes>")
@@ -1018,13 +1018,13 @@ Public Class Form_Query
     ''' <summary>
     ''' Returns one table row keyed "section/label/field name" for sorting. Example: section
     ''' "Network", label "IP", field "CIIP" gives "Network/IP/CIIP". Fields not on the form get
-    ''' "//CIIP". Memo and Heading fields get no link, so they cannot be inserted by clicking. The
+    ''' "//CIIP". Attachment and history fields get no link, so they cannot be inserted by clicking. The
     ''' first matching display item wins, and an unknown section shows as "General".
     ''' </summary>
     Private Function GetFieldHTML(ByVal rzFieldDef As FieldDef, ByVal rzDisplayItems As FormDisplayItemCollection, ByVal rzSections As FormSectionCollection) As Common.KeyValuePair
         Dim strHTML As New Text.StringBuilder
         strHTML.Append("<tr>")
-        If rzFieldDef.Format = FieldDef.FieldFormat.Memo OrElse rzFieldDef.Format = FieldDef.FieldFormat.Heading Then
+        If rzFieldDef.Format = FieldDef.FieldFormat.aAttachments OrElse rzFieldDef.Format = FieldDef.FieldFormat.hHistory Then
             strHTML.Append("<td class=FieldName title='Internal id: " & rzFieldDef.ID & "'>" & rzFieldDef.Name & "</td>")
         Else
             strHTML.Append("<td class=FieldName title='Internal id: " & rzFieldDef.ID & "'><a href=""DATA:FIELD|" & rzFieldDef.Name & """>" & rzFieldDef.Name & "</a></td>")
@@ -1047,7 +1047,7 @@ Public Class Form_Query
             strHTML.Append("<td></td><td></td>")
             strSectionLabelFieldName = "//" & rzFieldDef.Name
         End If
-        strHTML.Append("<td class=FieldData>" & rzFieldDef.Type.GetDescription)
+        strHTML.Append("<td class=FieldData>" & rzFieldDef.GetFieldTypeDescription)
         Dim strRange As String = GetRangeText(rzFieldDef)
         If strRange <> "" Then
             strHTML.Append("(" & strRange.Trim & ")")
@@ -1067,11 +1067,11 @@ Public Class Form_Query
         Dim strRange As String = ""
         If CStr(rzFieldDef.RangeLow) <> "" Then
             Select Case rzFieldDef.Type
-                Case FieldDef.FieldType.Date_, FieldDef.FieldType.Date_and_Time
+                Case FieldDef.FieldType.Date, FieldDef.FieldType.DateTime
                     If Not CStr(rzFieldDef.RangeLow).StartsWith("00") Then
                         strRange = CStr(rzFieldDef.RangeLow)
                     End If
-                Case FieldDef.FieldType.SingleSelectDropdown, FieldDef.FieldType.MultiSelect
+                Case FieldDef.FieldType.StandardSelectionList, FieldDef.FieldType.BooleanOR
                     For Each strRangeValue As String In rzFieldDef.GetRangeSelectionList
                         strRange &= "<a href=""DATA:VALUE|" & strRangeValue & """>" & strRangeValue & "</a>" & ","
                     Next
@@ -1082,7 +1082,7 @@ Public Class Form_Query
         End If
         If CStr(rzFieldDef.RangeHigh) <> "" Then
             Select Case rzFieldDef.Type
-                Case FieldDef.FieldType.Date_, FieldDef.FieldType.Date_and_Time
+                Case FieldDef.FieldType.Date, FieldDef.FieldType.DateTime
                     If Not CStr(rzFieldDef.RangeHigh).StartsWith("31/12/9999") Then
                         strRange &= "-" & CStr(rzFieldDef.RangeHigh)
                     End If

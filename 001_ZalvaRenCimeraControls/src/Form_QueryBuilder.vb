@@ -114,7 +114,7 @@ Public Class Form_QueryBuilder
 #Region " Private Functions "
 
     Private Sub Initialise()
-        Call LoadPosition()
+        Call LoadLocationAndSize()
 
         ' Must be read before HideQueryEditor can set the height to 0, or the criteria could never
         ' be shown again.
@@ -125,7 +125,7 @@ Public Class Form_QueryBuilder
         Else
             HideQueryEditor()
         End If
-        Call LoadPosition()
+        Call LoadLocationAndSize()
         ' Stays disabled until the editor raises QueryComplete.
         Me.cmdQuery.Enabled = False
 
@@ -178,7 +178,7 @@ Public Class Form_QueryBuilder
         Call Initialise()
 
         'This type of query disables the CIQueryEditor
-        Dim lzTypeCondition As New QueryCondition("FLD:O$CITYPE", QueryCondition.QueryOperator.oLike)
+        Dim lzTypeCondition As New QueryCondition("FLD:O$CITYPE", QueryCondition.QueryOperator.Like)
 
         'Standard queries
         'Note: names are reserved in the UI
@@ -191,9 +191,9 @@ Public Class Form_QueryBuilder
             'Build the main query block
             Dim lzRootCondition As QueryCondition
             If rstrStandardQueryName = "Standard: Find everything owned by me" Then
-                lzRootCondition = New QueryCondition("FLD:O$CIOWNER", QueryCondition.QueryOperator.oEquals)
+                lzRootCondition = New QueryCondition("FLD:O$CIOWNER", QueryCondition.QueryOperator.Equals)
             Else
-                lzRootCondition = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.oEquals)
+                lzRootCondition = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.Equals)
             End If
 
             ' One value per group membership, each built as group ID, slash, user ID. For example,
@@ -208,7 +208,7 @@ Public Class Form_QueryBuilder
 
             'Add CIStatus condition
             If CimeraCommonFunctions.Settings_GetBoolean("CIExplorer_HideFinalState", True) Then
-                Dim lzStatusCondition As New QueryCondition("FLD:O$CISTATUS", QueryCondition.QueryOperator.oNotEqual)
+                Dim lzStatusCondition As New QueryCondition("FLD:O$CISTATUS", QueryCondition.QueryOperator.NotEquals)
                 For Each liStatus As Status In gzSession.Cache.Statuses
                     If liStatus.IsFinal Then lzStatusCondition.AddValue(liStatus.ObjectID)
                 Next
@@ -217,7 +217,7 @@ Public Class Form_QueryBuilder
                 If lzStatusCondition.ValueCount > 0 Then lzRootBlock.QueryBlocks.Add(lzStatusCondition)
             End If
 
-            lzQuery = New CIQuery(CIObject.CIObjectType.oCIObject, ge_CIDetail.oNameAndClass, ge_CIDetail.oNameAndClass, ge_CIDetail.oTypeOnly, lzRootBlock)
+            lzQuery = New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.Minimum, ge_CIDetail.Minimum, ge_CIDetail.Minimum, lzRootBlock)
         End If
 
         Call Me.CIQueryEditor.Initialise(lzQuery)

@@ -95,7 +95,7 @@ Public Class Form_QueryCQL
     ''' </summary>
     Private Sub Initialise()
 
-        LoadPosition()
+        LoadLocationAndSize()
 
         HideDictionary()
         ' PATCH R4-2 - remember the state of the dictionary panel
@@ -662,10 +662,8 @@ Public Class Form_QueryCQL
         For Each lzFieldDef As FieldDef In lzItemType.CIFields
 
             ' PATCH R4-2 the Item ID field is internal only - do not show it to the user
-            If lzFieldDef.Type <> FieldDef.FieldType.IDType AndAlso _
-               lzFieldDef.Type <> FieldDef.FieldType.LastModifiedBy Then
+            If lzFieldDef.ID <> CIObject.FLD_OBJID Then
 
-                ' Fields of type LastModifiedBy are left out along with ID fields.
                 lzFieldHTML.Add(GetFieldHTML(lzFieldDef, lzItemType.CIDisplayItems, lzItemType.CISections))
 
             End If
@@ -684,21 +682,21 @@ Public Class Form_QueryCQL
         Dim llstrAllTypeIDs As KeyList = gzSession.Cache.CITypes.GetAncestors(lzItemType.ObjectID)
 
         ' Links come from every valid link whose part 1 covers this type or its ancestors, using
-        ' the forward text. Non-Explicit links whose part 2 covers the type are also listed, using
+        ' the forward text. Non-Owner links whose part 2 covers the type are also listed, using
         ' the backward text.
         lzBuilder.Append("<table>")
         lzBuilder.Append("<tr><td colspan=2 class=SectionHeader>Links</td></tr>")
         Dim lzLinkInfo As New Strings
         For Each lzVl As ValidLink In gzSession.Cache.ValidLinks
 
-            If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIObject).Contains(llstrAllTypeIDs) Then
+            If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIObject).Intersect(llstrAllTypeIDs).Any Then
 
                 Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).ForwardText
                 lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part2).ToString)
 
             End If
 
-            If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIObject).Contains(llstrAllTypeIDs) Then
+            If lzVl.Type <> ValidLink.LinkType.Owner AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIObject).Intersect(llstrAllTypeIDs).Any Then
 
                 Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).BackwardText
                 lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part1).ToString)
@@ -731,8 +729,8 @@ Public Class Form_QueryCQL
 
             For Each lzFieldDef As FieldDef In lzItemType.CIVFields
 
-                ' In version fields, ID-type fields are hidden except FLD:A$CIVCIID.
-                If lzFieldDef.ID = "FLD:A$CIVCIID" OrElse lzFieldDef.Type <> FieldDef.FieldType.IDType Then
+                ' In version fields, the item ID field is hidden; FLD:A$CIVCIID is shown.
+                If lzFieldDef.ID = "FLD:A$CIVCIID" OrElse lzFieldDef.ID <> CIObject.FLD_OBJID Then
 
                     lzFieldHTML.Add(GetFieldHTML(lzFieldDef, lzItemType.CIVDisplayItems, lzItemType.CIVSections))
 
@@ -751,14 +749,14 @@ Public Class Form_QueryCQL
             lzLinkInfo = New Strings
             For Each lzVl As ValidLink In gzSession.Cache.ValidLinks
 
-                If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIVersion).Contains(llstrAllTypeIDs) Then
+                If lzVl.GetAllTypeIDsPart1(ge_BasicObjectType.CIVersion).Intersect(llstrAllTypeIDs).Any Then
 
                     Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).ForwardText
                     lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part2).ToString)
 
                 End If
 
-                If lzVl.LinkType <> ValidLink.eLinkType.Explicit AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIVersion).Contains(llstrAllTypeIDs) Then
+                If lzVl.Type <> ValidLink.LinkType.Owner AndAlso lzVl.GetAllTypeIDsPart2(ge_BasicObjectType.CIVersion).Intersect(llstrAllTypeIDs).Any Then
 
                     Dim lstrText As String = gzSession.Cache.Links(lzVl.LinkObjectID).BackwardText
                     lzLinkInfo.Add(Me.BuildLinkedTypesText(lstrText, lzVl.Part1).ToString)
@@ -846,7 +844,7 @@ Public Class Form_QueryCQL
 
             Dim lblnVersion As Boolean = False
 
-            If CBool(lzVTC.CIObjType And ItemType.CIType.expversion) = True Then
+            If CBool(lzVTC.CIObjType And CIObject.CIObjectType.Version) = True Then
 
                 lblnVersion = True
 
@@ -921,7 +919,7 @@ Public Class Form_QueryCQL
     End Function
 
     ''' <summary>
-    ''' Secure string and text fields are listed without a link, so they cannot be inserted from the
+    ''' Attachment and history fields are listed without a link, so they cannot be inserted from the
     ''' dictionary. The first display item with a matching ID sets the section and label. An unknown
     ''' SectionID shows as "General".
     ''' </summary>
@@ -933,8 +931,8 @@ Public Class Form_QueryCQL
 
         lzBuilder.Append("<tr>")
 
-        If rzFieldDef.Format = FieldDef.FieldFormat.SecureString OrElse _
-           rzFieldDef.Format = FieldDef.FieldFormat.SecureText Then
+        If rzFieldDef.Format = FieldDef.FieldFormat.aAttachments OrElse _
+           rzFieldDef.Format = FieldDef.FieldFormat.hHistory Then
 
             lzBuilder.Append("<td class=FieldName>" & rzFieldDef.Name & "</td>")
 
@@ -1011,7 +1009,7 @@ Public Class Form_QueryCQL
 
             Select Case rzFieldDef.Type
 
-                Case Common.FieldDef.FieldType.DateTime, Common.FieldDef.FieldType.DateOnly
+                Case Common.FieldDef.FieldType.DateTime, Common.FieldDef.FieldType.Date
 
                     If rzFieldDef.RangeLow.StartsWith("00") = False Then
 
@@ -1019,7 +1017,7 @@ Public Class Form_QueryCQL
 
                     End If
 
-                Case Common.FieldDef.FieldType.StringSingleSel, Common.FieldDef.FieldType.StringMultiSel
+                Case Common.FieldDef.FieldType.StandardSelectionList, Common.FieldDef.FieldType.BooleanOR
 
                     For Each lstrRangeVal As String In rzFieldDef.GetRangeSelectionList
 
@@ -1044,7 +1042,7 @@ Public Class Form_QueryCQL
 
             Select Case rzFieldDef.Type
 
-                Case Common.FieldDef.FieldType.DateTime, Common.FieldDef.FieldType.DateOnly
+                Case Common.FieldDef.FieldType.DateTime, Common.FieldDef.FieldType.Date
 
                     If rzFieldDef.RangeHigh.StartsWith("31/12/9999") Then
 

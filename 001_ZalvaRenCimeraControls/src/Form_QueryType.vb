@@ -40,7 +40,7 @@ Public Class Form_QueryType
     Private Sub QueryControl_AdvancedQueryClicked(ByVal rstrTypeObjID As String, rstrBucketObjID As String, ByVal rzExistingQuery As ZalvaRen.Cimera.Common.QueryBlock) Handles QueryControl.AdvancedQueryClicked
         ' The advanced query form opens where this one sits and replaces it, so this form closes
         ' straight after.
-        Form_Query.Display(rstrTypeObjID, rstrBucketObjID, CIObject.CIObjectType.CI, rzExistingQuery).Location = Me.Location
+        Form_Query.Display(rstrTypeObjID, rstrBucketObjID, CIObject.CIObjectType.NonVersionable Or CIObject.CIObjectType.Stem, rzExistingQuery).Location = Me.Location
         Me.Close()
     End Sub
 
