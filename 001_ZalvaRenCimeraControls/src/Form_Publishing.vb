@@ -126,7 +126,7 @@ Public Class Form_Publishing
     Me.cboCategory.Items.Clear()
     ' This clears the designer's "cboCategory" placeholder text.
     Me.cboCategory.Text = ""
-    For Each lstrCategory As String In CType(gzMainForm.ShortcutBar.GetListOfShortcutGroupNames, System.Collections.ArrayList)
+    For Each lstrCategory As String In gzMainForm.ShortcutBar.GetListOfShortcutGroupNames
       Me.cboCategory.Items.Add(lstrCategory)
     Next
 

@@ -89,10 +89,10 @@ Public Class Form_ReportingDbHelper
         mstrObjParentObjIdColName = gzSession.Cache.CITypes("TYP:$VER").CIVFields("FLD:A$CIVCIID").Name
 
         Dim x As ItemType
-        ' Root and link types are skipped. Each versionable type gets a second top-level node for
+        ' Root and supplemental types are skipped. Each versionable type gets a second top-level node for
         ' its version.
         For Each x In gzSession.Cache.CITypes.BuiltItemTypes
-            If Not x.IsRoot AndAlso x.Category <> ItemType.CategoryType.Link Then
+            If Not x.IsRoot AndAlso x.Category <> ItemType.CategoryType.Supplemental Then
                 AddTypeNode(x, False, Nothing)
                 If x.IsVersionable Then
                     AddTypeNode(x, True, Nothing)
@@ -188,7 +188,7 @@ Public Class Form_ReportingDbHelper
                         For Each zItemTypeID As String In gzSession.Cache.CITypes.GetDescendents(zValidTypeCriteria.CITypeID)
                             Dim zItemType As ItemType = gzSession.Cache.CITypes.Item(zItemTypeID)
                             If zItemType.IsRoot Then Continue For
-                            If zItemType.Category <> Common.ItemType.CategoryType.Link Then
+                            If zItemType.Category <> Common.ItemType.CategoryType.Supplemental Then
                                 ' CIObjType is tested as bit flags. Either of the two low bits
                                 ' adds the plain type node, and the bit with value 4 adds the
                                 ' version node. Both may be added.
@@ -465,12 +465,12 @@ Public Class Form_ReportingDbHelper
     End Function
 
     ''' <summary>
-    ''' A user field expands into _Userid and _UserName nodes, and a team or user-list field into
+    ''' A user field expands into _Userid and _UserName nodes, and a link type group or user field into
     ''' _Group, _Userid and _UserName. The letter after the shared sort index keeps them in that
     ''' order.
     ''' </summary>
     Private Sub AddFieldNode(rzFieldDef As FieldDef, rzFDIs As FormDisplayItemCollection, rblnChecked As Boolean, rintSortIndex As Integer, rzFieldRootNode As ReportingTreeNode, rstrDescPrefix As String)
-        Dim strDescHint As String = rzFDIs.GetFieldLabelText(rzFieldDef.ID)
+        Dim strDescHint As String = rzFDIs.GetFieldLabelText(rzFieldDef.ID, rzFieldDef.ID)
         ' When the label text equals the field ID, no hint is shown.
         If strDescHint = rzFieldDef.ID Then
             strDescHint = ""
@@ -482,10 +482,10 @@ Public Class Form_ReportingDbHelper
         ' which sorts before "2012". Above 999 this no longer holds.
         Dim strSortIndex As String = rintSortIndex.ToString.PadLeft(3, "0"c)
         Select Case rzFieldDef.Type
-            Case FieldDef.FieldType.USER
+            Case FieldDef.FieldType.User
                 AddFieldNode(rzFieldDef.ID & "_Userid", strFieldName & "_Userid", rstrDescPrefix & strFieldName & "_Userid" & strDescHint, rblnChecked, strSortIndex & "A", rzFieldRootNode)
                 AddFieldNode(rzFieldDef.ID & "_UserName", strFieldName & "_UserName", rstrDescPrefix & strFieldName & "_UserName" & strDescHint, rblnChecked, strSortIndex & "B", rzFieldRootNode)
-            Case FieldDef.FieldType.PERDEFTEAM, FieldDef.FieldType.USERLIST 'USERLIST is not a PDT, but we treat it as one for SQL purposes.
+            Case FieldDef.FieldType.LinkTypeGroup, FieldDef.FieldType.LinkTypeUser 'LinkTypeUser is not a group field, but we treat it as one for SQL purposes.
                 AddFieldNode(rzFieldDef.ID & "_Group", strFieldName & "_Group", rstrDescPrefix & strFieldName & "_Group" & strDescHint, rblnChecked, strSortIndex & "A", rzFieldRootNode)
                 AddFieldNode(rzFieldDef.ID & "_Userid", strFieldName & "_Userid", rstrDescPrefix & strFieldName & "_Userid" & strDescHint, rblnChecked, strSortIndex & "B", rzFieldRootNode)
                 AddFieldNode(rzFieldDef.ID & "_UserName", strFieldName & "_UserName", rstrDescPrefix & strFieldName & "_UserName" & strDescHint, rblnChecked, strSortIndex & "C", rzFieldRootNode)
@@ -521,7 +521,7 @@ Public Class Form_ReportingDbHelper
         Dim zValidLink As ValidLinkAndDirection = gzSession.Cache.ValidLinks.GetValidLinkFromKey(rstrValidLinkKey)
         Dim zLink As Link = gzSession.Cache.Links.Item(zValidLink.ValidLink.LinkObjectID)
         Dim strText As String = zLink.ForwardText
-        If zValidLink.Direction = ValidLink.Direction.Reverse Then
+        If zValidLink.Direction = ValidLink.Direction.Backward Then
             strText = zLink.BackwardText
         End If
         Dim zReportingNodeChild As New ReportingTreeNode(rzToNode.Key & "|" & rstrValidLinkKey, strText)

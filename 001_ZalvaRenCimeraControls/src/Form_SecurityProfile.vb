@@ -36,12 +36,12 @@ Inherits CimeraForm
             Dim lzErrorInfo As New ErrorInfo
             Dim lnReturnCode As Long
             lnReturnCode = SECURITY_Get_Profile(rstrProfileObjID, lzProfile, lzErrorInfo)
-            If lnReturnCode > CimeraCallBackStatus.Information Then
+            If lnReturnCode > RC_OK Then
                 Form_ErrorDisplay.Display(lzErrorInfo)
             End If
-            ' Only codes above Warning abort. A Warning is displayed by the check above and then
+            ' Only codes above RC_WARNING abort. A warning is displayed by the check above and then
             ' the load continues.
-            If lnReturnCode > CimeraCallBackStatus.Warning Then
+            If lnReturnCode > RC_WARNING Then
                 Return Nothing
             End If
         End If
@@ -212,11 +212,11 @@ Inherits CimeraForm
                 Case Mode.eUpdate
                     lnReturnCode = SECURITY_Update_Profile(lzProfile, Nothing, lzErrorInfo)
             End Select
-            If lnReturnCode > CimeraCallBackStatus.Information Then
+            If lnReturnCode > RC_OK Then
                 Form_ErrorDisplay.Display(lzErrorInfo)
             End If
             ' The form stays open on failure so the user can correct and resubmit.
-            If lnReturnCode > CimeraCallBackStatus.Warning Then
+            If lnReturnCode > RC_WARNING Then
                 Exit Sub
             End If
 

@@ -57,11 +57,11 @@ Public Class Form_SecurityProfiles
         Dim rzProfiles As ResourceAccessProfileCollection = Nothing
 
         intStatus = CimeraGlobal.gzSession.GetSecurityProfiles(rzProfiles, rzError)
-        ' A status above STATUS_SUCCESS_NO_DATA shows the error, but the list is still loaded
-        ' unless the status is also above STATUS_SUCCESS_WITH_INFO.
-        If intStatus > STATUS_SUCCESS_NO_DATA Then
+        ' A status above RC_OK shows the error, but the list is still loaded
+        ' unless the status is also above RC_WARNING.
+        If intStatus > RC_OK Then
             Form_ErrorDisplay.Display(rzError)
-            If intStatus > STATUS_SUCCESS_WITH_INFO Then
+            If intStatus > RC_WARNING Then
                 Exit Sub
             End If
         End If

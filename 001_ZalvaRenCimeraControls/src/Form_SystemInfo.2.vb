@@ -205,7 +205,7 @@ Partial Public Class Form_SystemInfo
                 ' error.
                 txtReportingConnString.Text = .ReportingDb.ConnectionString
                 chkReportingUnicode.Checked = .ReportingDb.Unicode
-                txtReportingQueryUser.Text = .ReportingDb.DBQueryUserid
+                txtReportingQueryUser.Text = .ReportingDb.QueryUserid
                 txtReportingServerStatus.Text = rzSystemInfo.ReportingServerStatus.ToString()
                 txtReportingManagerStatus.Text = rzSystemInfo.ReportingManagerStatus.ToString()
                 If rzSystemInfo.ReportingManagerStatus <> CimeraServiceStatus.RUNNING Then

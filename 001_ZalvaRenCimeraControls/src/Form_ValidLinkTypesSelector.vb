@@ -170,10 +170,10 @@ Public Class Form_ValidLinkTypesSelector
   End Sub
 
   Private Sub AddTypeNodes(ByVal rItemType As ItemType)
-    ' Only Category None types get status children. Other categories are shown in italics with
+    ' Only Creatable types get status children. Other categories are shown in italics with
     ' their descendant names and have no state choices, and neither does the [Stem] node of a
     ' versionable type.
-    If (rItemType.Category = Common.ItemType.CategoryType.None) Then
+    If (rItemType.Category = Common.ItemType.CategoryType.Creatable) Then
       If rItemType.IsVersionable Then
 
         Dim TypeNode1 As New TypeNode
