@@ -210,13 +210,13 @@ Public Class Form_DataLoader
                         Case Else
                             Dim nField As FieldDef
                             nField = nFields(nDisplayItem.ObjectID)
-                            ' Attachment and history fields get no column. Every other field
+                            ' History and item reference fields get no column. Every other field
                             ' gets one entry in each of the three header rows, so the rows stay
                             ' aligned.
                             Select Case nField.Type
-                                Case FieldDef.FieldType.FileAttachments
-                                    'Do Nothing
                                 Case FieldDef.FieldType.History
+                                    'Do Nothing
+                                Case FieldDef.FieldType.CIObject
                                     'Do Nothing
                                 Case Else
                                     nLine1.Add(nSection.Name)

@@ -105,11 +105,11 @@ Public Class Form_FullTextQuery
 
             Select Case rstrKeyword.ToUpper
                 Case "TYPE"
-                    Return "O$CITYPE:" & ResolveFieldValue(KeywordItemType, rstrValue)
+                    Return "O$CITYPE:" & ResolveFieldValue(FieldDef.FieldType.ItemTypeReference, rstrValue)
                 Case "BUCKET"
-                    Return "O$CIBUCKET:" & ResolveFieldValue(KeywordBucket, rstrValue)
+                    Return "O$CIBUCKET:" & ResolveFieldValue(FieldDef.FieldType.BucketReference, rstrValue)
                 Case "STATUS"
-                    Return "O$CISTATUS:" & ResolveFieldValue(KeywordStatus, rstrValue)
+                    Return "O$CISTATUS:" & ResolveFieldValue(FieldDef.FieldType.StatusReference, rstrValue)
                 Case Else
                     lzFieldDef = Nothing
                     If mzType Is Nothing Then
@@ -184,11 +184,6 @@ Public Class Form_FullTextQuery
             Return lsbResult.ToString
         End Function
 
-        ' The TYPE, BUCKET and STATUS keywords have no field type of their own: values outside FieldDef.FieldType.
-        Private Const KeywordItemType As FieldDef.FieldType = CType(-1, FieldDef.FieldType)
-        Private Const KeywordBucket As FieldDef.FieldType = CType(-2, FieldDef.FieldType)
-        Private Const KeywordStatus As FieldDef.FieldType = CType(-3, FieldDef.FieldType)
-
         Private Function ResolveFieldValue(ByVal reFieldType As FieldDef.FieldType,
                                            ByVal rstrValue As String) As String
             Dim lzGroup As Group
@@ -208,8 +203,7 @@ Public Class Form_FullTextQuery
                     Else
                         Throw New KeywordParseException("No User matching name or userid '" & rstrValue & "' found.")
                     End If
-                Case FieldDef.FieldType.LinkTypeUser,
-                     FieldDef.FieldType.LinkTypeGroup
+                Case FieldDef.FieldType.LinkTypeUser
                     lzGroup = FindMatchingGroup(rstrValue)
                     If Not lzGroup Is Nothing Then
                         Return "GRP\:" & lzGroup.ObjectID.Substring(4)
@@ -221,14 +215,14 @@ Public Class Form_FullTextQuery
                             Throw New KeywordParseException("No Group or User matching name or userid '" & rstrValue & "' found.")
                         End If
                     End If
-                Case KeywordBucket
+                Case FieldDef.FieldType.BucketReference
                     Dim lzBucket As Bucket = FindMatchingBucket(rstrValue)
                     If Not lzBucket Is Nothing Then
                         Return "BKT\:" & lzBucket.ObjectID.Substring(4)
                     Else
                         Throw New KeywordParseException("No Bucket matching name '" & rstrValue & "' found.")
                     End If
-                Case KeywordStatus
+                Case FieldDef.FieldType.StatusReference
                     Dim lzStatus As Status = FindMatchingStatus(rstrValue)
                     If Not lzStatus Is Nothing Then
                         Return "STA\:" & lzStatus.ObjectID.Substring(4)
@@ -239,7 +233,7 @@ Public Class Form_FullTextQuery
                             Throw New KeywordParseException("No Status matching name '" & rstrValue & "' found or is not applicable to the specified Item Type")
                         End If
                     End If
-                Case KeywordItemType
+                Case FieldDef.FieldType.ItemTypeReference
                     If Not mzType Is Nothing Then
                         Throw New KeywordParseException("You may only specify one Item Type in a query string.")
                     End If

@@ -841,8 +841,8 @@ Public Class Form_Query
             strHTML.Append("<td class=ColumnHeader>Format</td><td class=ColumnHeader>Description</td>")
             Dim zFieldKVPList As New StringCollection
             For Each zFieldDef As FieldDef In itmType.CIFields
-                ' The item ID field is not listed.
-                If zFieldDef.ID <> CIObject.FLD_OBJID Then
+                ' Summary fields are not listed.
+                If zFieldDef.Type <> FieldDef.FieldType.Summary Then
                     zFieldKVPList.Add(GetFieldHTML(zFieldDef, itmType.CIDisplayItems, itmType.CISections))
                 End If
             Next
@@ -886,9 +886,9 @@ Public Class Form_Query
                 strHTML.Append("<td class=ColumnHeader>Format</td><td class=ColumnHeader>Description</td>")
                 zFieldKVPList.Clear()
                 For Each zFieldDef As FieldDef In itmType.CIVFields
-                    ' The version's item ID field is skipped, except FLD:A$CIVCIID, which is always
+                    ' Version summary fields are skipped, except FLD:A$CIVCIID, which is always
                     ' listed.
-                    If zFieldDef.ID = "FLD:A$CIVCIID" OrElse zFieldDef.ID <> CIObject.FLD_OBJID Then
+                    If zFieldDef.ID = "FLD:A$CIVCIID" OrElse zFieldDef.Type <> FieldDef.FieldType.Summary Then
                         zFieldKVPList.Add(GetFieldHTML(zFieldDef, itmType.CIVDisplayItems, itmType.CIVSections))
                     End If
                 Next
@@ -1018,13 +1018,13 @@ Public Class Form_Query
     ''' <summary>
     ''' Returns one table row keyed "section/label/field name" for sorting. Example: section
     ''' "Network", label "IP", field "CIIP" gives "Network/IP/CIIP". Fields not on the form get
-    ''' "//CIIP". Attachment and history fields get no link, so they cannot be inserted by clicking. The
+    ''' "//CIIP". Multi-line text and history fields get no link, so they cannot be inserted by clicking. The
     ''' first matching display item wins, and an unknown section shows as "General".
     ''' </summary>
     Private Function GetFieldHTML(ByVal rzFieldDef As FieldDef, ByVal rzDisplayItems As FormDisplayItemCollection, ByVal rzSections As FormSectionCollection) As Common.KeyValuePair
         Dim strHTML As New Text.StringBuilder
         strHTML.Append("<tr>")
-        If rzFieldDef.Format = FieldDef.FieldFormat.aAttachments OrElse rzFieldDef.Format = FieldDef.FieldFormat.hHistory Then
+        If rzFieldDef.Format = FieldDef.FieldFormat.MultiLineText OrElse rzFieldDef.Format = FieldDef.FieldFormat.hHistory Then
             strHTML.Append("<td class=FieldName title='Internal id: " & rzFieldDef.ID & "'>" & rzFieldDef.Name & "</td>")
         Else
             strHTML.Append("<td class=FieldName title='Internal id: " & rzFieldDef.ID & "'><a href=""DATA:FIELD|" & rzFieldDef.Name & """>" & rzFieldDef.Name & "</a></td>")
@@ -1071,7 +1071,7 @@ Public Class Form_Query
                     If Not CStr(rzFieldDef.RangeLow).StartsWith("00") Then
                         strRange = CStr(rzFieldDef.RangeLow)
                     End If
-                Case FieldDef.FieldType.StandardSelectionList, FieldDef.FieldType.BooleanOR
+                Case FieldDef.FieldType.StandardSelectionList, FieldDef.FieldType.UserSelectionList
                     For Each strRangeValue As String In rzFieldDef.GetRangeSelectionList
                         strRange &= "<a href=""DATA:VALUE|" & strRangeValue & """>" & strRangeValue & "</a>" & ","
                     Next

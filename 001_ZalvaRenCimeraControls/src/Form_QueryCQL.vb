@@ -662,8 +662,10 @@ Public Class Form_QueryCQL
         For Each lzFieldDef As FieldDef In lzItemType.CIFields
 
             ' PATCH R4-2 the Item ID field is internal only - do not show it to the user
-            If lzFieldDef.ID <> CIObject.FLD_OBJID Then
+            If lzFieldDef.Type <> FieldDef.FieldType.IDType AndAlso _
+               lzFieldDef.Type <> FieldDef.FieldType.LastModifiedBy Then
 
+                ' Fields of type LastModifiedBy are left out along with ID fields.
                 lzFieldHTML.Add(GetFieldHTML(lzFieldDef, lzItemType.CIDisplayItems, lzItemType.CISections))
 
             End If
@@ -729,8 +731,8 @@ Public Class Form_QueryCQL
 
             For Each lzFieldDef As FieldDef In lzItemType.CIVFields
 
-                ' In version fields, the item ID field is hidden; FLD:A$CIVCIID is shown.
-                If lzFieldDef.ID = "FLD:A$CIVCIID" OrElse lzFieldDef.ID <> CIObject.FLD_OBJID Then
+                ' In version fields, ID-type fields are hidden except FLD:A$CIVCIID.
+                If lzFieldDef.ID = "FLD:A$CIVCIID" OrElse lzFieldDef.Type <> FieldDef.FieldType.IDType Then
 
                     lzFieldHTML.Add(GetFieldHTML(lzFieldDef, lzItemType.CIVDisplayItems, lzItemType.CIVSections))
 
@@ -1017,7 +1019,7 @@ Public Class Form_QueryCQL
 
                     End If
 
-                Case Common.FieldDef.FieldType.StandardSelectionList, Common.FieldDef.FieldType.BooleanOR
+                Case Common.FieldDef.FieldType.StandardSelectionList, Common.FieldDef.FieldType.UserSelectionList
 
                     For Each lstrRangeVal As String In rzFieldDef.GetRangeSelectionList
 
