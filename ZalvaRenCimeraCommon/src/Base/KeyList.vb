@@ -56,17 +56,6 @@ Public Class KeyList
         Return Strings.Compare(Me, rzNew)
     End Function
 
-    ''' <summary>
-    ''' Each key wrapped in rstrQuote and joined by rstrDelimiter, as in 'A','B'.
-    ''' </summary>
-    Public Overloads Function ToString(ByVal rstrQuote As String, ByVal rstrDelimiter As String) As String
-        Dim lzSB As New Text.StringBuilder
-        For Each lstrKey As String In Me
-            If lzSB.Length > 0 Then lzSB.Append(rstrDelimiter)
-            lzSB.Append(rstrQuote).Append(lstrKey).Append(rstrQuote)
-        Next
-        Return lzSB.ToString
-    End Function
 #End Region
 
 End Class

@@ -35,6 +35,36 @@ Public Class Strings
             MyBase.Add(rzSO.GetString(i))
         Next
     End Sub
+
+    ''' <summary>
+    ''' Splits at any of the delimiters; rblnTrim trims each value, rblnSkipEmpty leaves out the
+    ''' values that are then empty.
+    ''' </summary>
+    Public Sub New(ByVal rstrValues As String, ByVal rachrDelimiters As Char(), ByVal rblnTrim As Boolean, ByVal rblnSkipEmpty As Boolean)
+        AddSplit(If(rstrValues, "").Split(rachrDelimiters), rblnTrim, rblnSkipEmpty)
+    End Sub
+
+    Public Sub New(ByVal rstrValues As String, ByVal rstrDelimiter As String, ByVal rblnTrim As Boolean, ByVal rblnSkipEmpty As Boolean)
+        AddSplit(If(rstrValues, "").Split({rstrDelimiter}, StringSplitOptions.None), rblnTrim, rblnSkipEmpty)
+    End Sub
+
+    ''' <summary>A trimmed list leaves out the empty values.</summary>
+    Public Sub New(ByVal rstrValues As String, ByVal rstrDelimiter As String, ByVal rblnTrim As Boolean)
+        Me.New(rstrValues, rstrDelimiter, rblnTrim, rblnTrim)
+    End Sub
+
+    Public Sub New(ByVal rstrValues As String, ByVal rblnTrim As Boolean)
+        Me.New(rstrValues, ",", rblnTrim, rblnTrim)
+    End Sub
+
+    Private Sub AddSplit(ByVal rastrValues As String(), ByVal rblnTrim As Boolean, ByVal rblnSkipEmpty As Boolean)
+        If rastrValues.Length = 1 AndAlso rastrValues(0) = "" Then Exit Sub
+        For Each lstrValue As String In rastrValues
+            If rblnTrim Then lstrValue = lstrValue.Trim
+            If rblnSkipEmpty AndAlso lstrValue = "" Then Continue For
+            MyBase.Add(lstrValue)
+        Next
+    End Sub
 #End Region
 
 #Region " Methods "
@@ -45,6 +75,30 @@ Public Class Strings
     Public Sub AddIfNotPresent(ByVal rstrValue As String)
         If Not Contains(rstrValue) Then Add(rstrValue)
     End Sub
+
+    ''' <summary>True when the list holds any of the values.</summary>
+    Public Overloads Function Contains(ByVal rzValues As IEnumerable(Of String)) As Boolean
+        For Each lstrValue As String In rzValues
+            If Contains(lstrValue) Then Return True
+        Next
+        Return False
+    End Function
+
+    Public Overloads Sub Add(ByVal rzValues As IEnumerable(Of String))
+        AddRange(rzValues)
+    End Sub
+
+    Public Sub AddIfNotPresent(ByVal rzValues As IEnumerable(Of String))
+        For Each lstrValue As String In rzValues.ToList
+            AddIfNotPresent(lstrValue)
+        Next
+    End Sub
+
+    ''' <summary>Each value wrapped in rstrQuote and joined by rstrDelimiter, as in "A","B".</summary>
+    Public Overloads Function ToString(ByVal rstrQuote As String, ByVal rstrDelimiter As String) As String
+        Return String.Join(rstrDelimiter, Me.Select(Function(lstrValue As String) rstrQuote & lstrValue & rstrQuote))
+    End Function
+
 
     ''' <summary>
     ''' Splits rstrValues at rchrDelimiter and adds each part not yet in the list; empty parts

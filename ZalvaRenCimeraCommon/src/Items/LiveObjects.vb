@@ -51,6 +51,11 @@ Public Class LiveObjects
         mzList.Remove(lzLiveObject)
     End Sub
 
+    ''' <summary>Removes the listed objects that are held.</summary>
+    Public Sub Remove(ByVal rzObjectIDs As KeyList)
+        RemoveIfExists(rzObjectIDs)
+    End Sub
+
     Public Sub RemoveIfExists(ByVal rzObjectIDs As IEnumerable(Of String))
         For Each lstrID As String In rzObjectIDs
             If Exists(lstrID) Then Remove(lstrID)

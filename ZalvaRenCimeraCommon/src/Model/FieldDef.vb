@@ -575,6 +575,16 @@ Public Class FieldDefCollection
         ReadMembers(rzSO)
     End Sub
 
+    ''' <summary>The fields of both collections, the first one's first; an ID held by both is taken once.</summary>
+    Public Sub New(ByVal rzFields1 As FieldDefCollection, ByVal rzFields2 As FieldDefCollection)
+        For Each lzFields As FieldDefCollection In {rzFields1, rzFields2}
+            If lzFields Is Nothing Then Continue For
+            For Each lzField As FieldDef In lzFields
+                If Not Exists(lzField.ID) Then Add(lzField)
+            Next
+        Next
+    End Sub
+
     Protected Overrides Function KeyOf(ByVal rzItem As FieldDef) As String
         Return rzItem.ID
     End Function

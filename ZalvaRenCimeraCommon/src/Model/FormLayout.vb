@@ -201,6 +201,15 @@ Public Class FormSection
         End Set
     End Property
 
+    ''' <summary>A section inherits with "#I"; with no expression it is not hidden.</summary>
+    Public ReadOnly Property HideFromDisplayItem() As FormDisplayItem.InheritableBoolean
+        Get
+            If mstrHideFromDisplayItemExpressionString = FieldRule.INHERIT Then Return FormDisplayItem.InheritableBoolean.Inherit
+            If mstrHideFromDisplayItemExpressionString = "" Then Return FormDisplayItem.InheritableBoolean.No
+            Return FormDisplayItem.InheritableBooleanFromHideExpression(mstrHideFromDisplayItemExpressionString)
+        End Get
+    End Property
+
     Public Property Comments() As String
         Get
             Return mstrComments
@@ -345,7 +354,6 @@ Public Class FormDisplayItem
         Inherit = -1
         No = 0
         Yes = 1
-        I_Parent = Inherit : notSet = Inherit : I_No = No
     End Enum
 
     Public Enum InheritableHorizontalAlignment
@@ -417,6 +425,42 @@ Public Class FormDisplayItem
         mstrControlFormat = If(rstrControlFormat, "")
         mstrComments = If(rstrComments, "")
     End Sub
+
+    ''' <summary>
+    ''' As above with "hide from display item" given as yes/no/inherit, as the display item form
+    ''' offers it: Yes hides always, No never, Inherit leaves it to the parent.
+    ''' </summary>
+    Public Sub New(ByVal rstrSectionID As String, ByVal rstrObjectID As String, ByVal rintControlHeight As Int32,
+                   ByVal rintControlWidth As Int32, ByVal rstrLabelText As String, ByVal rstrDisplayItemLabelText As String,
+                   ByVal rstrHelpText As String, ByVal rePreferredPosition As PreferredPositionEnum,
+                   ByVal rePositionNegotiation As PositionNegotiationEnum, ByVal reDisplayOnNewLine As InheritableBoolean,
+                   ByVal reLabelAlignment As InheritableHorizontalAlignment, ByVal rintPixelsBeforeLabel As Int32,
+                   ByVal rintPixelsBeforeControl As Int32, ByVal rintLabelWidth As Int32, ByVal rintLabelHeightLines As Int32,
+                   ByVal reHideFromLists As InheritableBoolean, ByVal reHideFromDisplayItem As InheritableBoolean,
+                   ByVal rstrControlFormat As String, ByVal rstrComments As String)
+        Me.New(rstrSectionID, rstrObjectID, rintControlHeight, rintControlWidth, rstrLabelText, rstrDisplayItemLabelText, rstrHelpText,
+               rePreferredPosition, rePositionNegotiation, reDisplayOnNewLine, reLabelAlignment, rintPixelsBeforeLabel,
+               rintPixelsBeforeControl, rintLabelWidth, rintLabelHeightLines, reHideFromLists,
+               HideExpressionFromInheritableBoolean(reHideFromDisplayItem), rstrControlFormat, rstrComments)
+    End Sub
+
+    Public Const HIDE_ALWAYS As String = "'TRUE'"
+    Public Const HIDE_NEVER As String = "'FALSE'"
+
+    Public Shared Function HideExpressionFromInheritableBoolean(ByVal reHide As InheritableBoolean) As String
+        Select Case reHide
+            Case InheritableBoolean.Yes : Return HIDE_ALWAYS
+            Case InheritableBoolean.No : Return HIDE_NEVER
+        End Select
+        Return ""
+    End Function
+
+    ''' <summary>An empty expression inherits, 'FALSE' never hides; any other expression (may) hide.</summary>
+    Public Shared Function InheritableBooleanFromHideExpression(ByVal rstrExpression As String) As InheritableBoolean
+        If String.IsNullOrEmpty(rstrExpression) Then Return InheritableBoolean.Inherit
+        If String.Equals(rstrExpression, HIDE_NEVER, StringComparison.OrdinalIgnoreCase) Then Return InheritableBoolean.No
+        Return InheritableBoolean.Yes
+    End Function
 
     ''' <summary>
     ''' The display item a child sees: each setting of the child override, or the parent's where
@@ -628,9 +672,9 @@ Public Class FormDisplayItem
         End Set
     End Property
 
-    Public ReadOnly Property HideFromDisplayItem() As Boolean
+    Public ReadOnly Property HideFromDisplayItem() As InheritableBoolean
         Get
-            Return mstrHideFromDisplayItemExpressionString <> ""
+            Return InheritableBooleanFromHideExpression(mstrHideFromDisplayItemExpressionString)
         End Get
     End Property
 

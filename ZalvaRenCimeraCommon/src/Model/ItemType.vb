@@ -651,8 +651,13 @@ Public Class ItemType
     End Function
 
     Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
+        Return IsNameUnique(mstrName, mstrObjectID, rzCache)
+    End Function
+
+    ''' <summary>True when no other held itemtype (another ID) has the name.</summary>
+    Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
         For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
-            If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
+            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
         Next
         Return True
     End Function
@@ -743,6 +748,15 @@ Public Class ItemTypeCollection
         Dim lzNames As New KeyList
         For Each lzType As ItemType In mzList
             lzNames.Add(lzType.Name)
+        Next
+        Return lzNames
+    End Function
+
+    ''' <summary>The names of the listed types held here (unknown IDs are passed over).</summary>
+    Public Function GetNames(ByVal rzObjectIDs As KeyList) As KeyList
+        Dim lzNames As New KeyList
+        For Each lstrID As String In rzObjectIDs
+            If Exists(lstrID) Then lzNames.Add(Me.Item(lstrID).Name)
         Next
         Return lzNames
     End Function

@@ -180,6 +180,15 @@ Public Class ItemTypes
         Return lzResult
     End Function
 
+    ''' <summary>The types and every type that inherits from one of them.</summary>
+    Public Function GetDescendents(ByVal rzObjectIDs As KeyList) As KeyList
+        Dim lzResult As New KeyList
+        For Each lstrID As String In rzObjectIDs
+            lzResult.AddIfNotPresent(GetDescendents(lstrID))
+        Next
+        Return lzResult
+    End Function
+
     Public Function GetDescendentsExclusive(ByVal rstrObjectID As String) As KeyList
         Dim lzResult As KeyList = GetDescendents(rstrObjectID)
         lzResult.Remove(rstrObjectID)

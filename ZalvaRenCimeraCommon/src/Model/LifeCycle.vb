@@ -322,8 +322,13 @@ Public Class LifeCycle
     End Function
 
     Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
+        Return IsNameUnique(mstrName, mstrObjectID, rzCache)
+    End Function
+
+    ''' <summary>True when no other held lifecycle (another ID) has the name.</summary>
+    Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
         For Each lzOther As LifeCycle In rzCache.LifeCycles
-            If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
+            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
         Next
         Return True
     End Function

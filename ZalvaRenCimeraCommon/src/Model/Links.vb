@@ -103,8 +103,6 @@ Public Class Link
         ParentChild = 0
         PeerPeer = 1
         Revision = 2
-        Primary = ParentChild : enCommunicationsLink = ParentChild
-        Peer = PeerPeer : MutuallyExclusive = PeerPeer : enSecureLink = PeerPeer
     End Enum
 
     Private mstrForwardText As String
@@ -203,8 +201,13 @@ Public Class Link
     End Property
 
     Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
+        Return IsNameUnique(mstrName, mstrObjectID, rzCache)
+    End Function
+
+    ''' <summary>True when no other held link (another ID) has the name.</summary>
+    Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
         For Each lzOther As Link In rzCache.Links
-            If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
+            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
         Next
         Return True
     End Function
@@ -606,7 +609,6 @@ Public Class ValidLink
         SelfField = 2
         InterType = 3
         MutuallyExclusive = 4
-        ParentChild = Owner : OneToN_OnePart1 = Owner : FileToFile = SelfField : Unit = SelfField
     End Enum
 
     Private mstrLinkObjectID As String

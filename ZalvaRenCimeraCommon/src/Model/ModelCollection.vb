@@ -105,6 +105,12 @@ Public MustInherit Class ModelCollection(Of T)
         If Exists(rstrKey) Then Remove(rstrKey)
     End Sub
 
+    Public Sub RemoveIfExists(ByVal rzKeys As KeyList)
+        For Each lstrKey As String In rzKeys
+            RemoveIfExists(lstrKey)
+        Next
+    End Sub
+
     Public Sub RemoveAll()
         mzList.Clear()
         mzIndex.Clear()

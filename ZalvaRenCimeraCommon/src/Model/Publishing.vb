@@ -208,8 +208,6 @@ Public Class QuerySymbolic
         Text = 0
         Item = 1
         ItemVersion = 2
-        tSelect = Item : CIFieldValue = Item
-        tSelectVersion = ItemVersion : CIFields = ItemVersion
     End Enum
 
     Private mstrName As String

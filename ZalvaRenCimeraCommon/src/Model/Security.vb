@@ -9,8 +9,6 @@ Public Enum ge_AccessLevel
     eUpdate = 4
     eCreate = 5
     eDelete = 6
-    View = eRead : access_level_view_only = eRead
-    eGeneralAccess = eUpdate : access_level_create_update_and_delete = eDelete
 End Enum
 
 ''' <summary>A person who may log on (USR:...).</summary>
@@ -24,7 +22,6 @@ Public Class User
         [ReadOnly] = 1
         Normal = 2
         FullAccess = 3
-        ReadWrite = Normal
     End Enum
 
     Private mstrUserid As String
