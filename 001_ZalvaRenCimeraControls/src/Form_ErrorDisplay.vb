@@ -79,7 +79,7 @@ Partial Public Class Form_ErrorDisplay
 			Message.Appearance.BackColor = Color.White
 			Message.Appearance.ImageVAlign = Infragistics.Win.VAlign.Top
 			Message.Appearance.TextVAlign = Infragistics.Win.VAlign.Middle
-			Message.Padding = New System.Drawing.Size(0, 3)
+			Message.Padding = New System.Windows.Forms.Padding(0, 3, 0, 3)
 			Message.Text = zInnerError.MessageText
 			Message.AutoSize = True
 			Select Case zInnerError.RC

@@ -80,7 +80,7 @@ Partial Class Form_GridHideColumns
         Me.UltraLabel7.Dock = System.Windows.Forms.DockStyle.Top
         Me.UltraLabel7.Location = New System.Drawing.Point(0, 0)
         Me.UltraLabel7.Name = "UltraLabel7"
-        Me.UltraLabel7.Padding = New System.Drawing.Size(10, 10)
+        Me.UltraLabel7.Padding = New System.Windows.Forms.Padding(10, 10, 10, 10)
         Me.UltraLabel7.Size = New System.Drawing.Size(296, 37)
         Me.UltraLabel7.TabIndex = 0
         Me.UltraLabel7.Text = "Select the columns to view"

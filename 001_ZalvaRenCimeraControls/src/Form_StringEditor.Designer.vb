@@ -68,7 +68,7 @@ Partial Class Form_StringEditor
         Me.lblTitle.Font = New System.Drawing.Font("Segoe UI", 12.0!)
         Me.lblTitle.Location = New System.Drawing.Point(0, 24)
         Me.lblTitle.Name = "lblTitle"
-        Me.lblTitle.Padding = New System.Drawing.Size(5, 0)
+        Me.lblTitle.Padding = New System.Windows.Forms.Padding(5, 0, 5, 0)
         Me.lblTitle.Size = New System.Drawing.Size(584, 23)
         Me.lblTitle.TabIndex = 14
         Me.lblTitle.Text = "Property: "

@@ -151,7 +151,7 @@ Partial Class Form_ValidLinkTypesSelector
         Me.lblInstructions.Dock = System.Windows.Forms.DockStyle.Top
         Me.lblInstructions.Location = New System.Drawing.Point(0, 0)
         Me.lblInstructions.Name = "lblInstructions"
-        Me.lblInstructions.Padding = New System.Drawing.Size(10, 0)
+        Me.lblInstructions.Padding = New System.Windows.Forms.Padding(10, 0, 10, 0)
         Me.lblInstructions.Size = New System.Drawing.Size(384, 44)
         Me.lblInstructions.TabIndex = 7
         Me.lblInstructions.Text = "lblInstructions"

@@ -11,7 +11,6 @@ Namespace Win.Misc
         Private meBorderStyle As UIElementBorderStyle
         Private mblnWrapText As Boolean = True
         Private mzInnerBorderPadding As Size
-        Private mzPadding As Size
 
         Public Property Appearance As Appearance
             Get
@@ -35,8 +34,7 @@ Namespace Win.Misc
             ImageAlign = ToContentAlignment(mzAppearance.ImageHAlign, mzAppearance.ImageVAlign, ContentAlignment.MiddleLeft)
             TextAlign = ToContentAlignment(mzAppearance.TextHAlign, mzAppearance.TextVAlign, ContentAlignment.TopLeft)
             Dim liIndent As Integer = If(MyBase.Image IsNot Nothing AndAlso mzAppearance.ImageHAlign <> HAlign.Right, MyBase.Image.Width + 2, 0)
-            Dim liWidth As Integer = mzInnerBorderPadding.Width + mzPadding.Width, liHeight As Integer = mzInnerBorderPadding.Height + mzPadding.Height
-            MyBase.Padding = New Padding(liWidth + liIndent, liHeight, liWidth, liHeight)
+            Padding = New Padding(mzInnerBorderPadding.Width + liIndent, mzInnerBorderPadding.Height, mzInnerBorderPadding.Width, mzInnerBorderPadding.Height)
         End Sub
 
         Public Property BackColorInternal As Color
@@ -56,17 +54,6 @@ Namespace Win.Misc
                 mblnWrapText = value
                 AutoEllipsis = Not value
                 Invalidate()
-            End Set
-        End Property
-
-        ''' <summary>Space between the border and the text, the same on the left and right and on the top and bottom.</summary>
-        Public Shadows Property Padding As Size
-            Get
-                Return mzPadding
-            End Get
-            Set(ByVal value As Size)
-                mzPadding = value
-                If mzAppearance Is Nothing Then MyBase.Padding = New Padding(value.Width, value.Height, value.Width, value.Height) Else ApplyAppearance()
             End Set
         End Property
 
@@ -133,7 +120,7 @@ Namespace Win.Misc
                 Case ContentAlignment.MiddleLeft, ContentAlignment.MiddleCenter, ContentAlignment.MiddleRight : leFlags = leFlags Or TextFormatFlags.VerticalCenter
                 Case ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight : leFlags = leFlags Or TextFormatFlags.Bottom
             End Select
-            Dim lzText As New Rectangle(MyBase.Padding.Left, MyBase.Padding.Top, ClientSize.Width - MyBase.Padding.Horizontal, ClientSize.Height - MyBase.Padding.Vertical)
+            Dim lzText As New Rectangle(Padding.Left, Padding.Top, ClientSize.Width - Padding.Horizontal, ClientSize.Height - Padding.Vertical)
             TextRenderer.DrawText(e.Graphics, Text, Font, lzText, If(Enabled, ForeColor, SystemColors.GrayText), leFlags)
         End Sub
     End Class
