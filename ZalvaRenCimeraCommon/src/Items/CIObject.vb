@@ -218,6 +218,23 @@ Public MustInherit Class CIObject
         Return Fields.GetValue(If(ObjType = CIObjectType.Version, FLD_VERSIONNAME, FLD_NAME))
     End Function
 
+    ''' <summary>The kinds of object a value of CIObjectType takes, as the lists show them.</summary>
+    Public Overloads Shared Function ToString(ByVal reObjType As CIObjectType) As String
+        Select Case reObjType
+            Case CIObjectType.None : Return "Any"
+            Case CIObjectType.NonVersionable : Return "Item"
+            Case CIObjectType.Stem : Return "Item (versioned)"
+            Case CIObjectType.Version : Return "Version"
+            Case CIObjectType.StemAndVersion : Return "Item and Versions"
+            Case CIObjectType.All : Return "All"
+        End Select
+        Dim lzParts As New List(Of String)
+        If (reObjType And CIObjectType.NonVersionable) <> 0 Then lzParts.Add("Item")
+        If (reObjType And CIObjectType.Stem) <> 0 Then lzParts.Add("Item (versioned)")
+        If (reObjType And CIObjectType.Version) <> 0 Then lzParts.Add("Version")
+        Return String.Join(" or ", lzParts)
+    End Function
+
     Public Function ToObjectSpec() As ObjectSpec
         Return New ObjectSpec(ObjectID, CIType, ObjType, CIStatus, ToString)
     End Function

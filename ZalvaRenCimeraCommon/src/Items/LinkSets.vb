@@ -294,4 +294,11 @@ Public Class LinkSetCollection
         Return lzSO
     End Function
 
+
+    ''' <summary>The target IDs of the link set for the key; empty when the item has none.</summary>
+    Public Function GetLinkTargets(ByVal rzValidLinkKey As Object) As KeyList
+        If Not Exists(rzValidLinkKey) Then Return New KeyList
+        Return Me.Item(rzValidLinkKey).GetTargetIds
+    End Function
+
 End Class

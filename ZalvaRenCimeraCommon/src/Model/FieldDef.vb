@@ -46,7 +46,7 @@ Public Class FieldDef
         GroupReference = Group : CIMERAGroup = Group : zcft_GROUP = Group
         ''' <summary>A user, chosen within a group.</summary>
         LinkTypeUser = 13
-        MultiUserReference = LinkTypeUser : CIMERAGroupUser = LinkTypeUser : zcft_GROUPUSER = LinkTypeUser
+        MultiUserReference = LinkTypeUser : CIMERAGroupUser = LinkTypeUser : zcft_GROUPUSER = LinkTypeUser : GROUPUSER = LinkTypeUser
         Name = LinkTypeUser : NameOrEmailAddress = LinkTypeUser : USERLIST = LinkTypeUser
         ''' <summary>A group, with a user of it optional.</summary>
         LinkTypeGroup = 14
@@ -616,6 +616,14 @@ Public Class FieldDefCollection
             lzClone.Add(lzField.Clone)
         Next
         Return lzClone
+    End Function
+
+
+    ''' <summary>The field from the local definitions, else from the inherited ones, or Nothing.</summary>
+    Public Shared Function GetFieldDef(ByVal rzLocal As FieldDefCollection, ByVal rzInherited As FieldDefCollection, ByVal rstrFieldID As String) As FieldDef
+        If rzLocal IsNot Nothing AndAlso rzLocal.Exists(rstrFieldID) Then Return rzLocal.Item(rstrFieldID)
+        If rzInherited IsNot Nothing AndAlso rzInherited.Exists(rstrFieldID) Then Return rzInherited.Item(rstrFieldID)
+        Return Nothing
     End Function
 
 End Class

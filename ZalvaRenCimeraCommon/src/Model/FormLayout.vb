@@ -339,6 +339,14 @@ Public Class FormSectionCollection
         Return lzClone
     End Function
 
+
+    ''' <summary>The section from the local ones, else from the inherited ones, or Nothing.</summary>
+    Public Shared Function GetFormSection(ByVal rzLocal As FormSectionCollection, ByVal rzInherited As FormSectionCollection, ByVal rstrID As String) As FormSection
+        If rzLocal IsNot Nothing AndAlso rzLocal.Exists(rstrID) Then Return rzLocal.Item(rstrID)
+        If rzInherited IsNot Nothing AndAlso rzInherited.Exists(rstrID) Then Return rzInherited.Item(rstrID)
+        Return Nothing
+    End Function
+
 End Class
 
 ''' <summary>
@@ -973,7 +981,7 @@ Public Class FormDisplayItemCollection
     End Function
 
     ''' <summary>The label of a field's display item, or the given name when the field is not shown.</summary>
-    Public Function GetFieldLabelText(ByVal rstrFieldID As String, ByVal rstrDefault As String) As String
+    Public Function GetFieldLabelText(ByVal rstrFieldID As String, Optional ByVal rstrDefault As String = "") As String
         Dim lzItem As FormDisplayItem = Me.Item(rstrFieldID)
         If lzItem Is Nothing OrElse lzItem.LabelText = "" Then Return rstrDefault
         Return lzItem.LabelText

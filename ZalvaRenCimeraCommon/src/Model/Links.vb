@@ -263,7 +263,12 @@ Public Class LinkCollection
     ''' items first, each merged with this link's override where it has one, then this link's own.
     ''' </summary>
     Public Function GetInheritedLink(ByVal rstrLinkObjectID As String) As Link
-        Dim lzLink As Link = Me.Item(rstrLinkObjectID)
+        Return GetInheritedLink(Me.Item(rstrLinkObjectID))
+    End Function
+
+    ''' <summary>As above for a link object, held or being edited.</summary>
+    Public Function GetInheritedLink(ByVal rzLink As Link) As Link
+        Dim lzLink As Link = rzLink
         If lzLink Is Nothing Then Return Nothing
         Dim lzBuilt As Link = CType(lzLink.Clone, Link)
         Dim lzRoot As Link = Me.Item(Link.ROOT_LINK)
@@ -668,10 +673,13 @@ Public Class ValidLink
         End Get
     End Property
 
-    Public ReadOnly Property Type() As LinkType
+    Public Property Type() As LinkType
         Get
             Return meType
         End Get
+        Set(ByVal value As LinkType)
+            meType = value
+        End Set
     End Property
 
     ''' <summary>Whether two items may be linked more than once by this valid link.</summary>

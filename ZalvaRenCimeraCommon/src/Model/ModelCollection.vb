@@ -79,6 +79,13 @@ Public MustInherit Class ModelCollection(Of T)
         Add(rzItem)
     End Sub
 
+    ''' <summary>Adds (or replaces) every member of the other collection.</summary>
+    Public Sub AddReplace(ByVal rzItems As ModelCollection(Of T))
+        For Each lzItem As T In rzItems.ToList
+            Add(lzItem)
+        Next
+    End Sub
+
     ''' <summary>Adds after the member with the given key, or at the end when that key is not held.</summary>
     Public Sub AddAfter(ByVal rzItem As T, ByVal rstrAfterKey As String)
         RemoveIfExists(KeyOf(rzItem))
@@ -109,6 +116,11 @@ Public MustInherit Class ModelCollection(Of T)
         For Each lstrKey As String In rzKeys
             RemoveIfExists(lstrKey)
         Next
+    End Sub
+
+    ''' <summary>Removes the held members with the keys.</summary>
+    Public Sub Remove(ByVal rzKeys As KeyList)
+        RemoveIfExists(rzKeys)
     End Sub
 
     Public Sub RemoveAll()

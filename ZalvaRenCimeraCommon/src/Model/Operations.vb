@@ -437,6 +437,7 @@ Public Enum ItemIntegrityCheckFlags
     None = 0
     ''' <summary>Items must have no fewer and no more links than their valid links allow.</summary>
     Links = 1
+    eCheckLinkItemLimits = Links
 End Enum
 
 ''' <summary>The integrity errors found on one item.</summary>

@@ -561,6 +561,7 @@ End Class
 ''' <summary>A query kept in the user's settings: CQL text, or a query-builder query when CIQuery is set.</summary>
 <Serializable()>
 Public Class NamedQuery
+    Inherits CimeraObject
     Implements ICimeraSerializable
 
     Private mstrObjectID As String
@@ -584,7 +585,7 @@ Public Class NamedQuery
         If Not rzSO.IsNull(3) Then mzCIQuery = New CIQuery(rzSO.GetSO(3))
     End Sub
 
-    Public ReadOnly Property ObjectID() As String
+    Public Overrides ReadOnly Property ObjectID() As String
         Get
             Return mstrObjectID
         End Get
