@@ -167,4 +167,37 @@ Public Class CommonModelTests
         Assert.Equal("PRO:2", lzProfile.ObjectID)
     End Sub
 
+    <Fact>
+    Public Sub ValidLinkTypesTextRoundTripsAndStrictRejectsUnknownNames()
+        Dim lzCache As CacheBase = NewCache()
+        Dim lzTypes As New ValidLinkTypes("B, X (LIVE; DEAD)", lzCache, True)
+        Assert.Equal(2, lzTypes.Count)
+        Assert.Equal(New KeyList("STA:LIVE,STA:DEAD"), lzTypes.GetTypeCriteria(CIObject.CIObjectType.NonVersionable, New KeyList("TYP:X")).ValidStatusList)
+        Assert.Equal("B, X (LIVE; DEAD)", lzTypes.ToString(lzCache))
+        Assert.Throws(Of FormatException)(Function() New ValidLinkTypes("B, Nowhere", lzCache, True))
+        Assert.Equal(1, New ValidLinkTypes("B, Nowhere", lzCache, False).Count)
+    End Sub
+
+    <Fact>
+    Public Sub ValidLinkKeysReachInheritedLinksOnlyWithAncestors()
+        Dim lzCache As CacheBase = NewCache()
+        Assert.Equal(New KeyList("VLK:1:F"), lzCache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes("TYP:C", ge_BasicObjectType.CIObject, lzCache, True))
+        Assert.Empty(lzCache.ValidLinks.GetAllValidLinksKeysReferencingItemTypes("TYP:C", ge_BasicObjectType.CIObject, lzCache, False))
+        Assert.Equal(New KeyList("VLK:1:B"), lzCache.ValidLinks.GetAllValidLinksKeysBetweenItemTypes("TYP:X", ge_BasicObjectType.CIObject, "TYP:C", ge_BasicObjectType.CIObject, lzCache))
+    End Sub
+
+    <Fact>
+    Public Sub DisplayItemHiddenAsYesNoInheritKeepsNoVisible()
+        Dim lzFields As New FieldDataCollection
+        Using lzEvaluator As New ExpressionEvaluator(Nothing, Nothing)
+            For Each leHide As FormDisplayItem.InheritableBoolean In {FormDisplayItem.InheritableBoolean.Yes, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.Inherit}
+                Dim lzFdi As New FormDisplayItem("TAB:MAIN", "FLD:SNAME", 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
+                                                 FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableHorizontalAlignment.Left, 0, 0, 0, 1,
+                                                 FormDisplayItem.InheritableBoolean.No, leHide, "", "")
+                Assert.Equal(leHide, lzFdi.HideFromDisplayItem)
+                Assert.Equal(leHide = FormDisplayItem.InheritableBoolean.Yes, lzFdi.IsHideFromForm(lzEvaluator, Nothing, lzFields))
+            Next
+        End Using
+    End Sub
+
 End Class

@@ -18,4 +18,11 @@ Public Class StringsListComparisonResults
         End Get
     End Property
 
+
+    Public ReadOnly Property DifferencesCount() As Int32
+        Get
+            Return mzAdditions.Count + mzDeletions.Count
+        End Get
+    End Property
+
 End Class

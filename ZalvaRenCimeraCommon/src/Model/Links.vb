@@ -437,6 +437,62 @@ Public Class ValidLinkTypes
         Return lzKeys
     End Function
 
+
+    ''' <summary>
+    ''' Reads the text form ToString(rzCache) writes: entries separated by commas, each an item
+    ''' type's name, " Version" after it for its versions, and the statuses' names in brackets
+    ''' separated by ";". With rblnStrict a name the cache does not hold throws a FormatException;
+    ''' otherwise that entry or status is passed over.
+    ''' </summary>
+    Public Sub New(ByVal rstrText As String, ByVal rzCache As CacheBase, ByVal rblnStrict As Boolean)
+        For Each lstrEntry As String In New Strings(rstrText, True)
+            Dim lstrStatuses As String = ""
+            Dim lintBracket As Int32 = lstrEntry.IndexOf("("c)
+            If lintBracket >= 0 Then
+                lstrStatuses = lstrEntry.Substring(lintBracket + 1).TrimEnd(")"c)
+                lstrEntry = lstrEntry.Substring(0, lintBracket).Trim
+            End If
+            Dim lzType As ItemType = rzCache.CITypes.RawItemTypes.FindByName(lstrEntry)
+            Dim leObjType As CIObject.CIObjectType = CIObject.CIObjectType.Version
+            If lzType Is Nothing AndAlso lstrEntry.EndsWith(" Version", StringComparison.OrdinalIgnoreCase) Then
+                lzType = rzCache.CITypes.RawItemTypes.FindByName(lstrEntry.Substring(0, lstrEntry.Length - 8).Trim)
+            ElseIf lzType IsNot Nothing Then
+                leObjType = If(lzType.IsVersionable, CIObject.CIObjectType.Stem, CIObject.CIObjectType.NonVersionable)
+            End If
+            If lzType Is Nothing Then
+                If rblnStrict Then Throw New FormatException("'" & lstrEntry & "' is not an item type.")
+                Continue For
+            End If
+            Dim lzStatusIDs As New KeyList
+            For Each lstrStatus As String In New Strings(lstrStatuses, ";", True)
+                Dim lzStatus As Status = Nothing
+                For Each lzCandidate As Status In rzCache.Statuses
+                    If String.Equals(lzCandidate.Name, lstrStatus, StringComparison.OrdinalIgnoreCase) Then lzStatus = lzCandidate : Exit For
+                Next
+                If lzStatus IsNot Nothing Then
+                    lzStatusIDs.AddIfNotPresent(lzStatus.ObjectID)
+                ElseIf rblnStrict Then
+                    Throw New FormatException("'" & lstrStatus & "' is not a status.")
+                End If
+            Next
+            Add(New ValidTypeCriteria(leObjType, lzType.ObjectID, lzStatusIDs))
+        Next
+    End Sub
+
+    ''' <summary>The criteria as names, in the form New(String, CacheBase, Boolean) reads.</summary>
+    Public Overloads Function ToString(ByVal rzCache As CacheBase) As String
+        Dim lzEntries As New List(Of String)
+        For Each lzCriteria As ValidTypeCriteria In mzList
+            Dim lstrEntry As String = rzCache.ToString(lzCriteria.CITypeID)
+            If lzCriteria.CIObjType = CIObject.CIObjectType.Version Then lstrEntry &= " Version"
+            If lzCriteria.ValidStatusList.Count > 0 Then
+                lstrEntry &= " (" & String.Join("; ", rzCache.Statuses.GetStatusNames(lzCriteria.ValidStatusList)) & ")"
+            End If
+            lzEntries.Add(lstrEntry)
+        Next
+        Return String.Join(", ", lzEntries)
+    End Function
+
 End Class
 
 ''' <summary>

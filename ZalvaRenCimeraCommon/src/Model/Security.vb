@@ -268,6 +268,30 @@ Public Class UserCollection
         Return Nothing
     End Function
 
+
+    ''' <summary>
+    ''' The users each value names, by object ID, userid or full name (case ignored); with
+    ''' rblnMatchPartialNames a value also matches the users whose full name holds it. Values that
+    ''' name no user are returned in NotMatched.
+    ''' </summary>
+    Public Function GetUsersFromUserNameOrIDs(ByVal rzValues As Strings, ByVal rblnMatchPartialNames As Boolean) As UserMatchResults
+        Dim lzResult As New UserMatchResults
+        For Each lstrValue As String In rzValues
+            Dim lblnFound As Boolean = False
+            For Each lzUser As User In mzList
+                If String.Equals(lzUser.ObjectID, lstrValue, StringComparison.OrdinalIgnoreCase) OrElse
+                   String.Equals(lzUser.Userid, lstrValue, StringComparison.OrdinalIgnoreCase) OrElse
+                   String.Equals(lzUser.FullName, lstrValue, StringComparison.OrdinalIgnoreCase) OrElse
+                   (rblnMatchPartialNames AndAlso lstrValue <> "" AndAlso lzUser.FullName.IndexOf(lstrValue, StringComparison.OrdinalIgnoreCase) >= 0) Then
+                    lzResult.Matched.Add(lzUser)
+                    lblnFound = True
+                End If
+            Next
+            If Not lblnFound Then lzResult.NotMatched.Add(lstrValue)
+        Next
+        Return lzResult
+    End Function
+
 End Class
 
 ''' <summary>A group of users (GRP:...). Workflow groups receive work; notifyees get its mail.</summary>
@@ -491,6 +515,23 @@ Public Class GroupMembershipCollection
         Return Exists(rstrGroupObjectID) AndAlso Me.Item(rstrGroupObjectID).Roles.Contains(rstrRoleObjectID)
     End Function
 
+
+    ''' <summary>Each group and role held, as a pair (group, role).</summary>
+    Public Function ToMemberRolePairs() As MemberRolePairCollection
+        Dim lzPairs As New MemberRolePairCollection
+        For Each lzMembership As GroupMembership In mzList
+            For Each lstrRoleID As String In lzMembership.Roles
+                lzPairs.Add(lzMembership.GroupObjectID, lstrRoleID)
+            Next
+        Next
+        Return lzPairs
+    End Function
+
+    ''' <summary>The group/role pairs the other memberships add and drop compared with these.</summary>
+    Public Function GetChanges(ByVal rzOther As GroupMembershipCollection) As StringsListComparisonResults
+        Return Strings.Compare(ToMemberRolePairs.KeyList, rzOther.ToMemberRolePairs.KeyList)
+    End Function
+
 End Class
 
 ''' <summary>What a user or group holds: its roles on groups.</summary>
@@ -594,6 +635,11 @@ Public Class MemberRolePairCollection
     Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As MemberRolePair
         Return New MemberRolePair(rzSO)
     End Function
+
+
+    Public Overloads Sub Add(ByVal rstrMemberID As String, ByVal rstrRoleID As String)
+        Add(New MemberRolePair(rstrMemberID, rstrRoleID))
+    End Sub
 
 End Class
 
@@ -761,4 +807,10 @@ Public Class ReadPermittedBucketsAndItemTypes
         info.AddValue("BASE", Me.SerializeObject.ToString, GetType(String))
     End Sub
 
+End Class
+
+''' <summary>What UserCollection.GetUsersFromUserNameOrIDs found: the users, and the values that named none.</summary>
+Public Class UserMatchResults
+    Public ReadOnly Matched As New UserCollection
+    Public ReadOnly NotMatched As New Strings
 End Class
