@@ -87,7 +87,16 @@ Public MustInherit Class LiveObject
             lstrValue = If(GetQueryValues(rstrFieldID).FirstOrDefault, "")
         End If
         If reFormat = Format.Raw Then Return lstrValue
+        Return FormatValue(lstrValue, rzCache, rzObjectSpecs, rstrFormat, rintMaxLength, rblnMultiLine)
+    End Function
 
+    ''' <summary>
+    ''' A stored value as lists show it: dates in local time (rstrFormat or the default), object IDs
+    ''' by name, one line unless rblnMultiLine, cut to rintMaxLength (0 = no limit).
+    ''' </summary>
+    Public Shared Function FormatValue(ByVal rstrValue As String, ByVal rzCache As CacheBase, ByVal rzObjectSpecs As ObjectSpecs,
+                                       ByVal rstrFormat As String, ByVal rintMaxLength As Integer, ByVal rblnMultiLine As Boolean) As String
+        Dim lstrValue As String = If(rstrValue, "")
         If mzStoredDate.IsMatch(lstrValue) Then
             Dim lzDate As New CimeraDateTime(If(lstrValue.Length = 10, lstrValue & " 00:00:00", lstrValue))
             Dim lstrDefault As String = If(lstrValue.Length = 10, "yyyy-MM-dd", "yyyy-MM-dd HH:mm")

@@ -471,6 +471,21 @@ Public Class FormDisplayItem
     End Function
 
     ''' <summary>
+    ''' A stored value of the field this item shows, as lists show it (LiveObject.FormatValue);
+    ''' a boolean takes the item's "[TrueText],[FalseText]" control format when it has one.
+    ''' </summary>
+    Public Function GetFormattedString(ByVal reType As FieldDef.FieldType, ByVal rstrValue As String, ByVal rstrFormat As String,
+                                       ByVal rzCache As CacheBase, ByVal rintMaxLength As Int32, ByVal rblnMultiLine As Boolean) As String
+        Dim lblnValue As Boolean
+        If reType = FieldDef.FieldType.Boolean AndAlso mstrControlFormat <> "" AndAlso Boolean.TryParse(rstrValue, lblnValue) Then
+            Dim lzTexts As New Strings(mstrControlFormat, {","c}, True, False)
+            Dim lintIndex As Int32 = If(lblnValue, 0, 1)
+            If lintIndex < lzTexts.Count AndAlso lzTexts(lintIndex) <> "" Then Return lzTexts(lintIndex)
+        End If
+        Return LiveObject.FormatValue(rstrValue, rzCache, Nothing, rstrFormat, rintMaxLength, rblnMultiLine)
+    End Function
+
+    ''' <summary>
     ''' The display item a child sees: each setting of the child override, or the parent's where
     ''' the child inherits (-1, "#I").
     ''' </summary>

@@ -348,7 +348,7 @@ Public Class UserQuery
     ''' <summary>The chart settings are held in their serialized text form.</summary>
     Public Sub New(ByVal rzPublishingOptions As PublishingOptions, ByVal reType As QueryType, ByVal rstrQueryString As String,
                    ByVal rstrChartConfig As String, ByVal rstrGridXmlConfig As String, ByVal reDefaultView As ViewType,
-                   ByVal rzSymbolics As QuerySymbolicCollection)
+                   Optional ByVal rzSymbolics As QuerySymbolicCollection = Nothing)
         MyBase.New("", rzPublishingOptions)
         meType = reType
         mstrQueryString = If(rstrQueryString, "")
