@@ -1,3 +1,4 @@
+Imports ZalvaRen.Cimera.Common
 Public Class ActionsListView
 
     Public Event ActionSelected(ByRef rzSelectedAction As Common.Action)

@@ -211,7 +211,7 @@ Public Class Form_admin_ImportMetadata
                         If CacheBase.IsItemType(zImportedCacheObject.ObjectID) Then
                             zCurrentCacheObject = CimeraGlobal.gzSession.Cache.CITypes.GetTypeDef(zImportedCacheObject.ObjectID).Clone
                         Else
-                            zCurrentCacheObject = CimeraGlobal.gzSession.Cache.GetCachedObject(zImportedCacheObject.ObjectID).CloneCacheObject
+                            zCurrentCacheObject = CimeraGlobal.gzSession.Cache.GetCachedObject(zImportedCacheObject.ObjectID).Clone
                         End If
                     End If
 

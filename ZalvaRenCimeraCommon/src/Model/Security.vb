@@ -185,6 +185,13 @@ Public Class User
         End Get
     End Property
 
+    ''' <summary>The maker's own staff: users whose company is ZalvaRen.</summary>
+    Public ReadOnly Property IsZalvaRen() As Boolean
+        Get
+            Return String.Equals(mstrCompany.Trim, "ZalvaRen", StringComparison.OrdinalIgnoreCase)
+        End Get
+    End Property
+
     ''' <summary>An administrator whose access level is full access may use the administration screens.</summary>
     Public ReadOnly Property IsAdminUser() As Boolean
         Get
