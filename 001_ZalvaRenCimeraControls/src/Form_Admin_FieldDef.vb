@@ -107,10 +107,17 @@ Partial Public Class Form_Admin_FieldDef
 
             Dim rzFieldType As FieldDef.FieldType
             Dim rstrFieldTypeDescription As String
-            For Each rzFieldType In [Enum].GetValues(GetType(FieldDef.FieldType))
-                ' Every type is offered. TrimStart strips every leading 'e' of the enum name.
-                rstrFieldTypeDescription = rzFieldType.ToString.TrimStart("e"c)
-                cboFieldType.Items.Add(rzFieldType, rstrFieldTypeDescription)
+            For Each rzFieldType In [Enum].GetValues(GetType(FieldDef.FieldType)).Cast(Of FieldDef.FieldType).Distinct
+                ' These four types are never offered in the combo, so a new FieldDef cannot be
+                ' created with them.
+                If rzFieldType <> FieldDef.FieldType.eFieldUniqueRef And _
+                   rzFieldType <> FieldDef.FieldType.eUnknown And _
+                   rzFieldType <> FieldDef.FieldType.eChoiceListItem And _
+                   rzFieldType <> FieldDef.FieldType.eChoiceListRef Then
+                    ' Several names stand for one type, so the label is the type's description.
+                    rstrFieldTypeDescription = FieldDef.GetDescription(rzFieldType)
+                    cboFieldType.Items.Add(rzFieldType, rstrFieldTypeDescription)
+                End If
             Next
 
             ' PopulateFieldType must run before PopulateRangeLow and SetTextLength. In add mode
@@ -631,8 +638,8 @@ Partial Public Class Form_Admin_FieldDef
                      FieldDef.FieldType.Currency
                     lblRangeLow.Text = "Lowest Value"
                     lblRangeHigh.Text = "Highest Value"
-                Case FieldDef.FieldType.Percentage, _
-                     FieldDef.FieldType.Measurement
+                Case FieldDef.FieldType.eBinary, _
+                     FieldDef.FieldType.eHex
                     lblRangeLow.Text = "Lowest Value"
                     lblRangeHigh.Text = "Highest Value"
                 Case Else
@@ -887,6 +894,11 @@ Partial Public Class Form_Admin_FieldDef
                 mzHelp.AddText(rstrHelpTextGEneric)
                 mzHelp.AddText("")
                 mzHelp.AddText("Note: for the digits to display correctly, even for a small value, it is necessary that the control is wide enough to display a value with the maximum number of digits.")
+
+            Case FieldDef.FieldType.eBinary, _
+                 FieldDef.FieldType.eHex
+                mzHelp.AddText(rstrHelpTextGEneric)
+                mzHelp.AddText("Binary and Hex min/max values as specified as integers")
 
             Case Else
                 mzHelp.AddText("Not applicable for fields of Type " & GetFieldType().ToString)
