@@ -40,7 +40,11 @@ Public Class Form_NewField
         End If
 
         cboFieldType.Items.Clear()
-        For Each leType As FieldDef.FieldType In [Enum].GetValues(GetType(FieldDef.FieldType))
+        ' One entry per type: the first commit's names for these (Decimal, Double, TimeSpan, Integer, SmallInteger,
+        ' BigInteger, ObjectId, Text, Char, Url, Image, ImageId, Memo, HTML) share them.
+        For Each leType As FieldDef.FieldType In {FieldDef.FieldType.Boolean, FieldDef.FieldType.Date, FieldDef.FieldType.Time, FieldDef.FieldType.DateTime,
+                                                  FieldDef.FieldType.Currency, FieldDef.FieldType.Measurement, FieldDef.FieldType.Numeric, FieldDef.FieldType.CIObject,
+                                                  FieldDef.FieldType.AlphaNumeric, FieldDef.FieldType.FileAttachments, FieldDef.FieldType.LargeText}
             cboFieldType.Items.Add(leType, FieldDef.GetDescription(leType))
         Next
 
