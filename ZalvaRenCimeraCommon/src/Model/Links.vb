@@ -103,8 +103,6 @@ Public Class Link
         ParentChild = 0
         PeerPeer = 1
         Revision = 2
-        Primary = ParentChild : enCommunicationsLink = ParentChild
-        Peer = PeerPeer : MutuallyExclusive = PeerPeer : enSecureLink = PeerPeer
     End Enum
 
     Private mstrForwardText As String
@@ -203,8 +201,13 @@ Public Class Link
     End Property
 
     Public Function IsNameUnique(ByVal rzCache As CacheBase) As Boolean
+        Return IsNameUnique(mstrName, mstrObjectID, rzCache)
+    End Function
+
+    ''' <summary>True when no other held link (another ID) has the name.</summary>
+    Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
         For Each lzOther As Link In rzCache.Links
-            If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then Return False
+            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
         Next
         Return True
     End Function
@@ -260,7 +263,12 @@ Public Class LinkCollection
     ''' items first, each merged with this link's override where it has one, then this link's own.
     ''' </summary>
     Public Function GetInheritedLink(ByVal rstrLinkObjectID As String) As Link
-        Dim lzLink As Link = Me.Item(rstrLinkObjectID)
+        Return GetInheritedLink(Me.Item(rstrLinkObjectID))
+    End Function
+
+    ''' <summary>As above for a link object, held or being edited.</summary>
+    Public Function GetInheritedLink(ByVal rzLink As Link) As Link
+        Dim lzLink As Link = rzLink
         If lzLink Is Nothing Then Return Nothing
         Dim lzBuilt As Link = CType(lzLink.Clone, Link)
         Dim lzRoot As Link = Me.Item(Link.ROOT_LINK)
@@ -427,6 +435,62 @@ Public Class ValidLinkTypes
             If Not lzKeys.Contains(lzKey) Then lzKeys.Add(lzKey)
         Next
         Return lzKeys
+    End Function
+
+
+    ''' <summary>
+    ''' Reads the text form ToString(rzCache) writes: entries separated by commas, each an item
+    ''' type's name, " Version" after it for its versions, and the statuses' names in brackets
+    ''' separated by ";". With rblnStrict a name the cache does not hold throws a FormatException;
+    ''' otherwise that entry or status is passed over.
+    ''' </summary>
+    Public Sub New(ByVal rstrText As String, ByVal rzCache As CacheBase, ByVal rblnStrict As Boolean)
+        For Each lstrEntry As String In New Strings(rstrText, True)
+            Dim lstrStatuses As String = ""
+            Dim lintBracket As Int32 = lstrEntry.IndexOf("("c)
+            If lintBracket >= 0 Then
+                lstrStatuses = lstrEntry.Substring(lintBracket + 1).TrimEnd(")"c)
+                lstrEntry = lstrEntry.Substring(0, lintBracket).Trim
+            End If
+            Dim lzType As ItemType = rzCache.CITypes.RawItemTypes.FindByName(lstrEntry)
+            Dim leObjType As CIObject.CIObjectType = CIObject.CIObjectType.Version
+            If lzType Is Nothing AndAlso lstrEntry.EndsWith(" Version", StringComparison.OrdinalIgnoreCase) Then
+                lzType = rzCache.CITypes.RawItemTypes.FindByName(lstrEntry.Substring(0, lstrEntry.Length - 8).Trim)
+            ElseIf lzType IsNot Nothing Then
+                leObjType = If(lzType.IsVersionable, CIObject.CIObjectType.Stem, CIObject.CIObjectType.NonVersionable)
+            End If
+            If lzType Is Nothing Then
+                If rblnStrict Then Throw New FormatException("'" & lstrEntry & "' is not an item type.")
+                Continue For
+            End If
+            Dim lzStatusIDs As New KeyList
+            For Each lstrStatus As String In New Strings(lstrStatuses, ";", True)
+                Dim lzStatus As Status = Nothing
+                For Each lzCandidate As Status In rzCache.Statuses
+                    If String.Equals(lzCandidate.Name, lstrStatus, StringComparison.OrdinalIgnoreCase) Then lzStatus = lzCandidate : Exit For
+                Next
+                If lzStatus IsNot Nothing Then
+                    lzStatusIDs.AddIfNotPresent(lzStatus.ObjectID)
+                ElseIf rblnStrict Then
+                    Throw New FormatException("'" & lstrStatus & "' is not a status.")
+                End If
+            Next
+            Add(New ValidTypeCriteria(leObjType, lzType.ObjectID, lzStatusIDs))
+        Next
+    End Sub
+
+    ''' <summary>The criteria as names, in the form New(String, CacheBase, Boolean) reads.</summary>
+    Public Overloads Function ToString(ByVal rzCache As CacheBase) As String
+        Dim lzEntries As New List(Of String)
+        For Each lzCriteria As ValidTypeCriteria In mzList
+            Dim lstrEntry As String = rzCache.ToString(lzCriteria.CITypeID)
+            If lzCriteria.CIObjType = CIObject.CIObjectType.Version Then lstrEntry &= " Version"
+            If lzCriteria.ValidStatusList.Count > 0 Then
+                lstrEntry &= " (" & String.Join("; ", rzCache.Statuses.GetStatusNames(lzCriteria.ValidStatusList)) & ")"
+            End If
+            lzEntries.Add(lstrEntry)
+        Next
+        Return String.Join(", ", lzEntries)
     End Function
 
 End Class
@@ -606,7 +670,6 @@ Public Class ValidLink
         SelfField = 2
         InterType = 3
         MutuallyExclusive = 4
-        ParentChild = Owner : OneToN_OnePart1 = Owner : FileToFile = SelfField : Unit = SelfField
     End Enum
 
     Private mstrLinkObjectID As String
@@ -666,10 +729,13 @@ Public Class ValidLink
         End Get
     End Property
 
-    Public ReadOnly Property Type() As LinkType
+    Public Property Type() As LinkType
         Get
             Return meType
         End Get
+        Set(ByVal value As LinkType)
+            meType = value
+        End Set
     End Property
 
     ''' <summary>Whether two items may be linked more than once by this valid link.</summary>
