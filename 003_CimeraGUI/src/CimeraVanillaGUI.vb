@@ -230,6 +230,15 @@ Module CimeraVanillaGUI
 
     End Sub
 
+    ''' <summary>
+    ''' Window handles have run out, so the error form cannot open either: CIG056 goes to a plain
+    ''' message box.
+    ''' </summary>
+    Sub ProcessWin32Exception(ex As Win32Exception)
+        Dim e As CimeraError = CimeraGUIError.CIG056(ex)
+        MsgBox(e.MessageText & vbCrLf & vbCrLf & e.Diagnostics, MsgBoxStyle.Critical)
+    End Sub
+
     Sub OnApplicationExit(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' gzSession is Nothing when an exception occurs before it is created.
