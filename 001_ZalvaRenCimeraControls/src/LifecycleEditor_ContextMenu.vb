@@ -85,7 +85,7 @@ Public Class LifecycleEditor_ContextMenu : Inherits CimeraContextMenu
                     zNodeInfo.FirstState = False
                     ' This text must match the suffix appended below exactly, including the space
                     ' and line break; the comparison ignores case.
-                    curNode.Text = Common.StringExtensions.Replace(curNode.Text, " " & vbCrLf & "[Initial State]", "", StringComparison.OrdinalIgnoreCase)
+                    curNode.Text = Microsoft.VisualBasic.Replace(curNode.Text, " " & vbCrLf & "[Initial State]", "", Compare:=CompareMethod.Text)
                 End If
             Next
 

@@ -82,9 +82,9 @@ Public Class ListView_Admin_Users
         ' Access level 0 shows purple, level 1 blue, and any other level keeps the default colour.
         ' A disabled user is set to dark gray below, which overrides both.
         Select Case rzUser.AccessLevel
-            Case 0
+            Case User.eAccessLevel.NoAccess
                 lzLVI.ForeColor = Color.Purple
-            Case 1
+            Case User.eAccessLevel.ReadOnly
                 lzLVI.ForeColor = Color.Blue
         End Select
         lzLVI.SubItems.Add(rzUser.IsAdministrator.ToStringYesBlank)

@@ -41,7 +41,7 @@ Public Class MenuItem_CheckValidLinkItemLimits
 
             Dim zIntegrityErrors As Common.ItemIntegrityErrorsCollection = Nothing
             Dim intResult As Int32 = gzSession.CheckItemIntegrity( _
-                Common.ItemIntegrityCheckFlags.eCheckLinkItemLimits, _
+                Common.ItemIntegrityCheckFlags.Links, _
                 zVLCheck, zItemTypeCheck, Nothing, zIntegrityErrors, _
                 zErrorInfo)
 
@@ -52,7 +52,7 @@ Public Class MenuItem_CheckValidLinkItemLimits
                 'some error occurred
                 Form_ErrorDisplay.Display(zErrorInfo)
                 'is failure significant
-                If intResult > Cimera.Common.Errors.eFailInsignificant Then Return
+                If intResult > RC_WARNING Then Return
             End If
 
             ' This relies on CheckItemIntegrity filling zIntegrityErrors, which starts as

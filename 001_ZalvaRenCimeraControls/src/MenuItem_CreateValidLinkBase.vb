@@ -13,8 +13,8 @@ Public MustInherit Class MenuItem_CreateValidLinkBase
 
     ''' <summary>
     ''' Builds a part with general access, min and max of 0 and all flags False, holding one
-    ''' criterion. A version key gives eItemTypeVersion. Otherwise the cached item type decides:
-    ''' eItemType if it is versionable, eItemTypeBase if not.
+    ''' criterion. A version key gives Version. Otherwise the cached item type decides:
+    ''' StemAndVersion if it is versionable, NonVersionable if not.
     ''' </summary>
     Protected Function GetValidLinkPartItemType(ByVal rItemTypeKey As Common.ItemTypeKey) As Common.ValidLinkPart
         Dim zItemTypePart As New Common.ValidLinkPart(Common.ge_AccessLevel.eGeneralAccess, _
@@ -26,7 +26,7 @@ Public MustInherit Class MenuItem_CreateValidLinkBase
         If rItemTypeKey.IsVersion Then
             'this is a version
             zItemTypePart.ValidLinkTypes.Add(New Cimera.Common.ValidTypeCriteria( _
-                                             Common.CIObject.CIObjectType.eItemTypeVersion, _
+                                             Common.CIObject.CIObjectType.Version, _
                                              rItemTypeKey.ItemTypeId, _
                                              New Common.KeyList))
         Else
@@ -34,13 +34,13 @@ Public MustInherit Class MenuItem_CreateValidLinkBase
             If gzSession.Cache.CITypes.RawItemTypes(rItemTypeKey.ItemTypeId).IsVersionable Then
                 'this is a versionable item, include all versions
                 zItemTypePart.ValidLinkTypes.Add(New Cimera.Common.ValidTypeCriteria( _
-                                                 Common.CIObject.CIObjectType.eItemType, _
+                                                 Common.CIObject.CIObjectType.StemAndVersion, _
                                                  rItemTypeKey.ItemTypeId, _
                                                  New Common.KeyList))
             Else
                 'this is a non-versionable item, all versions have same attributes
                 zItemTypePart.ValidLinkTypes.Add(New Cimera.Common.ValidTypeCriteria( _
-                                                 Common.CIObject.CIObjectType.eItemTypeBase, _
+                                                 Common.CIObject.CIObjectType.NonVersionable, _
                                                  rItemTypeKey.ItemTypeId, _
                                                  New Common.KeyList))
             End If

@@ -18,7 +18,7 @@ Public Class MenuItem_CreateValidLinkToPeer
 		Dim lzLinks As LinkCollection = Nothing
 
 		' Only OK goes on. Cancelling either dialog creates nothing.
-		If Form_Admin_SelectLNK.DisplayModal(Nothing, False, "Select Link for new Valid Link", "Select a Link for this Valid Link or create a new one", Link.LinkType.MutuallyExclusive, lzLinks) = DialogResult.OK Then
+		If Form_Admin_SelectLNK.DisplayModal(Nothing, False, "Select Link for new Valid Link", "Select a Link for this Valid Link or create a new one", Link.LinkType.PeerPeer, lzLinks) = DialogResult.OK Then
 			' Only the first chosen link is used. The collection is indexed from 1.
 			Dim lzLink As Link = lzLinks(1)
 			' The part starts from the source item type and is handed to the new rule after the
@@ -31,7 +31,7 @@ Public Class MenuItem_CreateValidLinkToPeer
 				' The rule is not saved here. It opens in the editor in Create mode with an empty
 				' object ID.
 				Form_ValidLinkEditor.Display(New ValidLink("", "New Valid Link", "", lzLink.ObjectID, ValidLink.LinkType.MutuallyExclusive,
-														   False, CIObject.CIObjectType.CacheObject, "", lzValidLinkedItemTypes, Nothing, 0), DisplayMode.Create)
+														   False, CIObject.CIObjectType.None, "", lzValidLinkedItemTypes, Nothing, 0), DisplayMode.Create)
 
 			End If
 

@@ -22,7 +22,7 @@ Public Class MenuItem_RunAdhocJob
 			Dim lzErrorInfo As New ErrorInfo()
 
 			' Only results above Info are shown. A failing job does not stop the remaining jobs.
-			If gzSession.RunScheduledJob(lzJob.ObjectID, lzErrorInfo) > SeverityCode.Info Then
+			If gzSession.RunScheduledJob(lzJob.ObjectID, lzErrorInfo) > RC_OK Then
 				Form_ErrorDisplay.Display(lzErrorInfo)
 			End If
 

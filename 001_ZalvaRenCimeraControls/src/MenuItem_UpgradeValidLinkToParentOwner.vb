@@ -23,16 +23,16 @@ Public Class MenuItem_UpgradeValidLinkToParentOwner
 
 			Dim lzErrorInfo As New ErrorInfo
 			Dim lzItemIntegrityErrors As ItemIntegrityErrorsCollection = Nothing
-			Dim liMaxSeverity As SeverityCode
+			Dim liMaxSeverity As Integer
 			liMaxSeverity = gzSession.CheckItemIntegrity(ItemIntegrityCheckFlags.Links, New KeyList(lzVL.ObjectID & ":R"), New KeyList, Nothing, lzItemIntegrityErrors, lzErrorInfo)
 
 			' Warnings are shown but the conversion still goes ahead.
-			If liMaxSeverity > SeverityCode.Info Then
+			If liMaxSeverity > RC_OK Then
 				Form_ErrorDisplay.Display(lzErrorInfo)
 			End If
 
 			' Anything above Warning stops the conversion before the type is changed.
-			If liMaxSeverity > SeverityCode.Warning Then
+			If liMaxSeverity > RC_WARNING Then
 				Exit Sub
 			End If
 
@@ -49,7 +49,7 @@ Public Class MenuItem_UpgradeValidLinkToParentOwner
 
 			' A new ErrorInfo, so errors from saving are not mixed with those from the check.
 			lzErrorInfo = New ErrorInfo
-			If gzSession.UpdateCacheObject(lzVL, Nothing, lzErrorInfo) > SeverityCode.Info Then
+			If gzSession.UpdateCacheObject(lzVL, Nothing, lzErrorInfo) > RC_OK Then
 				Form_ErrorDisplay.Display(lzErrorInfo)
 			End If
 

@@ -97,8 +97,8 @@ Public Class PropertyManager_FDI
 
         ' OrElse matters here: mFieldDef is only dereferenced when the item displays a field, so a
         ' Nothing mFieldDef is never touched. Height is offered for non-field items and for
-        ' JavaScript or LongText fields only.
-        If Not mFdi.DisplaysAField OrElse mFieldDef.Type = FieldDef.FieldType.JavaScript OrElse mFieldDef.Type = FieldDef.FieldType.LongText Then
+        ' History or LargeText fields only.
+        If Not mFdi.DisplaysAField OrElse mFieldDef.Type = FieldDef.FieldType.History OrElse mFieldDef.Type = FieldDef.FieldType.LargeText Then
             Dim lString As String = "Control height "
             If mFdi.DisplaysACustomAction Then
                 lString += "(lines)"
@@ -145,7 +145,7 @@ Public Class PropertyManager_FDI
             Select Case mFieldDef.Type
                 ' Only these field types get a display format. Other field types get no format
                 ' property.
-                Case vbFieldTypeCurrency, vbFieldTypeDate, vbFieldTypeDateTime, vbFieldTypeNumber, vbFieldTypeRichText, vbFieldTypeTime
+                Case FieldDef.FieldType.Currency, FieldDef.FieldType.Date, FieldDef.FieldType.DateTime, FieldDef.FieldType.Numeric, FieldDef.FieldType.LargeText, FieldDef.FieldType.Time
 
                     If lParentFdiExists Then
                         Me.PropertyGroup.Properties.Add(New PropString("Display format", mParentFdi.ControlFormat, mFdi.ControlFormat, "", Me.Mode = DisplayMode.Display, HelpTextElement.FDI_DisplayFormat_Field, AddressOf Me.ControlFormatChanged))

@@ -8,7 +8,7 @@ Public Class QueryControl_GroupUser
         ListBox.Items.Clear()
 
         Select Case meFieldType
-            Case FieldDef.FieldType.GROUPUSER
+            Case FieldDef.FieldType.LinkTypeUser
                 mnuGroupNoUser.Visible = False
         End Select
     End Sub

@@ -29,7 +29,7 @@ Public Class QueryControl_Numeric
                     Me.TextBox.Text = Convert.ToInt64(value(0)).ToString("X")
                 Case FieldDef.FieldType.Numeric
                     Me.TextBox.Text = value(0)
-                Case FieldDef.FieldType.NumericWithDecimal
+                Case FieldDef.FieldType.Currency, FieldDef.FieldType.Percentage, FieldDef.FieldType.Measurement
                     Me.TextBox.Text = value(0)
                 Case Else
             End Select
@@ -84,7 +84,7 @@ Public Class QueryControl_Numeric
                         Return Convert.ToInt64(TextBox.Text, 16).ToString
                     Case FieldDef.FieldType.Numeric
                         Return CLng(TextBox.Text).ToString
-                    Case FieldDef.FieldType.NumericWithDecimal
+                    Case FieldDef.FieldType.Currency, FieldDef.FieldType.Percentage, FieldDef.FieldType.Measurement
                         Return CDbl(TextBox.Text).ToString
                     Case Else
                 End Select
@@ -123,7 +123,7 @@ Public Class QueryControl_Numeric
                 ' IsNumeric also accepts decimals, so "1.5" passes it but fails here; the value
                 ' must parse as an Int64.
                 Return Int64.TryParse(TextBox.Text, valueCompare)
-            Case FieldDef.FieldType.NumericWithDecimal
+            Case FieldDef.FieldType.Currency, FieldDef.FieldType.Percentage, FieldDef.FieldType.Measurement
                 If IsNumeric(TextBox.Text) = False Then
                     Return False
                 Else

@@ -129,4 +129,10 @@ Module StringExtensions2
 
     End Function
 
+    ''' <summary>"Yes" for True, blank for False, as list columns show flags.</summary>
+    <Runtime.CompilerServices.Extension()> _
+    Public Function ToStringYesBlank(ByVal this As Boolean) As String
+        Return If(this, "Yes", "")
+    End Function
+
 End Module

@@ -188,16 +188,16 @@ Public Class UserControl_Admin_FormSections
         ' ShowExpanded, HideFromLists, HideFromDisplayItem and Comments resolve Inherit from the
         ' parent section with the same ID. Unlike Name and Position, this runs in both modes and
         ' does not check that the ID exists first.
-        If rzFormSection.ShowExpanded = eTriState.Inherit Then
+        If rzFormSection.ShowExpanded = FormDisplayItem.InheritableBoolean.Inherit Then
             lstrShowExpanded = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).ShowExpanded.ToString.TrimStart("e"c)
         End If
         Dim lstrHideFromLists As String = rzFormSection.HideFromLists.ToString.TrimStart("e"c)
-        If rzFormSection.HideFromLists = eTriState.Inherit Then
+        If rzFormSection.HideFromLists = FormDisplayItem.InheritableBoolean.Inherit Then
             lstrHideFromLists = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).HideFromLists.ToString.TrimStart("e"c)
         End If
-        Dim lstrHideFromDisplayItem As String = rzFormSection.HideFromDisplayItem.ToString.TrimStart("e"c)
-        If rzFormSection.HideFromDisplayItem = eTriState.Inherit Then
-            lstrHideFromDisplayItem = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).HideFromDisplayItem.ToString.TrimStart("e"c)
+        Dim lstrHideFromDisplayItem As String = rzFormSection.HideFromDisplayItemExpressionString
+        If rzFormSection.HideFromDisplayItemExpressionString = "#I" Then
+            lstrHideFromDisplayItem = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).HideFromDisplayItemExpressionString
         End If
         Dim lstrComments As String = rzFormSection.Comments
         ' "#I" in a text field marks the value as inherited from the parent.
@@ -219,10 +219,10 @@ Public Class UserControl_Admin_FormSections
                 If lstrDescription = "#I" Then
                     lstrDescription = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).Description
                 End If
-                If rzFormSection.PreferredPosition = eTriState.Inherit Then
+                If rzFormSection.PreferredPosition = PreferredPositionEnum.Inherit Then
                     lstrPreferredPosition = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).PreferredPosition.ToString.TrimStart("e"c)
                 End If
-                If rzFormSection.PositionNegotiation = eTriState.Inherit Then
+                If rzFormSection.PositionNegotiation = PositionNegotiationEnum.Inherit Then
                     lstrPositionNegotiation = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).PositionNegotiation.ToString.TrimStart("e"c)
                 End If
             Else
@@ -236,11 +236,11 @@ Public Class UserControl_Admin_FormSections
                     lstrDescription = "Description set to Inherit but no parent"
                     lblnRedText = True
                 End If
-                If rzFormSection.PreferredPosition = eTriState.Inherit Then
+                If rzFormSection.PreferredPosition = PreferredPositionEnum.Inherit Then
                     lstrPreferredPosition = "Preferred Position set to Inherit but no parent"
                     lblnRedText = True
                 End If
-                If rzFormSection.PositionNegotiation = eTriState.Inherit Then
+                If rzFormSection.PositionNegotiation = PositionNegotiationEnum.Inherit Then
                     lstrPositionNegotiation = "Position Negotiation set to Inherit but no parent"
                     lblnRedText = True
                 End If

@@ -117,7 +117,7 @@ Partial Class UserControl_Admin_MemberGroupRole
         '
         Me.lblHeader.Location = New System.Drawing.Point(56, 8)
         Me.lblHeader.Name = "lblHeader"
-        Me.lblHeader.Padding = New System.Drawing.Size(3, 0)
+        Me.lblHeader.Padding = New System.Windows.Forms.Padding(3, 0, 3, 0)
         Me.lblHeader.Size = New System.Drawing.Size(96, 16)
         Me.lblHeader.TabIndex = 0
         Me.lblHeader.Text = "lblHeader"

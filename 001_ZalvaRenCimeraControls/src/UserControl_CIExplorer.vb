@@ -156,7 +156,7 @@ Public Class UserControl_CiExplorer
 	End Sub
 
 	Private Sub QueryControl_AdvancedQueryClicked(ByVal rstrTypeObjID As String, ByVal rstrBucketObjID As String, ByVal rzExistingQuery As QueryBlock)
-		Dim rzForm As Form_Query = Form_Query.Display(rstrTypeObjID, rstrBucketObjID, CIObject.CIObjectType.CI, rzExistingQuery)
+		Dim rzForm As Form_Query = Form_Query.Display(rstrTypeObjID, rstrBucketObjID, CIObject.CIObjectType.NonVersionable Or CIObject.CIObjectType.Stem, rzExistingQuery)
         rzForm.Location = Me.Location
 	End Sub
 

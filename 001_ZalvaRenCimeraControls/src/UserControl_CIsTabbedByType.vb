@@ -84,7 +84,7 @@ Public Class UserControl_CIsTabbedByType
             Dim lzLiveObjects As LiveObjects = Nothing
             Dim lzError As New ErrorInfo
             Dim lintRC As Integer
-            lintRC = gzSession.GetItems(rzCIandVersionIDs, ge_CIDetail.Edit, ge_CIDetail.Edit, ge_CIDetail.Defined_Properties, lzLiveObjects, Nothing, lzError)
+            lintRC = gzSession.GetItems(rzCIandVersionIDs, ge_CIDetail.Editable, ge_CIDetail.Editable, ge_CIDetail.AllFields, lzLiveObjects, Nothing, lzError)
             If lzError.RC > 0 Then
                 Form_ErrorDisplay.Display(lzError)
             End If
@@ -168,9 +168,9 @@ Public Class UserControl_CIsTabbedByType
             End If
 
             mzTypeCategory = gzSession.Cache.CITypes(rstrTypeObjID).Category
-            ' Tabs are used for any category other than Common, and for a mixed set of object
-            ' types even when the category is Common.
-            mblnIsUsingTabs = mzTypeCategory <> CategoryType.Common OrElse _
+            ' Tabs are used for any category other than Creatable, and for a mixed set of object
+            ' types even when the category is Creatable.
+            mblnIsUsingTabs = mzTypeCategory <> CategoryType.Creatable OrElse _
                               mzDisplayMode = UserControl_CIsAndVersions.DisplayMode.Mixed
             If IsUsingTabs Then
                 ' Add the tab control
@@ -392,9 +392,9 @@ Public Class UserControl_CIsTabbedByType
                     mzCIObjects.Remove(rstrObjID)
                     mzCIObjects.Add(rzAffectedCI)
 
-                    ' This branches on the category, not on IsUsingTabs, so a Common-category list
+                    ' This branches on the category, not on IsUsingTabs, so a Creatable-category list
                     ' forwards every edit unfiltered.
-                    If mzTypeCategory = CategoryType.Common Then
+                    If mzTypeCategory = CategoryType.Creatable Then
                         CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Update, rstrObjID, rzAffectedCI)
                     Else
                         ' Find the selected tab

@@ -77,7 +77,7 @@ Partial Class UserControl_ItemDisplaySection
         Me.lblHeader.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Bold)
         Me.lblHeader.Location = New System.Drawing.Point(0, 0)
         Me.lblHeader.Name = "lblHeader"
-        Me.lblHeader.Padding = New System.Drawing.Size(3, 0)
+        Me.lblHeader.Padding = New System.Windows.Forms.Padding(3, 0, 3, 0)
         Me.lblHeader.Size = New System.Drawing.Size(438, 27)
         Me.lblHeader.TabIndex = 0
         Me.lblHeader.Text = "lblHeader"

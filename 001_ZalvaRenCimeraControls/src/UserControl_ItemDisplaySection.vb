@@ -48,7 +48,7 @@ Public Class UserControl_ItemDisplaySection
         Dim zLine As New List(Of FormDisplayItem)
         ' Items with DisplayOnNewLine = No join the current line. Any other value starts a new
         ' line. For example, flags Yes, No, No, Yes give two lines of three items and one item.
-        For Each zDisplayItem As FormDisplayItem In mItemDisplayInfo.DisplayItems.Find(mSection.ID)
+        For Each zDisplayItem As FormDisplayItem In mItemDisplayInfo.DisplayItems.GetSubset_InSection(mSection.ID, eFDIFilterCriteria.All)
             If zDisplayItem.DisplayOnNewLine = FormDisplayItem.InheritableBoolean.No Then
                 zLine.Add(zDisplayItem)
             Else

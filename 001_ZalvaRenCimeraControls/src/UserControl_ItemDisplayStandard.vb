@@ -153,7 +153,7 @@ Public Class UserControl_ItemDisplayStandard
           Return rzErr.RC
         End If
       End If
-      rzLinkedItems.Add(zLinkedItems)
+      rzLinkedItems.AddIfNotPresent(zLinkedItems)
 
       Return 0
     End If

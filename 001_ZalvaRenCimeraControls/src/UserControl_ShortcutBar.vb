@@ -1,3 +1,4 @@
+Imports ZalvaRen.Cimera.Common
 Public Class UserControl_ShortcutBar : Implements IUpdateHandler
 
 

@@ -93,7 +93,7 @@ Public Class WorkflowQueue
 
         Else
             If Me.chkAllMembers.Checked Then
-                lzAssigneeQuery = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.qoSTARTS_WITH)
+                lzAssigneeQuery = New QueryCondition("FLD:O$CIASSIGNEE", QueryCondition.QueryOperator.Like)
                 ' "G1/%" matches items held by the group itself and by any member of it.
                 lzAssigneeQuery.AddValue(CType(Me.cboGroups.SelectedItem.DataValue, Group).ObjectID & "/%")
             Else
@@ -122,7 +122,7 @@ Public Class WorkflowQueue
 
             'Don't show ALL fields
             Dim lzAND As New QueryAND(New QueryBlock() {lzAssigneeQuery, lzStatusQuery})
-            Dim lzQuery As New CIQuery(CimeraCommon.CIObject.CIObjectType.eCI, lintIconIndex, lintIconIndex, CimeraCommon.ge_CIDetail.Summary, lzAND, False, False, Nothing, False)
+            Dim lzQuery As New CIQuery(CimeraCommon.CIObject.CIObjectType.NonVersionable Or CimeraCommon.CIObject.CIObjectType.Stem, lintIconIndex, lintIconIndex, CimeraCommon.ge_CIDetail.Summary, lzAND, False, False, Nothing, False)
             Dim lzErr As New CimeraCommon.ErrorInfo
 
             CimeraGlobal.gzSession.Query(lzQuery, lzCIs, lzErr)
@@ -137,7 +137,7 @@ Public Class WorkflowQueue
             lzCIs = New LiveObjects
         End If
 
-        Me.QueueResults.Initialise("TYP:$ROOT", CimeraCommon.CIObject.CIObjectType.eCI, lzCIs, False)
+        Me.QueueResults.Initialise("TYP:$ROOT", CimeraCommon.CIObject.CIObjectType.NonVersionable Or CimeraCommon.CIObject.CIObjectType.Stem, lzCIs, False)
         Me.QueueResults.BringToFront()
     End Sub
     Private mblnEventsEnabled As Boolean

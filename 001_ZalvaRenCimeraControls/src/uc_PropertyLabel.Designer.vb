@@ -69,7 +69,7 @@ Partial Class uc_PropertyLabel
         Me.lblOverride.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Italic, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblOverride.Location = New System.Drawing.Point(0, 21)
         Me.lblOverride.Name = "lblOverride"
-        Me.lblOverride.Padding = New System.Drawing.Size(3, 0)
+        Me.lblOverride.Padding = New System.Windows.Forms.Padding(3, 0, 3, 0)
         Me.lblOverride.Size = New System.Drawing.Size(389, 21)
         Me.lblOverride.TabIndex = 8
         Me.lblOverride.Text = "Override value"

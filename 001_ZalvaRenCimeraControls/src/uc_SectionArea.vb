@@ -196,8 +196,8 @@ Public Class uc_SectionArea
         Dim rErr As New ErrorInfo
         Dim xNextID As Integer
         Dim rc As Short = gzSession.GetNextAvailableNumber("FLD", xNextID, rErr)
-        ' Any return code above SERVER_CALL_SUCCESS counts as failure.
-        If rc > SERVER_CALL_SUCCESS Then
+        ' Any return code above RC_OK counts as failure.
+        If rc > RC_OK Then
             Form_ErrorDisplay.Display(rErr)
             Return ""
         End If

@@ -60,14 +60,14 @@ Public Class uc_ValidLinkExplorerCanvas
 				Dim zPeers As New List(Of LinkedItemType)
 
 				' A version key matches criteria as Version, a versionable item type as
-				' ItemAndVersion, anything else as Item.
-				Dim zObjectType As CIObject.CIObjectType = CIObject.CIObjectType.Item
+				' StemAndVersion, anything else as NonVersionable.
+				Dim zObjectType As CIObject.CIObjectType = CIObject.CIObjectType.NonVersionable
 
 				If rItemTypeKey.IsVersion Then
 					zObjectType = CIObject.CIObjectType.Version
 				Else
 					If CimeraGlobal.gzSession.Cache.CITypes(rItemTypeKey.ItemTypeId).IsVersionable Then
-						zObjectType = CIObject.CIObjectType.ItemAndVersion
+						zObjectType = CIObject.CIObjectType.StemAndVersion
 					End If
 				End If
 
@@ -82,14 +82,14 @@ Public Class uc_ValidLinkExplorerCanvas
 					' both lists. Peer rules are tested on Part1 only, and Part1's types become
 					' the peers.
 					Select Case CimeraGlobal.gzSession.Cache.Links(zValidLink.LinkObjectID).Type
-						Case Link.LinkType.Primary
+						Case Link.LinkType.ParentChild
 							If zValidLink.Part1.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
 								zDirectDescendants.Add(New LinkedItemType(zValidLink.Part2, zValidLink.ObjectID))
 							End If
 							If zValidLink.Part2.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
 								zDirectAntecedents.Add(New LinkedItemType(zValidLink.Part1, zValidLink.ObjectID))
 							End If
-						Case Link.LinkType.Peer
+						Case Link.LinkType.PeerPeer
 							If zValidLink.Part1.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
 								zPeers.Add(New LinkedItemType(zValidLink.Part1, zValidLink.ObjectID))
 							End If
