@@ -52,7 +52,7 @@ Public Class MenuItem_CheckValidLinkItemLimits
                 'some error occurred
                 Form_ErrorDisplay.Display(zErrorInfo)
                 'is failure significant
-                If intResult > RC_WARNING Then Return
+                If intResult > Cimera.Common.RC_WARNING Then Return
             End If
 
             ' This relies on CheckItemIntegrity filling zIntegrityErrors, which starts as

@@ -40,7 +40,7 @@ Public Class Form_Splash
 
 
         Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
+            Form_ErrorDisplay.Display(ZalvaRen.Cimera.Common.CimeraError.CIM001(ex))
         End Try
     End Sub
 
