@@ -28,9 +28,9 @@ Public Class MenuItem_CreateItemTypeCreatable
 		' Each selected item must be an ItemType or the cast throws. One editor opens per
 		' selected type, and an empty selection opens nothing.
 		For Each lzItemType As ItemType In rzContextMenu.SelectedItems
-			' The new type gets the Creatable category and is given the selected type's
+			' The new type gets the eCreatable category and is given the selected type's
 			' ObjectID.
-			Form_ItemTypeEditor.Display(New Common.ItemType(False, ItemType.CategoryType.Creatable, lzItemType.ObjectID), DisplayMode.Create)
+			Form_ItemTypeEditor.Display(New Common.ItemType(False, ItemType.CategoryType.eCreatable, lzItemType.ObjectID), DisplayMode.Create)
 		Next
 	End Sub
 End Class

@@ -16,7 +16,7 @@ Public Class MenuItem_CreateItemTypeCreatableVersion
     Protected Overrides Sub Click_Handler(ByRef rzContextMenu As CimeraContextMenu)
         For Each zItemType As Common.ItemType In rzContextMenu.SelectedItems
             Form_ItemTypeEditor.Display(New Common.ItemType(True, _
-                Common.ItemType.CategoryType.Creatable, zItemType.ObjectID), _
+                Common.ItemType.CategoryType.eCreatable, zItemType.ObjectID), _
                 DisplayMode.Create)
         Next
     End Sub

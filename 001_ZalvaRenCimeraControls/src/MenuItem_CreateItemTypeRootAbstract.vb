@@ -28,9 +28,9 @@ Public Class MenuItem_CreateItemTypeRootAbstract
 		' Each selected item must be an ItemType or the cast throws. One editor opens per
 		' selected type, and an empty selection opens nothing.
 		For Each lzItemType As ItemType In rzContextMenu.SelectedItems
-			' The new type gets the Container category and is given the selected type's
+			' The new type gets the eSubContainer category and is given the selected type's
 			' ObjectID.
-			Form_ItemTypeEditor.Display(New Common.ItemType(False, ItemType.CategoryType.Container, lzItemType.ObjectID), DisplayMode.Create)
+			Form_ItemTypeEditor.Display(New Common.ItemType(False, ItemType.CategoryType.eSubContainer, lzItemType.ObjectID), DisplayMode.Create)
 		Next
 	End Sub
 End Class

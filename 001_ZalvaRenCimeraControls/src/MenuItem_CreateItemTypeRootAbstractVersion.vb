@@ -15,7 +15,7 @@ Public Class MenuItem_CreateItemTypeRootAbstractVersion
         ' loop cast throw.
         For Each zItemType As Common.ItemType In rzContextMenu.SelectedItems
             Form_ItemTypeEditor.Display(New Common.ItemType(True, _
-                Common.ItemType.CategoryType.Container, zItemType.ObjectID), _
+                Common.ItemType.CategoryType.eContainerState, zItemType.ObjectID), _
                 DisplayMode.Create)
         Next
     End Sub

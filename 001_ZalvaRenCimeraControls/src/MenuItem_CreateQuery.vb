@@ -27,6 +27,6 @@ Public Class MenuItem_CreateQuery
 	''' <param name="rzContextMenu">ContextMenu in which the Control is contained.</param>
 	Protected Overrides Sub Click_Handler(ByRef rzContextMenu As CimeraContextMenu)
 		' Opens the Query Builder (Wizard) form for a new query; the selection is ignored.
-		Form_Query.Display(UserQuery.QueryType.querybuilder)
+		Form_Query.Display(UserQuery.QueryType.Wizard)
 	End Sub
 End Class

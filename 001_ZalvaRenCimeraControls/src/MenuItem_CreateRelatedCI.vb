@@ -55,8 +55,8 @@ Public Class MenuItem_CreateRelatedCI
 		' throws. The selected item's ObjectID is passed as the parent.
 		For Each lzCI As CIObject In rzContextMenu.SelectedItems
 			' A new ValidLinkKey and ContextList are built on every pass, so no two calls
-			' share them. The key always uses the Forward (parent to child) direction.
-			CreateRelatedCI(ChildBucket, ChildType, New ValidLinkKey(ValidLink, Common.ValidLink.Direction.Forward), lzCI.ObjectID, New ContextList(New Context(Me)))
+			' share them. The key always uses the eParent direction.
+			CreateRelatedCI(ChildBucket, ChildType, New ValidLinkKey(ValidLink, Common.ValidLink.Direction.eParent), lzCI.ObjectID, New ContextList(New Context(Me)))
 		Next
 	End Sub
 End Class

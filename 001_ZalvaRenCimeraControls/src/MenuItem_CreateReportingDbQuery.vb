@@ -28,6 +28,6 @@ Public Class MenuItem_CreateReportingDbQuery
 	Protected Overrides Sub Click_Handler(ByRef rzContextMenu As CimeraContextMenu)
 		' Opens the query form for a new SQL query against the reporting database; the
 		' selection is ignored.
-		Form_Query.Display(UserQuery.QueryType.reportingdbsql)
+		Form_Query.Display(UserQuery.QueryType.SQL)
 	End Sub
 End Class

@@ -28,9 +28,9 @@ Public Class PropertyEditor_AbstractItemTypes
             zExcludedList = zDescendents
         End If
 
-        ' Supplemental types are offered in either versioning. Selection order is passed as
+        ' Abstract types are offered in either versioning. Selection order is passed as
         ' significant.
-        zDialogResult = Form_SelectMultipleItemTypes.DisplayModal(ItemTypes.ItemTypeCategoryFlags.Supplemental Or ItemTypes.ItemTypeCategoryFlags.Unversioned Or ItemTypes.ItemTypeCategoryFlags.Versioned, zExcludedList, True, "Select supplemental Item Types", "Select supplemental Item Types", zITYKL)
+        zDialogResult = Form_SelectMultipleItemTypes.DisplayModal(ItemTypes.ItemTypeCategoryFlags.Abstract Or ItemTypes.ItemTypeCategoryFlags.Unversioned Or ItemTypes.ItemTypeCategoryFlags.Versioned, zExcludedList, True, "Select supplemental Item Types", "Select supplemental Item Types", zITYKL)
 
         If zDialogResult = Windows.Forms.DialogResult.OK Then
             rstrValue = gzSession.Cache.CITypes.RawItemTypes.GetNames(zITYKL).ToString

@@ -25,9 +25,9 @@ Public Class PropertyEditor_ParentItemType
         ' passed back filled with the result.
         zITYCollection = gzSession.Cache.CITypes.RawItemTypes.FindByNames(rstrValue)
 
-        ' Only Container types are offered, and only those whose versioning matches: Versioned
+        ' Only ClassDesign types are offered, and only those whose versioning matches: Versioned
         ' when Versionable is set, Unversioned otherwise.
-        zFlags = ItemTypes.ItemTypeCategoryFlags.Container
+        zFlags = ItemTypes.ItemTypeCategoryFlags.ClassDesign
         If Versionable Then
             zFlags = zFlags Or ItemTypes.ItemTypeCategoryFlags.Versioned
         Else

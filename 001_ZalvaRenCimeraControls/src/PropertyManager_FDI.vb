@@ -97,8 +97,8 @@ Public Class PropertyManager_FDI
 
         ' OrElse matters here: mFieldDef is only dereferenced when the item displays a field, so a
         ' Nothing mFieldDef is never touched. Height is offered for non-field items and for
-        ' History or LargeText fields only.
-        If Not mFdi.DisplaysAField OrElse mFieldDef.Type = FieldDef.FieldType.History OrElse mFieldDef.Type = FieldDef.FieldType.LargeText Then
+        ' JavaScript or LongText fields only.
+        If Not mFdi.DisplaysAField OrElse mFieldDef.Type = FieldDef.FieldType.JavaScript OrElse mFieldDef.Type = FieldDef.FieldType.LongText Then
             Dim lString As String = "Control height "
             If mFdi.DisplaysACustomAction Then
                 lString += "(lines)"

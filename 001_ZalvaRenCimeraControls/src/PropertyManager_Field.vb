@@ -52,10 +52,10 @@ Public Class PropertyManager_Field
         Me.PropertyGroup.Properties.Add(New PropString("Field Type", mField.Type.ToString, "", True,
                 HelpTextElement.FLD_FieldType, Nothing, 0, Nothing))
 
-        ' The third argument is False for LargeText and History fields and True for every
+        ' The third argument is False for english_text and free_text fields and True for every
         ' other type.
         Dim lIsAuditedEditable As Boolean = True
-        If rField.Type = FieldDef.FieldType.LargeText OrElse rField.Type = FieldDef.FieldType.History Then
+        If rField.Type = FieldDef.FieldType.english_text OrElse rField.Type = FieldDef.FieldType.free_text Then
             lIsAuditedEditable = False
         End If
         Me.PropertyGroup.Properties.Add(New PropSelectionListBoolean("Audit changes", mField.IsAudited, lIsAuditedEditable,
@@ -70,19 +70,19 @@ Public Class PropertyManager_Field
 
         ' When FieldDef.IsClonable is false, no Copy on clone property exists, so
         ' CopyOnCloneChanged is never wired for that field.
-        If mField.IsClonable() Then
+        If FieldDef.IsClonable(mField.ID, mField.Type) Then
             Me.PropertyGroup.Properties.Add(New PropSelectionListBoolean("Copy on clone", mField.CopyOnClone, True,
                     Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_CopyOnClone, New PropSelectionListBoolean.ChangedValueHandler(AddressOf CopyOnCloneChanged)))
         End If
 
         Select Case rField.Type
-            Case FieldDef.FieldType.Numeric, FieldDef.FieldType.DateTime, FieldDef.FieldType.Measurement,
-                    FieldDef.FieldType.Currency, FieldDef.FieldType.Percentage, FieldDef.FieldType.Date, FieldDef.FieldType.Time
+            Case FieldDef.FieldType.decimal_integer, FieldDef.FieldType.time_period_object, FieldDef.FieldType.hexadecimal_integer,
+                    FieldDef.FieldType.decimal_real, FieldDef.FieldType.scientific_real, FieldDef.FieldType.date, FieldDef.FieldType.time_24_hour
                 Me.PropertyGroup.Properties.Add(New PropString("Range (Low)", mField.RangeLow, "",
                         Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_RangeLowAndHigh, New PropString.ChangedValueHandler(AddressOf RangeLowChanged), 0, Nothing))
                 Me.PropertyGroup.Properties.Add(New PropString("Range (High)", mField.RangeHigh, "",
                         Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_RangeLowAndHigh, New PropString.ChangedValueHandler(AddressOf RangeHighChanged), 0, Nothing))
-            Case FieldDef.FieldType.BooleanOR, FieldDef.FieldType.StandardSelectionList
+            Case FieldDef.FieldType.unordered_enumerated_value, FieldDef.FieldType.ordered_enumerated_value
                 ' For both enumerated types the list values are stored in RangeLow and go through
                 ' RangeLowChanged. RangeLowChanged passes the field type to validation, so it can
                 ' tell list text from a range bound.
@@ -90,10 +90,10 @@ Public Class PropertyManager_Field
                         Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_ListValues, New PropString.ChangedValueHandler(AddressOf RangeLowChanged), 0, Nothing))
         End Select
 
-        ' Only these three types get a text length; BooleanOR gets List Values
+        ' Only these three types get a text length; unordered_enumerated_value gets List Values
         ' but no length.
         Select Case rField.Type
-            Case FieldDef.FieldType.AlphaNumeric, FieldDef.FieldType.LargeText, FieldDef.FieldType.StandardSelectionList
+            Case FieldDef.FieldType.alphanumeric, FieldDef.FieldType.english_text, FieldDef.FieldType.ordered_enumerated_value
                 Me.PropertyGroup.Properties.Add(New PropInteger("Max Text Length", mField.TextLength, 0,
                         Mode = DisplayMode.Display OrElse lInherited, HelpTextElement.FLD_MaxTextLength, New PropInteger.ChangedValueHandler(AddressOf TextLengthChanged)))
         End Select

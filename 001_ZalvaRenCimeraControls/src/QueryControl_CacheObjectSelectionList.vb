@@ -41,11 +41,11 @@ Public Class QueryControl_CacheObjectSelectionList
         ' Initialise must have set the type ID before this runs.
         Dim meBaseCategory As ItemType.CategoryType = CimeraGlobal.gzSession.Cache.CITypes.Item(mstrTypeObjID).Category
 
-        Select Case mstrFieldObjID
-            Case CIObject.FLD_BUCKET
-                ' Creatable types list only the buckets for that type. Other categories list every
+        Select Case meFieldType
+            Case FieldDef.FieldType.Bucket
+                ' Core types list only the buckets for that type. Other categories list every
                 ' bucket in the cache.
-                If meBaseCategory = ItemType.CategoryType.Creatable Then
+                If meBaseCategory = ItemType.CategoryType.Core Then
                     For Each rzBucket As Bucket In CimeraGlobal.gzSession.Cache.Buckets.GetAllBucketsForType(mstrTypeObjID)
                         ListBox.Items.Add(New ListBoxItem(rzBucket.Name, rzBucket.ObjectID))
                     Next
@@ -55,10 +55,10 @@ Public Class QueryControl_CacheObjectSelectionList
                     Next
                 End If
 
-            Case CIObject.FLD_STATUS
-                ' Creatable types list only the statuses in the type's lifecycle. Other categories list
+            Case FieldDef.FieldType.Status
+                ' Core types list only the statuses in the type's lifecycle. Other categories list
                 ' every cached status.
-                If meBaseCategory = ItemType.CategoryType.Creatable Then
+                If meBaseCategory = ItemType.CategoryType.Core Then
                     Dim rzCIType As ItemType = CimeraGlobal.gzSession.Cache.CITypes.Item(mstrTypeObjID)
                     For Each rzStatus As Status In rzCIType.GetStatusesInLifecycle(CimeraGlobal.gzSession.Cache)
                         ListBox.Items.Add(New ListBoxItem(rzStatus.Name, rzStatus.ObjectID))
@@ -69,7 +69,7 @@ Public Class QueryControl_CacheObjectSelectionList
                     Next
                 End If
 
-            ' Any other field leaves the list empty.
+            ' Any other field type leaves the list empty.
             Case Else
                 Exit Sub
         End Select

@@ -16,14 +16,14 @@ Public Class QueryControl_DateTime
 
         Select Case meFieldType
 
-            Case FieldDef.FieldType.Date
+            Case FieldDef.FieldType.FieldType_Date
 
                 DateBox.Visible = True
                 TimeBox.Visible = False
                 lblTime.Visible = False
                 Me.Width = DateBox.Width
 
-            Case FieldDef.FieldType.DateTime
+            Case FieldDef.FieldType.FieldType_DateTime
 
                 DateBox.Visible = True
                 ' The time box at 144 with its designer width of 40 ends at 184, the control
@@ -35,7 +35,7 @@ Public Class QueryControl_DateTime
                 lblTime.Visible = True
                 Me.Width = 184
 
-            Case FieldDef.FieldType.Time
+            Case FieldDef.FieldType.FieldType_Time
 
                 DateBox.Visible = False
                 TimeBox.Visible = True
@@ -56,15 +56,15 @@ Public Class QueryControl_DateTime
 
             Select Case meFieldType
 
-                Case FieldDef.FieldType.Date
+                Case FieldDef.FieldType.FieldType_Date
                     zStrings = New Common.Strings(DateBoxValue.ToString)
 
-                Case FieldDef.FieldType.DateTime
+                Case FieldDef.FieldType.FieldType_DateTime
                     ' Both boxes are joined into one value in UTC mode, and the setter splits
                     ' it back with the same mode.
                     zStrings = New Common.Strings(New Common.CimeraDateTime(DateBoxValue, TimeBoxValue, Common.CimeraDateTime.TimeZoneMode.Utc).ToString)
 
-                Case FieldDef.FieldType.Time
+                Case FieldDef.FieldType.FieldType_Time
                     zStrings = New Common.Strings(TimeBoxValue.ToString)
 
                 Case Else
@@ -83,15 +83,15 @@ Public Class QueryControl_DateTime
             Select Case meFieldType
 
                 ' Unlike the getter, other field types are ignored here without error.
-                Case FieldDef.FieldType.Date
+                Case FieldDef.FieldType.FieldType_Date
                     DateBoxValue() = New Common.CimeraDate(value.Item(0))
 
-                Case FieldDef.FieldType.DateTime
+                Case FieldDef.FieldType.FieldType_DateTime
                     Dim zDateTime As New Common.CimeraDateTime(value.Item(0))
                     DateBoxValue() = zDateTime.GetDate(Common.CimeraDateTime.TimeZoneMode.Utc)
                     TimeBoxValue() = zDateTime.GetTime(Common.CimeraDateTime.TimeZoneMode.Utc)
 
-                Case FieldDef.FieldType.Time
+                Case FieldDef.FieldType.FieldType_Time
                     TimeBoxValue() = New Common.CimeraTime(value.Item(0))
 
             End Select

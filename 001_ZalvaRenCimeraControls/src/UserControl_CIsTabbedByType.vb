@@ -168,9 +168,9 @@ Public Class UserControl_CIsTabbedByType
             End If
 
             mzTypeCategory = gzSession.Cache.CITypes(rstrTypeObjID).Category
-            ' Tabs are used for any category other than Creatable, and for a mixed set of object
-            ' types even when the category is Creatable.
-            mblnIsUsingTabs = mzTypeCategory <> CategoryType.Creatable OrElse _
+            ' Tabs are used for any category other than Common, and for a mixed set of object
+            ' types even when the category is Common.
+            mblnIsUsingTabs = mzTypeCategory <> CategoryType.Common OrElse _
                               mzDisplayMode = UserControl_CIsAndVersions.DisplayMode.Mixed
             If IsUsingTabs Then
                 ' Add the tab control
@@ -392,9 +392,9 @@ Public Class UserControl_CIsTabbedByType
                     mzCIObjects.Remove(rstrObjID)
                     mzCIObjects.Add(rzAffectedCI)
 
-                    ' This branches on the category, not on IsUsingTabs, so a Creatable-category list
+                    ' This branches on the category, not on IsUsingTabs, so a Common-category list
                     ' forwards every edit unfiltered.
-                    If mzTypeCategory = CategoryType.Creatable Then
+                    If mzTypeCategory = CategoryType.Common Then
                         CIsAndVersionsList.ScreenedUpdateHandler(ObjectAction.Update, rstrObjID, rzAffectedCI)
                     Else
                         ' Find the selected tab

@@ -74,7 +74,7 @@ Public Class UserControl_Dashboard
 
 
         Select Case lzUserQuery.Type
-            Case UserQuery.QueryType.querybuilder
+            Case UserQuery.QueryType.eGraphical
                 Dim lzQueryControl As QueryControl_CIQueryEditor
                 lzQueryControl = New QueryControl_CIQueryEditor
                 lzCIQuery = New CIQuery(New SerializedObject(lzUserQuery.QueryString))
@@ -84,7 +84,7 @@ Public Class UserControl_Dashboard
                 lzCIQuery = lzQueryControl.BuildQuery(True)
 
                 lintError = rzQueryResults.RunQueryBuilderQuery(lzCIQuery)
-            Case UserQuery.QueryType.cql
+            Case UserQuery.QueryType.eDirectCql
                 lintError = rzQueryResults.ResolveSymbolics(lzUserQuery.QueryString,
                                                       lzUserQuery.Symbolics,
                                                       mzSymbolicBag, True)
@@ -96,7 +96,7 @@ Public Class UserControl_Dashboard
                 End If
 
                 lintError = rzQueryResults.RunCqlQuery(lzUserQuery.QueryString)
-            Case UserQuery.QueryType.reportingdbsql
+            Case UserQuery.QueryType.eDirectSql
                 lintError = rzQueryResults.ResolveSymbolics(lzUserQuery.QueryString,
                                                       lzUserQuery.Symbolics,
                                                       mzSymbolicBag, True)

@@ -59,7 +59,7 @@ Partial Class UserControl_DashboardElement
         '
         'QueryResults
         '
-        Me.QueryResults.CurrentView = ZalvaRen.Cimera.Common.UserQuery.ViewType.Grid
+        Me.QueryResults.CurrentView = ZalvaRen.Cimera.Common.UserQuery.ViewType.eGrid
         Me.QueryResults.Dock = System.Windows.Forms.DockStyle.Fill
         Me.QueryResults.Font = New System.Drawing.Font("Segoe UI", 8.25!)
         Me.QueryResults.GridConfig = resources.GetString("QueryResults.GridConfig")

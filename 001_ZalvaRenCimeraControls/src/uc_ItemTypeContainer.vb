@@ -58,7 +58,7 @@ Partial Public Class uc_ItemTypeContainer
     For Each zItemType As ItemType In colSelected
       If zItemType.IsCreatable Then
         lstStacks.Add(zItemType)
-      ElseIf zItemType.Category <> ItemType.CategoryType.Supplemental Then
+      ElseIf zItemType.Category <> ItemType.CategoryType.Branch Then
         lstItems.Add(zItemType)
       End If
     Next
@@ -105,7 +105,7 @@ Partial Public Class uc_ItemTypeContainer
 
     lblName.ContextMenuStrip = rTypeHierarchy.ItemTypeContextMenu
     lblName.Text = "Supplemental Types"
-    Dim colSupplementalTypes As List(Of ItemType) = gzSession.Cache.CITypes.GetItemTypesByCategory(ItemTypes.ItemTypeCategoryFlags.Supplemental, Nothing, Nothing).ToList
+    Dim colSupplementalTypes As List(Of ItemType) = gzSession.Cache.CITypes.GetItemTypesByCategory(ItemTypes.ItemTypeCategoryFlags.CustomerSpecific Or ItemTypes.ItemTypeCategoryFlags.SystemAndCustomerSpecific Or ItemTypes.ItemTypeCategoryFlags.Supplemental, Nothing, Nothing).ToList
     colSupplementalTypes.Sort()
     Dim ucStack As New uc_ItemTypeStack(colSupplementalTypes, mTypeHierarchy)
     Dim intWidth As Integer = INTERBOX_GAP

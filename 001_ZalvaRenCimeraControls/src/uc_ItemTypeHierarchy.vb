@@ -120,7 +120,7 @@ Public Class uc_ItemTypeHierarchy
         If gzSession.Cache.CITypes.Exists(rItemTypeId) Then
             zType = gzSession.Cache.CITypes.Item(rItemTypeId)
 
-            If zType.Category = ItemType.CategoryType.Supplemental Then
+            If zType.Category = ItemType.CategoryType.AbstractCIType Then
                 For Each zItemType As ItemType In gzSession.Cache.CITypes.RawItemTypes
                     If zItemType.SupplementalTypesObjIds.Contains(zType.ObjectID) _
                         Then Highlight(zItemType.ObjectID)
