@@ -170,11 +170,6 @@ Namespace Win.UltraWinEditors
             End Set
         End Property
 
-        ''' <summary>Selects a run of the editable text (length 0 places the caret).</summary>
-        Public Overloads Sub [Select](ByVal start As Integer, ByVal length As Integer)
-            mzCombo.Select(start, length)
-        End Sub
-
         ''' <summary>The DataValue of the selected item; with free text and no item, the text.</summary>
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public Property Value As Object
