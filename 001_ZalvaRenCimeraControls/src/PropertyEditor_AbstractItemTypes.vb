@@ -22,7 +22,7 @@ Public Class PropertyEditor_AbstractItemTypes
         ' it combines the descendants with GetAncestorsExclusive, and AddIfNotPresent keeps a key
         ' that appears in both from being added twice.
         If gzSession.Cache.CITypes.Exists(ItemTypeObjectId) Then
-            zDescendents = gzSession.Cache.CITypes.GetDescendents(New KeyList(ItemTypeObjectId))
+            zDescendents = gzSession.Cache.CITypes.GetDescendents(ItemTypeObjectId)
             zExcludedList = gzSession.Cache.CITypes.GetAncestorsExclusive(ItemTypeObjectId)
             zDescendents.AddIfNotPresent(zExcludedList)
             zExcludedList = zDescendents
@@ -33,7 +33,7 @@ Public Class PropertyEditor_AbstractItemTypes
         zDialogResult = Form_SelectMultipleItemTypes.DisplayModal(ItemTypes.ItemTypeCategoryFlags.Abstract Or ItemTypes.ItemTypeCategoryFlags.Unversioned Or ItemTypes.ItemTypeCategoryFlags.Versioned, zExcludedList, True, "Select supplemental Item Types", "Select supplemental Item Types", zITYKL)
 
         If zDialogResult = Windows.Forms.DialogResult.OK Then
-            rstrValue = gzSession.Cache.CITypes.RawItemTypes.GetNames(zITYKL).ToString
+            rstrValue = gzSession.Cache.CITypes.GetItemTypeNames(zITYKL).ToString
         End If
 
         Return zDialogResult

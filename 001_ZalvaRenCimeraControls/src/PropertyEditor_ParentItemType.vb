@@ -36,13 +36,13 @@ Public Class PropertyEditor_ParentItemType
 
         ' Descendants of the edited type are excluded, so none of them can be chosen as its
         ' container. The key "TYP:$ROOT" is excluded as well.
-        zExcludedList = gzSession.Cache.CITypes.GetDescendents(New KeyList(ItemTypeObjectId))
+        zExcludedList = gzSession.Cache.CITypes.GetDescendents(ItemTypeObjectId)
         zExcludedList.Add("TYP:$ROOT")
         zDialogResult = Form_Admin_SelectTYP.DisplayModal(zExcludedList, zFlags, True, "Select Container Item Type", "Select Container Item Type", zITYCollection)
 
         If zDialogResult = Windows.Forms.DialogResult.OK Then
             ' On OK the selected keys are turned back into their names as text.
-            rstrValue = gzSession.Cache.CITypes.RawItemTypes.GetNames(zITYCollection.KeyList).ToString
+            rstrValue = gzSession.Cache.CITypes.GetItemTypeNames(zITYCollection.KeyList).ToString
         End If
 
         Return zDialogResult
