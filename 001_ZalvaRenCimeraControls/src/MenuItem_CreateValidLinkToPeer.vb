@@ -31,7 +31,7 @@ Public Class MenuItem_CreateValidLinkToPeer
 				' The rule is not saved here. It opens in the editor in Create mode with an empty
 				' object ID.
 				Form_ValidLinkEditor.Display(New ValidLink("", "New Valid Link", "", lzLink.ObjectID, ValidLink.LinkType.MutuallyExclusive,
-														   False, CIObject.CIObjectType.CacheObject, "", lzValidLinkedItemTypes, Nothing, 0), DisplayMode.Create)
+														   False, CIObject.CIObjectType.None, "", lzValidLinkedItemTypes, Nothing, 0), DisplayMode.Create)
 
 			End If
 

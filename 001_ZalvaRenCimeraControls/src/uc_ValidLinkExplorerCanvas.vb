@@ -60,14 +60,14 @@ Public Class uc_ValidLinkExplorerCanvas
 				Dim zPeers As New List(Of LinkedItemType)
 
 				' A version key matches criteria as Version, a versionable item type as
-				' ItemAndVersion, anything else as Item.
-				Dim zObjectType As CIObject.CIObjectType = CIObject.CIObjectType.Item
+				' StemAndVersion, anything else as NonVersionable.
+				Dim zObjectType As CIObject.CIObjectType = CIObject.CIObjectType.NonVersionable
 
 				If rItemTypeKey.IsVersion Then
 					zObjectType = CIObject.CIObjectType.Version
 				Else
 					If CimeraGlobal.gzSession.Cache.CITypes(rItemTypeKey.ItemTypeId).IsVersionable Then
-						zObjectType = CIObject.CIObjectType.ItemAndVersion
+						zObjectType = CIObject.CIObjectType.StemAndVersion
 					End If
 				End If
 
