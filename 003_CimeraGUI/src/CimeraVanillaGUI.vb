@@ -56,12 +56,12 @@ Module CimeraVanillaGUI
             Try
                 Dim sVersion As String = Application.ProductVersion
                 ' A missing or unreadable splash image is reported but does not stop startup.
-                oSplashBitmap = New Bitmap(Application.StartupPath & "\CimeraImage.bmp")
+                oSplashBitmap = New Bitmap(IO.Path.Combine(Application.StartupPath, "CimeraImage.bmp"))
                 zSplash = New Form_SplashImage(oSplashBitmap, sVersion)
                 zSplash.Splash()
                 zSplash.Refresh()
             Catch ex As Exception
-                Form_ErrorDisplay.Display(CimeraGUIError.CIG128(Application.StartupPath & "\CimeraImage.bmp"))
+                Form_ErrorDisplay.Display(CimeraGUIError.CIG128(IO.Path.Combine(Application.StartupPath, "CimeraImage.bmp")))
             End Try
 
             gzSession = New Session()
