@@ -108,9 +108,9 @@ Public Class FieldControl_Base
     'if the FieldControlMode is set to display then make the field readonly @ display
     mblnReadOnly_Display = (reFieldControlMode = FieldControlMode.Display)
 
-    ' Relies on FieldAccess ordering: every level up to and including victReadOnly counts as
+    ' Relies on ge_AccessLevel ordering: every level up to and including eRead counts as
     ' read-only.
-    mblnReadOnly_Security = mzFieldData.Access <= Common.FieldAccess.victReadOnly
+    mblnReadOnly_Security = mzFieldData.Access <= Common.ge_AccessLevel.eRead
     mblnReadOnly_Conditional = False
     mblnReadOnly_Hidden = False
     mblnReadOnly_IsAggregate = mzFieldDef.IsAggregate
@@ -309,11 +309,11 @@ Public Class FieldControl_Base
       ' GUID fields accept only hex digits, so separators such as "-" are rejected. Bitfield
       ' fields accept only 0 and 1.
       Select Case Me.mzFieldDef.Type
-        Case Common.FieldDef.FieldType.victGUID
+        Case Common.FieldDef.FieldType.GUID
           If Not Char.IsDigit(lstrKey) AndAlso Not (lstrKey >= "A" AndAlso lstrKey <= "F") Then
             e.Handled = True
           End If
-        Case Common.FieldDef.FieldType.victBitfield
+        Case Common.FieldDef.FieldType.Bitfield
           If lstrKey <> "0" Then
             If lstrKey = "1" Then
               Exit Sub
