@@ -78,8 +78,8 @@ Partial Public Class ListView_Admin_ValidLinks
         rzItem.SubItems.Add(rzValidLink.InterTypeObjType.ToString.TrimStart("e"c))
         rzItem.SubItems.Add(rzValidLink.MatchingField)
         ' Every row needs exactly three cells here, blank or filled, so that later cells stay
-        ' under their headers. Side 1 limits are left blank for Unit rules.
-        If rzValidLink.Part1 Is Nothing OrElse rzValidLink.Type = ValidLink.LinkType.Unit Then
+        ' under their headers. Side 1 limits are left blank for SelfField rules.
+        If rzValidLink.Part1 Is Nothing OrElse rzValidLink.Type = ValidLink.LinkType.SelfField Then
             rzItem.SubItems.Add("")
             rzItem.SubItems.Add("")
             rzItem.SubItems.Add("")

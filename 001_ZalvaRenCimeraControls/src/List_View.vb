@@ -282,7 +282,7 @@ Inherits CimeraObjectListViewContextMenu
     ''' <remarks></remarks>
     Public Sub New()
         ' Restriction is off, so the link type passed here has no effect.
-        MyClass.New(rblnRestrictNewLinkType:=False, rzRestrictedLinkType:=Link.LinkType.enCommunicationsLink)
+        MyClass.New(rblnRestrictNewLinkType:=False, rzRestrictedLinkType:=Link.LinkType.ParentChild)
     End Sub
 
 
@@ -327,12 +327,12 @@ Inherits CimeraObjectListViewContextMenu
         ClearMenu()
 
         'Set the NewLink types visibility
-        If Not mblnRestrictNewLinkType OrElse mzRestrictedLinkType = Link.LinkType.enCommunicationsLink Then
+        If Not mblnRestrictNewLinkType OrElse mzRestrictedLinkType = Link.LinkType.ParentChild Then
             ' This runs before the selection check, so the new link items appear even with nothing
             ' selected. When restricted, only the item matching the allowed type is set here.
             Items(CType(MenuItemEntry.ITEM_NEWLink_ParentChild, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
         End If
-        If Not mblnRestrictNewLinkType OrElse mzRestrictedLinkType = Link.LinkType.enSecureLink Then
+        If Not mblnRestrictNewLinkType OrElse mzRestrictedLinkType = Link.LinkType.PeerPeer Then
             Items(CType(MenuItemEntry.ITEM_NEWLink_Peer, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
         End If
 

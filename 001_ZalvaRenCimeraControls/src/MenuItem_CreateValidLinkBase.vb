@@ -12,12 +12,12 @@ Public MustInherit Class MenuItem_CreateValidLinkBase
     End Sub
 
     ''' <summary>
-    ''' Builds a part with general access, min and max of 0 and all flags False, holding one
+    ''' Builds a part with update access, min and max of 0 and all flags False, holding one
     ''' criterion. A version key gives Version. Otherwise the cached item type decides:
     ''' StemAndVersion if it is versionable, NonVersionable if not.
     ''' </summary>
     Protected Function GetValidLinkPartItemType(ByVal rItemTypeKey As Common.ItemTypeKey) As Common.ValidLinkPart
-        Dim zItemTypePart As New Common.ValidLinkPart(Common.ge_AccessLevel.eGeneralAccess, _
+        Dim zItemTypePart As New Common.ValidLinkPart(Common.ge_AccessLevel.eUpdate, _
                                             0, _
                                             0, _
                                             False, _

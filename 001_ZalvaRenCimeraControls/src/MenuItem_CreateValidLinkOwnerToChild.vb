@@ -26,7 +26,7 @@ Public Class MenuItem_CreateValidLinkOwnerToChild
             ' set True. The selector below fills its ValidLinkTypes with the chosen child
             ' types.
             Dim zParentItemTypePart As New Common.ValidLinkPart( _
-                                Common.ge_AccessLevel.eGeneralAccess, _
+                                Common.ge_AccessLevel.eUpdate, _
                                 1, _
                                 1, _
                                 True, _

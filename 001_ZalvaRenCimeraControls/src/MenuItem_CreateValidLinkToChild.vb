@@ -25,7 +25,7 @@ Public Class MenuItem_CreateValidLinkToChild
             ' This part has min and max of 0 and all flags False. The selector below fills its
             ' ValidLinkTypes with the chosen child types.
             Dim zParentItemTypePart As New Common.ValidLinkPart( _
-                                Common.ge_AccessLevel.eGeneralAccess, _
+                                Common.ge_AccessLevel.eUpdate, _
                                 0, _
                                 0, _
                                 False, _

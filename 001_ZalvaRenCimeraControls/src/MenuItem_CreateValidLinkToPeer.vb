@@ -18,7 +18,7 @@ Public Class MenuItem_CreateValidLinkToPeer
 		Dim lzLinks As LinkCollection = Nothing
 
 		' Only OK goes on. Cancelling either dialog creates nothing.
-		If Form_Admin_SelectLNK.DisplayModal(Nothing, False, "Select Link for new Valid Link", "Select a Link for this Valid Link or create a new one", Link.LinkType.MutuallyExclusive, lzLinks) = DialogResult.OK Then
+		If Form_Admin_SelectLNK.DisplayModal(Nothing, False, "Select Link for new Valid Link", "Select a Link for this Valid Link or create a new one", Link.LinkType.PeerPeer, lzLinks) = DialogResult.OK Then
 			' Only the first chosen link is used. The collection is indexed from 1.
 			Dim lzLink As Link = lzLinks(1)
 			' The part starts from the source item type and is handed to the new rule after the

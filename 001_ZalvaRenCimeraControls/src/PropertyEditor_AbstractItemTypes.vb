@@ -33,7 +33,7 @@ Public Class PropertyEditor_AbstractItemTypes
         zDialogResult = Form_SelectMultipleItemTypes.DisplayModal(ItemTypes.ItemTypeCategoryFlags.Abstract Or ItemTypes.ItemTypeCategoryFlags.Unversioned Or ItemTypes.ItemTypeCategoryFlags.Versioned, zExcludedList, True, "Select supplemental Item Types", "Select supplemental Item Types", zITYKL)
 
         If zDialogResult = Windows.Forms.DialogResult.OK Then
-            rstrValue = gzSession.Cache.CITypes.GetItemTypeNames(zITYKL).ToString
+            rstrValue = gzSession.Cache.CITypes.RawItemTypes.GetNames(zITYKL).ToString
         End If
 
         Return zDialogResult

@@ -42,7 +42,7 @@ Public Class PropertyEditor_ParentItemType
 
         If zDialogResult = Windows.Forms.DialogResult.OK Then
             ' On OK the selected keys are turned back into their names as text.
-            rstrValue = gzSession.Cache.CITypes.GetItemTypeNames(zITYCollection.KeyList).ToString
+            rstrValue = gzSession.Cache.CITypes.RawItemTypes.GetNames(zITYCollection.KeyList).ToString
         End If
 
         Return zDialogResult

@@ -58,15 +58,15 @@ Public Class PropertyManager_Section
 		PropertyGroup.Properties.Add(New PropString("Mandatory Expression", lReferenceResolver.ConvertToUserReadable(mSection.MandatoryExpressionString), "False", Mode = DisplayMode.Display, HelpTextElement.Section_MandatoryExpression, New PropString.ChangedValueHandler(AddressOf MandatoryChanged)))
 
 		If lSeparate Then
-			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Show Expanded", mParentSection.ShowExpanded, mSection.ShowExpanded, FormDisplayItem.InheritableBoolean.I_Parent, Mode = DisplayMode.Display, HelpTextElement.Section_ShowExpanded, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf ShowExpandedChanged)))
+			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Show Expanded", mParentSection.ShowExpanded, mSection.ShowExpanded, FormDisplayItem.InheritableBoolean.Inherit, Mode = DisplayMode.Display, HelpTextElement.Section_ShowExpanded, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf ShowExpandedChanged)))
 		Else
-			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Show Expanded", mSection.ShowExpanded, FormDisplayItem.InheritableBoolean.I_Parent, Mode = DisplayMode.Display, HelpTextElement.Section_ShowExpanded, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf ShowExpandedChanged)))
+			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Show Expanded", mSection.ShowExpanded, FormDisplayItem.InheritableBoolean.Inherit, Mode = DisplayMode.Display, HelpTextElement.Section_ShowExpanded, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf ShowExpandedChanged)))
 		End If
 
 		If lSeparate Then
-			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Hide from Lists", mParentSection.HideFromLists, mSection.HideFromLists, FormDisplayItem.InheritableBoolean.I_No, Mode = DisplayMode.Display, HelpTextElement.Section_HideFromLists, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf HideFromListsChanged)))
+			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Hide from Lists", mParentSection.HideFromLists, mSection.HideFromLists, FormDisplayItem.InheritableBoolean.No, Mode = DisplayMode.Display, HelpTextElement.Section_HideFromLists, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf HideFromListsChanged)))
 		Else
-			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Hide from Lists", mSection.HideFromLists, FormDisplayItem.InheritableBoolean.I_No, Mode = DisplayMode.Display, HelpTextElement.Section_HideFromLists, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf HideFromListsChanged)))
+			PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean)("Hide from Lists", mSection.HideFromLists, FormDisplayItem.InheritableBoolean.No, Mode = DisplayMode.Display, HelpTextElement.Section_HideFromLists, New PropNewSelectionListEnum(Of FormDisplayItem.InheritableBoolean).ChangedValueHandler(AddressOf HideFromListsChanged)))
 		End If
 
 		If lSeparate AndAlso mParentSection.HideFromDisplayItemExpressionString <> "" Then

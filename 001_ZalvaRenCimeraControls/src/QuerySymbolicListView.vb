@@ -76,7 +76,7 @@ Public Class QuerySymbolicListView
         lzItem.SubItems.Add(rzSymbolic.UserPrompt.TruncateWithEllipses(100))
         ' The item type, context menu and where columns apply only to the two CI types. Other
         ' types get three blanks so every row has six cells.
-        If rzSymbolic.Type = QuerySymbolic.SymbolicType.CIFieldValue Or rzSymbolic.Type = QuerySymbolic.SymbolicType.CIFields Then
+        If rzSymbolic.Type = QuerySymbolic.SymbolicType.Item Or rzSymbolic.Type = QuerySymbolic.SymbolicType.ItemVersion Then
             If CimeraGlobal.gzSession.Cache.CITypes.Exists(rzSymbolic.GetItemTypeId) Then
                 lzItem.SubItems.Add(CimeraGlobal.gzSession.Cache.CITypes(rzSymbolic.GetItemTypeId).Name)
             Else

@@ -82,14 +82,14 @@ Public Class uc_ValidLinkExplorerCanvas
 					' both lists. Peer rules are tested on Part1 only, and Part1's types become
 					' the peers.
 					Select Case CimeraGlobal.gzSession.Cache.Links(zValidLink.LinkObjectID).Type
-						Case Link.LinkType.Primary
+						Case Link.LinkType.ParentChild
 							If zValidLink.Part1.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
 								zDirectDescendants.Add(New LinkedItemType(zValidLink.Part2, zValidLink.ObjectID))
 							End If
 							If zValidLink.Part2.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
 								zDirectAntecedents.Add(New LinkedItemType(zValidLink.Part1, zValidLink.ObjectID))
 							End If
-						Case Link.LinkType.Peer
+						Case Link.LinkType.PeerPeer
 							If zValidLink.Part1.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
 								zPeers.Add(New LinkedItemType(zValidLink.Part1, zValidLink.ObjectID))
 							End If
