@@ -195,9 +195,9 @@ Public Class UserControl_Admin_FormSections
         If rzFormSection.HideFromLists = FormDisplayItem.InheritableBoolean.Inherit Then
             lstrHideFromLists = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).HideFromLists.ToString.TrimStart("e"c)
         End If
-        Dim lstrHideFromDisplayItem As String = rzFormSection.HideFromDisplayItemExpressionString
-        If rzFormSection.HideFromDisplayItemExpressionString = "#I" Then
-            lstrHideFromDisplayItem = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).HideFromDisplayItemExpressionString
+        Dim lstrHideFromDisplayItem As String = rzFormSection.HideFromDisplayItem.ToString.TrimStart("e"c)
+        If rzFormSection.HideFromDisplayItem = FormDisplayItem.InheritableBoolean.Inherit Then
+            lstrHideFromDisplayItem = mzParentFieldSectionSet.GetFormSectionsInheritedPlusInheritedCosAbstract(rzFormSection.ID).HideFromDisplayItem.ToString.TrimStart("e"c)
         End If
         Dim lstrComments As String = rzFormSection.Comments
         ' "#I" in a text field marks the value as inherited from the parent.
