@@ -87,7 +87,16 @@ Public MustInherit Class LiveObject
             lstrValue = If(GetQueryValues(rstrFieldID).FirstOrDefault, "")
         End If
         If reFormat = Format.Raw Then Return lstrValue
+        Return FormatValue(lstrValue, rzCache, rzObjectSpecs, rstrFormat, rintMaxLength, rblnMultiLine)
+    End Function
 
+    ''' <summary>
+    ''' A stored value as lists show it: dates in local time (rstrFormat or the default), object IDs
+    ''' by name, one line unless rblnMultiLine, cut to rintMaxLength (0 = no limit).
+    ''' </summary>
+    Public Shared Function FormatValue(ByVal rstrValue As String, ByVal rzCache As CacheBase, ByVal rzObjectSpecs As ObjectSpecs,
+                                       ByVal rstrFormat As String, ByVal rintMaxLength As Integer, ByVal rblnMultiLine As Boolean) As String
+        Dim lstrValue As String = If(rstrValue, "")
         If mzStoredDate.IsMatch(lstrValue) Then
             Dim lzDate As New CimeraDateTime(If(lstrValue.Length = 10, lstrValue & " 00:00:00", lstrValue))
             Dim lstrDefault As String = If(lstrValue.Length = 10, "yyyy-MM-dd", "yyyy-MM-dd HH:mm")
@@ -216,6 +225,23 @@ Public MustInherit Class CIObject
     Public Overrides Function ToString() As String
         If mstrObjectSpecText <> "" Then Return mstrObjectSpecText
         Return Fields.GetValue(If(ObjType = CIObjectType.Version, FLD_VERSIONNAME, FLD_NAME))
+    End Function
+
+    ''' <summary>The kinds of object a value of CIObjectType takes, as the lists show them.</summary>
+    Public Overloads Shared Function ToString(ByVal reObjType As CIObjectType) As String
+        Select Case reObjType
+            Case CIObjectType.None : Return "Any"
+            Case CIObjectType.NonVersionable : Return "Item"
+            Case CIObjectType.Stem : Return "Item (versioned)"
+            Case CIObjectType.Version : Return "Version"
+            Case CIObjectType.StemAndVersion : Return "Item and Versions"
+            Case CIObjectType.All : Return "All"
+        End Select
+        Dim lzParts As New List(Of String)
+        If (reObjType And CIObjectType.NonVersionable) <> 0 Then lzParts.Add("Item")
+        If (reObjType And CIObjectType.Stem) <> 0 Then lzParts.Add("Item (versioned)")
+        If (reObjType And CIObjectType.Version) <> 0 Then lzParts.Add("Version")
+        Return String.Join(" or ", lzParts)
     End Function
 
     Public Function ToObjectSpec() As ObjectSpec

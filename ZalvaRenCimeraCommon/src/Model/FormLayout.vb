@@ -339,6 +339,14 @@ Public Class FormSectionCollection
         Return lzClone
     End Function
 
+
+    ''' <summary>The section from the local ones, else from the inherited ones, or Nothing.</summary>
+    Public Shared Function GetFormSection(ByVal rzLocal As FormSectionCollection, ByVal rzInherited As FormSectionCollection, ByVal rstrID As String) As FormSection
+        If rzLocal IsNot Nothing AndAlso rzLocal.Exists(rstrID) Then Return rzLocal.Item(rstrID)
+        If rzInherited IsNot Nothing AndAlso rzInherited.Exists(rstrID) Then Return rzInherited.Item(rstrID)
+        Return Nothing
+    End Function
+
 End Class
 
 ''' <summary>
@@ -460,6 +468,21 @@ Public Class FormDisplayItem
         If String.IsNullOrEmpty(rstrExpression) Then Return InheritableBoolean.Inherit
         If String.Equals(rstrExpression, HIDE_NEVER, StringComparison.OrdinalIgnoreCase) Then Return InheritableBoolean.No
         Return InheritableBoolean.Yes
+    End Function
+
+    ''' <summary>
+    ''' A stored value of the field this item shows, as lists show it (LiveObject.FormatValue);
+    ''' a boolean takes the item's "[TrueText],[FalseText]" control format when it has one.
+    ''' </summary>
+    Public Function GetFormattedString(ByVal reType As FieldDef.FieldType, ByVal rstrValue As String, ByVal rstrFormat As String,
+                                       ByVal rzCache As CacheBase, ByVal rintMaxLength As Int32, ByVal rblnMultiLine As Boolean) As String
+        Dim lblnValue As Boolean
+        If reType = FieldDef.FieldType.Boolean AndAlso mstrControlFormat <> "" AndAlso Boolean.TryParse(rstrValue, lblnValue) Then
+            Dim lzTexts As New Strings(mstrControlFormat, {","c}, True, False)
+            Dim lintIndex As Int32 = If(lblnValue, 0, 1)
+            If lintIndex < lzTexts.Count AndAlso lzTexts(lintIndex) <> "" Then Return lzTexts(lintIndex)
+        End If
+        Return LiveObject.FormatValue(rstrValue, rzCache, Nothing, rstrFormat, rintMaxLength, rblnMultiLine)
     End Function
 
     ''' <summary>
@@ -973,7 +996,7 @@ Public Class FormDisplayItemCollection
     End Function
 
     ''' <summary>The label of a field's display item, or the given name when the field is not shown.</summary>
-    Public Function GetFieldLabelText(ByVal rstrFieldID As String, ByVal rstrDefault As String) As String
+    Public Function GetFieldLabelText(ByVal rstrFieldID As String, Optional ByVal rstrDefault As String = "") As String
         Dim lzItem As FormDisplayItem = Me.Item(rstrFieldID)
         If lzItem Is Nothing OrElse lzItem.LabelText = "" Then Return rstrDefault
         Return lzItem.LabelText
