@@ -182,8 +182,8 @@ Public Class Form_DisplayItem
             ' Select Case True takes the first matching TypeOf. Any other type leaves the field
             ' collections as Nothing and the type text empty.
             Select Case True
-                Case TypeOf mzLiveObject Is CIStem
-                    With DirectCast(mzLiveObject, CIStem)
+                Case TypeOf mzLiveObject Is CIStem, TypeOf mzLiveObject Is NonVersionableCI
+                    With DirectCast(mzLiveObject, CIObject)
 
                         ' Need to determine the CI Type for fields etc
                         ' Set menu title to contain this for 'info' purposes
