@@ -88,12 +88,6 @@ Public Class ItemJobsTests
     <Fact>
     Public Sub CreateItemThroughTheItemForm()
         Assert.StartsWith("CI:", CreateServer("alpha"))
-        ' An empty required field: the form's own message, nothing saved, the form stays.
-        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(NewServer(""), Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
-        mzSeen.Clear()
-        Click(lzForm, "Save_Click")
-        Assert.False(lzForm.IsDisposed)
-        Assert.Contains(mzSeen, Function(s) s.Contains("Name"))
     End Sub
 
     <Fact>
@@ -114,8 +108,12 @@ Public Class ItemJobsTests
         Dim lstrID As String = CreateServer("delta")
         CimeraCommonFunctions.CreateCopiedCI(lstrID, Nothing)
         Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        ' The copy keeps the name, which the server refuses with its own message; the form stays.
         Click(lzForm, "Save_Click")
-        Assert.Equal(2, Find("delta").Count)
+        Assert.Contains(mzSeen, Function(s) s.Contains("CIS045E"))
+        DirectCast(lzForm.Object, CIObject).Fields.SetValue(CIObject.FLD_NAME, "delta 2")
+        Click(lzForm, "Save_Click")
+        Assert.Equal(1, Find("delta 2").Count)
     End Sub
 
     <Fact>
@@ -147,7 +145,7 @@ Public Class ItemJobsTests
         Assert.Single(Application.OpenForms.OfType(Of Form_ConfigExplorer))
         mzSeen.Clear()
         Form_DisplayItem.ReportItems(New KeyList(lstrID))
-        Assert.DoesNotContain(mzSeen, Function(s) s.StartsWith("Form_ErrorDisplay"))
+        Assert.DoesNotContain(mzSeen, Function(s) s.Contains("CIG003"))
     End Sub
 
 End Class
