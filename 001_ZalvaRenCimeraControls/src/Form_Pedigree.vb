@@ -129,6 +129,14 @@ Public Partial Class Form_Pedigree
       Return lintReturn
     End If
 
+    ' The query gives the versions only; the stem is read on its own.
+    If Not lzCIVersions.Exists(mstrCIStemID) Then
+      Dim lzStem As CIObject = Nothing
+      lintReturn = gzSession.GetCI(mstrCIStemID, lzStem, lzError, ge_CIDetail.Standard)
+      If lintReturn > 0 Then Form_ErrorDisplay.Display(lzError)
+      If lintReturn > 4 Then Return lintReturn
+      lzCIVersions.Add(lzStem)
+    End If
     Dim lzCIStem As CIStem = lzCIVersions.GetCIStem(mstrCIStemID)
     lzCIVersions.Remove(mstrCIStemID)   'CI stem dealt with above.  Remove from list of CI versions, i.e. now contains only version children. This avoids a change to the NetworkDiagram structure. e.g. entries that can in theory have no predecessor.
 

@@ -40,13 +40,19 @@ Public Class ItemJobsTests
         Directory.Delete(mstrDir, True)
     End Sub
 
+    Private ReadOnly mzHandled As New HashSet(Of Form)
+
     Private Sub OnIdle(ByVal sender As Object, ByVal e As EventArgs)
         For Each lzForm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Not lzForm.Modal OrElse Not lzForm.Visible OrElse lzForm.DialogResult <> DialogResult.None Then Continue For
+            If Not lzForm.Modal OrElse Not lzForm.Visible OrElse Not mzHandled.Add(lzForm) Then Continue For
             Dim lzErr As Object = If(TypeOf lzForm Is Form_ErrorDisplay, GetType(Form_ErrorDisplay).GetField("mzErr", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzForm), Nothing)
             mzSeen.Add(lzForm.GetType.Name & ": " & If(lzErr Is Nothing, DialogText(lzForm), DirectCast(lzErr, ErrorInfo).ToString))
-            If mzDialog IsNot Nothing Then mzDialog(lzForm)
-            If lzForm.DialogResult = DialogResult.None Then lzForm.DialogResult = DialogResult.Cancel
+            Try
+                If mzDialog IsNot Nothing Then mzDialog(lzForm)
+            Catch ex As Exception
+                mzSeen.Add(ex.ToString)
+            End Try
+            If lzForm.Visible AndAlso lzForm.DialogResult = DialogResult.None Then lzForm.DialogResult = DialogResult.Cancel
         Next
     End Sub
 
@@ -146,6 +152,69 @@ Public Class ItemJobsTests
         mzSeen.Clear()
         Form_DisplayItem.ReportItems(New KeyList(lstrID))
         Assert.DoesNotContain(mzSeen, Function(s) s.Contains("CIG003"))
+    End Sub
+
+    Private Function CreateObject(ByVal rzObject As CacheObject) As String
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.CreateCacheObject(rzObject, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Return rzObject.ObjectID
+    End Function
+
+    ''' <summary>A versionable type "Application" whose lifecycle goes New, Live, Dead (final); returns its stem's ID.</summary>
+    Private Function CreateApplication(ByVal rstrName As String) As String
+        Dim lstrNew As String = CreateObject(New Status("", "New", "", False, False, False, False, 0))
+        Dim lstrLive As String = CreateObject(New Status("", "Live", "", False, False, False, False, 0))
+        Dim lstrDead As String = CreateObject(New Status("", "Dead", "", False, False, False, True, 0))
+        Dim lzLifeCycle As New LifeCycle("", "Standard", lstrNew, "", 0)
+        lzLifeCycle.TransitionSets.Add(New LifeCycleTransition(lstrNew, lstrLive, True))
+        lzLifeCycle.TransitionSets.Add(New LifeCycleTransition(lstrLive, lstrDead, True))
+        Dim lstrType As String = CreateObject(New ItemType("", "Application", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, CreateObject(lzLifeCycle), 0))
+        Dim lzCI As CIObject = Nothing, lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.GetNewCI(lstrType, "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
+        Assert.True(CimeraCommonFunctions.CreateItem(lzCI, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Return lzCI.ObjectID
+    End Function
+
+    <Fact>
+    Public Sub NewVersionPedigreeAndVersionLists()
+        Dim lstrStem As String = CreateApplication("payroll")
+        CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        DirectCast(lzForm.Object, CIVersion).CIVersionName = "1.0"
+        Click(lzForm, "Save_Click")
+        Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo
+        Assert.True(CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr) <= RC_WARNING, String.Join(vbLf, mzSeen))
+        Assert.Equal(1, lzVersions.Count)
+        Dim lzStem As ObjectSpec = Nothing
+        Assert.True(CimeraCommonFunctions.Get_StemObjectSpec_ForVersion(lzVersions.GetLiveObject(1).ObjectID, lzStem, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(lstrStem, lzStem.ObjectID)
+        CimeraCommonFunctions.ListVersionsOfStem(New KeyList(lstrStem), "payroll", False)
+        Assert.Single(Application.OpenForms.OfType(Of Form_CIList))
+        mzSeen.Clear()
+        CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, lzVersions.GetLiveObject(1).ObjectID)
+        Assert.True(Application.OpenForms.OfType(Of Form_Pedigree).Count = 1, String.Join(vbLf, mzSeen))
+    End Sub
+
+    <Fact>
+    Public Sub PromoteThroughTheLifecycle()
+        Dim lstrID As String = CreateApplication("ledger")
+        mzDialog = Sub(f)
+                       If TypeOf f Is Form_Promote Then Click(f, "cmdPromote_Click")
+                   End Sub
+        Dim lzPromoted As CIObject = Nothing, lblnCancelled As Boolean
+        Assert.Equal(RC_OK, CimeraCommonFunctions.PromoteCI(lstrID, lzPromoted, Nothing, lblnCancelled))
+        Assert.True(lzPromoted IsNot Nothing, String.Join(vbLf, mzSeen))
+        Assert.Equal("Live", gzSession.Cache.Statuses(lzPromoted.CIStatus).Name)
+        CimeraCommonFunctions.PromoteMultipleCIs(New KeyList(lstrID), Nothing, lblnCancelled)
+        Dim lzCI As CIObject = Nothing, lzErr As New ErrorInfo
+        gzSession.GetCI(lstrID, lzCI, lzErr, ge_CIDetail.Summary)
+        Assert.Equal("Dead", gzSession.Cache.Statuses(lzCI.CIStatus).Name)
+        ' From the final status the lifecycle offers nothing: the dialog can only be cancelled.
+        mzSeen.Clear()
+        CimeraCommonFunctions.PromoteCI(lstrID, lzPromoted, Nothing, lblnCancelled)
+        Assert.True(lblnCancelled)
+        Assert.Contains(mzSeen, Function(s) s.Contains("<no further states>"))
     End Sub
 
 End Class
