@@ -217,4 +217,28 @@ Public Class ItemJobsTests
         Assert.Contains(mzSeen, Function(s) s.Contains("<no further states>"))
     End Sub
 
+    <Fact>
+    Public Sub WordTemplateFilledFromAnItem()
+        CreateServer("theta")
+        ' The template goes into the server's plug-ins folder; loading the plug-ins brings it down.
+        Dim lstrDir As String = Path.Combine(mstrDir, "PlugIns")
+        Directory.CreateDirectory(lstrDir)
+        Dim lstrTemplate As String = Path.Combine(lstrDir, "TEMPLATE#TYP#SERVER Sheet.txt")
+        File.WriteAllText(lstrTemplate, "Name: [[ITEM.FLD:A$CINAME]]")
+        Try
+            Dim lzErr As New ErrorInfo
+            Assert.True(gzPlugInManager.LoadPlugIns(lzErr) <= RC_WARNING, lzErr.ToString)
+            Dim lzTemplate As CimeraTemplate = gzPlugInManager.Templates.Cast(Of CimeraTemplate).Single
+            Dim lzObjects As New CimeraObjects
+            lzObjects.Add(Find("theta").GetLiveObject(1))
+            Assert.True(lzTemplate.IsSupporting(lzObjects))
+            CimeraCommonFunctions.FillTemplate(lzTemplate, lzObjects)
+            Dim lstrFilled As String = Directory.GetFiles(Path.GetTempPath, "TEMPLATE#TYP#SERVER Sheet *.txt").OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).Last
+            Assert.Equal("Name: theta", File.ReadAllText(lstrFilled))
+            File.Delete(lstrFilled)
+        Finally
+            File.Delete(Path.Combine(PlugInManager.GetPluginsDirectoryName.Replace("\"c, Path.DirectorySeparatorChar), "TEMPLATE#TYP#SERVER Sheet.txt"))
+        End Try
+    End Sub
+
 End Class
