@@ -241,4 +241,44 @@ Public Class ItemJobsTests
         End Try
     End Sub
 
+    ''' <summary>A valid link "Server hosts Server"; returns its forward key.</summary>
+    Private Function CreateHostsLink() As ValidLinkKey
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lstrLink As String = CreateObject(New Link("", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 0))
+        Return New ValidLinkKey(CreateObject(New ValidLink("", "Server hosts server", "", lstrLink, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)), ValidLink.Direction.Forward)
+    End Function
+
+    <Fact>
+    Public Sub RelatedItemAndLinksOnAnItem()
+        Dim lzKey As ValidLinkKey = CreateHostsLink()
+        Dim lstrHost As String = CreateServer("iota")
+        ' A related item made from the host, linked to it when it is created.
+        CimeraCommonFunctions.CreateRelatedCI("BKT:GENERAL", "TYP:SERVER", lzKey, lstrHost, Nothing)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        DirectCast(lzForm.Object, CIObject).Fields.SetValue(CIObject.FLD_NAME, "kappa")
+        Click(lzForm, "Save_Click")
+        Dim lstrGuest As String = Find("kappa").GetLiveObject(1).ObjectID
+        Dim lzLinks As CILinkDataCollection = Nothing, lzErr As New ErrorInfo
+        Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrGuest, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(lstrHost, lzLinks(1).CILink.TargetObjectID)
+        ' The same link again is not added twice.
+        Dim lblnContains As Boolean
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrGuest, lstrHost, lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(lblnContains)
+        ' Pasting an item the valid link does not allow: the check's own message.
+        Dim lzGuest As CIObject = Nothing, lzApp As CIObject = Nothing
+        gzSession.GetCI(lstrGuest, lzGuest, lzErr, ge_CIDetail.Summary)
+        gzSession.GetCI(CreateApplication("mu"), lzApp, lzErr, ge_CIDetail.Summary)
+        lzErr = New ErrorInfo
+        Assert.True(ValidLink.ValidateTargetCI_ValidTypeCriteria(gzSession.Cache, lzGuest, lzApp, gzSession.Cache.ValidLinks(lzKey.Id), lzKey.Direction, lzErr) > RC_OK)
+        Assert.NotEmpty(lzErr.Errors)
+        ' The link is displayed in the item form and has a history.
+        Dim lstrLinkID As String = lzLinks(1).CILink.ObjectID
+        CimeraCommonFunctions.DisplayLink(lstrLinkID, Nothing)
+        Assert.True(Application.OpenForms.OfType(Of Form_DisplayItem).Any(Function(f) Not f.IsDisposed AndAlso TypeOf f.Object Is CILink), String.Join(vbLf, mzSeen))
+        CimeraCommonFunctions.DisplayActionHistory(lstrLinkID, Nothing)
+        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayHistory))
+    End Sub
+
 End Class
