@@ -236,7 +236,7 @@ Public Class ItemController
                 lrc = FindStem(zVersionName, zStem, zErr1)
 
                 If lrc > 4 Then
-                    MessageLog.WriteLine($"> Error when searching for stem:{vbNewLine}{zErr1.ToString(True, False)}", TextBoxMessageLog.LogLevel.Error)
+                    MessageLog.WriteLine($"> Error when searching for stem:{vbNewLine}{zErr1.ToString()}", TextBoxMessageLog.LogLevel.Error)
                     Return 12
                 End If
 

@@ -21,7 +21,6 @@ Public MustInherit Class MenuItem_CreateValidLinkBase
                                             0, _
                                             0, _
                                             False, _
-                                            False, _
                                             False)
         If rItemTypeKey.IsVersion Then
             'this is a version

@@ -30,7 +30,6 @@ Public Class MenuItem_CreateValidLinkOwnerToChild
                                 1, _
                                 1, _
                                 True, _
-                                False, _
                                 False)
             Dim zDialogResult As DialogResult = Form_ValidLinkTypesSelector.DisplayModal( _
                 Form_ValidLinkTypesSelector.DisplayMode.Edit, _

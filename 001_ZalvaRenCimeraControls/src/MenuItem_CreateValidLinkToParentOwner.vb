@@ -29,7 +29,6 @@ Public Class MenuItem_CreateValidLinkToParentOwner
                                 0, _
                                 0, _
                                 False, _
-                                False, _
                                 False)
             Dim zDialogResult As DialogResult = Form_ValidLinkTypesSelector.DisplayModal( _
                 Form_ValidLinkTypesSelector.DisplayMode.Edit, _

@@ -107,7 +107,7 @@ Public Class listview_admin_ItemIntegrityErrors
                 For liErrorIdx As Integer = 0 To lrzItemErrors.Errors.Count - 1
                     ' Each key is the item ID plus the error index, so every error gets its
                     ' own key. An item "A" with two errors gives keys "A-0" and "A-1".
-                    Me.AllItems.Add(Me.BuildListViewItem(lrzItemErrors.ObjectSpec, lstrObjSpecResolved, lrzItemErrors.Errors(liErrorIdx)),
+                    Me.AllItems.Add(Me.BuildListViewItem(New Common.ObjectSpec(lrzItemErrors.ObjectId, "", Common.CIObject.CIObjectType.None, "", lrzItemErrors.ObjectSpec), lstrObjSpecResolved, lrzItemErrors.Errors(liErrorIdx)),
                                     (lrzItemErrors.ObjectId & "-" & liErrorIdx))
                 Next 'liErrorIdx
             Next
