@@ -161,6 +161,8 @@ Public MustInherit Class CIObject
         Version = 4
         StemAndVersion = Stem Or Version
         All = NonVersionable Or Stem Or Version
+        ''' <summary>A link between items; links are CILinks, so no CIObject carries it.</summary>
+        RelationshipInstance = 8
     End Enum
 
     Public Const FLD_OBJID As String = "FLD:A$CIOBJID"

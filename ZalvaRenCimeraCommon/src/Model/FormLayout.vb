@@ -37,6 +37,7 @@ Public Class FormSection
     Private mstrName As String
     Private mstrDescription As String
     Private meShowExpanded As FormDisplayItem.InheritableBoolean
+    Private mzThresholds As New ItemThresholds("", ChrW(3))
     Private mePreferredPosition As PreferredPositionEnum
     Private mePositionNegotiation As PositionNegotiationEnum
     Private mstrReadOnlyExpressionString As String
@@ -85,6 +86,7 @@ Public Class FormSection
                PickB(rzParent.meHideFromLists, rzChild.meHideFromLists),
                PickS(rzParent.mstrHideFromDisplayItemExpressionString, rzChild.mstrHideFromDisplayItemExpressionString),
                rzChild.mstrComments)
+        mzThresholds = If(rzChild.mzThresholds.Count > 0, rzChild.mzThresholds, rzParent.mzThresholds)
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
@@ -92,7 +94,19 @@ Public Class FormSection
                CType(rzSO.GetInt(4), PreferredPositionEnum), CType(rzSO.GetInt(5), PositionNegotiationEnum),
                rzSO.GetString(6), rzSO.GetString(7), CType(rzSO.GetInt(8), FormDisplayItem.InheritableBoolean),
                rzSO.GetString(9), rzSO.GetString(10))
+        ' The thresholds slot came later; older records have none.
+        If rzSO.Count > 11 Then mzThresholds = New ItemThresholds(rzSO.GetString(11), ChrW(3))
     End Sub
+
+    ''' <summary>Threshold colours of the section: condition, back colour and fore colour per line.</summary>
+    Public Property Thresholds() As ItemThresholds
+        Get
+            Return mzThresholds
+        End Get
+        Set(ByVal value As ItemThresholds)
+            mzThresholds = If(value, New ItemThresholds("", ChrW(3)))
+        End Set
+    End Property
 
     Friend Shared Function PickS(ByVal rstrParent As String, ByVal rstrChild As String) As String
         Return If(rstrChild = FieldRule.INHERIT, rstrParent, rstrChild)
@@ -287,7 +301,8 @@ Public Class FormSection
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrID, mstrName, mstrDescription, meShowExpanded,
                                     mePreferredPosition, mePositionNegotiation, mstrReadOnlyExpressionString,
-                                    mstrMandatoryExpressionString, meHideFromLists, mstrHideFromDisplayItemExpressionString, mstrComments)
+                                    mstrMandatoryExpressionString, meHideFromLists, mstrHideFromDisplayItemExpressionString, mstrComments,
+                                    mzThresholds.ToString)
     End Function
 
 End Class
