@@ -201,6 +201,15 @@ Public Class FormSection
         End Set
     End Property
 
+    ''' <summary>A section inherits with "#I"; with no expression it is not hidden.</summary>
+    Public ReadOnly Property HideFromDisplayItem() As FormDisplayItem.InheritableBoolean
+        Get
+            If mstrHideFromDisplayItemExpressionString = FieldRule.INHERIT Then Return FormDisplayItem.InheritableBoolean.Inherit
+            If mstrHideFromDisplayItemExpressionString = "" Then Return FormDisplayItem.InheritableBoolean.No
+            Return FormDisplayItem.InheritableBooleanFromHideExpression(mstrHideFromDisplayItemExpressionString)
+        End Get
+    End Property
+
     Public Property Comments() As String
         Get
             Return mstrComments
@@ -330,6 +339,14 @@ Public Class FormSectionCollection
         Return lzClone
     End Function
 
+
+    ''' <summary>The section from the local ones, else from the inherited ones, or Nothing.</summary>
+    Public Shared Function GetFormSection(ByVal rzLocal As FormSectionCollection, ByVal rzInherited As FormSectionCollection, ByVal rstrID As String) As FormSection
+        If rzLocal IsNot Nothing AndAlso rzLocal.Exists(rstrID) Then Return rzLocal.Item(rstrID)
+        If rzInherited IsNot Nothing AndAlso rzInherited.Exists(rstrID) Then Return rzInherited.Item(rstrID)
+        Return Nothing
+    End Function
+
 End Class
 
 ''' <summary>
@@ -345,7 +362,6 @@ Public Class FormDisplayItem
         Inherit = -1
         No = 0
         Yes = 1
-        I_Parent = Inherit : notSet = Inherit : I_No = No
     End Enum
 
     Public Enum InheritableHorizontalAlignment
@@ -417,6 +433,57 @@ Public Class FormDisplayItem
         mstrControlFormat = If(rstrControlFormat, "")
         mstrComments = If(rstrComments, "")
     End Sub
+
+    ''' <summary>
+    ''' As above with "hide from display item" given as yes/no/inherit, as the display item form
+    ''' offers it: Yes hides always, No never, Inherit leaves it to the parent.
+    ''' </summary>
+    Public Sub New(ByVal rstrSectionID As String, ByVal rstrObjectID As String, ByVal rintControlHeight As Int32,
+                   ByVal rintControlWidth As Int32, ByVal rstrLabelText As String, ByVal rstrDisplayItemLabelText As String,
+                   ByVal rstrHelpText As String, ByVal rePreferredPosition As PreferredPositionEnum,
+                   ByVal rePositionNegotiation As PositionNegotiationEnum, ByVal reDisplayOnNewLine As InheritableBoolean,
+                   ByVal reLabelAlignment As InheritableHorizontalAlignment, ByVal rintPixelsBeforeLabel As Int32,
+                   ByVal rintPixelsBeforeControl As Int32, ByVal rintLabelWidth As Int32, ByVal rintLabelHeightLines As Int32,
+                   ByVal reHideFromLists As InheritableBoolean, ByVal reHideFromDisplayItem As InheritableBoolean,
+                   ByVal rstrControlFormat As String, ByVal rstrComments As String)
+        Me.New(rstrSectionID, rstrObjectID, rintControlHeight, rintControlWidth, rstrLabelText, rstrDisplayItemLabelText, rstrHelpText,
+               rePreferredPosition, rePositionNegotiation, reDisplayOnNewLine, reLabelAlignment, rintPixelsBeforeLabel,
+               rintPixelsBeforeControl, rintLabelWidth, rintLabelHeightLines, reHideFromLists,
+               HideExpressionFromInheritableBoolean(reHideFromDisplayItem), rstrControlFormat, rstrComments)
+    End Sub
+
+    Public Const HIDE_ALWAYS As String = "'TRUE'"
+    Public Const HIDE_NEVER As String = "'FALSE'"
+
+    Public Shared Function HideExpressionFromInheritableBoolean(ByVal reHide As InheritableBoolean) As String
+        Select Case reHide
+            Case InheritableBoolean.Yes : Return HIDE_ALWAYS
+            Case InheritableBoolean.No : Return HIDE_NEVER
+        End Select
+        Return ""
+    End Function
+
+    ''' <summary>An empty expression inherits, 'FALSE' never hides; any other expression (may) hide.</summary>
+    Public Shared Function InheritableBooleanFromHideExpression(ByVal rstrExpression As String) As InheritableBoolean
+        If String.IsNullOrEmpty(rstrExpression) Then Return InheritableBoolean.Inherit
+        If String.Equals(rstrExpression, HIDE_NEVER, StringComparison.OrdinalIgnoreCase) Then Return InheritableBoolean.No
+        Return InheritableBoolean.Yes
+    End Function
+
+    ''' <summary>
+    ''' A stored value of the field this item shows, as lists show it (LiveObject.FormatValue);
+    ''' a boolean takes the item's "[TrueText],[FalseText]" control format when it has one.
+    ''' </summary>
+    Public Function GetFormattedString(ByVal reType As FieldDef.FieldType, ByVal rstrValue As String, ByVal rstrFormat As String,
+                                       ByVal rzCache As CacheBase, ByVal rintMaxLength As Int32, ByVal rblnMultiLine As Boolean) As String
+        Dim lblnValue As Boolean
+        If reType = FieldDef.FieldType.Boolean AndAlso mstrControlFormat <> "" AndAlso Boolean.TryParse(rstrValue, lblnValue) Then
+            Dim lzTexts As New Strings(mstrControlFormat, {","c}, True, False)
+            Dim lintIndex As Int32 = If(lblnValue, 0, 1)
+            If lintIndex < lzTexts.Count AndAlso lzTexts(lintIndex) <> "" Then Return lzTexts(lintIndex)
+        End If
+        Return LiveObject.FormatValue(rstrValue, rzCache, Nothing, rstrFormat, rintMaxLength, rblnMultiLine)
+    End Function
 
     ''' <summary>
     ''' The display item a child sees: each setting of the child override, or the parent's where
@@ -628,9 +695,9 @@ Public Class FormDisplayItem
         End Set
     End Property
 
-    Public ReadOnly Property HideFromDisplayItem() As Boolean
+    Public ReadOnly Property HideFromDisplayItem() As InheritableBoolean
         Get
-            Return mstrHideFromDisplayItemExpressionString <> ""
+            Return InheritableBooleanFromHideExpression(mstrHideFromDisplayItemExpressionString)
         End Get
     End Property
 
@@ -929,7 +996,7 @@ Public Class FormDisplayItemCollection
     End Function
 
     ''' <summary>The label of a field's display item, or the given name when the field is not shown.</summary>
-    Public Function GetFieldLabelText(ByVal rstrFieldID As String, ByVal rstrDefault As String) As String
+    Public Function GetFieldLabelText(ByVal rstrFieldID As String, Optional ByVal rstrDefault As String = "") As String
         Dim lzItem As FormDisplayItem = Me.Item(rstrFieldID)
         If lzItem Is Nothing OrElse lzItem.LabelText = "" Then Return rstrDefault
         Return lzItem.LabelText

@@ -208,8 +208,6 @@ Public Class QuerySymbolic
         Text = 0
         Item = 1
         ItemVersion = 2
-        tSelect = Item : CIFieldValue = Item
-        tSelectVersion = ItemVersion : CIFields = ItemVersion
     End Enum
 
     Private mstrName As String
@@ -350,7 +348,7 @@ Public Class UserQuery
     ''' <summary>The chart settings are held in their serialized text form.</summary>
     Public Sub New(ByVal rzPublishingOptions As PublishingOptions, ByVal reType As QueryType, ByVal rstrQueryString As String,
                    ByVal rstrChartConfig As String, ByVal rstrGridXmlConfig As String, ByVal reDefaultView As ViewType,
-                   ByVal rzSymbolics As QuerySymbolicCollection)
+                   Optional ByVal rzSymbolics As QuerySymbolicCollection = Nothing)
         MyBase.New("", rzPublishingOptions)
         meType = reType
         mstrQueryString = If(rstrQueryString, "")
@@ -563,6 +561,7 @@ End Class
 ''' <summary>A query kept in the user's settings: CQL text, or a query-builder query when CIQuery is set.</summary>
 <Serializable()>
 Public Class NamedQuery
+    Inherits CimeraObject
     Implements ICimeraSerializable
 
     Private mstrObjectID As String
@@ -586,7 +585,7 @@ Public Class NamedQuery
         If Not rzSO.IsNull(3) Then mzCIQuery = New CIQuery(rzSO.GetSO(3))
     End Sub
 
-    Public ReadOnly Property ObjectID() As String
+    Public Overrides ReadOnly Property ObjectID() As String
         Get
             Return mstrObjectID
         End Get
