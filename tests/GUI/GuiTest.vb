@@ -78,7 +78,13 @@ Public MustInherit Class GuiTest
     ''' </summary>
     Protected Sub WhenShown(Of T As Form)(ract As Action(Of T))
         Watch()
-        mzWaiting.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf f Is T, Sub(f) ract(CType(f, T))))
+        WhenShown(Of T)(Function(f) True, ract)
+    End Sub
+
+    ''' <summary>The same, for the first form of type T that rfnMatch picks.</summary>
+    Protected Sub WhenShown(Of T As Form)(rfnMatch As Func(Of T, Boolean), ract As Action(Of T))
+        Watch()
+        mzWaiting.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf f Is T AndAlso rfnMatch(CType(f, T)), Sub(f) ract(CType(f, T))))
     End Sub
 
     ''' <summary>Presses the button with this text on the next message box.</summary>

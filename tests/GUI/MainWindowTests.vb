@@ -1,0 +1,127 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports ZalvaRen.Cimera.UI
+
+''' <summary>
+''' The main window's own jobs (JOBS.md group B), through its menus.
+''' </summary>
+Public Class MainWindowTests
+    Inherits GuiTest
+
+    Private Shared Sub Click(rzMain As Form_Main, rstrItem As String)
+        Part(Of ToolStripItem)(rzMain, rstrItem).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub OpenItemAsksForAnIdAndOpensTheObject()
+        Dim lzMain As Form_Main = OpenMain()
+        WhenShown(Of Form)(Function(f) f.Controls.OfType(Of TextBox).Any,
+            Sub(f)
+                f.Controls.OfType(Of TextBox).First.Text = "usr:admin"
+                f.AcceptButton.PerformClick()
+            End Sub)
+        Click(lzMain, "mnuFile_OpenItem")
+        Assert.Single(Application.OpenForms.OfType(Of Form_Admin_User))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub UserDetailsShowAndThePasswordChanges()
+        Dim lzMain As Form_Main = OpenMain()
+        Click(lzMain, "mnuFile_UserDetails")
+        Assert.Single(Application.OpenForms.OfType(Of Form_Admin_User))
+        WhenShown(Of Form_SetPassword)(
+            Sub(f)
+                Part(Of TextBox)(f, "txtOldPassword").Text = "admin"
+                Part(Of TextBox)(f, "txtNewPassword").Text = "secret"
+                Part(Of TextBox)(f, "txtConfirmPassword").Text = "secret"
+                Part(Of Infragistics.Win.Misc.UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Click(lzMain, "mnuFile_ChangePassword")
+        Assert.Empty(ErrorsShown)
+        gzSession.Logout()
+        Assert.Equal(RC_OK, gzSession.Logon("CIMERA", "ADMIN", "secret", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, New ErrorInfo))
+    End Sub
+
+    <Fact>
+    Public Sub SaveSettingsWritesTheSettingsFile()
+        Dim lzMain As Form_Main = OpenMain()
+        gzSettings.SetString("GuiTest", "kept")
+        AnswerMessageBox("OK")
+        Click(lzMain, "mnuFile_SaveSettings")
+        Dim lzSaved As New CimeraSettings(mstrDir, "CimeraClient.config")
+        lzSaved.LoadSettings(New ErrorInfo, False)
+        Assert.Equal("kept", lzSaved.GetString("GuiTest", ""))
+    End Sub
+
+    <Fact>
+    Public Sub ViewOptionsHideFinalItemsAndChangeTheLayout()
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lblnHide As Boolean = IsHideItemsInFinalState
+        Click(lzMain, "mnuView_HideItems")
+        Assert.Equal(Not lblnHide, IsHideItemsInFinalState)
+        Assert.Equal(Not lblnHide, Part(Of ToolStripMenuItem)(lzMain, "mnuStatusBar_HideItems").Checked)
+
+        Click(lzMain, "mnuView_ShortcutBar")
+        Assert.Null(Part(Of Control)(lzMain, "ShortcutBar").Parent)
+        Click(lzMain, "mnuView_CIExplorer")
+        Assert.Null(Part(Of Control)(lzMain, "pnlCIExplorer").Parent)
+        Click(lzMain, "mnuView_AllowFullColumnWidths")
+        Assert.True(CimeraCommonFunctions.Settings_GetBoolean("CIExplorer_LeaveUnformattedForExporting", False))
+    End Sub
+
+    <Fact>
+    Public Sub WindowListOffersTheOpenFormsAndHelpShowsTheAboutBox()
+        Dim lzMain As Form_Main = OpenMain()
+        Click(lzMain, "mnuFile_UserDetails")
+        Dim lzWindow As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuWindow")
+        lzWindow.ShowDropDown()
+        Dim lzEntry As ToolStripItem = Assert.Single(lzWindow.DropDownItems.OfType(Of MenuItem_CimeraForm))
+        Assert.Equal(Application.OpenForms.OfType(Of Form_Admin_User).Single.Text, lzEntry.Text)
+        lzWindow.HideDropDown()
+
+        Dim lblnShown As Boolean
+        WhenShown(Of Form_AboutBox)(Sub(f)
+                                        lblnShown = True
+                                        f.Close()
+                                    End Sub)
+        Click(lzMain, "mnuHelp_About")
+        Assert.True(lblnShown)
+    End Sub
+
+    <Fact>
+    Public Sub TrayIconMenuAndNotificationOpenTheObject()
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzIcon As NotifyIcon = Part(Of NotifyIcon)(lzMain, "StatusBarIcon")
+        Assert.Equal({"mnuStatusBar_HideItems", "mnuStatusBar_AdminMode", "mnuStatusBar_OpenItem", "mnuStatusBar_Exit"},
+                     lzIcon.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem).Select(Function(i) i.Name).ToArray)
+        lzMain.DisplayNotification("Done", "Item saved", "USR:ADMIN")
+        GetType(Form_Main).GetMethod("StatusBarIcon_BalloonTipClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzMain, {lzIcon, EventArgs.Empty})
+        Assert.Single(Application.OpenForms.OfType(Of Form_Admin_User))
+    End Sub
+
+    <Fact>
+    Public Sub ElevatedAdminModeTogglesAndShowsInTheStatusBar()
+        Dim lzMain As Form_Main = OpenMain()
+        Click(lzMain, "mnuAdmin_ElevatedAdminMode")
+        Assert.True(gzSession.IsElevatedAdminMode)
+        Assert.EndsWith("(ELEVATED)", Part(Of ToolStripItem)(lzMain, "StatusUser").Text)
+        Click(lzMain, "mnuStatusBar_AdminMode")
+        Assert.False(gzSession.IsElevatedAdminMode)
+        Assert.Equal("User: ADMIN (USR:ADMIN)", Part(Of ToolStripItem)(lzMain, "StatusUser").Text)
+    End Sub
+
+    <Fact>
+    Public Sub ANewQueryReachesTheOpenMainWindow()
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzQuery As New UserQuery(New PublishingOptions("Servers", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, "find server",
+                                     New ChartUserConfig("", "", ChartUserConfig.ChartType.None, ChartUserConfig.ChartDataFormat.Absolute, ChartUserConfig.DateGroupingPeriod.None, 0, 0, 0, 0),
+                                     "", UserQuery.ViewType.Grid, Nothing)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.CreatePublishableItem(lzQuery, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzItems As PublishableItemCollection = Part(Of PublishableItemCollection)(lzMain, "mzPublishableItems")
+        Assert.True(lzItems.Cast(Of PublishableItem).Any(Function(p) p.PublishingOptions.Name = "Servers"))
+    End Sub
+
+End Class
