@@ -34,11 +34,8 @@ Public Class Form_Logon
                 Return DialogResult.OK
             Else
                 'Display modally
-                'Have to do some nasty hacks to get the form to redraw. The setting visible=false seems to be necessary
-                'otherwise it doesn't display hidden settings.
-                frm.Visible = True
-                frm.SetFocus()
-                frm.Visible = False
+                ' Focus is set once the dialog shows (showing and hiding it first leaves it disabled under Mono).
+                AddHandler frm.Shown, Sub() frm.SetFocus()
                 Return frm.ShowDialog
             End If
         End Using

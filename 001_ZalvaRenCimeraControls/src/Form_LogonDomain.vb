@@ -37,10 +37,8 @@ Public Class Form_LogonDomain
                 Return DialogResult.OK
             Else
                 'Show the form only if not automatic one-click start
-                'First, select the input control
-                o.Visible = True
-                o.SetFocus()
-                o.Visible = False
+                'First, select the input control (once shown: showing and hiding it first leaves it disabled under Mono)
+                AddHandler o.Shown, Sub() o.SetFocus()
 
                 Dim d As DialogResult = o.ShowDialog()
                 Return d

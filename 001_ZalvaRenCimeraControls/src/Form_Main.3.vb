@@ -298,6 +298,8 @@ Partial Public Class Form_Main
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
 
         Try
+            ' ExitCimera disconnects before Application.Exit, which raises Closing here again: nothing is left to ask.
+            If Not gzSession.IsConnected Then Exit Sub
             'Make sure all forms are closed and save options for next time we start
 
             'Make sure this is what the user really wants
