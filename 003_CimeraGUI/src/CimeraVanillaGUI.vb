@@ -56,12 +56,12 @@ Module CimeraVanillaGUI
             Try
                 Dim sVersion As String = Application.ProductVersion
                 ' A missing or unreadable splash image is reported but does not stop startup.
-                oSplashBitmap = New Bitmap(Application.StartupPath & "\CimeraImage.bmp")
+                oSplashBitmap = New Bitmap(IO.Path.Combine(Application.StartupPath, "CimeraImage.bmp"))
                 zSplash = New Form_SplashImage(oSplashBitmap, sVersion)
                 zSplash.Splash()
                 zSplash.Refresh()
             Catch ex As Exception
-                Form_ErrorDisplay.Display(CimeraGUIError.CIG128(Application.StartupPath & "\CimeraImage.bmp"))
+                Form_ErrorDisplay.Display(CimeraGUIError.CIG128(IO.Path.Combine(Application.StartupPath, "CimeraImage.bmp")))
             End Try
 
             gzSession = New Session()
@@ -228,6 +228,15 @@ Module CimeraVanillaGUI
 
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Window handles have run out, so the error form cannot open either: CIG056 goes to a plain
+    ''' message box.
+    ''' </summary>
+    Sub ProcessWin32Exception(ex As Win32Exception)
+        Dim e As CimeraError = CimeraGUIError.CIG056(ex)
+        MsgBox(e.MessageText & vbCrLf & vbCrLf & e.Diagnostics, MsgBoxStyle.Critical)
     End Sub
 
     Sub OnApplicationExit(ByVal sender As Object, ByVal e As System.EventArgs)
