@@ -52,7 +52,22 @@ Partial Public Class RequestProcessor
         lzCI.Fields.SetValue(CIObject.FLD_BUCKET, rzRequest.BucketObjID)
         lzCI.Fields.SetValue(CIObject.FLD_STATUS, InitialStatusOf(lzType))
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eCreate, "create items of type " & lzType.Name, rzErr) Then Return
+        GrantFields(lzCI, ge_AccessLevel.eCreate)
         rzRequest.NewCI = lzCI
+    End Sub
+
+    ''' <summary>
+    ''' Every field of the item's type, there with the access given (the item form shows a field
+    ''' the item lacks, or one of read access, as read-only); the IDs the server sets stay read.
+    ''' </summary>
+    Private Sub GrantFields(ByVal rzCI As CIObject, ByVal reAccess As ge_AccessLevel)
+        Dim lzType As ItemType = ItemTypeOf(rzCI.CIType)
+        If lzType Is Nothing Then Return
+        For Each lzDef As FieldDef In If(TypeOf rzCI Is CIVersion, lzType.CIVFields, lzType.CIFields)
+            If Not rzCI.Fields.Exists(lzDef.ID) Then rzCI.Fields.Add(New FieldData(lzDef.ID, "", reAccess, Nothing))
+            rzCI.Fields(lzDef.ID).Access = If(lzDef.ID = CIObject.FLD_OBJID OrElse lzDef.ID = CIObject.FLD_TYPE OrElse lzDef.ID = CIObject.FLD_STEMID, ge_AccessLevel.eRead, reAccess)
+        Next
+        rzCI.Fields.SetUnconditionalReadOnlyFields(Nothing, If(TypeOf rzCI Is CIVersion, lzType.CIVFieldRules, lzType.CIFieldRules))
     End Sub
 
     Private Function InitialStatusOf(ByVal rzType As ItemType) As String
@@ -74,6 +89,7 @@ Partial Public Class RequestProcessor
         lzVersion.CIVersionName = ""
         Dim lzType As ItemType = ItemTypeOf(lzFrom.CIType)
         If lzType IsNot Nothing Then lzVersion.Fields.SetValue(CIObject.FLD_STATUS, InitialStatusOf(lzType))
+        GrantFields(lzVersion, ge_AccessLevel.eCreate)
         rzRequest.NewCIVersion = lzVersion
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzFrom, Nothing, False, Nothing)
     End Sub
@@ -94,6 +110,7 @@ Partial Public Class RequestProcessor
             Case TypeOf lzFrom Is CIStem : lzCopy = New CIStem("", lzFrom.CIType, CopyFields(lzFrom))
             Case Else : lzCopy = New NonVersionableCI("", lzFrom.CIType, CopyFields(lzFrom))
         End Select
+        GrantFields(lzCopy, ge_AccessLevel.eCreate)
         rzRequest.CopiedCI = lzCopy
     End Sub
 
@@ -351,6 +368,7 @@ Partial Public Class RequestProcessor
         If IsLockedByOther(lzCI.ObjectID, rzErr) Then Return
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
         ServerStore.LockItem(mzManager, lzCI.ObjectID, mzSession)
+        GrantFields(lzCI, ge_AccessLevel.eUpdate)
         AttachLinkSets(lzCI)
         rzRequest.CI = lzCI
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzCI, Nothing, rzRequest.IgnoreLinkedItemsInFinalState, Nothing)

@@ -76,6 +76,17 @@ Public Class ItemJobsTests
         rzForm.GetType.GetMethod(rstrHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).Invoke(rzForm, {rzForm, EventArgs.Empty})
     End Sub
 
+    ''' <summary>Types the name into the form's name box and leaves it, as a user does.</summary>
+    Private Shared Sub TypeName(ByVal rzForm As Form, ByVal rstrName As String)
+        Dim lzField As FieldControl_AlphaNum = AllControls(rzForm).OfType(Of FieldControl_AlphaNum).First
+        lzField.TextBox.Text = rstrName
+        Click(lzField, "AlphanumTextBox_Leave")
+    End Sub
+
+    Private Shared Function AllControls(ByVal rzControl As Control) As IEnumerable(Of Control)
+        Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     Private Function Find(ByVal rstrName As String) As LiveObjects
         Dim lzResults As LiveObjects = Nothing, lzErr As New ErrorInfo
         Assert.True(gzSession.Query(CQLParser.Parse("FIND Server WHERE name = '" & rstrName & "'", gzSession.Cache).Query, lzResults, lzErr) <= RC_WARNING, lzErr.ToString)
@@ -94,6 +105,11 @@ Public Class ItemJobsTests
     <Fact>
     Public Sub CreateItemThroughTheItemForm()
         Assert.StartsWith("CI:", CreateServer("alpha"))
+        ' An empty required field: the form's own message, nothing saved, the form stays.
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(NewServer(""), Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Click(lzForm, "Save_Click")
+        Assert.False(lzForm.IsDisposed, String.Join(vbLf, mzSeen))
+        Assert.Contains(mzSeen, Function(s) s.StartsWith("MessageBoxForm: Error"))
     End Sub
 
     <Fact>
@@ -104,7 +120,7 @@ Public Class ItemJobsTests
         Assert.Contains("beta", lzForm.Text)
         Click(lzForm, "Edit_Click")
         lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
-        DirectCast(lzForm.Object, CIObject).Fields.SetValue(CIObject.FLD_NAME, "gamma")
+        TypeName(lzForm, "gamma")
         Click(lzForm, "Save_Click")
         Assert.Equal(1, Find("gamma").Count)
     End Sub
@@ -117,7 +133,7 @@ Public Class ItemJobsTests
         ' The copy keeps the name, which the server refuses with its own message; the form stays.
         Click(lzForm, "Save_Click")
         Assert.Contains(mzSeen, Function(s) s.Contains("CIS045E"))
-        DirectCast(lzForm.Object, CIObject).Fields.SetValue(CIObject.FLD_NAME, "delta 2")
+        TypeName(lzForm, "delta 2")
         Click(lzForm, "Save_Click")
         Assert.Equal(1, Find("delta 2").Count)
     End Sub
@@ -256,7 +272,7 @@ Public Class ItemJobsTests
         ' A related item made from the host, linked to it when it is created.
         CimeraCommonFunctions.CreateRelatedCI("BKT:GENERAL", "TYP:SERVER", lzKey, lstrHost, Nothing)
         Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
-        DirectCast(lzForm.Object, CIObject).Fields.SetValue(CIObject.FLD_NAME, "kappa")
+        TypeName(lzForm, "kappa")
         Click(lzForm, "Save_Click")
         Dim lstrGuest As String = Find("kappa").GetLiveObject(1).ObjectID
         Dim lzLinks As CILinkDataCollection = Nothing, lzErr As New ErrorInfo
