@@ -386,12 +386,13 @@ Public Class FieldControl_LinkBase
                                 If rzAddNewButtonItems(0).DropDownItems.Count > 0 Then
                                     ' This means there were 2 or more buckets to add the item to - so we move the drop down items to the new item drop down list
                                     AddNewButton.Visible = False
-                                    ' Adding a ToolStripItem to another collection takes it out of
-                                    ' its old owner's collection, so Count falls each pass and the
-                                    ' loop always takes item 0. Without that move the loop would
-                                    ' never end.
+                                    ' Each item is taken out of its old owner's collection before
+                                    ' it is added (Mono's Add does not), so Count falls each pass
+                                    ' and the loop always takes item 0.
                                     Do While rzAddNewButtonItems(0).DropDownItems.Count > 0
-                                        AddNewDropDownButton.DropDownItems.Add(rzAddNewButtonItems(0).DropDownItems(0))
+                                        Dim lzItem As ToolStripItem = rzAddNewButtonItems(0).DropDownItems(0)
+                                        rzAddNewButtonItems(0).DropDownItems.RemoveAt(0)
+                                        AddNewDropDownButton.DropDownItems.Add(lzItem)
                                     Loop
                                 Else
                                     AddNewButton.Tag = rzAddNewButtonItems(0).Tag

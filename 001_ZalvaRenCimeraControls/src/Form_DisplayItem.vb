@@ -521,17 +521,21 @@ Public Class Form_DisplayItem
 
             'Build the menu again, clearing any existing
             Do While mnuActions.DropDownItems.Count > 0
-                ' Adding a ToolStripItem to another collection removes it from its current owner,
-                ' so each Add shrinks the source collection and both Do While loops end once every
-                ' item has moved. The items go back into the context menu first so
+                ' Each item is taken out of one collection before it goes into the other (Mono's Add
+                ' does not take it from its owner), so both Do While loops end once every item has
+                ' moved. The items go back into the context menu first so
                 ' BuildMenu_FromCIObject can rebuild them fresh each time the drop-down opens.
-                mzDisplayItemActionContextMenu.Items.Add(mnuActions.DropDownItems(0))
+                Dim lzItem As ToolStripItem = mnuActions.DropDownItems(0)
+                mnuActions.DropDownItems.RemoveAt(0)
+                mzDisplayItemActionContextMenu.Items.Add(lzItem)
             Loop
 
             mzDisplayItemActionContextMenu.BuildMenu_FromCIObject(mzLiveObject, leParentType)
 
             Do While mzDisplayItemActionContextMenu.Items.Count > 0
-                mnuActions.DropDownItems.Add(mzDisplayItemActionContextMenu.Items(0))
+                Dim lzItem As ToolStripItem = mzDisplayItemActionContextMenu.Items(0)
+                mzDisplayItemActionContextMenu.Items.RemoveAt(0)
+                mnuActions.DropDownItems.Add(lzItem)
             Loop
 
         Catch ex As Exception

@@ -24,6 +24,7 @@ Public Class ItemJobsTests
         Assert.True(gzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
         Assert.True(gzSession.Logon("CIMERA", "ADMIN", "admin", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
         gzPlugInManager = New PlugInManager
+        Assert.True(gzPlugInManager.LoadPlugIns(lzErr) <= RC_WARNING, lzErr.ToString)
         gzSettings = New CimeraSettings(mstrDir, "CimeraClient.config")
         gzUpdateHandlers = New List(Of IUpdateHandler)
         AddHandler Application.Idle, AddressOf OnIdle
@@ -46,7 +47,7 @@ Public Class ItemJobsTests
         For Each lzForm As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not lzForm.Modal OrElse Not lzForm.Visible OrElse Not mzHandled.Add(lzForm) Then Continue For
             Dim lzErr As Object = If(TypeOf lzForm Is Form_ErrorDisplay, GetType(Form_ErrorDisplay).GetField("mzErr", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzForm), Nothing)
-            mzSeen.Add(lzForm.GetType.Name & ": " & If(lzErr Is Nothing, DialogText(lzForm), DirectCast(lzErr, ErrorInfo).ToString))
+            mzSeen.Add(lzForm.GetType.Name & ": " & If(lzErr Is Nothing, DialogText(lzForm), String.Join(" ", DirectCast(lzErr, ErrorInfo).Errors.Cast(Of CimeraError).Select(Function(lzE) lzE.MessageID & " " & lzE.MessageText & " " & lzE.Diagnostics))))
             Try
                 If mzDialog IsNot Nothing Then mzDialog(lzForm)
             Catch ex As Exception
@@ -118,6 +119,9 @@ Public Class ItemJobsTests
         CimeraCommonFunctions.DisplayCI(lstrID, Nothing)
         Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
         Assert.Contains("beta", lzForm.Text)
+        ' The Actions menu is the item's right-click menu.
+        Click(lzForm, "mnuActions_Click")
+        Assert.True(mzSeen.Count = 0, String.Join(vbLf, mzSeen))
         Click(lzForm, "Edit_Click")
         lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
         TypeName(lzForm, "gamma")
@@ -228,6 +232,7 @@ Public Class ItemJobsTests
         Assert.Equal("Dead", gzSession.Cache.Statuses(lzCI.CIStatus).Name)
         ' From the final status the lifecycle offers nothing: the dialog can only be cancelled.
         mzSeen.Clear()
+        mzDialog = Nothing
         CimeraCommonFunctions.PromoteCI(lstrID, lzPromoted, Nothing, lblnCancelled)
         Assert.True(lblnCancelled)
         Assert.Contains(mzSeen, Function(s) s.Contains("<no further states>"))
