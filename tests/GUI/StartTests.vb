@@ -22,6 +22,15 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub WindowSwitchOpensTheProcessModeller()
+        LogOn()
+        Call New CommandLineParameters("/w PROCESSMODELLER").OpenWindow()
+        Application.DoEvents()
+        Assert.Empty(ErrorsShown)
+        Assert.Single(Application.OpenForms.OfType(Of Form_Admin_Main))
+    End Sub
+
+    <Fact>
     Public Sub SplashShowsThePictureUntilClosed()
         Dim lzSplash As New Form_SplashImage(New Bitmap(40, 20), "1.2.3")
         lzSplash.Splash()

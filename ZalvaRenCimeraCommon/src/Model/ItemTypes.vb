@@ -52,6 +52,13 @@ Public Class ItemTypes
         End Get
     End Property
 
+    ''' <summary>By position from 1, as the collections count (the built types).</summary>
+    Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As ItemType
+        Get
+            Return BuiltItemTypes.Item(rintIndex)
+        End Get
+    End Property
+
     Public Function GetTypeDef(ByVal rstrObjectID As String) As ItemType
         Return Me.Item(rstrObjectID)
     End Function
