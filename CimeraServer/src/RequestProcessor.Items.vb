@@ -352,6 +352,13 @@ Partial Public Class RequestProcessor
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
         ServerStore.LockItem(mzManager, lzCI.ObjectID, mzSession)
         AttachLinkSets(lzCI)
+        ' The item to update carries every field of its type, those never set being empty.
+        Dim lzType As ItemType = ItemTypeOf(lzCI.CIType)
+        If lzType IsNot Nothing Then
+            For Each lzDef As FieldDef In If(TypeOf lzCI Is CIVersion, lzType.CIVFields, lzType.CIFields)
+                If Not lzCI.Fields.Exists(lzDef.ID) Then lzCI.Fields.Add(New FieldData(lzDef.ID, "", Nothing, ""))
+            Next
+        End If
         rzRequest.CI = lzCI
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzCI, Nothing, rzRequest.IgnoreLinkedItemsInFinalState, Nothing)
     End Sub
