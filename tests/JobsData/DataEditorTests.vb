@@ -1,0 +1,25 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports Infragistics.Win.UltraWinGrid
+
+''' <summary>The data editor (JOBS.md job 53): a grid of the selected items; an edited cell is saved by Update.</summary>
+Public Class DataEditorTests
+    Inherits DataJobsTest
+
+    <Fact>
+    Public Sub EditedCellIsSavedToItsItem()
+        LogOn()
+        Dim lzObjects As New CimeraObjects
+        For Each lzCI As CIObject In LoadServers()
+            lzObjects.Add(lzCI)
+        Next
+        Form_DataEditor.Display(lzObjects)
+        Dim lzForm As Form_DataEditor = Application.OpenForms.OfType(Of Form_DataEditor).Single
+        Dim lzRow As UltraGridRow = Part(Of UltraGrid)(lzForm, "UltraGrid1").Rows.Cast(Of UltraGridRow).Single(Function(r) r.Cells("FLD:A$CIOBJID").Text = "CI:2")
+        lzRow.Cells("FLD:A$CINAME").Value = "srv-renamed"
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
+        Assert.Equal("srv-renamed", ReadCI("CI:2").Fields("FLD:A$CINAME").Value)
+        Assert.True(lzForm.IsDisposed)
+        Assert.Empty(ErrorsShown)
+    End Sub
+End Class
