@@ -53,8 +53,9 @@ Public Class Form_ImportLinks
             cboItemType1.Items.Add(oItemType.ObjectID, oItemType.Name)
             cboItemType2.Items.Add(oItemType.ObjectID, oItemType.Name)
         Next
-        cboItemType1.SelectedIndex = 1
-        cboItemType2.SelectedIndex = 1
+        ' The second type, or the only one when the database has a single creatable type.
+        cboItemType1.SelectedIndex = Math.Min(1, cboItemType1.Items.Count - 1)
+        cboItemType2.SelectedIndex = Math.Min(1, cboItemType2.Items.Count - 1)
 
 
         If gzSession.User.Userid = "testuser" Then
@@ -519,7 +520,7 @@ Public Class Form_ImportLinks
     Private Function QueryExcelDataSource(ByRef rdtResults As DataTable, ByRef rzErr As ErrorInfo) As Integer
         Dim blnResults As Boolean
         Dim strFilePath As String = txtFilePath.Text
-        Dim dbConnection As New OleDb.OleDbConnection
+        Dim dbConnection As OleDb.OleDbConnection = Nothing
 
         Try
 
@@ -538,6 +539,10 @@ Public Class Form_ImportLinks
             End If
 
             Try
+                ' The Jet provider exists only on Windows. Elsewhere (Mono) OleDb throws when a connection
+                ' is built, and again from its finalizer, which would end the program: none is built.
+                If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Throw New PlatformNotSupportedException("OLE DB (Microsoft.Jet.OLEDB.4.0) is available only on Windows")
+                dbConnection = New OleDb.OleDbConnection
                 dbConnection.ConnectionString = strConnectionString
                 dbConnection.Open()
             Catch ex As Exception
