@@ -23,17 +23,37 @@ Public Class DataLoaderTests
         Return gzSession.Cache.Buckets.Item(1).Name
     End Function
 
+    ''' <summary>A peer valid link Server to Server, made as the valid link editor makes one; its key for the forward direction.</summary>
+    Private Shared Function ServerToServerLink() As String
+        Dim lzErr As New ErrorInfo
+        Dim lzLink As CacheObject = New Link("", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 1)
+        Assert.True(gzSession.CreateCacheObject(lzLink, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzParts = Enumerable.Range(0, 2).Select(Function(i)
+                                                        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+                                                        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+                                                        Return lzPart
+                                                    End Function).ToList
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server hosts server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzParts(0), lzParts(1), 1)
+        Assert.True(gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Return lzValidLink.ObjectID & ":F"
+    End Function
+
     <Fact>
-    Public Sub LoadCreatesRoleGroupUserAndItems()
+    Public Sub LoadCreatesRoleGroupUserItemsAndLinks()
         LogOn()
+        Dim lstrKey As String = ServerToServerLink()
         Dim lstrLog As String = RunLoader(String.Join(vbCrLf,
             "$$ROLE", "Tester,,Role made for the run",
             "$$GROUP", "Testers,False,Group made for the run",
             "$$USER", "jdoe,John,Doe,jdoe@example.org,False,True,False,pw1,Tester|Testers",
-            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER", "srv-a," & Bucket() & ",jdoe", "srv-b," & Bucket() & ",jdoe"), False)
+            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER," & lstrKey, "host-a," & Bucket() & ",jdoe,", "host-b," & Bucket() & ",jdoe,host-a"), False)
         Assert.Contains("> LOAD SUCCEEDED", lstrLog)
         Assert.Empty(ErrorsShown)
         Assert.NotNull(gzSession.Cache.Users.FindByUserid("jdoe"))
+        Dim lzLinked As LiveObjects = Nothing
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetCI("CI:2", lzCI, New ErrorInfo, ge_CIDetail.Full, True, False, lzLinked))
+        Assert.Contains("CI:1", lzLinked.Cast(Of CimeraObject).Select(Function(o) o.ObjectID))
     End Sub
 
     <Fact>
