@@ -57,6 +57,25 @@ Public Class DataLoaderTests
     End Sub
 
     <Fact>
+    Public Sub TemplateHasAColumnPerFieldOfTheTypesForm()
+        LogOn()
+        Dim lzType As CacheObject = gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER")
+        CType(lzType, ItemType).CISections.Add(New FormSection("SEC:MAIN", "Main"))
+        For Each lstrField As String In {"FLD:A$CINAME", "FLD:O$CIBUCKET"}
+            CType(lzType, ItemType).CIDisplayItems.Add(New FormDisplayItem("SEC:MAIN", lstrField, 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
+                FormDisplayItem.InheritableBoolean.Inherit, FormDisplayItem.InheritableHorizontalAlignment.Inherit, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.Inherit, "", "", ""))
+        Next
+        Assert.Equal(RC_OK, gzSession.UpdateCacheObject(lzType, Nothing, New ErrorInfo))
+        Dim lstrDir As String = Path.Combine(Path.GetTempPath, "Cimera", "DataLoader")
+        Dim lzBefore As New HashSet(Of String)(If(Directory.Exists(lstrDir), Directory.GetFiles(lstrDir), {}))
+        Form_DataLoader.Display()
+        Part(Of Infragistics.Win.Misc.UltraButton)(Application.OpenForms.OfType(Of Form_DataLoader).Single, "cmdTemplate").ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Server").PerformClick()
+        Dim lstrFile As String = Directory.GetFiles(lstrDir, "Server_*.csv").Single(Function(f) Not lzBefore.Contains(f))
+        Assert.Equal({"$$ITEM,Server", """//Main"",""Main""", """//Name"",""Bucket""", "FLD:A$CINAME,FLD:O$CIBUCKET"}, File.ReadAllLines(lstrFile))
+        File.Delete(lstrFile)
+    End Sub
+
+    <Fact>
     Public Sub ValidateReportsTheBadRowByLine()
         LogOn()
         Dim lstrLog As String = RunLoader(String.Join(vbCrLf,
