@@ -39,8 +39,11 @@ Partial Public Class RequestProcessor
             Case TypeOf rzRequest Is ServerRequest_SetPassword
                 SetPassword(CType(rzRequest, ServerRequest_SetPassword), rzErr)
             Case TypeOf rzRequest Is ServerRequest_GetMemberPrivileges
+                ' A user reads their own privileges; an administrator anyone's.
                 Dim lzRequest As ServerRequest_GetMemberPrivileges = CType(rzRequest, ServerRequest_GetMemberPrivileges)
-                lzRequest.MemberPrivileges = ServerStore.GetMemberPrivileges(mzManager, lzRequest.UserObjID)
+                If lzRequest.UserObjID = mzSession.UserObjectID OrElse CheckAdministrator("read another member's privileges", lzRequest.UserObjID, rzErr) Then
+                    lzRequest.MemberPrivileges = ServerStore.GetMemberPrivileges(mzManager, lzRequest.UserObjID)
+                End If
             Case TypeOf rzRequest Is ServerRequest_GetGroupsAndUserMembers
                 CType(rzRequest, ServerRequest_GetGroupsAndUserMembers).GroupsAndMembers = GroupsAndMembers()
             Case TypeOf rzRequest Is ServerRequest_GetGroupsMemberHasRoleOn
