@@ -52,8 +52,8 @@ Public Class ItemTypes
         End Get
     End Property
 
-    ''' <summary>By position from 1, as the collections count (the built types).</summary>
-    Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As ItemType
+    ''' <summary>The built type at a 1-based position.</summary>
+    Default Public ReadOnly Property Item(ByVal rintIndex As Int32) As ItemType
         Get
             Return BuiltItemTypes.Item(rintIndex)
         End Get
