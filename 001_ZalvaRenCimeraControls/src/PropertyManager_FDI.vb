@@ -145,7 +145,7 @@ Public Class PropertyManager_FDI
             Select Case mFieldDef.Type
                 ' Only these field types get a display format. Other field types get no format
                 ' property.
-                Case vbFieldTypeCurrency, vbFieldTypeDate, vbFieldTypeDateTime, vbFieldTypeNumber, vbFieldTypeRichText, vbFieldTypeTime
+                Case FieldDef.FieldType.Currency, FieldDef.FieldType.Date, FieldDef.FieldType.DateTime, FieldDef.FieldType.Numeric, FieldDef.FieldType.LargeText, FieldDef.FieldType.Time
 
                     If lParentFdiExists Then
                         Me.PropertyGroup.Properties.Add(New PropString("Display format", mParentFdi.ControlFormat, mFdi.ControlFormat, "", Me.Mode = DisplayMode.Display, HelpTextElement.FDI_DisplayFormat_Field, AddressOf Me.ControlFormatChanged))

@@ -84,7 +84,7 @@ Public Class UserControl_CIsTabbedByType
             Dim lzLiveObjects As LiveObjects = Nothing
             Dim lzError As New ErrorInfo
             Dim lintRC As Integer
-            lintRC = gzSession.GetItems(rzCIandVersionIDs, ge_CIDetail.Edit, ge_CIDetail.Edit, ge_CIDetail.Defined_Properties, lzLiveObjects, Nothing, lzError)
+            lintRC = gzSession.GetItems(rzCIandVersionIDs, ge_CIDetail.Editable, ge_CIDetail.Editable, ge_CIDetail.AllFields, lzLiveObjects, Nothing, lzError)
             If lzError.RC > 0 Then
                 Form_ErrorDisplay.Display(lzError)
             End If
