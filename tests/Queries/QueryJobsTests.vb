@@ -1,0 +1,108 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports ZalvaRen.Cimera.UI
+
+''' <summary>
+''' Finding items, queries, charts, dashboards and grids (JOBS.md groups C and F) on three servers
+''' made for the run: web01 and web02 (a CQL condition selects them) and db01 (it does not).
+''' </summary>
+Public Class QueryJobsTests
+    Inherits GuiTest
+
+    Private Const mcstrWeb As String = "FIND Server WHERE name LIKE 'web%'"
+
+    Private Function OpenMainWithServers() As Form_Main
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzErr As New ErrorInfo
+        For Each lstrName As String In {"web01", "web02", "db01"}
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lstrName)
+            Assert.Equal(RC_OK, gzSession.CreateCI(lzCI, Nothing, lzErr))
+        Next
+        Return lzMain
+    End Function
+
+    Private Function NewCqlQuery(rstrText As String) As Form_Query
+        Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.cql)
+        Part(Of Control)(lzForm, "txtQuery").Text = rstrText
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Application.DoEvents()
+        Return lzForm
+    End Function
+
+    Private Shared Function ResultCount(rzForm As Form_Query) As String
+        Return Part(Of Object)(Part(Of Object)(rzForm, "QueryResults"), "lblCount").Text
+    End Function
+
+    <Fact>
+    Public Sub CqlQueryRunsItsConditionAndASyntaxErrorShowsTheParsersMessage()
+        OpenMainWithServers()
+        Assert.Equal("2 rows", ResultCount(NewCqlQuery(mcstrWeb)))
+        Dim lstrShown As String = ""
+        Using lzTimer As New Timer With {.Interval = 100, .Enabled = True}
+            AddHandler lzTimer.Tick, Sub()
+                                         Dim lzBox As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
+                                         If lzBox Is Nothing Then Return
+                                         lstrShown = CStr(lzBox.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzBox))
+                                         lzBox.Close()
+                                     End Sub
+            NewCqlQuery("FIND Server WHERE name LIKE")
+        End Using
+        Assert.Contains("Expected", lstrShown)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub SavedQueryIsListedAndRunsFromTheQueryMenu()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Web servers"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(NewCqlQuery(mcstrWeb), "mnuFile_SaveAs").PerformClick()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_Refresh").PerformClick()
+        Dim lzQueries As Form_Queries = Form_Queries.Display()
+        Assert.Contains("Web servers", AllItems(Part(Of ListView)(lzQueries, "lvwQueries")))
+        Dim lzMenu As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuQuery")
+        lzMenu.ShowDropDown()
+        lzMenu.DropDownItems.OfType(Of MenuItem_UserQuery).Single(Function(m) m.Text = "Web servers").PerformClick()
+        Dim lzRun As Form_Query = Application.OpenForms.OfType(Of Form_Query).Last
+        Assert.Equal("2 rows", ResultCount(lzRun))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub ChartBarsCountTheItemsOfTheQuery()
+        OpenMainWithServers()
+        Dim lzChart As Form_Chart = Form_Chart.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
+        Dim ldtCount As DataTable = Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart.DataTable_Count
+        Assert.Equal(2, ldtCount.Rows.Cast(Of DataRow).Sum(Function(r) ldtCount.Columns.Cast(Of DataColumn).Skip(1).Sum(Function(c) CInt(If(IsDBNull(r(c)), 0, r(c))))))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub ItemListShowsTheQueryItemsInAGridThatExportsToAWorkbook()
+        OpenMainWithServers()
+        Dim lzList As Form_CIList = Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
+        Application.DoEvents()
+        Dim lzActions As CimeraListControl = FindAll(Of CimeraListControl)(lzList).Last
+        Assert.Equal("web01|web02", AllItems(Part(Of ListView)(lzActions, "lvwDisplay")))
+        Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayGrid").PerformClick()
+        Dim lzGrid As UserControl_Grid = Part(Of UserControl_Grid)(Application.OpenForms.OfType(Of Form_Grid).Single, "uc_Grid")
+        Assert.Equal(2, lzGrid.UltraGrid.Rows.Count)
+        Dim lstrDir As String = IO.Path.GetDirectoryName(CimeraCommonFunctions.GetCimeraTempFileName("Grid Exports", "Grid", "xls"))
+        Dim lintBefore As Integer = IO.Directory.GetFiles(lstrDir).Length
+        lzGrid.ExportToExcel()
+        Assert.Equal(lintBefore + 1, IO.Directory.GetFiles(lstrDir).Length)
+    End Sub
+
+    Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
+        Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
+    End Function
+
+    Private Shared Function AllItems(rzList As ListView) As String
+        Return String.Join("|", rzList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Function
+
+End Class
