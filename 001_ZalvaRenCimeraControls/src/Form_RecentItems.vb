@@ -55,7 +55,7 @@ Public Class Form_RecentItems
     Private Sub PopulateList()
 
         ' An empty selection leaves the current list as it is.
-        If cboHowManyToList.Value <> "" Then
+        If CStr(cboHowManyToList.Value) <> "" Then
             Dim nWantedNumber As Integer
             If IsNumeric(cboHowManyToList.Value) Then
                 nWantedNumber = cboHowManyToList.Value

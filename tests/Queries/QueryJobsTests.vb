@@ -50,7 +50,7 @@ Public Class QueryJobsTests
             NewCqlQuery("FIND Server WHERE name LIKE")
         End Using
         Assert.Contains("Expected", lstrShown)
-        Assert.Empty(ErrorsShown)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
     <Fact>
@@ -69,7 +69,7 @@ Public Class QueryJobsTests
         lzMenu.DropDownItems.OfType(Of MenuItem_UserQuery).Single(Function(m) m.Text = "Web servers").PerformClick()
         Dim lzRun As Form_Query = Application.OpenForms.OfType(Of Form_Query).Last
         Assert.Equal("2 rows", ResultCount(lzRun))
-        Assert.Empty(ErrorsShown)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
     <Fact>
@@ -78,7 +78,7 @@ Public Class QueryJobsTests
         Dim lzChart As Form_Chart = Form_Chart.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
         Dim ldtCount As DataTable = Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart.DataTable_Count
         Assert.Equal(2, ldtCount.Rows.Cast(Of DataRow).Sum(Function(r) ldtCount.Columns.Cast(Of DataColumn).Skip(1).Sum(Function(c) CInt(If(IsDBNull(r(c)), 0, r(c))))))
-        Assert.Empty(ErrorsShown)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
     <Fact>
@@ -95,6 +95,42 @@ Public Class QueryJobsTests
         Dim lintBefore As Integer = IO.Directory.GetFiles(lstrDir).Length
         lzGrid.ExportToExcel()
         Assert.Equal(lintBefore + 1, IO.Directory.GetFiles(lstrDir).Length)
+    End Sub
+
+    <Fact>
+    Public Sub NewItemExplorerWindowListsTheItemsOfTheTypeChosenInItsTree()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuView_New_CIExplorer").PerformClick()
+        Dim lzExplorer As Form_CIExplorer = Application.OpenForms.OfType(Of Form_CIExplorer).Single
+        Dim lzTree As TreeView = Part(Of TreeView)(Part(Of Object)(Part(Of Object)(lzExplorer, "CiExplorer1"), "BucketTypeTree1"), "tvwBucketsTypes")
+        lzTree.SelectedNode = lzTree.Nodes(0).Nodes(0)
+        Application.DoEvents()
+        Dim lzList As ListView = FindAll(Of CimeraListControl)(lzExplorer).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0)
+        Assert.Equal("db01|web01|web02", String.Join("|", AllItems(lzList).Split("|"c).OrderBy(Function(n) n)))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub RecentItemsListsTheItemsDisplayed()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzFound As LiveObjects = Nothing
+        Assert.Equal(RC_OK, gzSession.Query(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, lzFound, New ErrorInfo))
+        gzSession.RecentItemsList.Add(lzFound.KeyList)
+        Part(Of ToolStripMenuItem)(lzMain, "mnuRecent").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Dim lzRecent As Form_RecentItems = Application.OpenForms.OfType(Of Form_RecentItems).Single
+        Dim lzList As ListView = FindAll(Of CimeraListControl)(lzRecent).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0)
+        Assert.Equal(2, lzList.Items.Count)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub StandardQueryFindsTheItemsOwnedByMe()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_Owned").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal("3 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)

@@ -34,8 +34,9 @@ Public Class KeyList
         Return New KeyList(CType(Me, IEnumerable))
     End Function
 
+    ''' <summary>Up to rintCount keys from rintIndex (fewer when the list ends first: the recent items list asks for up to N).</summary>
     Public Shadows Function GetRange(ByVal rintIndex As Integer, ByVal rintCount As Integer) As KeyList
-        Return New KeyList(CType(MyBase.GetRange(rintIndex, rintCount), IEnumerable))
+        Return New KeyList(CType(MyBase.GetRange(rintIndex, Math.Min(rintCount, Count - rintIndex)), IEnumerable))
     End Function
 
     ''' <summary>
