@@ -127,10 +127,23 @@ Public Class QueryJobsTests
     <Fact>
     Public Sub StandardQueryFindsTheItemsOwnedByMe()
         Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Ops", "", False, New KeyList, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivs As MemberPrivileges = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        lzPrivs.GroupMemberships.Add("GRP:OPS", "ROL:$PUBLISHER")
+        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
+        Dim lzFound As LiveObjects = Nothing
+        Assert.Equal(RC_OK, gzSession.Query(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, lzFound, lzErr))
+        For Each lstrID As String In lzFound.KeyList
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lstrID, lzCI, lzErr))
+            lzCI.Fields.SetValue("FLD:O$CIOWNER", "GRP:OPS/" & gzSession.User.ObjectID)
+            Assert.Equal(RC_OK, gzSession.UpdateCI(lzCI, Nothing, lzErr))
+        Next
         Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_Owned").PerformClick()
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
-        Assert.Equal("3 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
-        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal("2 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
     End Sub
 
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
