@@ -117,7 +117,7 @@ Partial Public Class RequestProcessor
                 rzErr.AddError(CimeraServerError.CIS050("publish for " & lstrOwner, lstrOwner))
                 Return
             End If
-            rzItem.SetObjectID(ServerStore.NewObjectID(mzManager, "QRY"))
+            rzItem.SetObjectID(ServerStore.NewObjectID(mzManager, If(TypeOf rzItem Is Dashboard, "DSH", "QRY")))
         Else
             Dim lstrStoredOwner As String = ServerStore.GetStoredObjectOwner(mzManager, ServerStore.KIND_PUBLISHABLEITEM, rzItem.ObjectID)
             If lstrStoredOwner Is Nothing Then

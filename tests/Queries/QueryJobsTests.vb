@@ -146,6 +146,28 @@ Public Class QueryJobsTests
         Assert.Equal("2 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
     End Sub
 
+    <Fact>
+    Public Sub DashboardMadeOfASavedQueryIsSavedListedAndRunFromTheMenu()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzQuery As PublishableItem = New UserQuery(New PublishingOptions("Web servers", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, mcstrWeb, Nothing, "", UserQuery.ViewType.Grid, Nothing)
+        Assert.Equal(RC_OK, gzSession.CreatePublishableItem(lzQuery, Nothing, New ErrorInfo))
+        Part(Of ToolStripMenuItem)(lzMain, "mnuDashboard_NewDashboard").PerformClick()
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Web board"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(Application.OpenForms.OfType(Of Form_DashboardEditor).Single, "mnuFile_SaveAs").PerformClick()
+        Assert.Contains("Web board", AllItems(Part(Of ListView)(Form_Dashboards.Display(), "lvwDashboards")))
+        Part(Of ToolStripMenuItem)(lzMain, "mnuDashboard_Refresh").PerformClick()
+        Dim lzMenu As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuDashboard")
+        lzMenu.ShowDropDown()
+        lzMenu.DropDownItems.OfType(Of MenuItem_Dashboard).Single(Function(m) m.Text = "Web board").PerformClick()
+
+        Dim lzElement As UserControl_DashboardElement = FindAll(Of UserControl_DashboardElement)(Application.OpenForms.OfType(Of Form_Dashboard).Single).Single
+        Assert.Equal("2 rows", Part(Of Object)(Part(Of Object)(lzElement, "QueryResults"), "lblCount").Text)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
