@@ -168,6 +168,24 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub ReportingSqlQueryRunsAndItsAssistantWritesTheSqlOfACheckedType()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Assert.Equal(RC_OK, gzSession.ExtractDatabase_ApplyUpdates("", "", New ErrorInfo))
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_NewQueryReporting").PerformClick()
+        Dim lzForm As Form_Query = Application.OpenForms.OfType(Of Form_Query).Single
+        Part(Of Control)(lzForm, "txtQuery").Text = "SELECT [Name] FROM V_SERVER WHERE [Name] LIKE 'web%'"
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Assert.Equal("2 rows", ResultCount(lzForm))
+        Part(Of ToolStripMenuItem)(lzForm, "mnuView_ShowReportingDbAssistant").PerformClick()
+        Dim lzHelper As Form_ReportingDbHelper = Application.OpenForms.OfType(Of Form_ReportingDbHelper).Single
+        Dim lzTree As Infragistics.Win.UltraWinTree.UltraTree = Part(Of Infragistics.Win.UltraWinTree.UltraTree)(lzHelper, "UltraTree1")
+        lzTree.Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).First(Function(n) n.Text = "Server").CheckedState = CheckState.Checked
+        Part(Of Object)(lzHelper, "cmdGenerateSql").PerformClick()
+        Assert.Contains("V_SERVER", Part(Of Control)(lzHelper, "txtSql").Text)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
