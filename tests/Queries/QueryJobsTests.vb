@@ -186,6 +186,26 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub QuerySymbolicTakesItsValueFromTheBagAndIsListedInTheSymbolicsScreen()
+        OpenMainWithServers()
+        Dim lzSymbolics As New QuerySymbolicCollection
+        lzSymbolics.Add(New QuerySymbolic("Prefix", QuerySymbolic.SymbolicType.Text, "Name starts with", "", True))
+        Dim lzQuery As New UserQuery(New PublishingOptions("By prefix", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql,
+                                     "FIND Server WHERE name LIKE '[Prefix]%'", Nothing, "", UserQuery.ViewType.Grid, lzSymbolics)
+        Assert.Equal("2 rows", ResultCount(Form_Query.Display(lzQuery, New QuerySymbolicBag From {{"PREFIX", "web"}})))
+        Dim lzForm As Form_Query = Form_Query.Display(lzQuery, New QuerySymbolicBag From {{"PREFIX", "db"}})
+        Assert.Equal("1 row", ResultCount(lzForm))
+        Dim lstrListed As String = ""
+        WhenShown(Of Form_QuerySymbolics)(Sub(f)
+                                              lstrListed = AllItems(Part(Of ListView)(f, "lvwSymbolics"))
+                                              f.Close()
+                                          End Sub)
+        Part(Of ToolStripMenuItem)(lzForm, "mnuFile_Symbolics").PerformClick()
+        Assert.Equal("Prefix", lstrListed)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
