@@ -206,6 +206,33 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub ManageQueriesRunsAndDeletesTheSelectedQuery()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        For Each lstrName As String In {"Web servers", "DB servers"}
+            Dim lzQuery As PublishableItem = New UserQuery(New PublishingOptions(lstrName, "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, mcstrWeb, Nothing, "", UserQuery.ViewType.Grid, Nothing)
+            Assert.Equal(RC_OK, gzSession.CreatePublishableItem(lzQuery, Nothing, New ErrorInfo))
+        Next
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_ManageQueries").PerformClick()
+        Dim lzList As ListView = Part(Of ListView)(Application.OpenForms.OfType(Of Form_Queries).Single, "lvwQueries")
+        Dim lzMenu As ContextMenuStrip = lzList.ContextMenuStrip
+        For Each lzRow As ListViewItem In lzList.Items
+            lzRow.Selected = (lzRow.Text = "Web servers")
+        Next
+        lzMenu.Show(lzList, Point.Empty)
+        lzMenu.Items.OfType(Of MenuItem_RunQuery).Single.PerformClick()
+        Assert.Equal("2 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
+        For Each lzRow As ListViewItem In lzList.Items
+            lzRow.Selected = (lzRow.Text = "DB servers")
+        Next
+        lzMenu.Show(lzList, Point.Empty)
+        AnswerMessageBox("Yes")
+        lzMenu.Items.OfType(Of MenuItem_DeleteQuery).Single.PerformClick()
+        Application.DoEvents()
+        Assert.Equal("Web servers", AllItems(lzList))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
