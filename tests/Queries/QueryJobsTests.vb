@@ -78,6 +78,20 @@ Public Class QueryJobsTests
         Dim lzChart As Form_Chart = Form_Chart.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
         Dim ldtCount As DataTable = Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart.DataTable_Count
         Assert.Equal(2, ldtCount.Rows.Cast(Of DataRow).Sum(Function(r) ldtCount.Columns.Cast(Of DataColumn).Skip(1).Sum(Function(c) CInt(If(IsDBNull(r(c)), 0, r(c))))))
+        ' Grouped by name, each server has a bar of its own.
+        Dim lzChartControl As ChartControl = Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart
+        Dim lzGroupBy As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzChartControl, "cboGroupByField1")
+        lzGroupBy.SelectedItem = lzGroupBy.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) CStr(i.DataValue) = CIObject.FLD_NAME)
+        Assert.Equal(2, lzChartControl.DataTable_Count.Rows.Count)
+        ' A click on a bar lists its items.
+        Dim lzUltraChart As Control = Part(Of Control)(Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart, "UltraChart")
+        lzUltraChart.Refresh()
+        Dim lzBar As Drawing.Drawing2D.GraphicsPath = Part(Of Drawing.Drawing2D.GraphicsPath)(Part(Of IList)(lzUltraChart, "mzHits")(0), "Path")
+        Dim lzAt As RectangleF = lzBar.GetBounds
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzUltraChart,
+            {New MouseEventArgs(MouseButtons.Left, 1, CInt(lzAt.X + lzAt.Width / 2), CInt(lzAt.Y + lzAt.Height / 2), 0)})
+        Dim lzList As Form_CIList = Application.OpenForms.OfType(Of Form_CIList).Single
+        Assert.Equal(1, FindAll(Of CimeraListControl)(lzList).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
