@@ -109,6 +109,19 @@ Public Class QueryJobsTests
         Dim lintBefore As Integer = IO.Directory.GetFiles(lstrDir).Length
         lzGrid.ExportToExcel()
         Assert.Equal(lintBefore + 1, IO.Directory.GetFiles(lstrDir).Length)
+        Application.DoEvents()
+        ' Nothing here opens a workbook: the code's own error says so.
+        Assert.All(ErrorsShown, Sub(e) Assert.Contains("CIG024E", e))
+        ErrorsShown.Clear()
+        Part(Of ToolStripMenuItem)(lzGrid, "mnuHideColumns").PerformClick()
+        Dim lzColumns As ListView = Part(Of ListView)(Part(Of Object)(Application.OpenForms.OfType(Of Form_GridHideColumns).Single, "UserControl_Grid_HideColumns1"), "lvwGridColumns")
+        Dim lzShown As ListViewItem = lzColumns.Items.Cast(Of ListViewItem).First(Function(i) i.Checked)
+        lzShown.Checked = False
+        Assert.True(lzGrid.UltraGrid.DisplayLayout.Bands(0).Columns(CStr(lzShown.Tag)).Hidden)
+        ' No printer here: the print screen reports it and the program goes on.
+        Part(Of ToolStripMenuItem)(lzGrid, "mnuPrint").PerformClick()
+        Application.DoEvents()
+        Assert.Contains("No printers", Assert.Single(ErrorsShown))
     End Sub
 
     <Fact>
