@@ -154,20 +154,7 @@ Public Class QueryJobsTests
     <Fact>
     Public Sub StandardQueryFindsTheItemsOwnedByMe()
         Dim lzMain As Form_Main = OpenMainWithServers()
-        Dim lzErr As New ErrorInfo
-        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Ops", "", False, New KeyList, 0), New MemberPrivileges, Nothing, lzErr))
-        Dim lzPrivs As MemberPrivileges = Nothing
-        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
-        lzPrivs.GroupMemberships.Add("GRP:OPS", "ROL:$PUBLISHER")
-        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
-        Dim lzFound As LiveObjects = Nothing
-        Assert.Equal(RC_OK, gzSession.Query(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, lzFound, lzErr))
-        For Each lstrID As String In lzFound.KeyList
-            Dim lzCI As CIObject = Nothing
-            Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lstrID, lzCI, lzErr))
-            lzCI.Fields.SetValue("FLD:O$CIOWNER", "GRP:OPS/" & gzSession.User.ObjectID)
-            Assert.Equal(RC_OK, gzSession.UpdateCI(lzCI, Nothing, lzErr))
-        Next
+        GiveTheWebServersToMyGroup()
         Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_Owned").PerformClick()
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
         Assert.Equal("2 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
@@ -257,6 +244,41 @@ Public Class QueryJobsTests
         lzMenu.Items.OfType(Of MenuItem_DeleteQuery).Single.PerformClick()
         Application.DoEvents()
         Assert.Equal("Web servers", AllItems(lzList))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    ''' <summary>Puts me in a group and makes web01 and web02 owned by me in it.</summary>
+    Private Sub GiveTheWebServersToMyGroup()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Ops", "", False, New KeyList, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivs As MemberPrivileges = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        lzPrivs.GroupMemberships.Add("GRP:OPS", "ROL:$PUBLISHER")
+        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
+        Dim lzFound As LiveObjects = Nothing
+        Assert.Equal(RC_OK, gzSession.Query(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, lzFound, lzErr))
+        For Each lstrID As String In lzFound.KeyList
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lstrID, lzCI, lzErr))
+            lzCI.Fields.SetValue("FLD:O$CIOWNER", "GRP:OPS/" & gzSession.User.ObjectID)
+            Assert.Equal(RC_OK, gzSession.UpdateCI(lzCI, Nothing, lzErr))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FindUseOfAUserListsTheItemsItOwnsAndOfABucketAllItsItems()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        GiveTheWebServersToMyGroup()
+        Dim lzMenu As New ContextMenu_Listview_Users
+        lzMenu.Show(lzMain, Point.Empty)
+        lzMenu.SelectedItems = New ArrayList From {gzSession.User}
+        lzMenu.Items.OfType(Of MenuItem_FindUse_UsersOwnedOrAssigned).Single.PerformClick()
+        Dim lzBuckets As New ContextMenu_Listview_Buckets
+        lzBuckets.Show(lzMain, Point.Empty)
+        lzBuckets.SelectedItems = New ArrayList From {gzSession.Cache.Buckets("BKT:GENERAL")}
+        lzBuckets.Items.OfType(Of MenuItem_FindUse_Bucket).Single.PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal({2, 3}, Application.OpenForms.OfType(Of Form_CIList).Select(Function(f) FindAll(Of CimeraListControl)(f).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count)))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
