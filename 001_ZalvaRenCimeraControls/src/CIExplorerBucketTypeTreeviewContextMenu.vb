@@ -82,7 +82,7 @@ Partial Public Class CIExplorerBucketTypeTreeviewContextMenu
 
 				' Full-text query is offered only when the database is indexed and an indexing
 				' server name is set.
-				If gzSession.CimeraDb.IsIndexed AndAlso gzSession.IndexingServerName <> "" Then
+				If gzSession.CimeraDb.IsIndexed AndAlso (gzSession.IndexingServerName <> "" OrElse gzSession.IsInLocalMode) Then
 					Me.Items(3).Visible = True
 					Dim rzFullTextQueryItem As MenuItem_QueryTypeFullText = CType(Items(3), MenuItem_QueryTypeFullText)
 					rzFullTextQueryItem.Bucket = mstrBucketObjID

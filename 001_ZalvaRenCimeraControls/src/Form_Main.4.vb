@@ -243,9 +243,9 @@ Partial Public Class Form_Main
 
     Private Sub Menu_Query_Popup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuery.DropDownOpening
         Try
-            ' Full-text query needs both an indexed database and a non-empty indexing server name.
+            ' Full-text query needs an indexed database and an indexing server (named, or local).
             ' If either is missing, the item is disabled rather than failing on click.
-            mnuQuery_FullTextQuery.Enabled = (CimeraGlobal.gzSession.CimeraDb.IsIndexed AndAlso CimeraGlobal.gzSession.IndexingServerName <> "")
+            mnuQuery_FullTextQuery.Enabled = (CimeraGlobal.gzSession.CimeraDb.IsIndexed AndAlso (CimeraGlobal.gzSession.IndexingServerName <> "" OrElse CimeraGlobal.gzSession.IsInLocalMode))
             mnuQuery_NewQueryReporting.Enabled = CimeraGlobal.gzSession.CimeraDb.IsReportingDbEnabled
 
             'clear out existing queries on the menu (first 4 are always there)

@@ -176,7 +176,7 @@ Public Class Session
     ''' Local mode is defined only by a local update server being held. StartLocalUpdateServer sets
     ''' it and Disconnect clears it. Every Get*Server method branches on this.
     ''' </summary>
-    Private Function IsInLocalMode() As Boolean
+    Public Function IsInLocalMode() As Boolean
 
         Return Not (mzLocalUpdateServer Is Nothing)
 

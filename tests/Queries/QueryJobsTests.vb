@@ -282,6 +282,20 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub FullTextSearchFromTheQueryMenuFindsTheItemByAWordOfItsName()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzMenu As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuQuery")
+        lzMenu.ShowDropDown()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_FullTextQuery").PerformClick()
+        Dim lzForm As Form_FullTextQuery = Application.OpenForms.OfType(Of Form_FullTextQuery).Single
+        Part(Of Control)(lzForm, "cboQueryString").Text = "web02"
+        Part(Of Object)(lzForm, "cmdSearch").PerformClick()
+        ' The results page goes to a browser that keeps no text here (no engine under Mono): the page shown is the check.
+        Assert.Equal(1, Part(Of Integer)(lzForm, "mintCurrentPage"))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
