@@ -296,6 +296,35 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub MyQueueAndGroupQueueListTheWorkflowItemsAssignedToMeAndToMyGroup()
+        LogOn()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.UpdateCacheObject(New Status("STA:$EXISTS", "Exists", "", True, True, False, False, 0), Nothing, lzErr))
+        Dim lzRole As New Role("ROL:WORKER", "Worker", "", 0)
+        Assert.Equal(RC_OK, gzSession.CreateRole(lzRole, Nothing, lzErr))
+        Dim lzGroup As New Group("GRP:OPS", "Ops", "", True, New KeyList, 0)
+        Assert.Equal(RC_OK, gzSession.CreateGroup(lzGroup, New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivs As MemberPrivileges = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        lzPrivs.GroupMemberships.Add(lzGroup.ObjectID, lzRole.ObjectID)
+        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
+        For Each lzAssignee As String() In {({"web01", lzGroup.ObjectID & "/USR:ADMIN"}), ({"web02", lzGroup.ObjectID & "/"}), ({"db01", ""})}
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lzAssignee(0))
+            lzCI.Fields.SetValue("FLD:O$CIASSIGNEE", lzAssignee(1))
+            Assert.Equal(RC_OK, gzSession.CreateCI(lzCI, Nothing, lzErr))
+        Next
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzMine As WorkflowQueue = Part(Of WorkflowQueue)(lzMain, "MyWorkflowQueue")
+        Dim lzGroupQueue As WorkflowQueue = Part(Of WorkflowQueue)(lzMain, "GroupWorkflowQueue")
+        Assert.Equal({"web01", "web02"}, {lzMine, lzGroupQueue}.Select(Function(q) AllItems(FindAll(Of CimeraListControl)(q).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0))))
+        Part(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(lzGroupQueue, "chkAllMembers").Checked = True
+        Assert.Equal(2, FindAll(Of CimeraListControl)(lzGroupQueue).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
