@@ -38,6 +38,7 @@ Public Class Form_Query
     Private Sub Initialise(ByVal rstrTypeObjID As String, ByVal rstrBucketObjID As String, ByVal reObjType As CIObject.CIObjectType, ByVal rzQueryBlock As QueryBlock)
         meMode = PublishableItemDisplayMode.Edit
         Me.Initialise(UserQuery.QueryType.querybuilder)
+        mzPublishingOptions = New PublishingOptions("", "", "", gzSession.User.ObjectID, Nothing)
         Me.ReadOnly = False
         Me.QueryEditor.Initialise(rstrTypeObjID, rstrBucketObjID, reObjType, rzQueryBlock)
         Me.ShowCriteria()

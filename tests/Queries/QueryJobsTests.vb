@@ -325,6 +325,26 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub QueryBuilderQueryRunsItsConditionAndRunsAgainOnceSaved()
+        OpenMainWithServers()
+        Dim lzForm As Form_Query = Form_Query.Display("TYP:SERVER", "BKT:GENERAL", CIObject.CIObjectType.NonVersionable,
+                                                      New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Like, "web%"))
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Assert.Equal("2 rows", ResultCount(lzForm))
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Web servers (builder)"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(lzForm, "mnuFile_SaveAs").PerformClick()
+        Dim lzSaved As PublishableItemCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetPublishableItemsByOwner(PublishableItemTypeFlags.Query, New KeyList(gzSession.User.ObjectID), lzSaved, New ErrorInfo))
+        Dim lzQuery As UserQuery = lzSaved.Cast(Of UserQuery).Single
+        Assert.Equal(UserQuery.QueryType.querybuilder, lzQuery.Type)
+        Assert.Equal("2 rows", ResultCount(Form_Query.Display(lzQuery.ObjectID, PublishableItemDisplayMode.Run)))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
