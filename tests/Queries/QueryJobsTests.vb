@@ -345,6 +345,28 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub QueryPublishedToAGroupICanPublishToIsOwnedByTheGroup()
+        OpenMainWithServers()
+        Dim lzTeam As New Group("GRP:TEAM", "Team", "", True, New KeyList, 0)
+        Assert.Equal(RC_OK, gzSession.CreateGroup(lzTeam, New MemberPrivileges, Nothing, New ErrorInfo))
+        Dim lzOffered As String = ""
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Team web servers"
+                                          Part(Of Object)(f, "optType").CheckedIndex = 1
+                                          Dim lzOwner As Object = Part(Of Object)(f, "cboOwnerGroup")
+                                          lzOffered = String.Join("|", CType(lzOwner.Items, IEnumerable).Cast(Of Infragistics.Win.ValueListItem).Select(Function(i) i.DisplayText))
+                                          lzOwner.SelectedIndex = 0
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(NewCqlQuery(mcstrWeb), "mnuFile_SaveAs").PerformClick()
+        Assert.Equal("Team", lzOffered)
+        Dim lzSaved As PublishableItemCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetPublishableItemsByOwner(PublishableItemTypeFlags.Query, New KeyList(lzTeam.ObjectID), lzSaved, New ErrorInfo))
+        Assert.Equal("Team web servers", lzSaved.Cast(Of UserQuery).Single.PublishingOptions.Name)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
