@@ -102,6 +102,17 @@ Public Class QueryJobsTests
         Application.DoEvents()
         Dim lzActions As CimeraListControl = FindAll(Of CimeraListControl)(lzList).Last
         Assert.Equal("web01|web02", AllItems(Part(Of ListView)(lzActions, "lvwDisplay")))
+        ' Export to CSV writes the listed items (opening the file needs a desktop program: its error is expected).
+        Dim lstrCsvDir As String = IO.Path.GetDirectoryName(CimeraCommonFunctions.GetCimeraTempFileName("Export", "", "csv"))
+        Dim lzBefore As String() = IO.Directory.GetFiles(lstrCsvDir)
+        Part(Of ToolStripMenuItem)(lzActions, "mnuExportCsv").PerformClick()
+        Dim lstrCsv As String = IO.File.ReadAllText(IO.Directory.GetFiles(lstrCsvDir).Except(lzBefore).Single)
+        Assert.Contains("""web02""", lstrCsv)
+        Assert.DoesNotContain("db01", lstrCsv)
+        Application.DoEvents()
+        ErrorsShown.Clear()
+        Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayChart").PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_Chart))
         Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayGrid").PerformClick()
         Dim lzGrid As UserControl_Grid = Part(Of UserControl_Grid)(Application.OpenForms.OfType(Of Form_Grid).Single, "uc_Grid")
         Assert.Equal(2, lzGrid.UltraGrid.Rows.Count)
