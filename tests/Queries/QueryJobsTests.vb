@@ -190,6 +190,18 @@ Public Class QueryJobsTests
 
         Dim lzElement As UserControl_DashboardElement = FindAll(Of UserControl_DashboardElement)(Application.OpenForms.OfType(Of Form_Dashboard).Single).Single
         Assert.Equal("2 rows", Part(Of Object)(Part(Of Object)(lzElement, "QueryResults"), "lblCount").Text)
+        ' Edited from Manage Dashboards: a second element added and saved.
+        Dim lzList As ListView = Part(Of ListView)(Application.OpenForms.OfType(Of Form_Dashboards).Single, "lvwDashboards")
+        lzList.Items(0).Selected = True
+        lzList.ContextMenuStrip.Show(lzList, Point.Empty)
+        lzList.ContextMenuStrip.Items.OfType(Of MenuItem_EditDashboard).Single.PerformClick()
+        Dim lzEditor As Form_DashboardEditor = Application.OpenForms.OfType(Of Form_DashboardEditor).Last
+        Part(Of Object)(lzEditor, "cmdAdd").PerformClick()
+        Part(Of Object)(lzEditor, "cmdPreview").PerformClick()
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuFile_Save").PerformClick()
+        Dim lzSaved As Dashboard = Nothing
+        Assert.Equal(RC_OK, gzSession.GetDashboard(CType(lzList.Items(0).Tag, Dashboard).ObjectID, lzSaved, New ErrorInfo))
+        Assert.Equal(2, lzSaved.Elements.Count)
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
