@@ -80,6 +80,10 @@ Partial Public Class CimeraListView
         Font = CimeraGlobal.CimeraDefaultFont
 
         mzColumns = New CimeraColumnCollection(Me)
+        ' Mono's ListView draws the columns of its own collection (field "columns"), which a second
+        ' collection does not share as it does on Windows: there it is pointed at this one.
+        Dim lzMonoColumns As Reflection.FieldInfo = GetType(ListView).GetField("columns", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        If lzMonoColumns IsNot Nothing Then lzMonoColumns.SetValue(Me, mzColumns)
 
         View = View.Details
         ' The base ordering stays off, so rows are ordered only by ListViewItemSorter.

@@ -144,6 +144,8 @@ Public Class QueryJobsTests
         lzTree.SelectedNode = lzTree.Nodes(0).Nodes(0)
         Application.DoEvents()
         Dim lzList As ListView = FindAll(Of CimeraListControl)(lzExplorer).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0)
+        ' The columns the list view draws are the list's own (name, status, type, ID).
+        Assert.Equal(4, lzList.Columns.Count)
         Assert.Equal("db01|web01|web02", String.Join("|", AllItems(lzList).Split("|"c).OrderBy(Function(n) n)))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
