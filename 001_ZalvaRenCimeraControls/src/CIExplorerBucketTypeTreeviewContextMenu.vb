@@ -81,7 +81,7 @@ Partial Public Class CIExplorerBucketTypeTreeviewContextMenu
 				rzQueryItem.CIType = rzCIType.ObjectID
 
 				' Full-text query is offered only when the database is indexed and an indexing
-				' server name is set.
+				' server is named or runs locally.
 				If gzSession.CimeraDb.IsIndexed AndAlso (gzSession.IndexingServerName <> "" OrElse gzSession.IsInLocalMode) Then
 					Me.Items(3).Visible = True
 					Dim rzFullTextQueryItem As MenuItem_QueryTypeFullText = CType(Items(3), MenuItem_QueryTypeFullText)

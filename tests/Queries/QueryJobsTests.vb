@@ -147,6 +147,15 @@ Public Class QueryJobsTests
         ' The columns the list view draws are the list's own (name, status, type, ID).
         Assert.Equal(4, lzList.Columns.Count)
         Assert.Equal("db01|web01|web02", String.Join("|", AllItems(lzList).Split("|"c).OrderBy(Function(n) n)))
+        ' The tree menu's simple query on the type finds the servers whose name holds the text.
+        Dim lzBounds As Rectangle = lzTree.Nodes(0).Nodes(0).Bounds
+        Cursor.Position = lzTree.PointToScreen(New Point(lzBounds.X + 5, lzBounds.Y + lzBounds.Height \ 2))
+        lzTree.ContextMenuStrip.Show(lzTree, lzTree.PointToClient(Cursor.Position))
+        lzTree.ContextMenuStrip.Items.OfType(Of MenuItem_QueryType).Single.PerformClick()
+        Dim lzQueryControl As UserControl_QueryWithinType = Part(Of UserControl_QueryWithinType)(Application.OpenForms.OfType(Of Form_QueryType).Single, "QueryControl")
+        Part(Of TextBox)(lzQueryControl, "txtSearch").Text = "web"
+        Part(Of Button)(lzQueryControl, "cmdSearch").PerformClick()
+        Assert.Equal(2, FindAll(Of CimeraListControl)(lzQueryControl).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
