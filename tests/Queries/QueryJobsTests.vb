@@ -50,6 +50,13 @@ Public Class QueryJobsTests
             NewCqlQuery("FIND Server WHERE name LIKE")
         End Using
         Assert.Contains("Expected", lstrShown)
+        ' The dictionary of a type and the CQL syntax help open from the query screen's menus.
+        Dim lzForm As Form_Query = Application.OpenForms.OfType(Of Form_Query).Last
+        Part(Of ToolStripMenuItem)(lzForm, "mnuView_ShowDictionary").PerformClick()
+        Dim lzTypes As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboType")
+        lzTypes.SelectedItem = lzTypes.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) i.DisplayText = "Server")
+        Part(Of ToolStripMenuItem)(lzForm, "mnuHelp_CQLSyntax").PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayBrowser))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
