@@ -82,6 +82,7 @@ Public Class QueryJobsTests
     <Fact>
     Public Sub ChartBarsCountTheItemsOfTheQuery()
         OpenMainWithServers()
+        gzSession.IsElevatedAdminMode = True
         Dim lzChart As Form_Chart = Form_Chart.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
         Dim ldtCount As DataTable = Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart.DataTable_Count
         Assert.Equal(2, ldtCount.Rows.Cast(Of DataRow).Sum(Function(r) ldtCount.Columns.Cast(Of DataColumn).Skip(1).Sum(Function(c) CInt(If(IsDBNull(r(c)), 0, r(c))))))
@@ -99,6 +100,9 @@ Public Class QueryJobsTests
             {New MouseEventArgs(MouseButtons.Left, 1, CInt(lzAt.X + lzAt.Width / 2), CInt(lzAt.Y + lzAt.Height / 2), 0)})
         Dim lzList As Form_CIList = Application.OpenForms.OfType(Of Form_CIList).Single
         Assert.Equal(1, FindAll(Of CimeraListControl)(lzList).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
+        ' In elevated admin mode the chart's menu shows the tables behind it.
+        Part(Of ContextMenu)(lzChartControl, "ContextMenu1").MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Show DataTables").PerformClick()
+        Assert.NotEmpty(Application.OpenForms.OfType(Of Form_DataGrids))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
