@@ -52,6 +52,13 @@ Public Class ItemTypes
         End Get
     End Property
 
+    ''' <summary>The built type at this position (from 1, up to Count).</summary>
+    Default Public ReadOnly Property Item(ByVal rintIndex As Int32) As ItemType
+        Get
+            Return BuiltItemTypes(rintIndex)
+        End Get
+    End Property
+
     Public Function GetTypeDef(ByVal rstrObjectID As String) As ItemType
         Return Me.Item(rstrObjectID)
     End Function
