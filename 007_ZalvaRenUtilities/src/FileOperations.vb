@@ -52,9 +52,16 @@ Public Class FileOperations
 
 #Region "Opening"
 
-    ''' <summary>Opens the file with the program the system associates with it.</summary>
+    ''' <summary>
+    ''' Opens the file with the program the system associates with it. On Linux and the like that
+    ''' is the desktop's xdg-open: Mono's shell start would run the document itself.
+    ''' </summary>
     Public Shared Sub OpenFile(ByVal rstrFileName As String)
-        ActionFile("", LocalPath(rstrFileName), "")
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start(New ProcessStartInfo("xdg-open", """" & LocalPath(rstrFileName) & """") With {.UseShellExecute = False})
+        Else
+            ActionFile("", LocalPath(rstrFileName), "")
+        End If
     End Sub
 
     Public Shared Sub PrintFile(ByVal rstrFileName As String)

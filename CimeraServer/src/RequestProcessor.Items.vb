@@ -190,6 +190,7 @@ Partial Public Class RequestProcessor
         If lzStored.CIStatus <> lstrFromStatus AndAlso Not IsTransitionAllowed(lzStored, lstrFromStatus, lzStored.CIStatus, rzErr) Then Return
         If IsDuplicateName(lzStored, rzErr) Then Return
         If Not rblnSilent Then lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
+        SetObjectSpec(lzStored)
 
         Dim lzActivity As Activity = Activity.FromCIUpdate(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, lzStored, lzStored.ToString, Function(rstrFieldID) FieldNameOf(lzStored, rstrFieldID))
         If Not SaveLinkChanges(lzChanged, lzActivity, rzErr) Then Return
