@@ -52,10 +52,10 @@ Public Class ItemTypes
         End Get
     End Property
 
-    ''' <summary>The built type at this position (from 1, up to Count).</summary>
+    ''' <summary>The built type at a 1-based position.</summary>
     Default Public ReadOnly Property Item(ByVal rintIndex As Int32) As ItemType
         Get
-            Return BuiltItemTypes(rintIndex)
+            Return BuiltItemTypes.Item(rintIndex)
         End Get
     End Property
 

@@ -1,0 +1,87 @@
+Imports System.IO
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+
+''' <summary>
+''' The data loader (JOBS.md job 54): Data Loader form, validate and load of a CSV made for the run.
+''' </summary>
+Public Class DataLoaderTests
+    Inherits GuiTest
+
+    Private Function RunLoader(rstrCsv As String, rblnValidate As Boolean) As String
+        Dim lstrFile As String = Path.Combine(mstrDir, "load.csv")
+        File.WriteAllText(lstrFile, rstrCsv)
+        Form_DataLoader.Display()
+        Dim lzForm As Form_DataLoader = Application.OpenForms.OfType(Of Form_DataLoader).Single
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboLogLevel").SelectedIndex = 0
+        Part(Of TextBox)(lzForm, "txtFilepath").Text = lstrFile
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, If(rblnValidate, "cmdValidate", "cmdLoad")).PerformClick()
+        Return Part(Of TextBox)(lzForm, "txtMessages").Text
+    End Function
+
+    Private Function Bucket() As String
+        Return gzSession.Cache.Buckets.Item(1).Name
+    End Function
+
+    ''' <summary>A peer valid link Server to Server, made as the valid link editor makes one; its key for the forward direction.</summary>
+    Private Shared Function ServerToServerLink() As String
+        Dim lzErr As New ErrorInfo
+        Dim lzLink As CacheObject = New Link("", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 1)
+        Assert.True(gzSession.CreateCacheObject(lzLink, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzParts = Enumerable.Range(0, 2).Select(Function(i)
+                                                        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+                                                        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+                                                        Return lzPart
+                                                    End Function).ToList
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server hosts server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzParts(0), lzParts(1), 1)
+        Assert.True(gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Return lzValidLink.ObjectID & ":F"
+    End Function
+
+    <Fact>
+    Public Sub LoadCreatesRoleGroupUserItemsAndLinks()
+        LogOn()
+        Dim lstrKey As String = ServerToServerLink()
+        Dim lstrLog As String = RunLoader(String.Join(vbCrLf,
+            "$$ROLE", "Tester,,Role made for the run",
+            "$$GROUP", "Testers,False,Group made for the run",
+            "$$USER", "jdoe,John,Doe,jdoe@example.org,False,True,False,pw1,Tester|Testers",
+            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER," & lstrKey, "host-a," & Bucket() & ",jdoe,", "host-b," & Bucket() & ",jdoe,host-a"), False)
+        Assert.Contains("> LOAD SUCCEEDED", lstrLog)
+        Assert.Empty(ErrorsShown)
+        Assert.NotNull(gzSession.Cache.Users.FindByUserid("jdoe"))
+        Dim lzLinked As LiveObjects = Nothing
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetCI("CI:2", lzCI, New ErrorInfo, ge_CIDetail.Full, True, False, lzLinked))
+        Assert.Contains("CI:1", lzLinked.Cast(Of CimeraObject).Select(Function(o) o.ObjectID))
+    End Sub
+
+    <Fact>
+    Public Sub TemplateHasAColumnPerFieldOfTheTypesForm()
+        LogOn()
+        Dim lzType As CacheObject = gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER")
+        CType(lzType, ItemType).CISections.Add(New FormSection("SEC:MAIN", "Main"))
+        For Each lstrField As String In {"FLD:A$CINAME", "FLD:O$CIBUCKET"}
+            CType(lzType, ItemType).CIDisplayItems.Add(New FormDisplayItem("SEC:MAIN", lstrField, 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
+                FormDisplayItem.InheritableBoolean.Inherit, FormDisplayItem.InheritableHorizontalAlignment.Inherit, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.Inherit, "", "", ""))
+        Next
+        Assert.Equal(RC_OK, gzSession.UpdateCacheObject(lzType, Nothing, New ErrorInfo))
+        Dim lstrDir As String = Path.Combine(Path.GetTempPath, "Cimera", "DataLoader")
+        Dim lzBefore As New HashSet(Of String)(If(Directory.Exists(lstrDir), Directory.GetFiles(lstrDir), {}))
+        Form_DataLoader.Display()
+        Part(Of Infragistics.Win.Misc.UltraButton)(Application.OpenForms.OfType(Of Form_DataLoader).Single, "cmdTemplate").ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Server").PerformClick()
+        Dim lstrFile As String = Directory.GetFiles(lstrDir, "Server_*.csv").Single(Function(f) Not lzBefore.Contains(f))
+        Assert.Equal({"$$ITEM,Server", """//Main"",""Main""", """//Name"",""Bucket""", "FLD:A$CINAME,FLD:O$CIBUCKET"}, File.ReadAllLines(lstrFile))
+        File.Delete(lstrFile)
+    End Sub
+
+    <Fact>
+    Public Sub ValidateReportsTheBadRowByLine()
+        LogOn()
+        Dim lstrLog As String = RunLoader(String.Join(vbCrLf,
+            "$$USER", "jdoe,John,Doe,jdoe@example.org,False,True,False,pw1",
+            "kdoe,Kate,Doe,kdoe@example.org,maybe,True,False,pw2"), True)
+        Assert.Contains("000003 kdoe,Kate,Doe,kdoe@example.org,maybe,True,False,pw2" & vbCrLf & "> Invalid value 'maybe' in column 5", lstrLog)
+        Assert.Contains("> VALIDATION FAILED", lstrLog)
+    End Sub
+End Class
