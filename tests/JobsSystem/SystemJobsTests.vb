@@ -171,7 +171,11 @@ Public Class SystemJobsTests
             Threading.Thread.Sleep(100)
         Next
         Dim lzLogList As Form_ScheduledJobLogList = Form_ScheduledJobLogList.Display(lstrID)
-        Assert.Equal(lzLogs(0), Part(Of ListView)(lzLogList, "lvwLogFiles").Items(0).Text)
+        Dim lzLogFiles As ListView = Part(Of ListView)(lzLogList, "lvwLogFiles")
+        Assert.Equal(lzLogs(0), lzLogFiles.Items(0).Text)
+        lzLogFiles.Items(0).Selected = True
+        lzLogFiles.ContextMenuStrip.Items(0).PerformClick()
+        Assert.Contains("Nightly extract", OpenedFiles())
 
         AnswerMessageBox("Yes")
         ClickMenu(Of MenuItem_DeleteItem)(lzList, lzMenu, lstrID)
@@ -242,6 +246,7 @@ Public Class SystemJobsTests
         NewItem("Extract box")
         Dim lzForm As form_admin_ExtractDatabase = form_admin_ExtractDatabase.Display
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdExtractDatabase_Create").PerformClick()
+        Assert.Contains("1 items written", OpenedFiles())
         Dim lzSchema As DBSchema = Nothing
         Assert.Equal(RC_OK, gzSession.ExtractDatabase_GetDBSchemaFromExtractDB("", lzSchema, New ErrorInfo))
         Assert.Contains(lzSchema.Tables, Function(t) t.Name = "V_SERVER")
