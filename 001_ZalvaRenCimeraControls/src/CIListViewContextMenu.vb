@@ -155,9 +155,9 @@ Partial Public Class CIListViewContextMenu
             Me.CIItemTypeID = CType(rzLiveObject, CIVersion).CIType
         ElseIf rzLiveObject.ObjectID.StartsWith("CIS:") OrElse rzLiveObject.ObjectID.StartsWith("CI:") Then
             Me.Content = CIListViewContextMenu.ContentType.CI
-            Me.CIItemTypeID = CType(rzLiveObject, CIStem).CIType
+            Me.CIItemTypeID = CType(rzLiveObject, CIObject).CIType
             ' An empty bucket value sends creation down the per-bucket submenu path.
-            Me.CIBucketID = CType(rzLiveObject, CIStem).Fields("FLD:O$CIBUCKET").Value
+            Me.CIBucketID = CType(rzLiveObject, CIObject).Fields("FLD:O$CIBUCKET").Value
             If rzLiveObject.ObjectID.StartsWith("CIS:") Then
                 Me.ContentTypeCIisStem = True
             End If

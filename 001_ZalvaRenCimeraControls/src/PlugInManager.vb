@@ -26,7 +26,7 @@ Public Class PlugInManager
         ' Each database ID gets its own folder, e.g.
         ' LocalApplicationData\ZalvaRen\Cimera\Client\<DBID>\PlugIns, so plug-in sets from
         ' different databases never mix.
-        Return System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\" & "ZalvaRen" & "\" & "Cimera" & "\" & "Client" & "\" & gzSession.CimeraDb.DBID & "\" & "PlugIns"
+        Return Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "ZalvaRen", "Cimera", "Client", gzSession.CimeraDb.DBID, "PlugIns")
     End Function
 
     '------------------------------------------------------------------------------------------------------------------------

@@ -1,0 +1,124 @@
+Imports System.IO
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+
+''' <summary>
+''' Plug-ins (JOBS.md group K): the sample plug-in assembly (tests/PlugInSample, built on its own as
+''' a customer builds one) is put in the server's plug-in folder; each hook writes a line to Log.
+''' </summary>
+Public Class PlugInTests
+    Inherits GuiTest
+    Implements IDisposable
+
+    Protected ReadOnly Log As New List(Of String)
+    Private ReadOnly mstrClientPlugIns As String
+
+    Public Sub New()
+        AppDomain.CurrentDomain.SetData("SamplePlugInLog", Log)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(mstrDir, "client"))
+        mstrClientPlugIns = Path.Combine(mstrDir, "client", "ZalvaRen", "Cimera", "Client", "CIMERA", "PlugIns")
+        Dim lstrServerPlugIns As String = Path.Combine(mstrDir, "CIMERA", "PlugIns")
+        Directory.CreateDirectory(lstrServerPlugIns)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "PlugInSample", "bin", "Debug", "net48", "SamplePlugIns.dll"),
+                  Path.Combine(lstrServerPlugIns, "SamplePlugIns.dll"))
+    End Sub
+
+    Private Overloads Sub Dispose() Implements IDisposable.Dispose
+        AppDomain.CurrentDomain.SetData("SamplePlugInLog", Nothing)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
+        MyBase.Dispose()
+    End Sub
+
+    Private Function NewItem(rstrName As String) As CIObject
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, New ErrorInfo))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
+        Return lzCI
+    End Function
+
+    <Fact>
+    Public Sub ServerPlugInsReachTheClientLoadAndShowInTheInfoForm()
+        Directory.CreateDirectory(mstrClientPlugIns)
+        File.WriteAllText(Path.Combine(mstrClientPlugIns, "Gone.dll"), "")
+        Dim lzMain As Form_Main = OpenMain()
+        Assert.True(File.Exists(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll")))
+        Assert.False(File.Exists(Path.Combine(mstrClientPlugIns, "Gone.dll")))
+        Assert.Equal(11, gzPlugInManager.PlugIns.Count)
+        Assert.Equal("Item Pre-Create", gzPlugInManager.PlugIns("sampleplugins.samplePreCreate").PlugInTypeShort)
+
+        Part(Of ToolStripItem)(lzMain, "mnuCustom_PlugIns").PerformClick()
+        Dim lzList As ListView = Part(Of ListView)(Assert.Single(Application.OpenForms.OfType(Of Form_PlugIns)), "lvwPlugIns")
+        Assert.Contains(lzList.Items.Cast(Of ListViewItem), Function(i) i.Text = "SamplePlugIns.SampleStandard" AndAlso i.SubItems(2).Text = "Standard (Category: Samples)")
+    End Sub
+
+    <Fact>
+    Public Sub StandardPlugInRunsFromTheCustomMenuTheTrayAndTheShortcutBar()
+        Dim lzMain As Form_Main = OpenMain()
+        Assert.Contains("Standard.IsSupporting|ADMIN", Log)
+        Dim lzCustom As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuCustom")
+        lzCustom.DropDownItems.OfType(Of ToolStripMenuItem).Single(Function(m) m.Text = "Samples").DropDownItems(0).PerformClick()
+        Assert.Single(Log.Where(Function(l) l = "Standard.Execute"))
+        Dim lzTray As ContextMenuStrip = Part(Of NotifyIcon)(lzMain, "StatusBarIcon").ContextMenuStrip
+        lzTray.Items.OfType(Of ToolStripMenuItem).Single(Function(m) m.Text = "Samples").DropDownItems(0).PerformClick()
+        Assert.Equal(2, Log.Where(Function(l) l = "Standard.Execute").Count)
+        Application.DoEvents()
+        Dim lzBar As Control = Part(Of Control)(lzMain, "ShortcutBar")
+        AllControls(lzBar).OfType(Of Button).First(Function(b) b.Text = "Samples").PerformClick()
+        Application.DoEvents()
+        AllControls(lzBar).OfType(Of Button).First(Function(b) b.Text = "Sample standard" AndAlso b.Visible).PerformClick()
+        Assert.Equal(3, Log.Where(Function(l) l = "Standard.Execute").Count)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
+        Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    <Fact>
+    Public Sub ObjectActionRunsFromTheItemMenuOnTheSelection()
+        OpenMain()
+        Dim lzCI As CIObject = NewItem("web01")
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, New ErrorInfo))
+        Dim lzMenu As New CIListViewContextMenu
+        lzMenu.BuildMenu_FromCIObject(lzCI, CIListViewContextMenu.ParentComponent.ListView)
+        lzMenu.Show(gzMainForm, Point.Empty)
+        lzMenu.Items.OfType(Of MenuItem_PlugIn).Single(Function(m) m.Text = "Sample object action").PerformClick()
+        Assert.Contains("ObjectAction.Execute|" & lzCI.ObjectID, Log)
+    End Sub
+
+    <Fact>
+    Public Sub ItemDisplayPlugInSuppliesTheFormForItsItems()
+        OpenMain()
+        Dim lzCI As CIObject = NewItem("Sample server")
+        Form_DisplayItem.GetInitializedForm(lzCI, New LiveObjects, Form_DisplayItem.DisplayMode.Create, New ContextList(New Context(gzMainForm)))
+        Assert.Contains("ItemDisplay.GetNewForm|" & lzCI.ObjectID & "|Create", Log)
+        Form_DisplayItem.GetInitializedForm(NewItem("web02"), New LiveObjects, Form_DisplayItem.DisplayMode.Create, New ContextList(New Context(gzMainForm)))
+        Assert.Single(Log.Where(Function(l) l.StartsWith("ItemDisplay")))
+    End Sub
+
+    <Fact>
+    Public Sub PreAndPostHooksRunAroundCreateUpdateAndDelete()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzCI As CIObject = NewItem("web01")
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, lzErr))
+        Dim lstrID As String = lzCI.ObjectID
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lstrID, lzCI, lzErr))
+        Assert.Equal(RC_OK, CimeraCommonFunctions.UpdateItem(lzCI, New ReasonInfo("moved", Nothing), lzErr))
+        WhenShown(Of Form_Delete)(Sub(f) Part(Of Infragistics.Win.Misc.UltraButton)(f, "cmdDelete").PerformClick())
+        CimeraCommonFunctions.DeleteCI_Prompt(lstrID, Nothing, New ContextList(New Context(gzMainForm)))
+        Assert.Equal({"PreCreate|web01", "PostCreate|" & lstrID, "PreUpdate|" & lstrID & "|moved", "PostUpdate|" & lstrID,
+                      "PreDelete|" & lstrID & "|", "PostDelete|" & lstrID}, Log.Where(Function(l) l.StartsWith("Pre") OrElse l.StartsWith("Post")).ToArray)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub APreCreatePlugInRefusingStopsTheCreate()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(8, CimeraCommonFunctions.CreateItem(NewItem("REFUSE me"), Nothing, lzErr))
+        Assert.Equal("CIP001E", lzErr.Errors(0).MessageID)
+        Assert.DoesNotContain(Log, Function(l) l.StartsWith("PostCreate"))
+    End Sub
+
+End Class
