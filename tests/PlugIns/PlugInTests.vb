@@ -121,4 +121,33 @@ Public Class PlugInTests
         Assert.DoesNotContain(Log, Function(l) l.StartsWith("PostCreate"))
     End Sub
 
+    Private Shared Function DisplayItem(rstrControlFormat As String) As FormDisplayItem
+        Return New FormDisplayItem("SEC:1", "FDI:1", 1, 80, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
+                                   FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableHorizontalAlignment.None, 0, 0, 0, 1,
+                                   FormDisplayItem.InheritableBoolean.No, "", rstrControlFormat, "")
+    End Function
+
+    <Fact>
+    Public Sub CustomActionButtonRunsThePlugInOnTheItem()
+        OpenMain()
+        Dim lzCI As CIObject = NewItem("web01")
+        Dim lzControl As New FieldControl_CustomAction
+        lzControl.Initialise(lzCI, DisplayItem("Go | PlugInClassName=SamplePlugIns.SampleCustomAction"), Nothing, Nothing, New ToolTip)
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzControl, "cmdCustomAction").PerformClick()
+        Assert.Contains("CustomAction.Execute|" & lzCI.ObjectID, Log)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub ValidLinkAddItemsPlugInIsAskedForTheTargets()
+        OpenMain()
+        Dim lzCI As CIObject = NewItem("web01")
+        Dim lzControl As New FieldControl_LinkedItems
+        GetType(FieldControl_LinkBase).GetField("mzCI", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzControl, lzCI)
+        Dim lzArgs As Object() = {"SamplePlugIns.SampleValidLinkAddItems", New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", New KeyList), New KeyList, Nothing}
+        Dim leStatus = GetType(FieldControl_LinkBase).GetMethod("GetTargetItemsFromAPlugIn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzControl, lzArgs)
+        Assert.Equal(CimeraPlugInValidLinkAddItemsListAllowed.PluginReturnStatus.NotComplete_UseSimpleQuery, leStatus)
+        Assert.Contains("ValidLinkAddItems.Execute|" & lzCI.ObjectID & "|TYP:SERVER", Log)
+    End Sub
+
 End Class
