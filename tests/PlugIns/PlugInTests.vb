@@ -17,11 +17,22 @@ Public Class PlugInTests
         AppDomain.CurrentDomain.SetData("SamplePlugInLog", Log)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(mstrDir, "client"))
         mstrClientPlugIns = Path.Combine(mstrDir, "client", "ZalvaRen", "Cimera", "Client", "CIMERA", "PlugIns")
-        Dim lstrServerPlugIns As String = Path.Combine(mstrDir, "CIMERA", "PlugIns")
+    End Sub
+
+    ''' <summary>As OpenMain, with the sample assembly put in the server's plug-in folder after logon.</summary>
+    Private Function OpenMainWithSample() As Form_Main
+        LogOn()
+        Dim lstrServerPlugIns As String = ZalvaRen.Cimera.Server.CimeraServerSettings.ResolvePath(gzSession.CimeraDb.GetPluginsMasterDir)
         Directory.CreateDirectory(lstrServerPlugIns)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "PlugInSample", "bin", "Debug", "net48", "SamplePlugIns.dll"),
                   Path.Combine(lstrServerPlugIns, "SamplePlugIns.dll"))
-    End Sub
+        gzPlugInManager = New PlugInManager
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzPlugInManager.LoadPlugIns(lzErr) <= RC_WARNING, lzErr.ToString)
+        gzMainForm = Form_Main.Display()
+        Application.DoEvents()
+        Return gzMainForm
+    End Function
 
     Private Overloads Sub Dispose() Implements IDisposable.Dispose
         AppDomain.CurrentDomain.SetData("SamplePlugInLog", Nothing)
@@ -40,7 +51,7 @@ Public Class PlugInTests
     Public Sub ServerPlugInsReachTheClientLoadAndShowInTheInfoForm()
         Directory.CreateDirectory(mstrClientPlugIns)
         File.WriteAllText(Path.Combine(mstrClientPlugIns, "Gone.dll"), "")
-        Dim lzMain As Form_Main = OpenMain()
+        Dim lzMain As Form_Main = OpenMainWithSample()
         Assert.True(File.Exists(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll")))
         Assert.False(File.Exists(Path.Combine(mstrClientPlugIns, "Gone.dll")))
         Assert.Equal(11, gzPlugInManager.PlugIns.Count)
@@ -53,7 +64,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub StandardPlugInRunsFromTheCustomMenuTheTrayAndTheShortcutBar()
-        Dim lzMain As Form_Main = OpenMain()
+        Dim lzMain As Form_Main = OpenMainWithSample()
         Assert.Contains("Standard.IsSupporting|ADMIN", Log)
         Dim lzCustom As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuCustom")
         lzCustom.DropDownItems.OfType(Of ToolStripMenuItem).Single(Function(m) m.Text = "Samples").DropDownItems(0).PerformClick()
@@ -76,7 +87,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub ObjectActionRunsFromTheItemMenuOnTheSelection()
-        OpenMain()
+        OpenMainWithSample()
         Dim lzCI As CIObject = NewItem("web01")
         Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, New ErrorInfo))
         Dim lzMenu As New CIListViewContextMenu
@@ -88,7 +99,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub ItemDisplayPlugInSuppliesTheFormForItsItems()
-        OpenMain()
+        OpenMainWithSample()
         Dim lzCI As CIObject = NewItem("Sample server")
         Form_DisplayItem.GetInitializedForm(lzCI, New LiveObjects, Form_DisplayItem.DisplayMode.Create, New ContextList(New Context(gzMainForm)))
         Assert.Contains("ItemDisplay.GetNewForm|" & lzCI.ObjectID & "|Create", Log)
@@ -98,7 +109,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub PreAndPostHooksRunAroundCreateUpdateAndDelete()
-        OpenMain()
+        OpenMainWithSample()
         Dim lzErr As New ErrorInfo
         Dim lzCI As CIObject = NewItem("web01")
         Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, lzErr))
@@ -114,7 +125,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub APreCreatePlugInRefusingStopsTheCreate()
-        OpenMain()
+        OpenMainWithSample()
         Dim lzErr As New ErrorInfo
         Assert.Equal(8, CimeraCommonFunctions.CreateItem(NewItem("REFUSE me"), Nothing, lzErr))
         Assert.Equal("CIP001E", lzErr.Errors(0).MessageID)
@@ -129,7 +140,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub CustomActionButtonRunsThePlugInOnTheItem()
-        OpenMain()
+        OpenMainWithSample()
         Dim lzCI As CIObject = NewItem("web01")
         Dim lzControl As New FieldControl_CustomAction
         lzControl.Initialise(lzCI, DisplayItem("Go | PlugInClassName=SamplePlugIns.SampleCustomAction"), Nothing, Nothing, New ToolTip)
@@ -140,7 +151,7 @@ Public Class PlugInTests
 
     <Fact>
     Public Sub ValidLinkAddItemsPlugInIsAskedForTheTargets()
-        OpenMain()
+        OpenMainWithSample()
         Dim lzCI As CIObject = NewItem("web01")
         Dim lzControl As New FieldControl_LinkedItems
         GetType(FieldControl_LinkBase).GetField("mzCI", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzControl, lzCI)
