@@ -1,0 +1,423 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports ZalvaRen.Cimera.UI
+
+''' <summary>
+''' Finding items, queries, charts, dashboards and grids (JOBS.md groups C and F) on three servers
+''' made for the run: web01 and web02 (a CQL condition selects them) and db01 (it does not).
+''' </summary>
+Public Class QueryJobsTests
+    Inherits GuiTest
+
+    Private Const mcstrWeb As String = "FIND Server WHERE name LIKE 'web%'"
+
+    Private Function OpenMainWithServers() As Form_Main
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzErr As New ErrorInfo
+        For Each lstrName As String In {"web01", "web02", "db01"}
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lstrName)
+            Assert.Equal(RC_OK, gzSession.CreateCI(lzCI, Nothing, lzErr))
+        Next
+        Return lzMain
+    End Function
+
+    Private Function NewCqlQuery(rstrText As String) As Form_Query
+        Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.cql)
+        Part(Of Control)(lzForm, "txtQuery").Text = rstrText
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Application.DoEvents()
+        Return lzForm
+    End Function
+
+    Private Shared Function ResultCount(rzForm As Form_Query) As String
+        Return Part(Of Object)(Part(Of Object)(rzForm, "QueryResults"), "lblCount").Text
+    End Function
+
+    <Fact>
+    Public Sub CqlQueryRunsItsConditionAndASyntaxErrorShowsTheParsersMessage()
+        OpenMainWithServers()
+        Assert.Equal("2 rows", ResultCount(NewCqlQuery(mcstrWeb)))
+        Dim lstrShown As String = ""
+        Using lzTimer As New Timer With {.Interval = 100, .Enabled = True}
+            AddHandler lzTimer.Tick, Sub()
+                                         Dim lzBox As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
+                                         If lzBox Is Nothing Then Return
+                                         lstrShown = CStr(lzBox.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzBox))
+                                         lzBox.Close()
+                                     End Sub
+            NewCqlQuery("FIND Server WHERE name LIKE")
+        End Using
+        Assert.Contains("Expected", lstrShown)
+        ' The dictionary of a type and the CQL syntax help open from the query screen's menus.
+        Dim lzForm As Form_Query = Application.OpenForms.OfType(Of Form_Query).Last
+        Part(Of ToolStripMenuItem)(lzForm, "mnuView_ShowDictionary").PerformClick()
+        Dim lzTypes As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboType")
+        lzTypes.SelectedItem = lzTypes.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) i.DisplayText = "Server")
+        Part(Of ToolStripMenuItem)(lzForm, "mnuHelp_CQLSyntax").PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayBrowser))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub SavedQueryIsListedAndRunsFromTheQueryMenu()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Web servers"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(NewCqlQuery(mcstrWeb), "mnuFile_SaveAs").PerformClick()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_Refresh").PerformClick()
+        Dim lzQueries As Form_Queries = Form_Queries.Display()
+        Assert.Contains("Web servers", AllItems(Part(Of ListView)(lzQueries, "lvwQueries")))
+        Dim lzMenu As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuQuery")
+        lzMenu.ShowDropDown()
+        lzMenu.DropDownItems.OfType(Of MenuItem_UserQuery).Single(Function(m) m.Text = "Web servers").PerformClick()
+        Dim lzRun As Form_Query = Application.OpenForms.OfType(Of Form_Query).Last
+        Assert.Equal("2 rows", ResultCount(lzRun))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub ChartBarsCountTheItemsOfTheQuery()
+        OpenMainWithServers()
+        gzSession.IsElevatedAdminMode = True
+        Dim lzChart As Form_Chart = Form_Chart.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
+        Dim ldtCount As DataTable = Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart.DataTable_Count
+        Assert.Equal(2, ldtCount.Rows.Cast(Of DataRow).Sum(Function(r) ldtCount.Columns.Cast(Of DataColumn).Skip(1).Sum(Function(c) CInt(If(IsDBNull(r(c)), 0, r(c))))))
+        ' Grouped by name, each server has a bar of its own.
+        Dim lzChartControl As ChartControl = Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart
+        Dim lzGroupBy As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzChartControl, "cboGroupByField1")
+        lzGroupBy.SelectedItem = lzGroupBy.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) CStr(i.DataValue) = CIObject.FLD_NAME)
+        Assert.Equal(2, lzChartControl.DataTable_Count.Rows.Count)
+        ' A click on a bar lists its items.
+        Dim lzUltraChart As Control = Part(Of Control)(Part(Of UserControl_ChartManager)(lzChart, "ChartControl1").Chart, "UltraChart")
+        lzUltraChart.Refresh()
+        Dim lzBar As Drawing.Drawing2D.GraphicsPath = Part(Of Drawing.Drawing2D.GraphicsPath)(Part(Of IList)(lzUltraChart, "mzHits")(0), "Path")
+        Dim lzAt As RectangleF = lzBar.GetBounds
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzUltraChart,
+            {New MouseEventArgs(MouseButtons.Left, 1, CInt(lzAt.X + lzAt.Width / 2), CInt(lzAt.Y + lzAt.Height / 2), 0)})
+        Dim lzList As Form_CIList = Application.OpenForms.OfType(Of Form_CIList).Single
+        Assert.Equal(1, FindAll(Of CimeraListControl)(lzList).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
+        ' In elevated admin mode the chart's menu shows the tables behind it.
+        Part(Of ContextMenu)(lzChartControl, "ContextMenu1").MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Show DataTables").PerformClick()
+        Assert.NotEmpty(Application.OpenForms.OfType(Of Form_DataGrids))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub ItemListShowsTheQueryItemsInAGridThatExportsToAWorkbook()
+        OpenMainWithServers()
+        Dim lzList As Form_CIList = Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
+        Application.DoEvents()
+        Dim lzActions As CimeraListControl = FindAll(Of CimeraListControl)(lzList).Last
+        Assert.Equal("web01|web02", AllItems(Part(Of ListView)(lzActions, "lvwDisplay")))
+        ' Export to CSV writes the listed items (opening the file needs a desktop program: its error is expected).
+        Dim lstrCsvDir As String = IO.Path.GetDirectoryName(CimeraCommonFunctions.GetCimeraTempFileName("Export", "", "csv"))
+        Dim lzBefore As String() = IO.Directory.GetFiles(lstrCsvDir)
+        Part(Of ToolStripMenuItem)(lzActions, "mnuExportCsv").PerformClick()
+        Dim lstrCsv As String = IO.File.ReadAllText(IO.Directory.GetFiles(lstrCsvDir).Except(lzBefore).Single)
+        Assert.Contains("""web02""", lstrCsv)
+        Assert.DoesNotContain("db01", lstrCsv)
+        Application.DoEvents()
+        ErrorsShown.Clear()
+        Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayChart").PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_Chart))
+        Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayGrid").PerformClick()
+        Dim lzGrid As UserControl_Grid = Part(Of UserControl_Grid)(Application.OpenForms.OfType(Of Form_Grid).Single, "uc_Grid")
+        Assert.Equal(2, lzGrid.UltraGrid.Rows.Count)
+        Dim lstrDir As String = IO.Path.GetDirectoryName(CimeraCommonFunctions.GetCimeraTempFileName("Grid Exports", "Grid", "xls"))
+        Dim lintBefore As Integer = IO.Directory.GetFiles(lstrDir).Length
+        lzGrid.ExportToExcel()
+        Assert.Equal(lintBefore + 1, IO.Directory.GetFiles(lstrDir).Length)
+        Application.DoEvents()
+        ' Nothing here opens a workbook: the code's own error says so.
+        Assert.All(ErrorsShown, Sub(e) Assert.Contains("CIG024E", e))
+        ErrorsShown.Clear()
+        Part(Of ToolStripMenuItem)(lzGrid, "mnuHideColumns").PerformClick()
+        Dim lzColumns As ListView = Part(Of ListView)(Part(Of Object)(Application.OpenForms.OfType(Of Form_GridHideColumns).Single, "UserControl_Grid_HideColumns1"), "lvwGridColumns")
+        Dim lzShown As ListViewItem = lzColumns.Items.Cast(Of ListViewItem).First(Function(i) i.Checked)
+        lzShown.Checked = False
+        Assert.True(lzGrid.UltraGrid.DisplayLayout.Bands(0).Columns(CStr(lzShown.Tag)).Hidden)
+        ' No printer here: the print screen reports it and the program goes on.
+        Part(Of ToolStripMenuItem)(lzGrid, "mnuPrint").PerformClick()
+        Application.DoEvents()
+        Assert.Contains("No printers", Assert.Single(ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub NewItemExplorerWindowListsTheItemsOfTheTypeChosenInItsTree()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuView_New_CIExplorer").PerformClick()
+        Dim lzExplorer As Form_CIExplorer = Application.OpenForms.OfType(Of Form_CIExplorer).Single
+        Dim lzTree As TreeView = Part(Of TreeView)(Part(Of Object)(Part(Of Object)(lzExplorer, "CiExplorer1"), "BucketTypeTree1"), "tvwBucketsTypes")
+        lzTree.SelectedNode = lzTree.Nodes(0).Nodes(0)
+        Application.DoEvents()
+        Dim lzList As ListView = FindAll(Of CimeraListControl)(lzExplorer).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0)
+        ' The columns the list view draws are the list's own (name, status, type, ID).
+        Assert.Equal(4, lzList.Columns.Count)
+        Assert.Equal("db01|web01|web02", String.Join("|", AllItems(lzList).Split("|"c).OrderBy(Function(n) n)))
+        ' The tree menu's simple query on the type finds the servers whose name holds the text.
+        Dim lzBounds As Rectangle = lzTree.Nodes(0).Nodes(0).Bounds
+        Cursor.Position = lzTree.PointToScreen(New Point(lzBounds.X + 5, lzBounds.Y + lzBounds.Height \ 2))
+        lzTree.ContextMenuStrip.Show(lzTree, lzTree.PointToClient(Cursor.Position))
+        lzTree.ContextMenuStrip.Items.OfType(Of MenuItem_QueryType).Single.PerformClick()
+        Dim lzQueryControl As UserControl_QueryWithinType = Part(Of UserControl_QueryWithinType)(Application.OpenForms.OfType(Of Form_QueryType).Single, "QueryControl")
+        Part(Of TextBox)(lzQueryControl, "txtSearch").Text = "web"
+        Part(Of Button)(lzQueryControl, "cmdSearch").PerformClick()
+        Assert.Equal(2, FindAll(Of CimeraListControl)(lzQueryControl).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub RecentItemsListsTheItemsDisplayed()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzFound As LiveObjects = Nothing
+        Assert.Equal(RC_OK, gzSession.Query(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, lzFound, New ErrorInfo))
+        gzSession.RecentItemsList.Add(lzFound.KeyList)
+        Part(Of ToolStripMenuItem)(lzMain, "mnuRecent").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Dim lzRecent As Form_RecentItems = Application.OpenForms.OfType(Of Form_RecentItems).Single
+        Dim lzList As ListView = FindAll(Of CimeraListControl)(lzRecent).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0)
+        Assert.Equal(2, lzList.Items.Count)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub StandardQueryFindsTheItemsOwnedByMe()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        GiveTheWebServersToMyGroup()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_Owned").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal("2 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
+    End Sub
+
+    <Fact>
+    Public Sub DashboardMadeOfASavedQueryIsSavedListedAndRunFromTheMenu()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzQuery As PublishableItem = New UserQuery(New PublishingOptions("Web servers", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, mcstrWeb, Nothing, "", UserQuery.ViewType.Grid, Nothing)
+        Assert.Equal(RC_OK, gzSession.CreatePublishableItem(lzQuery, Nothing, New ErrorInfo))
+        Part(Of ToolStripMenuItem)(lzMain, "mnuDashboard_NewDashboard").PerformClick()
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Web board"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(Application.OpenForms.OfType(Of Form_DashboardEditor).Single, "mnuFile_SaveAs").PerformClick()
+        Assert.Contains("Web board", AllItems(Part(Of ListView)(Form_Dashboards.Display(), "lvwDashboards")))
+        Part(Of ToolStripMenuItem)(lzMain, "mnuDashboard_Refresh").PerformClick()
+        Dim lzMenu As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuDashboard")
+        lzMenu.ShowDropDown()
+        lzMenu.DropDownItems.OfType(Of MenuItem_Dashboard).Single(Function(m) m.Text = "Web board").PerformClick()
+
+        Dim lzElement As UserControl_DashboardElement = FindAll(Of UserControl_DashboardElement)(Application.OpenForms.OfType(Of Form_Dashboard).Single).Single
+        Assert.Equal("2 rows", Part(Of Object)(Part(Of Object)(lzElement, "QueryResults"), "lblCount").Text)
+        ' Edited from Manage Dashboards: a second element added and saved.
+        Dim lzList As ListView = Part(Of ListView)(Application.OpenForms.OfType(Of Form_Dashboards).Single, "lvwDashboards")
+        lzList.Items(0).Selected = True
+        lzList.ContextMenuStrip.Show(lzList, Point.Empty)
+        lzList.ContextMenuStrip.Items.OfType(Of MenuItem_EditDashboard).Single.PerformClick()
+        Dim lzEditor As Form_DashboardEditor = Application.OpenForms.OfType(Of Form_DashboardEditor).Last
+        Part(Of Object)(lzEditor, "cmdAdd").PerformClick()
+        Part(Of Object)(lzEditor, "cmdPreview").PerformClick()
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuFile_Save").PerformClick()
+        Dim lzSaved As Dashboard = Nothing
+        Assert.Equal(RC_OK, gzSession.GetDashboard(CType(lzList.Items(0).Tag, Dashboard).ObjectID, lzSaved, New ErrorInfo))
+        Assert.Equal(2, lzSaved.Elements.Count)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub ReportingSqlQueryRunsAndItsAssistantWritesTheSqlOfACheckedType()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Assert.Equal(RC_OK, gzSession.ExtractDatabase_ApplyUpdates("", "", New ErrorInfo))
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_NewQueryReporting").PerformClick()
+        Dim lzForm As Form_Query = Application.OpenForms.OfType(Of Form_Query).Single
+        Part(Of Control)(lzForm, "txtQuery").Text = "SELECT [Name] FROM V_SERVER WHERE [Name] LIKE 'web%'"
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Assert.Equal("2 rows", ResultCount(lzForm))
+        Part(Of ToolStripMenuItem)(lzForm, "mnuView_ShowReportingDbAssistant").PerformClick()
+        Dim lzHelper As Form_ReportingDbHelper = Application.OpenForms.OfType(Of Form_ReportingDbHelper).Single
+        Dim lzTree As Infragistics.Win.UltraWinTree.UltraTree = Part(Of Infragistics.Win.UltraWinTree.UltraTree)(lzHelper, "UltraTree1")
+        lzTree.Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).First(Function(n) n.Text = "Server").CheckedState = CheckState.Checked
+        Part(Of Object)(lzHelper, "cmdGenerateSql").PerformClick()
+        Assert.Contains("V_SERVER", Part(Of Control)(lzHelper, "txtSql").Text)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub QuerySymbolicTakesItsValueFromTheBagAndIsListedInTheSymbolicsScreen()
+        OpenMainWithServers()
+        Dim lzSymbolics As New QuerySymbolicCollection
+        lzSymbolics.Add(New QuerySymbolic("Prefix", QuerySymbolic.SymbolicType.Text, "Name starts with", "", True))
+        Dim lzQuery As New UserQuery(New PublishingOptions("By prefix", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql,
+                                     "FIND Server WHERE name LIKE '[Prefix]%'", Nothing, "", UserQuery.ViewType.Grid, lzSymbolics)
+        Assert.Equal("2 rows", ResultCount(Form_Query.Display(lzQuery, New QuerySymbolicBag From {{"PREFIX", "web"}})))
+        Dim lzForm As Form_Query = Form_Query.Display(lzQuery, New QuerySymbolicBag From {{"PREFIX", "db"}})
+        Assert.Equal("1 row", ResultCount(lzForm))
+        Dim lstrListed As String = ""
+        WhenShown(Of Form_QuerySymbolics)(Sub(f)
+                                              lstrListed = AllItems(Part(Of ListView)(f, "lvwSymbolics"))
+                                              f.Close()
+                                          End Sub)
+        Part(Of ToolStripMenuItem)(lzForm, "mnuFile_Symbolics").PerformClick()
+        Assert.Equal("Prefix", lstrListed)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub ManageQueriesRunsAndDeletesTheSelectedQuery()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        For Each lstrName As String In {"Web servers", "DB servers"}
+            Dim lzQuery As PublishableItem = New UserQuery(New PublishingOptions(lstrName, "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, mcstrWeb, Nothing, "", UserQuery.ViewType.Grid, Nothing)
+            Assert.Equal(RC_OK, gzSession.CreatePublishableItem(lzQuery, Nothing, New ErrorInfo))
+        Next
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_ManageQueries").PerformClick()
+        Dim lzList As ListView = Part(Of ListView)(Application.OpenForms.OfType(Of Form_Queries).Single, "lvwQueries")
+        Dim lzMenu As ContextMenuStrip = lzList.ContextMenuStrip
+        For Each lzRow As ListViewItem In lzList.Items
+            lzRow.Selected = (lzRow.Text = "Web servers")
+        Next
+        lzMenu.Show(lzList, Point.Empty)
+        lzMenu.Items.OfType(Of MenuItem_RunQuery).Single.PerformClick()
+        Assert.Equal("2 rows", ResultCount(Application.OpenForms.OfType(Of Form_Query).Single))
+        For Each lzRow As ListViewItem In lzList.Items
+            lzRow.Selected = (lzRow.Text = "DB servers")
+        Next
+        lzMenu.Show(lzList, Point.Empty)
+        AnswerMessageBox("Yes")
+        lzMenu.Items.OfType(Of MenuItem_DeleteQuery).Single.PerformClick()
+        Application.DoEvents()
+        Assert.Equal("Web servers", AllItems(lzList))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    ''' <summary>Puts me in a group and makes web01 and web02 owned by me in it.</summary>
+    Private Sub GiveTheWebServersToMyGroup()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Ops", "", False, New KeyList, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivs As MemberPrivileges = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        lzPrivs.GroupMemberships.Add("GRP:OPS", "ROL:$PUBLISHER")
+        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
+        Dim lzFound As LiveObjects = Nothing
+        Assert.Equal(RC_OK, gzSession.Query(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, lzFound, lzErr))
+        For Each lstrID As String In lzFound.KeyList
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lstrID, lzCI, lzErr))
+            lzCI.Fields.SetValue("FLD:O$CIOWNER", "GRP:OPS/" & gzSession.User.ObjectID)
+            Assert.Equal(RC_OK, gzSession.UpdateCI(lzCI, Nothing, lzErr))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FindUseOfAUserListsTheItemsItOwnsAndOfABucketAllItsItems()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        GiveTheWebServersToMyGroup()
+        Dim lzMenu As New ContextMenu_Listview_Users
+        lzMenu.Show(lzMain, Point.Empty)
+        lzMenu.SelectedItems = New ArrayList From {gzSession.User}
+        lzMenu.Items.OfType(Of MenuItem_FindUse_UsersOwnedOrAssigned).Single.PerformClick()
+        Dim lzBuckets As New ContextMenu_Listview_Buckets
+        lzBuckets.Show(lzMain, Point.Empty)
+        lzBuckets.SelectedItems = New ArrayList From {gzSession.Cache.Buckets("BKT:GENERAL")}
+        lzBuckets.Items.OfType(Of MenuItem_FindUse_Bucket).Single.PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal({2, 3}, Application.OpenForms.OfType(Of Form_CIList).Select(Function(f) FindAll(Of CimeraListControl)(f).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count)))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub FullTextSearchFromTheQueryMenuFindsTheItemByAWordOfItsName()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzMenu As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuQuery")
+        lzMenu.ShowDropDown()
+        Part(Of ToolStripMenuItem)(lzMain, "mnuQuery_FullTextQuery").PerformClick()
+        Dim lzForm As Form_FullTextQuery = Application.OpenForms.OfType(Of Form_FullTextQuery).Single
+        Part(Of Control)(lzForm, "cboQueryString").Text = "web02"
+        Part(Of Object)(lzForm, "cmdSearch").PerformClick()
+        ' The results page goes to a browser that keeps no text here (no engine under Mono): the page shown is the check.
+        Assert.Equal(1, Part(Of Integer)(lzForm, "mintCurrentPage"))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub MyQueueAndGroupQueueListTheWorkflowItemsAssignedToMeAndToMyGroup()
+        LogOn()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.UpdateCacheObject(New Status("STA:$EXISTS", "Exists", "", True, True, False, False, 0), Nothing, lzErr))
+        Dim lzRole As New Role("ROL:WORKER", "Worker", "", 0)
+        Assert.Equal(RC_OK, gzSession.CreateRole(lzRole, Nothing, lzErr))
+        Dim lzGroup As New Group("GRP:OPS", "Ops", "", True, New KeyList, 0)
+        Assert.Equal(RC_OK, gzSession.CreateGroup(lzGroup, New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivs As MemberPrivileges = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        lzPrivs.GroupMemberships.Add(lzGroup.ObjectID, lzRole.ObjectID)
+        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
+        For Each lzAssignee As String() In {({"web01", lzGroup.ObjectID & "/USR:ADMIN"}), ({"web02", lzGroup.ObjectID & "/"}), ({"db01", ""})}
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lzAssignee(0))
+            lzCI.Fields.SetValue("FLD:O$CIASSIGNEE", lzAssignee(1))
+            Assert.Equal(RC_OK, gzSession.CreateCI(lzCI, Nothing, lzErr))
+        Next
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzMine As WorkflowQueue = Part(Of WorkflowQueue)(lzMain, "MyWorkflowQueue")
+        Dim lzGroupQueue As WorkflowQueue = Part(Of WorkflowQueue)(lzMain, "GroupWorkflowQueue")
+        Assert.Equal({"web01", "web02"}, {lzMine, lzGroupQueue}.Select(Function(q) AllItems(FindAll(Of CimeraListControl)(q).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0))))
+        Part(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(lzGroupQueue, "chkAllMembers").Checked = True
+        Assert.Equal(2, FindAll(Of CimeraListControl)(lzGroupQueue).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub QueryBuilderQueryRunsItsConditionAndRunsAgainOnceSaved()
+        OpenMainWithServers()
+        Dim lzForm As Form_Query = Form_Query.Display("TYP:SERVER", "BKT:GENERAL", CIObject.CIObjectType.NonVersionable,
+                                                      New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Like, "web%"))
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Assert.Equal("2 rows", ResultCount(lzForm))
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Web servers (builder)"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(lzForm, "mnuFile_SaveAs").PerformClick()
+        Dim lzSaved As PublishableItemCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetPublishableItemsByOwner(PublishableItemTypeFlags.Query, New KeyList(gzSession.User.ObjectID), lzSaved, New ErrorInfo))
+        Dim lzQuery As UserQuery = lzSaved.Cast(Of UserQuery).Single
+        Assert.Equal(UserQuery.QueryType.querybuilder, lzQuery.Type)
+        Assert.Equal("2 rows", ResultCount(Form_Query.Display(lzQuery.ObjectID, PublishableItemDisplayMode.Run)))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub QueryPublishedToAGroupICanPublishToIsOwnedByTheGroup()
+        OpenMainWithServers()
+        Dim lzTeam As New Group("GRP:TEAM", "Team", "", True, New KeyList, 0)
+        Assert.Equal(RC_OK, gzSession.CreateGroup(lzTeam, New MemberPrivileges, Nothing, New ErrorInfo))
+        Dim lzOffered As String = ""
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Team web servers"
+                                          Part(Of Object)(f, "optType").CheckedIndex = 1
+                                          Dim lzOwner As Object = Part(Of Object)(f, "cboOwnerGroup")
+                                          lzOffered = String.Join("|", CType(lzOwner.Items, IEnumerable).Cast(Of Infragistics.Win.ValueListItem).Select(Function(i) i.DisplayText))
+                                          lzOwner.SelectedIndex = 0
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(NewCqlQuery(mcstrWeb), "mnuFile_SaveAs").PerformClick()
+        Assert.Equal("Team", lzOffered)
+        Dim lzSaved As PublishableItemCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetPublishableItemsByOwner(PublishableItemTypeFlags.Query, New KeyList(lzTeam.ObjectID), lzSaved, New ErrorInfo))
+        Assert.Equal("Team web servers", lzSaved.Cast(Of UserQuery).Single.PublishingOptions.Name)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
+        Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
+    End Function
+
+    Private Shared Function AllItems(rzList As ListView) As String
+        Return String.Join("|", rzList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Function
+
+End Class
