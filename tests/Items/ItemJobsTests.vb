@@ -302,4 +302,31 @@ Public Class ItemJobsTests
         Assert.Single(Application.OpenForms.OfType(Of Form_DisplayHistory))
     End Sub
 
+    <Fact>
+    Public Sub FileAttachmentGoesUpWithTheItemAndComesBack()
+        ' A type whose form shows a file attachments field.
+        Dim lzType As New ItemType("", "Document", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
+        lzType.CIFields.Add(New FieldDef("FLD:TFILES", FieldDef.FieldType.FileAttachments, "Files"))
+        lzType.CISections.Add(New FormSection("SEC:DOC", "Document"))
+        lzType.CIDisplayItems.Add(New FormDisplayItem("SEC:DOC", "FLD:TFILES", 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                      FormDisplayItem.InheritableHorizontalAlignment.Left, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lzCI As CIObject = Nothing, lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.GetNewCI(CreateObject(lzType), "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "doc1")
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzField As FieldControl_FileAttachments = AllControls(lzForm).OfType(Of FieldControl_FileAttachments).Single
+        Dim lstrFile As String = Path.Combine(mstrDir, "note.txt")
+        File.WriteAllText(lstrFile, "hello")
+        lzField.GetType.GetMethod("AddFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke(lzField, {lstrFile})
+        Click(lzField, "Attachments_Leave")
+        Click(lzForm, "Save_Click")
+        Dim lzSaved As LiveObjects = Nothing
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Document WHERE name = 'doc1'", gzSession.Cache).Query, lzSaved, lzErr) <= RC_WARNING, String.Join(vbLf, mzSeen))
+        Dim lzEntry As FileAttachmentsEntry = New FileAttachmentCollection(New SerializedData(lzSaved.GetCIObject(1).Fields.GetValue("FLD:TFILES"))).First
+        Assert.StartsWith("FIL:", lzEntry.ItemLibraryID)
+        ' Opening it brings it down from the item library under its own name.
+        CimeraCommonFunctions.DisplayAttachment(lzEntry.Name, lzEntry.ItemLibraryID)
+        Assert.Equal("hello", File.ReadAllText(Path.Combine(CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir(Path.Combine("Attachments", lzEntry.ItemLibraryID.Replace(":"c, "_"c))), "note.txt")))
+    End Sub
+
 End Class
