@@ -329,4 +329,37 @@ Public Class ItemJobsTests
         Assert.Equal("hello", File.ReadAllText(Path.Combine(CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir(Path.Combine("Attachments", lzEntry.ItemLibraryID.Replace(":"c, "_"c))), "note.txt")))
     End Sub
 
+    <Fact>
+    Public Sub CustomActionButtonCallsItsPlugIn()
+        Dim lzType As New ItemType("", "Job", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
+        lzType.CISections.Add(New FormSection("SEC:JOB", "Job"))
+        lzType.CIDisplayItems.Add(New FormDisplayItem("SEC:JOB", "CA:RUN", 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                      FormDisplayItem.InheritableHorizontalAlignment.Left, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No,
+                                                      "Run|PlugInClassName=" & GetType(RecordingAction).FullName, ""))
+        Dim lzCI As CIObject = Nothing, lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.GetNewCI(CreateObject(lzType), "BKT:GENERAL", lzCI, lzErr))
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzButton As FieldControl_CustomAction = AllControls(lzForm).OfType(Of FieldControl_CustomAction).Single
+        ' Without the plug-in: the control's own message.
+        Click(lzButton, "cmdCustomAction_Click")
+        Assert.Contains(mzSeen, Function(s) s.Contains("CIG069"))
+        gzPlugInManager.PlugIns.Add(New RecordingAction)
+        Click(lzButton, "cmdCustomAction_Click")
+        Assert.Same(lzForm.Object, RecordingAction.Called)
+    End Sub
+
+    Public Class RecordingAction
+        Inherits CimeraPlugInCustomAction
+        Public Shared Called As CimeraObject
+
+        Public Overrides Function GetDescription() As String
+            Return "Records the object it runs for"
+        End Function
+
+        Public Overrides Function Execute(ByVal rzCimeraObject As CimeraObject) As Integer
+            Called = rzCimeraObject
+            Return 0
+        End Function
+    End Class
+
 End Class
