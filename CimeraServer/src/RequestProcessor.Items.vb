@@ -68,6 +68,17 @@ Partial Public Class RequestProcessor
             rzCI.Fields(lzDef.ID).Access = If(lzDef.ID = CIObject.FLD_OBJID OrElse lzDef.ID = CIObject.FLD_TYPE OrElse lzDef.ID = CIObject.FLD_STEMID, ge_AccessLevel.eRead, reAccess)
         Next
         rzCI.Fields.SetUnconditionalReadOnlyFields(Nothing, If(TypeOf rzCI Is CIVersion, lzType.CIVFieldRules, lzType.CIFieldRules))
+        ' And a link set, open for links to be added and removed, for each valid link the item may take part in.
+        If rzCI.LinkSets Is Nothing Then rzCI.LinkSets = New LinkSetCollection
+        For Each lzValidLink As ValidLink In ServerStore.GetCacheObjectsOfClass(Of ValidLink)(mzManager)
+            For Each leDirection As ValidLink.Direction In {ValidLink.Direction.Forward, ValidLink.Direction.Backward}
+                Dim lzKey As New ValidLinkKey(lzValidLink.ObjectID, leDirection)
+                Dim lzPart As ValidLinkPart = If(leDirection = ValidLink.Direction.Forward, lzValidLink.Part1, lzValidLink.Part2)
+                If lzPart.MatchesItem(rzCI.CIType, rzCI.ObjType, rzCI.CIStatus, mzItemTypes) AndAlso Not rzCI.LinkSets.Exists(lzKey) Then
+                    rzCI.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))
+                End If
+            Next
+        Next
     End Sub
 
     Private Function InitialStatusOf(ByVal rzType As ItemType) As String
@@ -369,8 +380,8 @@ Partial Public Class RequestProcessor
         If IsLockedByOther(lzCI.ObjectID, rzErr) Then Return
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
         ServerStore.LockItem(mzManager, lzCI.ObjectID, mzSession)
-        GrantFields(lzCI, ge_AccessLevel.eUpdate)
         AttachLinkSets(lzCI)
+        GrantFields(lzCI, ge_AccessLevel.eUpdate)
         ' The item to update carries every field of its type, those never set being empty.
         Dim lzType As ItemType = ItemTypeOf(lzCI.CIType)
         If lzType IsNot Nothing Then

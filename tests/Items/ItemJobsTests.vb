@@ -74,7 +74,11 @@ Public Class ItemJobsTests
 
     ''' <summary>Calls a form's own handler (a menu or button click) by its name.</summary>
     Private Shared Sub Click(ByVal rzForm As Object, ByVal rstrHandler As String)
-        rzForm.GetType.GetMethod(rstrHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).Invoke(rzForm, {rzForm, EventArgs.Empty})
+        Dim lzType As Type = rzForm.GetType
+        While lzType.GetMethod(rstrHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public) Is Nothing
+            lzType = lzType.BaseType
+        End While
+        lzType.GetMethod(rstrHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).Invoke(rzForm, {rzForm, EventArgs.Empty})
     End Sub
 
     ''' <summary>Types the name into the form's name box and leaves it, as a user does.</summary>
@@ -346,6 +350,38 @@ Public Class ItemJobsTests
         gzPlugInManager.PlugIns.Add(New RecordingAction)
         Click(lzButton, "cmdCustomAction_Click")
         Assert.Same(lzForm.Object, RecordingAction.Called)
+    End Sub
+
+    <Fact>
+    Public Sub ClipboardItemPastedIntoALinkField()
+        ' A Rack holds servers; its form shows the link as a field.
+        Dim lzRack As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        Dim lzServer As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzServer.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzType As New ItemType("", "Rack", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
+        Dim lstrType As String = CreateObject(lzType)
+        lzRack.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, lstrType, Nothing))
+        Dim lstrLink As String = CreateObject(New Link("", "Holding", "", "holds", "held in", Link.LinkType.PeerPeer, 0))
+        Dim lstrValidLink As String = CreateObject(New ValidLink("", "Rack holds server", "", lstrLink, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzRack, lzServer, 0))
+        lzType = DirectCast(gzSession.Cache.CITypes.RawItemTypes(lstrType), ItemType)
+        lzType.CISections.Add(New FormSection("SEC:RACK", "Rack"))
+        lzType.CIDisplayItems.Add(New FormDisplayItem("SEC:RACK", lstrValidLink & ":F", 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                      FormDisplayItem.InheritableHorizontalAlignment.Left, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lstrServer As String = CreateServer("sigma")
+        CimeraCommonFunctions.CopyItemsToCimeraClipboard(Find("sigma"))
+
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI(lstrType, "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "rack1")
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Click(AllControls(lzForm).OfType(Of FieldControl_Links).Single, "Paste_Click")
+        Click(lzForm, "Save_Click")
+        Dim lzRacks As LiveObjects = Nothing, lzLinks As CILinkDataCollection = Nothing
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Rack WHERE name = 'rack1'", gzSession.Cache).Query, lzRacks, lzErr) <= RC_WARNING, String.Join(vbLf, mzSeen))
+        Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lzRacks.GetLiveObject(1).ObjectID, New ValidLinkKey(lstrValidLink, ValidLink.Direction.Forward), False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(lstrServer, lzLinks(1).CILink.TargetObjectID)
     End Sub
 
     Public Class RecordingAction
