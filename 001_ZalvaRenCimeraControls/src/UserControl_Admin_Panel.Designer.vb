@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class UserControl_Admin_Panel
     Inherits System.Windows.Forms.UserControl
 
