@@ -9,10 +9,10 @@ Partial Class uc_PropValue
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
-            mNormalFont.Dispose()
-            mBoldFont.Dispose()
         Finally
             MyBase.Dispose(disposing)
+            mNormalFont.Dispose()
+            mBoldFont.Dispose()
         End Try
     End Sub
 

@@ -10,13 +10,54 @@ Public Class ModellerTests
 
     <Fact>
     Public Sub ProcessModellerOpensFromTheCommandLineWithItsTabs()
-        LogOn()
+        OpenMain()
         Call New CommandLineParameters("/w PROCESSMODELLER").OpenWindow()
         Dim lzForm As Form_Admin_Main = Application.OpenForms.OfType(Of Form_Admin_Main).Single
         Dim lzTabbed As UserControl_Admin_MetadataTabbed = Part(Of UserControl_Admin_MetadataTabbed)(lzForm, "UserControl_Admin_MetadataTabbed1")
         Assert.Equal(11, Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzTabbed, "Tabs").Tabs.Count)
         Assert.True(Part(Of ToolStripItem)(lzForm, "cmdValidateAll").Available)
         Assert.Empty(ErrorsShown)
+    End Sub
+
+    ''' <summary>Creates a type through the editor's property grid and Save, as the Create menus do.</summary>
+    Private Function CreateItemType(rstrName As String, rstrParent As String, reCategory As ItemType.CategoryType, rblnVersionable As Boolean) As ItemType
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(New ItemType(rblnVersionable, reCategory, rstrParent), DisplayMode.Create)
+        Dim lzGrid As uc_PropertyGrid = Part(Of uc_PropertyGrid)(lzEditor, "ItemTypeProperties")
+        Dim lzName As uc_PropValue = AllControls(lzGrid).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Name")
+        Part(Of TextBox)(lzName, "txtValue").Text = rstrName
+        lzName.CheckValid()
+        ErrorsShown.AddRange(AllControls(lzGrid).OfType(Of uc_PropValue).Where(Function(v) Not v.IsValid).Select(Function(v) Part(Of ErrorProvider)(v, "mErrorControl").GetError(Part(Of Control)(v, "txtValue"))))
+        If reCategory = ItemType.CategoryType.eCreatable Then Press("No")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Return gzSession.Cache.CITypes.BuiltItemTypes.ToList.FirstOrDefault(Function(t) t.Name = rstrName)
+    End Function
+
+    ''' <summary>Presses the button with this text on the next message box.</summary>
+    Private Sub Press(rstrButton As String)
+        WhenShown(Of Form)(Sub(f)
+                               If f.GetType.Name <> "MessageBoxForm" Then Press(rstrButton) : Return
+                               Dim lzButton = AllControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = rstrButton)
+                               If lzButton Is Nothing Then ErrorsShown.Add(AllText(f)) : f.Close() Else lzButton.PerformClick()
+                           End Sub)
+    End Sub
+
+    Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
+        Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    <Fact>
+    Public Sub ItemTypeEditorCreatesAnInheritedTypeAndRefusesADuplicateName()
+        OpenMain()
+        Dim lzParent As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lzChild As ItemType = CreateItemType("Disk", lzParent.ObjectID, ItemType.CategoryType.eCreatable, False)
+        Assert.True(lzChild IsNot Nothing, String.Join("|", ErrorsShown))
+        Assert.Contains(lzParent.ObjectID, gzSession.Cache.CITypes.GetAncestors(lzChild.ObjectID).Cast(Of String))
+        Assert.Empty(ErrorsShown)
+        Assert.Null(CreateItemType("Partition", lzChild.ObjectID, ItemType.CategoryType.eCreatable, False))
+        Assert.Contains("can only inherit from a 'Container'", String.Join("|", ErrorsShown))
+        ErrorsShown.Clear()
+        CreateItemType("Disk", lzParent.ObjectID, ItemType.CategoryType.eCreatable, False)
+        Assert.Contains("Name is already in use", String.Join("|", ErrorsShown))
     End Sub
 
 End Class
