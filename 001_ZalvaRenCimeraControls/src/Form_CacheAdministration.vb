@@ -248,7 +248,7 @@ Public Class Form_CacheAdministration
             Dim strTempDirectory As String = CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir("Admin Metadata Export\" & gzSession.CimeraDb.DBID)
             ' The time uses hyphens because ":" is not allowed in Windows folder names; each
             ' export gets its own folder unless two run within the same second.
-            Dim strExportDirectory As String = strTempDirectory & "\" & gzSession.CimeraDb.DBID & " - " & Now.ToString("yyyy-MM-dd HH-mm-ss")
+            Dim strExportDirectory As String = IO.Path.Combine(strTempDirectory, gzSession.CimeraDb.DBID & " - " & Now.ToString("yyyy-MM-dd HH-mm-ss"))
 
             System.IO.Directory.CreateDirectory(strExportDirectory)
 
@@ -302,7 +302,7 @@ Public Class Form_CacheAdministration
 
                 ' ":" is swapped for "-" so the ID is a valid file name, e.g. "TYP:ABC" becomes
                 ' "TYP-ABC.xml".
-                strFileName = strExportDirectory & "\" & rzCacheObj.ObjectID.Replace(":", "-") & ".xml"
+                strFileName = IO.Path.Combine(strExportDirectory, rzCacheObj.ObjectID.Replace(":", "-") & ".xml")
                 rzXDOC.Save(strFileName)
             Next
 

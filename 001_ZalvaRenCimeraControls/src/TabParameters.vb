@@ -586,9 +586,10 @@ Public Class TabParameters
   Public WriteOnly Property ItemTypes_List As ItemTypes
     Set(value As ItemTypes)
       Dim zTypeList = New ItemTypeCollection
-      ' An empty value leaves an empty list rather than Nothing.
-      For Each zType As ItemType In value
-        zTypeList.Add(zType)
+      ' The loop runs from 1 to Count, so it expects value to be indexed from 1. An empty value
+      ' leaves an empty list rather than Nothing.
+      For intType = 1 To value.Count
+        zTypeList.Add(value.Item(intType))
       Next
       mzItemTypesList = zTypeList
     End Set

@@ -27,19 +27,10 @@ Public Class ModellerTests
         Part(Of TextBox)(lzName, "txtValue").Text = rstrName
         lzName.CheckValid()
         ErrorsShown.AddRange(AllControls(lzGrid).OfType(Of uc_PropValue).Where(Function(v) Not v.IsValid).Select(Function(v) Part(Of ErrorProvider)(v, "mErrorControl").GetError(Part(Of Control)(v, "txtValue"))))
-        If reCategory = ItemType.CategoryType.eCreatable Then Press("No")
+        If reCategory = ItemType.CategoryType.eCreatable Then AnswerMessageBox("No")
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Return gzSession.Cache.CITypes.BuiltItemTypes.ToList.FirstOrDefault(Function(t) t.Name = rstrName)
     End Function
-
-    ''' <summary>Presses the button with this text on the next message box.</summary>
-    Private Sub Press(rstrButton As String)
-        WhenShown(Of Form)(Sub(f)
-                               If f.GetType.Name <> "MessageBoxForm" Then Press(rstrButton) : Return
-                               Dim lzButton = AllControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = rstrButton)
-                               If lzButton Is Nothing Then ErrorsShown.Add(AllText(f)) : f.Close() Else lzButton.PerformClick()
-                           End Sub)
-    End Sub
 
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
@@ -53,11 +44,37 @@ Public Class ModellerTests
         Assert.True(lzChild IsNot Nothing, String.Join("|", ErrorsShown))
         Assert.Contains(lzParent.ObjectID, gzSession.Cache.CITypes.GetAncestors(lzChild.ObjectID).Cast(Of String))
         Assert.Empty(ErrorsShown)
-        Assert.Null(CreateItemType("Partition", lzChild.ObjectID, ItemType.CategoryType.eCreatable, False))
+        AnswerMessageBox("OK")
+        Assert.Null(CreateItemType("Partition", lzChild.ObjectID, ItemType.CategoryType.Container, False))
         Assert.Contains("can only inherit from a 'Container'", String.Join("|", ErrorsShown))
         ErrorsShown.Clear()
-        CreateItemType("Disk", lzParent.ObjectID, ItemType.CategoryType.eCreatable, False)
+        CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
         Assert.Contains("Name is already in use", String.Join("|", ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub MetadataExportWritesOneFilePerCacheObject()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Export", "CIMERA")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        AnswerMessageBox("No")
+        Form_CacheAdministration.Admin_MetadataExport()
+        Dim lzFiles As String() = IO.Directory.GetFiles(Assert.Single(IO.Directory.GetDirectories(lstrDir))).Select(Function(f) IO.Path.GetFileName(f)).ToArray
+        Assert.Contains(lzType.ObjectID.Replace(":", "-") & ".xml", lzFiles)
+        Assert.Contains("USR-ADMIN.xml", lzFiles)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub InheritanceReportListsEachItemType()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Reports")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        Form_Admin_Reports.Display().DisplayItemTypeInheritanceReport()
+        Dim lstrReport As String = IO.File.ReadAllText(Assert.Single(IO.Directory.GetFiles(lstrDir)))
+        Assert.Contains("Item Type : Hardware    (" & lzType.ObjectID & ")", lstrReport)
     End Sub
 
 End Class

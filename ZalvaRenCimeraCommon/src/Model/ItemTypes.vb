@@ -56,6 +56,17 @@ Public Class ItemTypes
         Return Me.Item(rstrObjectID)
     End Function
 
+    ''' <summary>The built type at a position from 1 to Count, like the other model collections.</summary>
+    Default Public ReadOnly Property Item(ByVal rintIndex As Int32) As ItemType
+        Get
+            Return BuiltItemTypes.Item(rintIndex)
+        End Get
+    End Property
+
+    Public Function GetTypeDef(ByVal rintIndex As Int32) As ItemType
+        Return Me.Item(rintIndex)
+    End Function
+
     Public Function Exists(ByVal rstrObjectID As String) As Boolean
         Return mzRaw.Exists(rstrObjectID)
     End Function
