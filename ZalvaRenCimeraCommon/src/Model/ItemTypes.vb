@@ -63,6 +63,10 @@ Public Class ItemTypes
         Return Me.Item(rstrObjectID)
     End Function
 
+    Public Function GetTypeDef(ByVal rintIndex As Int32) As ItemType
+        Return Me.Item(rintIndex)
+    End Function
+
     Public Function Exists(ByVal rstrObjectID As String) As Boolean
         Return mzRaw.Exists(rstrObjectID)
     End Function

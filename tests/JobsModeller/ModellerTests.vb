@@ -1,0 +1,91 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports ZalvaRen.Cimera.UI
+
+''' <summary>
+''' The Process Modeller and metadata administration (JOBS.md group H, jobs 71 and 79-82).
+''' </summary>
+Public Class ModellerTests
+    Inherits GuiTest
+
+    <Fact>
+    Public Sub ProcessModellerOpensFromTheCommandLineWithItsTabs()
+        OpenMain()
+        Call New CommandLineParameters("/w PROCESSMODELLER").OpenWindow()
+        Dim lzForm As Form_Admin_Main = Application.OpenForms.OfType(Of Form_Admin_Main).Single
+        Dim lzTabbed As UserControl_Admin_MetadataTabbed = Part(Of UserControl_Admin_MetadataTabbed)(lzForm, "UserControl_Admin_MetadataTabbed1")
+        Assert.Equal(11, Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzTabbed, "Tabs").Tabs.Count)
+        Assert.True(Part(Of ToolStripItem)(lzForm, "cmdValidateAll").Available)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    ''' <summary>Creates a type through the editor's property grid and Save, as the Create menus do.</summary>
+    Private Function CreateItemType(rstrName As String, rstrParent As String, reCategory As ItemType.CategoryType, rblnVersionable As Boolean) As ItemType
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(New ItemType(rblnVersionable, reCategory, rstrParent), DisplayMode.Create)
+        Dim lzGrid As uc_PropertyGrid = Part(Of uc_PropertyGrid)(lzEditor, "ItemTypeProperties")
+        Dim lzName As uc_PropValue = AllControls(lzGrid).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Name")
+        Part(Of TextBox)(lzName, "txtValue").Text = rstrName
+        lzName.CheckValid()
+        ErrorsShown.AddRange(AllControls(lzGrid).OfType(Of uc_PropValue).Where(Function(v) Not v.IsValid).Select(Function(v) Part(Of ErrorProvider)(v, "mErrorControl").GetError(Part(Of Control)(v, "txtValue"))))
+        If reCategory = ItemType.CategoryType.eCreatable Then AnswerMessageBox("No")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Return gzSession.Cache.CITypes.BuiltItemTypes.ToList.FirstOrDefault(Function(t) t.Name = rstrName)
+    End Function
+
+    Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
+        Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    <Fact>
+    Public Sub ItemTypeEditorCreatesAnInheritedTypeAndRefusesADuplicateName()
+        OpenMain()
+        Dim lzParent As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lzChild As ItemType = CreateItemType("Disk", lzParent.ObjectID, ItemType.CategoryType.eCreatable, False)
+        Assert.True(lzChild IsNot Nothing, String.Join("|", ErrorsShown))
+        Assert.Contains(lzParent.ObjectID, gzSession.Cache.CITypes.GetAncestors(lzChild.ObjectID).Cast(Of String))
+        Assert.Empty(ErrorsShown)
+        AnswerMessageBox("OK")
+        Assert.Null(CreateItemType("Partition", lzChild.ObjectID, ItemType.CategoryType.Container, False))
+        Assert.Contains("can only inherit from a 'Container'", String.Join("|", ErrorsShown))
+        ErrorsShown.Clear()
+        CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Assert.Contains("Name is already in use", String.Join("|", ErrorsShown))
+    End Sub
+
+    <Fact(Skip:="Admin_MetadataExport looks for the node SO/Values/CacheUpdateLevel, which CimeraXMLSerializer does not write (CIM001)")>
+    Public Sub MetadataExportWritesOneFilePerCacheObject()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Export", "CIMERA")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        AnswerMessageBox("No")
+        Form_CacheAdministration.Admin_MetadataExport()
+        Assert.Empty(ErrorsShown)
+        Dim lzFiles As String() = IO.Directory.GetFiles(Assert.Single(IO.Directory.GetDirectories(lstrDir))).Select(Function(f) IO.Path.GetFileName(f)).ToArray
+        Assert.Contains(lzType.ObjectID.Replace(":", "-") & ".xml", lzFiles)
+        Assert.Contains("USR-ADMIN.xml", lzFiles)
+    End Sub
+
+    <Fact>
+    Public Sub InheritanceReportListsEachItemType()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Reports")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        Form_Admin_Reports.Display().DisplayItemTypeInheritanceReport()
+        Dim lstrReport As String = IO.File.ReadAllText(Assert.Single(IO.Directory.GetFiles(lstrDir)))
+        Assert.Contains("Item Type : Hardware    (" & lzType.ObjectID & ")", lstrReport)
+    End Sub
+
+    <Fact>
+    Public Sub SystemInfoShowsItsControlsFilledForLocalMode()
+        OpenMain()
+        Dim lzForm As Form_SystemInfo = Form_SystemInfo.Display()
+        Dim lzServer As Control = Part(Of Control)(lzForm, "txtServer")
+        Assert.True(lzServer.Visible AndAlso lzServer.Width > 0)
+        Assert.Equal("Local", lzServer.Text)
+        Assert.True(AllControls(lzForm).Count > 100)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+End Class
