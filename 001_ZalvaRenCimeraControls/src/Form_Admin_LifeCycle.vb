@@ -931,7 +931,7 @@ Partial Public Class Form_Admin_LifeCycle
                 PopulateTransitionsListview()
                 ' Tag holds the status ObjectID, so this reloads the name from the cache in case
                 ' the status was renamed.
-                PopulateInitialStatus(txtInitialStatus.Tag)
+                PopulateInitialStatus(CStr(txtInitialStatus.Tag))
 
             End If
 

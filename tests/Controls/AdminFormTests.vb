@@ -4,7 +4,7 @@ Imports ZalvaRen.Cimera.UI
 Imports Infragistics.Win.Misc
 
 ''' <summary>
-''' The modeller's admin forms for buckets and statuses: an object created through its form, then
+''' The modeller's admin forms for buckets, statuses and lifecycles: an object created through its form, then
 ''' changed through it, against the starter database.
 ''' </summary>
 Public Class AdminFormTests
@@ -49,6 +49,36 @@ Public Class AdminFormTests
         OK(lzForm)
         Assert.Empty(ErrorsShown)
         Assert.True(gzSession.Cache.Statuses("STA:DRAFT").IsFinal)
+    End Sub
+
+    <Fact>
+    Public Sub LifecycleIsCreatedWithAChosenInitialStatusAndChangedThroughItsForm()
+        OpenMain()
+        Dim lzStatus As CacheObject = New Status("STA:DRAFT", "Draft", "", False, False, False, False, 0), lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzStatus, Nothing, lzErr))
+        Form_Admin_LifeCycle.DisplayAdd()
+        Dim lzForm As Form_Admin_LifeCycle = Application.OpenForms.OfType(Of Form_Admin_LifeCycle).Single
+        Part(Of Control)(lzForm, "txtObjID").Text = "simple"
+        Part(Of Control)(lzForm, "txtName").Text = "Simple"
+        WhenShown(Of Form_Admin_SelectSTA)(
+            Sub(f)
+                Dim lzList As ListView = Part(Of ListView)(f, "mlvwStatuses")
+                Assert.Single(lzList.Items).Selected = True
+                ' The list reports a selection on mouse-up, as after a click.
+                GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Part(Of UltraButton)(lzForm, "cmdInitialStatusSelect").PerformClick()
+        OK(lzForm)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal("STA:DRAFT", gzSession.Cache.LifeCycles("LCY:SIMPLE").InitialStatusObjectID)
+
+        Form_Admin_LifeCycle.Display("LCY:SIMPLE", Form_Admin_LifeCycle.Mode.eUpdate)
+        lzForm = Application.OpenForms.OfType(Of Form_Admin_LifeCycle).Single
+        Part(Of Control)(lzForm, "txtName").Text = "Plain"
+        OK(lzForm)
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("Plain", gzSession.Cache.LifeCycles("LCY:SIMPLE").Name)
     End Sub
 
 End Class
