@@ -51,23 +51,30 @@ Public Class AdminFormTests
         Assert.True(gzSession.Cache.Statuses("STA:DRAFT").IsFinal)
     End Sub
 
+    ''' <summary>Picks the status with this name in the next status selection dialog.</summary>
+    Private Sub PickStatus(rstrName As String)
+        WhenShown(Of Form_Admin_SelectSTA)(
+            Sub(f)
+                Dim lzList As ListView = Part(Of ListView)(f, "mlvwStatuses")
+                lzList.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.StartsWith(rstrName)).Selected = True
+                ' The list reports a selection on mouse-up, as after a click.
+                GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+    End Sub
+
     <Fact>
-    Public Sub LifecycleIsCreatedWithAChosenInitialStatusAndChangedThroughItsForm()
+    Public Sub LifecycleIsCreatedWithAChosenInitialStatusAndGetsATransitionThroughItsForm()
         OpenMain()
         Dim lzStatus As CacheObject = New Status("STA:DRAFT", "Draft", "", False, False, False, False, 0), lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzStatus, Nothing, lzErr))
+        lzStatus = New Status("STA:LIVE", "Live", "", False, False, False, False, 0)
         Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzStatus, Nothing, lzErr))
         Form_Admin_LifeCycle.DisplayAdd()
         Dim lzForm As Form_Admin_LifeCycle = Application.OpenForms.OfType(Of Form_Admin_LifeCycle).Single
         Part(Of Control)(lzForm, "txtObjID").Text = "simple"
         Part(Of Control)(lzForm, "txtName").Text = "Simple"
-        WhenShown(Of Form_Admin_SelectSTA)(
-            Sub(f)
-                Dim lzList As ListView = Part(Of ListView)(f, "mlvwStatuses")
-                Assert.Single(lzList.Items).Selected = True
-                ' The list reports a selection on mouse-up, as after a click.
-                GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
-                Part(Of UltraButton)(f, "cmdOK").PerformClick()
-            End Sub)
+        PickStatus("Draft")
         Part(Of UltraButton)(lzForm, "cmdInitialStatusSelect").PerformClick()
         OK(lzForm)
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
@@ -75,10 +82,19 @@ Public Class AdminFormTests
 
         Form_Admin_LifeCycle.Display("LCY:SIMPLE", Form_Admin_LifeCycle.Mode.eUpdate)
         lzForm = Application.OpenForms.OfType(Of Form_Admin_LifeCycle).Single
-        Part(Of Control)(lzForm, "txtName").Text = "Plain"
+        WhenShown(Of Form_Admin_LifeCycleTransition)(
+            Sub(f)
+                Dim lzFrom As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboStatusFrom")
+                lzFrom.SelectedItem = lzFrom.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) CStr(i.DataValue) = "STA:DRAFT")
+                PickStatus("Live")
+                Part(Of UltraButton)(f, "cmdStatusToSelect").PerformClick()
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Part(Of UltraButton)(lzForm, "cmdCreateTransition").PerformClick()
         OK(lzForm)
-        Assert.Empty(ErrorsShown)
-        Assert.Equal("Plain", gzSession.Cache.LifeCycles("LCY:SIMPLE").Name)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Dim lzTransition As LifeCycleTransition = Assert.Single(gzSession.Cache.LifeCycles("LCY:SIMPLE").TransitionSets.GetTransitionsAll.Cast(Of LifeCycleTransition))
+        Assert.Equal("STA:DRAFT>STA:LIVE", lzTransition.FromStatusObjectID & ">" & lzTransition.ToStatusObjectID)
     End Sub
 
 End Class
