@@ -22,7 +22,7 @@ Public Class PropertyEditor_AbstractItemTypes
         ' it combines the descendants with GetAncestorsExclusive, and AddIfNotPresent keeps a key
         ' that appears in both from being added twice.
         If gzSession.Cache.CITypes.Exists(ItemTypeObjectId) Then
-            zDescendents = gzSession.Cache.CITypes.GetDescendents(New KeyList(ItemTypeObjectId))
+            zDescendents = gzSession.Cache.CITypes.GetDescendents(ItemTypeObjectId)
             zExcludedList = gzSession.Cache.CITypes.GetAncestorsExclusive(ItemTypeObjectId)
             zDescendents.AddIfNotPresent(zExcludedList)
             zExcludedList = zDescendents
