@@ -165,6 +165,7 @@ Partial Public Class RequestProcessor
 
     Private Sub SaveProfile(ByVal rzProfile As ResourceAccessProfile, ByVal rblnNew As Boolean, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator("change security profiles", rzProfile.ObjectID, rzErr) Then Return
+        If rblnNew AndAlso String.IsNullOrEmpty(rzProfile.ObjectID) Then rzProfile.SetObjectID(ServerStore.NewObjectID(mzManager, "PRO"))
         If String.IsNullOrEmpty(rzProfile.ObjectID) Then
             rzErr.AddError(CimeraServerError.CIS060(""))
             Return

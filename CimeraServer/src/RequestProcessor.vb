@@ -131,7 +131,7 @@ Partial Public Class RequestProcessor
         Dim lstrMsg As String = Nothing
         If CheckAccess(lzCreds, "TYP", rzCI.CIType, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
         If Not String.IsNullOrEmpty(rzCI.CIBucket) Then
-            If CheckAccess(lzCreds, "BKT", rzCI.CIBucket, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
+            If CheckAccess(lzCreds, "BUCKETS", rzCI.CIBucket, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
         End If
         Return True
     End Function

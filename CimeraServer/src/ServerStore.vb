@@ -112,7 +112,7 @@ Public NotInheritable Class ServerStore
         Next
         If Not rblnIsAdministrator Then
             Dim lzProfiles As List(Of ResourceAccessProfile) = GetProfiles(rzManager)
-            lzBuckets = SecurityRules.Readable(lzBuckets, "BKT", lzProfiles, rzPrivileges, rstrUserObjectID)
+            lzBuckets = SecurityRules.Readable(lzBuckets, "BUCKETS", lzProfiles, rzPrivileges, rstrUserObjectID)
             lzTypes = SecurityRules.Readable(lzTypes, "TYP", lzProfiles, rzPrivileges, rstrUserObjectID)
         End If
         Return New ReadPermittedBucketsAndItemTypes(lzBuckets, lzTypes)

@@ -104,6 +104,11 @@ Public Class ResourceACL
         Return rzItem.ToString
     End Function
 
+    ''' <summary>An entry not yet made (Nothing, as the profile screen passes for a new one) is not held.</summary>
+    Public Overrides Sub Add(ByVal rzItem As ResourceACLEntry)
+        If rzItem IsNot Nothing Then MyBase.Add(rzItem)
+    End Sub
+
     Protected Overrides Function NewMember(ByVal rzSO As SerializedObject) As ResourceACLEntry
         Return New ResourceACLEntry(rzSO)
     End Function
@@ -111,7 +116,7 @@ Public Class ResourceACL
 End Class
 
 ''' <summary>
-''' A security profile (PRO:...): for one class of resource ("TYP", "BKT", "ITEMS", ...) and a
+''' A security profile (PRO:...): for one class of resource ("BUCKETS", "ITEMS", "VALIDLINKS", "TYP") and a
 ''' resource mask, the access each listed member has and the access of everyone else (UACC).
 ''' A mask is made of "."-separated parts; "*" stands for exactly one part, "**" for any number of
 ''' remaining parts and a part ending in "*" for any part starting with what precedes it. An ITEMS
@@ -128,7 +133,7 @@ Public Class ResourceAccessProfile
         Other = 0
         ITEMS = 1
         TYP = 2
-        BKT = 3
+        BUCKETS = 3
         ItemsResource = ITEMS
     End Enum
 

@@ -1,14 +1,14 @@
 Imports System.Runtime.Serialization
 
-''' <summary>Access levels, each including the ones below it.</summary>
+''' <summary>Access levels, each including the ones below it; the values are those the profile and access list screens offer.</summary>
 Public Enum ge_AccessLevel
-    eNone = 0
-    eExecute = 1
-    eRead = 2
-    eUse = 3
-    eUpdate = 4
-    eCreate = 5
-    eDelete = 6
+    eNone = 1
+    eExecute = 2
+    eRead = 4
+    eUse = 8
+    eUpdate = 16
+    eCreate = 32
+    eDelete = 64
 End Enum
 
 ''' <summary>A person who may log on (USR:...).</summary>
