@@ -1,0 +1,199 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports ZalvaRen.Cimera.UI
+Imports Infragistics.Win.Misc
+
+''' <summary>
+''' Admin security (JOBS.md group I, jobs 72-75): users, groups and memberships, roles and
+''' security profiles, made through their screens by the starter administrator.
+''' </summary>
+Public Class SecurityJobTests
+    Inherits GuiTest
+
+    Private Shared Function NewUser(rstrUserid As String, rstrPassword As String, Optional rzPrivileges As MemberPrivileges = Nothing) As User
+        Dim lzUser As New User("", rstrUserid, "Jane", "Doe", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.CreateUser(lzUser, If(rzPrivileges, New MemberPrivileges), rstrPassword, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Return lzUser
+    End Function
+
+    Private Shared Function Logon(rstrUserid As String, rstrPassword As String, rzErr As ErrorInfo) As Session
+        Dim lzSession As New Session
+        lzSession.Connect(rzErr)
+        lzSession.Logon("CIMERA", rstrUserid, rstrPassword, LocalCacheMemory.INMEMORY_CACHE_KEYWORD, rzErr)
+        Return lzSession
+    End Function
+
+    ''' <summary>Selects the row whose Tag fits as a click does (the list reports the change on mouse-up).</summary>
+    Private Shared Sub Pick(rzList As ListView, rzWhich As Func(Of Object, Boolean))
+        rzList.Items.Cast(Of ListViewItem).Single(Function(i) rzWhich(i.Tag)).Selected = True
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(rzList, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+    End Sub
+
+    ''' <summary>Lets the answering timer see the error forms shown so far.</summary>
+    Private Shared Sub Pump()
+        For lintTick As Integer = 1 To 5
+            Threading.Thread.Sleep(120)
+            Application.DoEvents()
+        Next
+    End Sub
+
+    Private Sub AnswerPassword(rstrPassword As String)
+        WhenShown(Of Form_SetInitialPassword)(
+            Sub(f)
+                Part(Of TextBox)(f, "txtNewPassword").Text = rstrPassword
+                Part(Of TextBox)(f, "txtConfirmPassword").Text = rstrPassword
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorCreatesAUserWithItsPasswordAndADisabledUserCannotLogOn()
+        OpenMain()
+        AnswerPassword("pw1")
+        Dim lzForm As Form_Admin_User = Form_Admin_User.Display(CType(Nothing, User), Form_Admin_User.Mode.Add)
+        Part(Of Control)(lzForm, "txtUserid").Text = "JANE"
+        Part(Of Control)(lzForm, "txtFirstName").Text = "Jane"
+        Part(Of Control)(lzForm, "txtSurname").Text = "Doe"
+        Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Dim lzJane As User = gzSession.Cache.Users.Cast(Of User).Single(Function(u) u.Userid = "JANE")
+
+        Dim lzErr As New ErrorInfo
+        Logon("JANE", "pw1", lzErr).Disconnect()
+        Assert.Equal(RC_OK, lzErr.RC)
+        DisableUser(lzJane.ObjectID)
+        Assert.False(gzSession.Cache.Users(lzJane.ObjectID).IsEnabled)
+        Dim lzRefused As New ErrorInfo
+        Logon("JANE", "pw1", lzRefused).Disconnect()
+        Assert.True(lzRefused.RC > RC_WARNING)
+        EnableUser(lzJane.ObjectID)
+        Assert.True(gzSession.Cache.Users(lzJane.ObjectID).IsEnabled)
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorCreatesAGroupAndGivesAUserARoleOnIt()
+        OpenMain()
+        Dim lzGroupForm As Form_Admin_Group = Form_Admin_Group.DisplayAdd()
+        Part(Of TextBox)(lzGroupForm, "txtName").Text = "Operations"
+        Part(Of UltraButton)(lzGroupForm, "cmdOK").PerformClick()
+        Dim lzGroup As Group = gzSession.Cache.Groups.Cast(Of Group).Single(Function(g) g.Name = "Operations")
+        Dim lzRole As New Role("", "Reader", "", 0)
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateRole(lzRole, Nothing, lzErr))
+        Dim lzJane As User = NewUser("JANE", "pw1")
+
+        WhenShown(Of Form_Admin_GroupMembership)(
+            Sub(f)
+                Pick(Part(Of ListView)(f, "lvwGroups"), Function(o) CType(o, Group).ObjectID = lzGroup.ObjectID)
+                Pick(Part(Of ListView)(f, "lvwRoles"), Function(o) CType(o, Role).ObjectID = lzRole.ObjectID)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Dim lzUserForm As Form_Admin_User = Form_Admin_User.Display(lzJane.ObjectID, Form_Admin_User.Mode.Update)
+        Part(Of UltraButton)(Part(Of Control)(lzUserForm, "UserControl_Admin_MemberGroupRole1"), "cmdAddGM").PerformClick()
+        Part(Of ToolStripMenuItem)(lzUserForm, "mnuSave").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+
+        Dim lzPairs As MemberRolePairCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMembersWithRoleOnGroup(lzGroup.ObjectID, lzPairs, lzErr))
+        Assert.Equal(lzJane.ObjectID & "/" & lzRole.ObjectID, String.Join(",", lzPairs.Cast(Of MemberRolePair).Select(Function(p) p.MemberID & "/" & p.RoleID)))
+        Dim lzGroups As GroupCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetGroupsMemberHasRoleOn(lzJane.ObjectID, lzGroups, lzErr))
+        Assert.True(lzGroups.Exists(lzGroup.ObjectID))
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorCreatesAndUpdatesARoleAndSeesWhoUsesIt()
+        OpenMain()
+        Dim lzForm As Form_Admin_Role = Form_Admin_Role.DisplayAdd()
+        Part(Of Control)(lzForm, "txtObjID").Text = "reader"
+        Part(Of Control)(lzForm, "txtName").Text = "Reader"
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("Reader", gzSession.Cache.Roles("ROL:READER").Name)
+
+        lzForm = Form_Admin_Role.Display("ROL:READER", Form_Admin_Role.Mode.eUpdate)
+        Part(Of Control)(lzForm, "txtDescription").Text = "reads"
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Assert.Equal("reads", gzSession.Cache.Roles("ROL:READER").Description)
+
+        Dim lzErr As New ErrorInfo
+        Dim lzGroup As New Group("GRP:OPS", "Operations", "", False, Nothing, 0)
+        Assert.Equal(RC_OK, gzSession.CreateGroup(lzGroup, New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivileges As New MemberPrivileges
+        lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
+        Dim lzJane As User = NewUser("JANE", "pw1", lzPrivileges)
+        Dim lzUsing As MemberGroupPairCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMembersUsingARole("ROL:READER", lzUsing, lzErr))
+        Assert.Equal(lzJane.ObjectID, Assert.Single(lzUsing.Cast(Of MemberGroupPair)).MemberID)
+    End Sub
+
+
+    <Fact>
+    Public Sub ProfileLetsTheGroupReadOneBucketOnlyAndItsUserMayNotChangeIt()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzSecret As CacheObject = New Bucket("BKT:SECRET", "Secret", "", New KeyList("TYP:SERVER"), 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzSecret, Nothing, lzErr))
+        For Each lstrBucket As String In {"BKT:GENERAL", "BKT:SECRET"}
+            Dim lzCI As CIObject = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", lstrBucket, lzCI, lzErr))
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lstrBucket)
+            Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Next
+        Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:READER", "Reader", "", 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", False, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivileges As New MemberPrivileges
+        lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
+        NewUser("JANE", "pw1", lzPrivileges)
+
+        ' The group's profile: members holding Reader on Operations read the General bucket.
+        WhenShown(Of Form_AccessListEntry)(
+            Sub(f)
+                Part(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "optGroup").Value = "GRP"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboGroup_Group").Value = "GRP:OPS"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "optRoleUser").Value = "ROL"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboRoleUser_Role").Value = "ROL:READER"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboAccess").Value = CInt(ge_AccessLevel.eRead)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display("", Form_SecurityProfile.Mode.eAdd)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboClass").Value = "BUCKETS"
+        Part(Of Control)(lzForm, "txtResourceMask").Text = "BKT:GENERAL"
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eNone)
+        Part(Of ListView)(lzForm, "lvwAccessList").ContextMenuStrip.Items(AccessListContextMenu.MenuItemEntry.ITEM_NEW).PerformClick()
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        ' Every other bucket: a clone of it with the mask widened and the entry removed.
+        Dim lzProfiles As ResourceAccessProfileCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetSecurityProfiles(lzProfiles, lzErr))
+        lzForm = Form_SecurityProfile.Display(Assert.Single(lzProfiles.Cast(Of ResourceAccessProfile)).ObjectID, Form_SecurityProfile.Mode.eClone)
+        Part(Of Control)(lzForm, "txtResourceMask").Text = "**"
+        Dim lzList As ListView = Part(Of ListView)(lzForm, "lvwAccessList")
+        lzList.Items(0).Selected = True
+        lzList.ContextMenuStrip.Items(AccessListContextMenu.MenuItemEntry.ITEM_REMOVE).PerformClick()
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+
+        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Assert.Equal(RC_OK, lzErr.RC)
+            Dim lzSeen As LiveObjects = Nothing
+            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
+            Dim lzOnly As CIObject = Assert.Single(lzSeen.Cast(Of CIObject))
+            Assert.Equal("BKT:GENERAL", lzOnly.CIBucket)
+            Dim lzReadOnly As New ErrorInfo, lzCI As CIObject = Nothing
+            Assert.True(lzJane.GetCIForUpdate(lzOnly.ObjectID, lzCI, lzReadOnly) > RC_WARNING)
+            Assert.Equal("CIS050E", lzReadOnly.Errors(0).MessageID)
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzJane.CreateRole(New Role("", "Mine", "", 0), Nothing, lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzJane.Disconnect()
+        End Try
+    End Sub
+
+End Class
