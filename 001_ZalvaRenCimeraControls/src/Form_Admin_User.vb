@@ -631,6 +631,10 @@ Public Class Form_Admin_User
     End Sub
 
     Private Sub cmdSendEmail_Click(sender As Object, e As EventArgs) Handles cmdSendEmail.Click
-        System.Diagnostics.Process.Start(String.Format("mailto: {0}", txtEmail.Text.Trim))
+        Try
+            System.Diagnostics.Process.Start(String.Format("mailto: {0}", txtEmail.Text.Trim))
+        Catch ex As System.Exception
+            Form_ErrorDisplay.Display(CIM001(ex))
+        End Try
     End Sub
 End Class
