@@ -178,6 +178,10 @@ Public Class SecurityJobTests
         Pump()
         Assert.Empty(ErrorsShown)
 
+        Dim lzListed As ListView = Part(Of ListView)(Form_SecurityProfiles.Display(), "lvwProfiles")
+        Assert.Equal(2, lzListed.Items.Count)
+        Assert.Equal("Resource Mask", lzListed.Columns(1).Text)
+
         Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
         Try
             Assert.Equal(RC_OK, lzErr.RC)
