@@ -68,7 +68,7 @@ Public Class CimeraColumnCollection
 
     ''' <summary>
     ''' The list view's own columns. Mono gives each header collection a list of its own, so the
-    ''' columns are kept in the one the list view draws.
+    ''' columns are kept in the one the list view draws (this one, where the list view hands it out).
     ''' </summary>
     Private ReadOnly Property OwnerColumns As ListView.ColumnHeaderCollection
         Get
@@ -77,15 +77,16 @@ Public Class CimeraColumnCollection
     End Property
 
     Public Overrides Function Add(ByVal value As ColumnHeader) As Integer
+        If OwnerColumns Is Me Then Return MyBase.Add(value)
         Return OwnerColumns.Add(value)
     End Function
 
     Public Overrides Sub Clear()
-        OwnerColumns.Clear()
+        If OwnerColumns Is Me Then MyBase.Clear() Else OwnerColumns.Clear()
     End Sub
 
     Public Overrides Sub AddRange(ByVal values() As ColumnHeader)
-        OwnerColumns.AddRange(values)
+        If OwnerColumns Is Me Then MyBase.AddRange(values) Else OwnerColumns.AddRange(values)
     End Sub
 
     Public Shadows ReadOnly Property Count As Integer
