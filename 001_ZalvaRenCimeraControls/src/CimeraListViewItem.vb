@@ -59,60 +59,24 @@ End Class
 Public Class CimeraColumnCollection
     Inherits ListView.ColumnHeaderCollection
 
-    Private ReadOnly mzOwner As ListView
-
     Public Sub New(owner As ListView)
         MyBase.New(owner)
-        mzOwner = owner
     End Sub
-
-    ''' <summary>
-    ''' The list view's own columns. Mono gives each header collection a list of its own, so the
-    ''' columns are kept in the one the list view draws (this one, where the list view hands it out).
-    ''' </summary>
-    Private ReadOnly Property OwnerColumns As ListView.ColumnHeaderCollection
-        Get
-            Return mzOwner.Columns
-        End Get
-    End Property
-
-    Public Overrides Function Add(ByVal value As ColumnHeader) As Integer
-        If OwnerColumns Is Me Then Return MyBase.Add(value)
-        Return OwnerColumns.Add(value)
-    End Function
-
-    Public Overrides Sub Clear()
-        If OwnerColumns Is Me Then MyBase.Clear() Else OwnerColumns.Clear()
-    End Sub
-
-    Public Overrides Sub AddRange(ByVal values() As ColumnHeader)
-        If OwnerColumns Is Me Then MyBase.AddRange(values) Else OwnerColumns.AddRange(values)
-    End Sub
-
-    Public Shadows ReadOnly Property Count As Integer
-        Get
-            Return OwnerColumns.Count
-        End Get
-    End Property
-
-    Public Shadows Function GetEnumerator() As IEnumerator
-        Return OwnerColumns.GetEnumerator()
-    End Function
 
     Public Overloads Sub Add(ByRef rzColumnHeader As CimeraColumnHeader)
-        OwnerColumns.Add(rzColumnHeader)
+        MyBase.Add(rzColumnHeader)
     End Sub
     Public Overloads Sub Add(ByVal rstrTitle As String)
-        OwnerColumns.Add(New CimeraColumnHeader(rstrTitle, rstrTitle, CimeraColumnHeader.ColumnFormat.eAlpha))
+        MyBase.Add(New CimeraColumnHeader(rstrTitle, rstrTitle, CimeraColumnHeader.ColumnFormat.eAlpha))
     End Sub
     Public Overloads Sub Add(ByVal rstrTitle As String, ByVal rstrID As String)
-        OwnerColumns.Add(New CimeraColumnHeader(rstrTitle, rstrID, CimeraColumnHeader.ColumnFormat.eAlpha))
+        MyBase.Add(New CimeraColumnHeader(rstrTitle, rstrID, CimeraColumnHeader.ColumnFormat.eAlpha))
     End Sub
     Public Overloads Sub Add(ByVal rstrTitle As String, ByVal reFormat As CimeraColumnHeader.ColumnFormat)
-        OwnerColumns.Add(New CimeraColumnHeader(rstrTitle, rstrTitle, reFormat))
+        MyBase.Add(New CimeraColumnHeader(rstrTitle, rstrTitle, reFormat))
     End Sub
     Public Overloads Sub Add(ByVal rstrTitle As String, ByVal rstrID As String, ByVal reFormat As CimeraColumnHeader.ColumnFormat)
-        OwnerColumns.Add(New CimeraColumnHeader(rstrTitle, rstrID, reFormat))
+        MyBase.Add(New CimeraColumnHeader(rstrTitle, rstrID, reFormat))
     End Sub
     ''' <summary>
     ''' Format is checked first, so a float or integer format gives a numeric column whatever
@@ -142,7 +106,7 @@ Public Class CimeraColumnCollection
     ''' </summary>
     Default Public Overloads ReadOnly Property Item(ByVal rintIndex As Integer) As CimeraColumnHeader
         Get
-            Return DirectCast(OwnerColumns(rintIndex), CimeraColumnHeader)
+            Return DirectCast(MyBase.Item(rintIndex), CimeraColumnHeader)
         End Get
     End Property
 
