@@ -103,9 +103,7 @@ Public Module CimeraCommonFunctions
     ''' </summary>
     Public Sub CimeraOpenFile(ByVal rstrFilePath As String)
         Try
-            Dim lzStartInfo As New ProcessStartInfo(rstrFilePath)
-            lzStartInfo.UseShellExecute = True
-            Process.Start(lzStartInfo)
+            ZalvaRen.Utilities.FileOperations.OpenFile(rstrFilePath)
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraGUIError.CIG024(rstrFilePath, ex.Message))
         End Try
