@@ -58,6 +58,8 @@ Public MustInherit Class CimeraTreeViewContextMenu
 
 		Dim lzSelectedObjects As New CimeraObjects
 		lzSelectedObjects.Add(rzSelectedObject)
+		' MenuItem_PlugIn hands the plug-in the menu's selection when clicked.
+		SelectedItems = New Collections.ArrayList From {rzSelectedObject}
 
 		For Each lzPlugIn As CimeraPlugIn In gzPlugInManager.PlugIns
 			If TypeOf lzPlugIn Is CimeraPlugInObjectAction Then

@@ -98,6 +98,19 @@ Public Class PlugInTests
     End Sub
 
     <Fact>
+    Public Sub ObjectActionRunsFromTheExplorerTreeMenuOnTheNode()
+        OpenMainWithSample()
+        Dim lzCI As CIObject = NewItem("web01")
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, New ErrorInfo))
+        Dim lzTree As ConfigExplorerTreeView = Part(Of ConfigExplorerTreeView)(Form_ConfigExplorer.Display(lzCI.ObjectID), "utvwConfigExplorer")
+        Dim lzMenu As ConfigExplorerContextMenu = Part(Of ConfigExplorerContextMenu)(lzTree, "ConfigExplorerMenu")
+        lzMenu.BuildMenu(lzTree.Nodes(0))
+        lzMenu.Items.OfType(Of MenuItem_PlugIn).Single(Function(m) m.Text = "Sample object action").PerformClick()
+        Assert.Contains("ObjectAction.Execute|" & lzCI.ObjectID, Log)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
     Public Sub ItemDisplayPlugInSuppliesTheFormForItsItems()
         OpenMainWithSample()
         Dim lzCI As CIObject = NewItem("Sample server")
