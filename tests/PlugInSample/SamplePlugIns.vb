@@ -80,14 +80,21 @@ Public Class SampleCustomAction : Inherits CimeraPlugInCustomAction
     End Function
 End Class
 
-''' <summary>Offers no list of its own: the host falls back to its simple query.</summary>
+''' <summary>Offers the items of the target type whose name starts with "web".</summary>
 Public Class SampleValidLinkAddItems : Inherits CimeraPlugInValidLinkAddItemsListAllowed
     Public Overrides Function GetDescription() As String
         Return "Sample valid link add-items"
     End Function
     Public Overrides Function Execute(rzCIObject As CIObject, rzTargetItemsValidTypeCriteria As ValidTypeCriteria, ByRef rzPotentialTargetItems_CIObjects As LiveObjects) As PluginReturnStatus
         SampleLog.Add("ValidLinkAddItems.Execute|" & rzCIObject.ObjectID & "|" & rzTargetItemsValidTypeCriteria.CITypeID)
-        Return PluginReturnStatus.NotComplete_UseSimpleQuery
+        Dim lzFound As LiveObjects = Nothing
+        Dim lzQuery As New CIQuery(rzTargetItemsValidTypeCriteria.CIObjType, ge_CIDetail.AllFields, ge_CIDetail.None, ge_CIDetail.None,
+                                   New QueryCondition("FLD:O$CITYPE", QueryCondition.QueryOperator.Equals, rzTargetItemsValidTypeCriteria.CITypeID), False, False, Nothing, False)
+        If CimeraGlobal.gzSession.Query(lzQuery, lzFound, New ErrorInfo) > 4 Then Return PluginReturnStatus.NotComplete_UseSimpleQuery
+        For Each lzObject As LiveObject In lzFound
+            If CType(lzObject, CIObject).Fields.GetValue(CIObject.FLD_NAME).StartsWith("web") Then rzPotentialTargetItems_CIObjects.Add(lzObject)
+        Next
+        Return PluginReturnStatus.Completed_OK
     End Function
 End Class
 

@@ -51,6 +51,9 @@ Public Class PlugInTests
     Public Sub ServerPlugInsReachTheClientLoadAndShowInTheInfoForm()
         Directory.CreateDirectory(mstrClientPlugIns)
         File.WriteAllText(Path.Combine(mstrClientPlugIns, "Gone.dll"), "")
+        ' A stale copy of a server plug-in (another date) is replaced before it is loaded.
+        File.WriteAllText(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll"), "old")
+        File.SetLastWriteTime(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll"), New Date(2020, 1, 1))
         Dim lzMain As Form_Main = OpenMainWithSample()
         Assert.True(File.Exists(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll")))
         Assert.False(File.Exists(Path.Combine(mstrClientPlugIns, "Gone.dll")))
@@ -163,15 +166,19 @@ Public Class PlugInTests
     End Sub
 
     <Fact>
-    Public Sub ValidLinkAddItemsPlugInIsAskedForTheTargets()
+    Public Sub ValidLinkAddItemsPlugInSuppliesTheTargets()
         OpenMainWithSample()
-        Dim lzCI As CIObject = NewItem("web01")
+        Dim lzWeb As CIObject = NewItem("web02"), lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzWeb, Nothing, lzErr))
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(NewItem("db01"), Nothing, lzErr))
+        Dim lzCI As CIObject = NewItem("rack1")
         Dim lzControl As New FieldControl_LinkedItems
         GetType(FieldControl_LinkBase).GetField("mzCI", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzControl, lzCI)
         Dim lzArgs As Object() = {"SamplePlugIns.SampleValidLinkAddItems", New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", New KeyList), New KeyList, Nothing}
         Dim leStatus = GetType(FieldControl_LinkBase).GetMethod("GetTargetItemsFromAPlugIn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzControl, lzArgs)
-        Assert.Equal(CimeraPlugInValidLinkAddItemsListAllowed.PluginReturnStatus.NotComplete_UseSimpleQuery, leStatus)
-        Assert.Contains("ValidLinkAddItems.Execute|" & lzCI.ObjectID & "|TYP:SERVER", Log)
+        Assert.Equal(CimeraPlugInValidLinkAddItemsListAllowed.PluginReturnStatus.Completed_OK, leStatus)
+        Assert.Equal({lzWeb.ObjectID}, CType(lzArgs(3), LiveObjects).Cast(Of LiveObject).Select(Function(o) o.ObjectID).ToArray)
+        Assert.Contains("ValidLinkAddItems.Execute||TYP:SERVER", Log)
     End Sub
 
 End Class
