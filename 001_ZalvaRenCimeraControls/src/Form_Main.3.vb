@@ -188,6 +188,8 @@ Partial Public Class Form_Main
         If lzCategories.Count > 0 Then
             lzStandardContextMenu.Items.Add(New ToolStripSeparator)
         End If
+        ' The fixed entries leave the hidden designer menu first (Mono's Add keeps them in both, and they show blank).
+        mnuStatusBar.DropDownItems.Clear()
         lzStandardContextMenu.Items.Add(mnuStatusBar_HideItems)
         If CimeraGlobal.gzSession.User.IsAdministrator Then
             lzStandardContextMenu.Items.Add(mnuStatusBar_AdminMode)
