@@ -39,4 +39,13 @@ Public Class LegacyEditorTests
         Assert.Empty(ErrorsShown)
     End Sub
 
+    ''' <summary>The XML that Display/Update/Clone (XML) offer for a type is its definition: what it inherits stays with its parent.</summary>
+    <Fact>
+    Public Sub ItemTypeXmlHoldsWhatTheTypeDefinesNotWhatItInherits()
+        LogOn()
+        Dim lstrXML As String = Part(Of Control)(Form_UpdateXML.Display("TYP:SERVER", DisplayMode.Update), "txtXML").Text
+        Assert.Contains("SEC:SERVER", lstrXML)
+        Assert.DoesNotContain("FLD:A$CIOBJID", lstrXML)
+    End Sub
+
 End Class

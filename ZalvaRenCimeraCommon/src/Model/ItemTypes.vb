@@ -59,12 +59,13 @@ Public Class ItemTypes
         End Get
     End Property
 
+    ''' <summary>The type as defined and stored (raw), without what it inherits; Item gives the built type.</summary>
     Public Function GetTypeDef(ByVal rstrObjectID As String) As ItemType
-        Return Me.Item(rstrObjectID)
+        Return mzRaw.Item(rstrObjectID)
     End Function
 
     Public Function GetTypeDef(ByVal rintIndex As Int32) As ItemType
-        Return Me.Item(rintIndex)
+        Return mzRaw.Item(rintIndex)
     End Function
 
     Public Function Exists(ByVal rstrObjectID As String) As Boolean
