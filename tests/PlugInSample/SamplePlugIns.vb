@@ -118,12 +118,14 @@ Public Class SamplePostCreate : Inherits CimeraPlugInPostCreate
     End Sub
 End Class
 
+''' <summary>Fails (throws) for the reason text "fail".</summary>
 Public Class SamplePreUpdate : Inherits CimeraPlugInPreUpdate
     Public Overrides Function GetDescription() As String
         Return "Sample pre-update"
     End Function
     Public Overrides Function Execute(rzUpdatedItem As CIObject, rzReason As ReasonInfo) As Integer
         SampleLog.Add("PreUpdate|" & rzUpdatedItem.ObjectID & "|" & If(rzReason Is Nothing, "", rzReason.ReasonText))
+        If rzReason IsNot Nothing AndAlso rzReason.ReasonText = "fail" Then Throw New InvalidOperationException("Sample pre-update failed")
         Return 0
     End Function
 End Class

@@ -148,6 +148,18 @@ Public Class PlugInTests
         Assert.DoesNotContain(Log, Function(l) l.StartsWith("PostCreate"))
     End Sub
 
+    <Fact>
+    Public Sub AFailingPlugInIsReportedAndStopsTheUpdate()
+        OpenMainWithSample()
+        Dim lzErr As New ErrorInfo
+        Dim lzCI As CIObject = NewItem("web01")
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzCI.ObjectID, lzCI, lzErr))
+        Assert.Equal(20, CimeraCommonFunctions.UpdateItem(lzCI, New ReasonInfo("fail", Nothing), lzErr))
+        Assert.Contains(ErrorsShown, Function(e) e.Contains("Unhandled exception occurred in Plug-In"))
+        Assert.DoesNotContain(Log, Function(l) l.StartsWith("PostUpdate"))
+    End Sub
+
     Private Shared Function DisplayItem(rstrControlFormat As String) As FormDisplayItem
         Return New FormDisplayItem("SEC:1", "FDI:1", 1, 80, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
                                    FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableHorizontalAlignment.None, 0, 0, 0, 1,
