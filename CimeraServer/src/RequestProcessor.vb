@@ -47,7 +47,7 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' What the user may do to a resource of a class (BKT, TYP, ...): the profiles of that class
+    ''' What the user may do to a resource of a class (BUCKETS, ITEMS, ...): the profiles of that class
     ''' that name the resource decide; with none, every access is granted.
     ''' </summary>
     Public Function CheckAccess(ByVal rzUserCreds As UserCredentials, ByVal rstrClass As String, ByVal rstrResource As String, ByRef reDesiredAccess As ge_AccessLevel, ByRef reUserAccessGranted As ge_AccessLevel, ByRef rzMatchingProfile As ResourceAccessProfile, ByRef rstrAccessMsg As String, ByVal rzErr As ErrorInfo) As Integer Implements IProcessUpdateServerRequests.CheckAccess
@@ -129,7 +129,7 @@ Partial Public Class RequestProcessor
         Dim leGranted As ge_AccessLevel
         Dim lzProfile As ResourceAccessProfile = Nothing
         Dim lstrMsg As String = Nothing
-        If CheckAccess(lzCreds, "TYP", rzCI.CIType, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
+        If CheckAccess(lzCreds, ResourceAccessProfile.ITEMS, rzCI.CIType, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
         If Not String.IsNullOrEmpty(rzCI.CIBucket) Then
             If CheckAccess(lzCreds, "BUCKETS", rzCI.CIBucket, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
         End If

@@ -101,7 +101,7 @@ Public NotInheritable Class ServerStore
 
     ''' <summary>
     ''' The buckets and item types the user may read: all of them for an administrator; for
-    ''' others those the security profiles (classes BKT and TYP) let the user read.
+    ''' others those the security profiles (classes BUCKETS and ITEMS) let the user read.
     ''' </summary>
     Public Shared Function GetReadPermitted(ByVal rzManager As CimeraDBManager, ByVal rstrUserObjectID As String, ByVal rblnIsAdministrator As Boolean, ByVal rzPrivileges As MemberPrivileges) As ReadPermittedBucketsAndItemTypes
         Dim lzBuckets As New KeyList
@@ -113,7 +113,7 @@ Public NotInheritable Class ServerStore
         If Not rblnIsAdministrator Then
             Dim lzProfiles As List(Of ResourceAccessProfile) = GetProfiles(rzManager)
             lzBuckets = SecurityRules.Readable(lzBuckets, "BUCKETS", lzProfiles, rzPrivileges, rstrUserObjectID)
-            lzTypes = SecurityRules.Readable(lzTypes, "TYP", lzProfiles, rzPrivileges, rstrUserObjectID)
+            lzTypes = SecurityRules.Readable(lzTypes, ResourceAccessProfile.ITEMS, lzProfiles, rzPrivileges, rstrUserObjectID)
         End If
         Return New ReadPermittedBucketsAndItemTypes(lzBuckets, lzTypes)
     End Function

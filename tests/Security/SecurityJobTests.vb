@@ -200,4 +200,32 @@ Public Class SecurityJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ItemsProfileMadeOnItsScreenGovernsTheItemTypeOnTheServer()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web1")
+        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        NewUser("JANE", "pw1")
+        Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display("", Form_SecurityProfile.Mode.eAdd)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboClass").Value = ResourceAccessProfile.ITEMS
+        Part(Of Control)(lzForm, "txtResourceMask").Text = "TYP:SERVER.CI"
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eRead)
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+
+        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzSeen As LiveObjects = Nothing
+            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzJane.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzJane.Disconnect()
+        End Try
+    End Sub
+
 End Class

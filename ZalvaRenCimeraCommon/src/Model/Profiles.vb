@@ -116,7 +116,7 @@ Public Class ResourceACL
 End Class
 
 ''' <summary>
-''' A security profile (PRO:...): for one class of resource ("BUCKETS", "ITEMS", "VALIDLINKS", "TYP") and a
+''' A security profile (PRO:...): for one class of resource ("BUCKETS", "ITEMS", "VALIDLINKS") and a
 ''' resource mask, the access each listed member has and the access of everyone else (UACC).
 ''' A mask is made of "."-separated parts; "*" stands for exactly one part, "**" for any number of
 ''' remaining parts and a part ending in "*" for any part starting with what precedes it. An ITEMS
@@ -279,6 +279,12 @@ Public Class ResourceAccessProfile
     ''' <summary>True when the profile is of the class and its mask covers the resource name.</summary>
     Public Function Matches(ByVal rstrClassName As String, ByVal rstrResource As String) As Boolean
         If Not String.Equals(mstrClassName, rstrClassName, StringComparison.OrdinalIgnoreCase) Then Return False
+        If Me.Class = ProfileClass.ITEMS Then
+            ' An ITEMS mask is read as its four parts; an item type's ID alone names its items (CI), any field, any status.
+            Dim lzMask As ItemsMask = ITEMSResourceMask
+            If Not If(rstrResource, "").Contains(".") Then rstrResource &= ".CI.*.*"
+            Return MaskMatches({lzMask.ItemTypeID, lzMask.ObjectType, lzMask.FieldID, lzMask.StatusID}, 0, rstrResource.Split("."c), 0)
+        End If
         Return MaskMatches(mstrProfileName.Split("."c), 0, If(rstrResource, "").Split("."c), 0)
     End Function
 
