@@ -228,4 +228,88 @@ Public Class SecurityJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ProfileIsUpdatedItsHistoryShownAndItIsDeletedFromTheProfileList()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzProfile As New ResourceAccessProfile("", "BUCKETS", "BKT:GENERAL", ge_AccessLevel.eRead, Nothing, 0)
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(lzProfile, Nothing, lzErr))
+        Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display(lzProfile.ObjectID, Form_SecurityProfile.Mode.eUpdate)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eUpdate)
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Assert.Equal(RC_OK, gzSession.GetSecurityProfile(lzProfile.ObjectID, lzProfile, lzErr))
+        Assert.Equal(ge_AccessLevel.eUpdate, lzProfile.UACC)
+
+        Dim lzProfiles As Form_SecurityProfiles = Form_SecurityProfiles.Display()
+        Dim lzList As ListView = Part(Of ListView)(lzProfiles, "lvwProfiles")
+        Dim lzMenu As SecProfileContextMenu = Part(Of SecProfileContextMenu)(lzProfiles, "ProfileContextMenu")
+        lzList.Items(0).Selected = True
+        lzMenu.BuildMenu(lzList.SelectedItems)
+        lzMenu.Items(SecProfileContextMenu.MenuItemEntry.ITEM_HISTORY).PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayHistory))
+        AnswerMessageBox("Yes")
+        lzMenu.Items(SecProfileContextMenu.MenuItemEntry.ITEM_DELETE).PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Dim lzLeft As ResourceAccessProfileCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetSecurityProfiles(lzLeft, lzErr))
+        Assert.Equal(0, lzLeft.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GroupPickerOffersTheUsersWithARoleOnTheChosenGroup()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:READER", "Reader", "", 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", False, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivileges As New MemberPrivileges
+        lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
+        Dim lzJane As User = NewUser("JANE", "pw1", lzPrivileges)
+        NewUser("BOB", "pw2")
+
+        Dim lstrOffered As String = ""
+        WhenShown(Of Form_Admin_GroupUser)(
+            Sub(f)
+                Pick(Part(Of ListView)(f, "lvwGroups"), Function(o) CType(o, Group).ObjectID = "GRP:OPS")
+                Dim lzUsers As ListView = Part(Of ListView)(f, "lvwUsers")
+                lstrOffered = String.Join(",", lzUsers.Items.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, User).Userid))
+                Pick(lzUsers, Function(o) True)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Dim lzGroup As Group = Nothing, lzChosen As UserCollection = Nothing
+        Assert.Equal(DialogResult.OK, Form_Admin_GroupUser.DisplayModal(True, lzGroup, lzChosen))
+        Assert.Equal("JANE", lstrOffered)
+        Assert.Equal("GRP:OPS", lzGroup.ObjectID)
+        Assert.Equal(lzJane.ObjectID, Assert.Single(lzChosen.Cast(Of User)).ObjectID)
+    End Sub
+
+    <Fact>
+    Public Sub MailOfACustomRequestIsRefusedWithTheServersMessageWhereNoMailServerIs()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzAlex As New User("", "ALEX", "Alex", "Dev", "", "", "", "", "", "", "", "", "", True, True, User.eAccessLevel.FullAccess, 0)
+        Assert.Equal(RC_OK, gzSession.CreateUser(lzAlex, New MemberPrivileges, "pw", Nothing, lzErr))
+        gzSession.Disconnect()
+        Assert.True(gzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(RC_OK, gzSession.Logon("CIMERA", "ALEX", "pw", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr))
+        ' The button sits on a tab page not shown, where PerformClick does nothing; its click is raised as a click on it would.
+        Dim lzButton As UltraButton = Part(Of UltraButton)(Form_Admin_Mickey.Display, "cmdSendEmail")
+        Dim lzClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        lzClick.Invoke(lzButton, {EventArgs.Empty})
+        Pump()
+        Assert.Contains("CIS120E", Assert.Single(ErrorsShown))
+        Dim lzListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        lzListener.Start()
+        Dim lintPort As Integer = CType(lzListener.LocalEndpoint, Net.IPEndPoint).Port
+        lzListener.Stop()
+        Try
+            ZalvaRen.Cimera.Server.ServerServicesSettings.SMTPServer = "127.0.0.1:" & lintPort
+            lzClick.Invoke(lzButton, {EventArgs.Empty})
+            Pump()
+            Assert.Contains("CIS121E", ErrorsShown(1))
+        Finally
+            ZalvaRen.Cimera.Server.ServerServicesSettings.SMTPServer = ""
+        End Try
+    End Sub
+
 End Class
