@@ -338,7 +338,7 @@ Partial Class Form_Admin_User
         Me.cmdSendEmail.ButtonStyle = Infragistics.Win.UIElementButtonStyle.WindowsVista
         Me.cmdSendEmail.Location = New System.Drawing.Point(355, 19)
         Me.cmdSendEmail.Name = "cmdSendEmail"
-        Me.cmdSendEmail.Size = New System.Drawing.Size(70, 22)
+        Me.cmdSendEmail.Size = New System.Drawing.Size(70, 23)
         Me.cmdSendEmail.TabIndex = 1
         Me.cmdSendEmail.Text = "Send Email"
         Me.cmdSendEmail.UseOsThemes = Infragistics.Win.DefaultableBoolean.[False]

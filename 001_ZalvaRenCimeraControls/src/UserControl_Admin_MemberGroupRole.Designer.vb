@@ -71,7 +71,7 @@ Partial Class UserControl_Admin_MemberGroupRole
         '
         Me.cmdDeleteGM.Location = New System.Drawing.Point(208, 4)
         Me.cmdDeleteGM.Name = "cmdDeleteGM"
-        Me.cmdDeleteGM.Size = New System.Drawing.Size(72, 22)
+        Me.cmdDeleteGM.Size = New System.Drawing.Size(72, 23)
         Me.cmdDeleteGM.TabIndex = 8
         Me.cmdDeleteGM.Text = "&Delete"
         '
@@ -79,7 +79,7 @@ Partial Class UserControl_Admin_MemberGroupRole
         '
         Me.cmdAddGM.Location = New System.Drawing.Point(130, 4)
         Me.cmdAddGM.Name = "cmdAddGM"
-        Me.cmdAddGM.Size = New System.Drawing.Size(72, 22)
+        Me.cmdAddGM.Size = New System.Drawing.Size(72, 23)
         Me.cmdAddGM.TabIndex = 7
         Me.cmdAddGM.Text = "&Add..."
         '
