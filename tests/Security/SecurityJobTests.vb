@@ -232,13 +232,26 @@ Public Class SecurityJobTests
     Public Sub ProfileIsUpdatedItsHistoryShownAndItIsDeletedFromTheProfileList()
         OpenMain()
         Dim lzErr As New ErrorInfo
-        Dim lzProfile As New ResourceAccessProfile("", "BUCKETS", "BKT:GENERAL", ge_AccessLevel.eRead, Nothing, 0)
+        Dim lzACL As New ResourceACL
+        lzACL.Add(New ResourceACLEntry("", "", ge_AccessLevel.eRead))
+        Dim lzProfile As New ResourceAccessProfile("", "BUCKETS", "BKT:GENERAL", ge_AccessLevel.eRead, lzACL, 0)
         Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(lzProfile, Nothing, lzErr))
+        ' The entry's access alone is changed through its own screen.
+        WhenShown(Of Form_AccessListEntry)(
+            Sub(f)
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboAccess").Value = CInt(ge_AccessLevel.eUpdate)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
         Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display(lzProfile.ObjectID, Form_SecurityProfile.Mode.eUpdate)
-        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eUpdate)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eNone)
+        Dim lzEntries As ListView = Part(Of ListView)(lzForm, "lvwAccessList")
+        lzEntries.Items(0).Selected = True
+        lzEntries.ContextMenuStrip.Items(AccessListContextMenu.MenuItemEntry.ITEM_UPDATE).PerformClick()
         Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
         Assert.Equal(RC_OK, gzSession.GetSecurityProfile(lzProfile.ObjectID, lzProfile, lzErr))
-        Assert.Equal(ge_AccessLevel.eUpdate, lzProfile.UACC)
+        Assert.Equal({ge_AccessLevel.eNone, ge_AccessLevel.eUpdate}, {lzProfile.UACC, Assert.Single(lzProfile.AccessList.Cast(Of ResourceACLEntry)).AccessLevel})
 
         Dim lzProfiles As Form_SecurityProfiles = Form_SecurityProfiles.Display()
         Dim lzList As ListView = Part(Of ListView)(lzProfiles, "lvwProfiles")

@@ -79,8 +79,9 @@ Public Class ResourceACLEntry
         End If
     End Sub
 
+    ''' <summary>The entry's key: who and what access, so that the profile screen's update of an entry's access alone is no duplicate.</summary>
     Public Overrides Function ToString() As String
-        Return mstrGroupObjectID & "|" & mstrUserObjectID
+        Return mstrGroupObjectID & "|" & mstrUserObjectID & "|" & CInt(meAccessLevel)
     End Function
 
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
