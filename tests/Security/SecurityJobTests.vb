@@ -126,9 +126,11 @@ Public Class SecurityJobTests
         Dim lzPrivileges As New MemberPrivileges
         lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
         Dim lzJane As User = NewUser("JANE", "pw1", lzPrivileges)
-        Dim lzUsing As MemberGroupPairCollection = Nothing
-        Assert.Equal(RC_OK, gzSession.GetMembersUsingARole("ROL:READER", lzUsing, lzErr))
-        Assert.Equal(lzJane.ObjectID, Assert.Single(lzUsing.Cast(Of MemberGroupPair)).MemberID)
+        ' Who uses the role: the Roles tab's summary of it.
+        Dim lzSummary As New UserControl_Admin_Role_Summary
+        Assert.Equal(0, lzSummary.Initialise("ROL:READER"))
+        Dim lzRow As ListViewItem = Assert.Single(Part(Of ListView)(lzSummary, "lvwMemberGroupPairs").Items.Cast(Of ListViewItem))
+        Assert.Equal({lzJane.CacheObjectName, "Reader", "Operations"}, lzRow.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))
     End Sub
 
 
@@ -323,6 +325,24 @@ Public Class SecurityJobTests
         Finally
             ZalvaRen.Cimera.Server.ServerServicesSettings.SMTPServer = ""
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub GroupAndMemberPickerListsTheWorkflowGroupsWithTheirMembers()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:READER", "Reader", "", 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", True, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:CLUB", "Club", "", False, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivileges As New MemberPrivileges
+        lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
+        lzPrivileges.GroupMemberships.Add("GRP:CLUB", "ROL:READER")
+        Dim lzJane As User = NewUser("JANE", "pw1", lzPrivileges)
+
+        Dim lzPicker As New UserControl_SelectGroupUser
+        lzPicker.InitialiseControl()
+        Dim lzList As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzPicker, "cboGroupUserList")
+        Assert.Equal({"GRP:OPS/", "GRP:OPS/" & lzJane.ObjectID}, lzList.Items.Cast(Of Infragistics.Win.ValueListItem).Select(Function(i) CStr(i.DataValue)))
     End Sub
 
 End Class
