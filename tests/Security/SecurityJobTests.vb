@@ -345,4 +345,27 @@ Public Class SecurityJobTests
         Assert.Equal({"GRP:OPS/", "GRP:OPS/" & lzJane.ObjectID}, lzList.Items.Cast(Of Infragistics.Win.ValueListItem).Select(Function(i) CStr(i.DataValue)))
     End Sub
 
+    <Fact>
+    Public Sub AdministratorSetsAUsersPasswordWhichTheUserMayNotDoForAnother()
+        OpenMain()
+        Dim lzJane As User = NewUser("JANE", "pw1")
+        WhenShown(Of Form_SetPassword)(
+            Sub(f)
+                Part(Of TextBox)(f, "txtNewPassword").Text = "pw2"
+                Part(Of TextBox)(f, "txtConfirmPassword").Text = "pw2"
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Assert.Equal(DialogResult.OK, Form_SetPassword.DisplayModal(lzJane.ObjectID))
+        Dim lzErr As New ErrorInfo
+        Dim lzSession As Session = Logon("JANE", "pw2", lzErr)
+        Try
+            Assert.Equal(RC_OK, lzErr.RC)
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzSession.SetPassword("USR:ADMIN", "", "x", lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzSession.Disconnect()
+        End Try
+    End Sub
+
 End Class
