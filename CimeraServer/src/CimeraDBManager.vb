@@ -129,7 +129,7 @@ Public Class CimeraDBManager
             Next
             Dim ldomObjects As New Xml.XmlDocument With {.XmlResolver = Nothing, .PreserveWhitespace = True}
             ldomObjects.Load(Path.Combine(CimeraServerSettings.ShippedDatabaseDir, "CimeraStarterObjects.xml"))
-            For Each lxelObject As Xml.XmlElement In ldomObjects.DocumentElement.SelectNodes("Object")
+            For Each lxelObject As Xml.XmlElement In ldomObjects.DocumentElement.SelectNodes("SO")
                 Try
                     Dim lzObject As CacheObject = CacheObject.GetCacheObject(New XMLSerializedObject(lxelObject))
                     If TypeOf lzObject Is User Then ServerStore.SaveUserSecurity(Me, CType(lzObject, User), Nothing)

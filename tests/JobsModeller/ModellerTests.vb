@@ -52,7 +52,7 @@ Public Class ModellerTests
         Assert.Contains("Name is already in use", String.Join("|", ErrorsShown))
     End Sub
 
-    <Fact(Skip:="Admin_MetadataExport looks for the node SO/Values/CacheUpdateLevel, which CimeraXMLSerializer does not write (CIM001)")>
+    <Fact>
     Public Sub MetadataExportWritesOneFilePerCacheObject()
         OpenMain()
         Dim lzType As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)

@@ -3,13 +3,16 @@ Imports System.Xml
 
 ''' <summary>
 ''' Writes a SerializedObject as XML, for export, import and settings; XMLSerializedObject reads
-''' it back. An object is an Object element with a Class attribute holding, in order, an
-''' optional Base element (the base class's Object) and one child per slot: Null, Value (text;
-''' Encoding="base64" when the text has line breaks or characters XML cannot hold) or Object.
+''' it back. An object is an SO element with a Class attribute and one Values element holding,
+''' in order, the base class's slots closed by a Base element naming the base class (so a cache
+''' object's own record, e.g. SO/Values/CacheUpdateLevel, stands directly under Values), then one
+''' child per slot: Null, SO, or a value element named as the slot (Value when unnamed; text,
+''' Encoding="base64" when the text has line breaks or characters XML cannot hold).
 ''' </summary>
 Public Class CimeraXMLSerializer
 
-    Friend Const cstrObject As String = "Object"
+    Friend Const cstrObject As String = "SO"
+    Friend Const cstrValues As String = "Values"
     Friend Const cstrClass As String = "Class"
     Friend Const cstrBase As String = "Base"
     Friend Const cstrNull As String = "Null"
@@ -22,17 +25,23 @@ Public Class CimeraXMLSerializer
     Public Function Serialize(ByVal rzSO As SerializedObject) As XmlElement
         Dim lzElement As XmlElement = mzDocument.CreateElement(cstrObject)
         lzElement.SetAttribute(cstrClass, rzSO.ClassName)
+        WriteValues(lzElement.AppendChild(mzDocument.CreateElement(cstrValues)), rzSO)
+        Return lzElement
+    End Function
+
+    Private Sub WriteValues(ByVal rzValues As XmlNode, ByVal rzSO As SerializedObject)
         If rzSO.SerializedBaseClass IsNot Nothing Then
-            lzElement.AppendChild(mzDocument.CreateElement(cstrBase)).AppendChild(Serialize(rzSO.SerializedBaseClass))
+            WriteValues(rzValues, rzSO.SerializedBaseClass)
+            CType(rzValues.AppendChild(mzDocument.CreateElement(cstrBase)), XmlElement).SetAttribute(cstrClass, rzSO.SerializedBaseClass.ClassName)
         End If
         For i As Integer = 0 To rzSO.Count - 1
             Dim lzSlot As Object = rzSO.GetSlot(i)
             If lzSlot Is Nothing Then
-                lzElement.AppendChild(mzDocument.CreateElement(cstrNull))
+                rzValues.AppendChild(mzDocument.CreateElement(cstrNull))
             ElseIf TypeOf lzSlot Is SerializedObject Then
-                lzElement.AppendChild(Serialize(CType(lzSlot, SerializedObject)))
+                rzValues.AppendChild(Serialize(CType(lzSlot, SerializedObject)))
             Else
-                Dim lzValue As XmlElement = mzDocument.CreateElement(cstrValue)
+                Dim lzValue As XmlElement = mzDocument.CreateElement(If(rzSO.GetSlotName(i), cstrValue))
                 Dim lstrText As String = CStr(lzSlot)
                 If NeedsEncoding(lstrText) Then
                     lzValue.SetAttribute(cstrEncoding, cstrBase64)
@@ -40,11 +49,10 @@ Public Class CimeraXMLSerializer
                 Else
                     lzValue.InnerText = lstrText
                 End If
-                lzElement.AppendChild(lzValue)
+                rzValues.AppendChild(lzValue)
             End If
         Next
-        Return lzElement
-    End Function
+    End Sub
 
     Private Shared Function NeedsEncoding(ByVal rstrText As String) As Boolean
         If rstrText.Trim <> rstrText Then Return True

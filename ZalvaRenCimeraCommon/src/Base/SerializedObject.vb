@@ -16,6 +16,7 @@ Public Class SerializedObject
     Private mstrClassName As String
     Private mzBase As SerializedObject
     Private mzSlots As New List(Of Object)
+    Private mzSlotNames As String()
     Private Const mcstrDateFormat As String = "yyyy-MM-ddTHH:mm:ss.fffffff"
 #End Region
 
@@ -49,6 +50,11 @@ Public Class SerializedObject
     Friend Function GetSlot(ByVal rintIndex As Integer) As Object
         Return mzSlots(rintIndex)
     End Function
+
+    Friend Function GetSlotName(ByVal rintIndex As Integer) As String
+        If mzSlotNames Is Nothing OrElse rintIndex >= mzSlotNames.Length Then Return Nothing
+        Return mzSlotNames(rintIndex)
+    End Function
 #End Region
 
 #Region " Accessors "
@@ -75,6 +81,15 @@ Public Class SerializedObject
 #End Region
 
 #Region " Writing "
+    ''' <summary>
+    ''' Names the slots in order for the XML form, where CimeraXMLSerializer writes each value as an
+    ''' element of its name; the text form and the reading code stay by position.
+    ''' </summary>
+    Public Function WithSlotNames(ByVal ParamArray rstrNames() As String) As SerializedObject
+        mzSlotNames = rstrNames
+        Return Me
+    End Function
+
     ''' <summary>
     ''' Appends one value as the next slot.
     ''' </summary>

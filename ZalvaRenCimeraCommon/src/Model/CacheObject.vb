@@ -205,7 +205,7 @@ Public MustInherit Class CacheObject
 
 #Region " ICimeraSerializable / ISerializable "
     Public Overridable Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Return New SerializedObject("CacheObject", Nothing, mstrObjectID, mstrName, mstrDescription, mintCacheUpdateLevel)
+        Return New SerializedObject("CacheObject", Nothing, mstrObjectID, mstrName, mstrDescription, mintCacheUpdateLevel).WithSlotNames("ObjectID", "Name", "Description", "CacheUpdateLevel")
     End Function
 
     Public Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
