@@ -720,7 +720,8 @@ Public Class Form_admin_ImportMetadata
 
             ' Removes unchanged rows and any row whose Status is set, i.e. already Added or
             ' Updated, or a security object that cannot be updated.
-            For Each lItem As CimeraListViewItem In lvwMTDObjects.Items
+            ' A copy is walked (as the framework's own enumerator does), so each removal skips no row.
+            For Each lItem As CimeraListViewItem In lvwMTDObjects.Items.Cast(Of CimeraListViewItem).ToList
                 Dim lzTagStructure As TagStructure = CType(lItem.Tag, TagStructure)
                 lvwMTDObjects.SuspendLayout()
                 If lzTagStructure.eCacheObjectCompare = CacheObjectCompare.NoChange Then lItem.Remove()

@@ -88,4 +88,79 @@ Public Class ModellerTests
         Assert.Empty(ErrorsShown)
     End Sub
 
+    <Fact>
+    Public Sub ToolbarButtonsShowAndValidateAllReportsNoErrors()
+        OpenMain()
+        Dim lzForm As Form_Admin_Main = Form_Admin_Main.Display(TabParameters.eTabKey.ItemTypes)
+        For Each lstrButton As String In {"cmdCheckForChanges", "cmdImportMetadata", "cmdValidateAll"}
+            Dim lzImage As Bitmap = CType(Part(Of ToolStripItem)(lzForm, lstrButton).Image, Bitmap)
+            Assert.True(Enumerable.Range(0, lzImage.Width * lzImage.Height).Any(Function(i) lzImage.GetPixel(i Mod lzImage.Width, i \ lzImage.Width).A > 0), lstrButton & " shows nothing")
+        Next
+        Dim lblnAnswered As Boolean
+        WhenShown(Of Form)(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
+                                                                              lblnAnswered = True
+                                                                              f.Close()
+                                                                          End Sub)
+        Part(Of ToolStripItem)(lzForm, "cmdValidateAll").PerformClick()
+        Assert.True(lblnAnswered)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateXmlChangesABucketAndCloneRefusesItsExistingId()
+        OpenMain()
+        Dim lzForm As Form_UpdateXML = Form_UpdateXML.Display("BKT:GENERAL", DisplayMode.Update)
+        Dim lzXML As Control = Part(Of Control)(lzForm, "txtXML")
+        lzXML.Text = lzXML.Text.Replace("<Description>The starter bucket<", "<Description>Edited<")
+        Part(Of Button)(lzForm, "cmdOK").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("Edited", gzSession.Cache.GetCachedObject("BKT:GENERAL").Description)
+        lzForm = Form_UpdateXML.Display("BKT:GENERAL", DisplayMode.Create)
+        lzXML = Part(Of Control)(lzForm, "txtXML")
+        lzXML.Text = lzXML.Text.Replace("<Name>General<", "<Name>Copy<")
+        Part(Of Button)(lzForm, "cmdOK").PerformClick()
+        Assert.Contains("BKT:GENERAL", String.Join("|", ErrorsShown))
+        Assert.Single(gzSession.Cache.Buckets.Cast(Of Bucket))
+    End Sub
+
+    <Fact>
+    Public Sub MetadataImportPutsBackAChangedObjectFromItsExport()
+        OpenMain()
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Export", "CIMERA")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        AnswerMessageBox("No")
+        Form_CacheAdministration.Admin_MetadataExport()
+        Dim lzBucket As CacheObject = gzSession.Cache.GetCachedObject("BKT:GENERAL").Clone
+        lzBucket.Description = "Changed"
+        Assert.Equal(RC_OK, gzSession.UpdateCacheObject(lzBucket, Nothing, New ErrorInfo))
+        Dim lzForm As Form_admin_ImportMetadata = Form_admin_ImportMetadata.Display()
+        GetType(Form_admin_ImportMetadata).GetField("mstrSelectFilesInitialDir", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzForm, Assert.Single(IO.Directory.GetDirectories(lstrDir)))
+        WhenShown(Of Form)(Function(f) f.GetType.Name = "DialogForm", Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
+        Part(Of Button)(lzForm, "cmdSelectDir").PerformClick()
+        Dim lzRows As List(Of ListViewItem) = Part(Of CimeraListView)(lzForm, "lvwMTDObjects").Items.Cast(Of ListViewItem).ToList
+        Dim lzRow As ListViewItem = lzRows.Single(Function(r) r.SubItems(3).Text = "BKT:GENERAL")
+        Assert.Equal("Updated", lzRow.SubItems(2).Text)
+        Assert.Equal("NoChange", lzRows.Single(Function(r) r.SubItems(3).Text = "STA:$EXISTS").SubItems(2).Text)
+        lzRow.Selected = True
+        lzForm.mnuAddOrUpdate(Nothing, EventArgs.Empty)
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("The starter bucket", gzSession.Cache.GetCachedObject("BKT:GENERAL").Description)
+    End Sub
+
+    <Fact>
+    Public Sub CacheAdministrationListsBucketsAndReusesItsWindow()
+        OpenMain()
+        Dim lzForm As Form_CacheAdministration = Form_CacheAdministration.Display(GetType(Bucket))
+        Assert.Equal("Administer Buckets", lzForm.Text)
+        Dim lzList As CacheObjectListView = Part(Of CacheObjectListView)(lzForm, "lvwCacheObjects")
+        Assert.Equal("BKT:GENERAL", Assert.Single(lzList.Items.Cast(Of ListViewItem)).SubItems(1).Text)
+        Assert.Same(lzForm, Form_CacheAdministration.Display(GetType(Bucket)))
+        lzList.Items(0).Selected = True
+        Dim lzMenu As CacheAdminContextMenu = Part(Of CacheAdminContextMenu)(lzForm, "CacheObjectContextMenu")
+        lzMenu.BuildMenu(lzList.SelectedItems)
+        lzMenu.Items(CacheAdminContextMenu.MenuItemEntry.ITEM_UPDATE).PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_Admin_Bucket))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
 End Class

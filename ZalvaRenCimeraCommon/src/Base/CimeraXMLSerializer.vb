@@ -46,7 +46,8 @@ Public Class CimeraXMLSerializer
                 If NeedsEncoding(lstrText) Then
                     lzValue.SetAttribute(cstrEncoding, cstrBase64)
                     lzValue.InnerText = Convert.ToBase64String(Encoding.UTF8.GetBytes(lstrText))
-                Else
+                ElseIf lstrText <> "" Then
+                    ' An empty value stays an empty element, which an indenting save leaves as it is.
                     lzValue.InnerText = lstrText
                 End If
                 rzValues.AppendChild(lzValue)
