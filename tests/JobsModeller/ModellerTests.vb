@@ -137,10 +137,11 @@ Public Class ModellerTests
         GetType(Form_admin_ImportMetadata).GetField("mstrSelectFilesInitialDir", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzForm, Assert.Single(IO.Directory.GetDirectories(lstrDir)))
         WhenShown(Of Form)(Function(f) f.GetType.Name = "DialogForm", Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
         Part(Of Button)(lzForm, "cmdSelectDir").PerformClick()
-        Dim lzRows As List(Of ListViewItem) = Part(Of CimeraListView)(lzForm, "lvwMTDObjects").Items.Cast(Of ListViewItem).ToList
-        Dim lzRow As ListViewItem = lzRows.Single(Function(r) r.SubItems(3).Text = "BKT:GENERAL")
-        Assert.Equal("Updated", lzRow.SubItems(2).Text)
-        Assert.Equal("NoChange", lzRows.Single(Function(r) r.SubItems(3).Text = "STA:$EXISTS").SubItems(2).Text)
+        Dim lzList As CimeraListView = Part(Of CimeraListView)(lzForm, "lvwMTDObjects")
+        Assert.Equal("NoChange", lzList.Items.Cast(Of ListViewItem).Single(Function(r) r.SubItems(3).Text = "STA:$EXISTS").SubItems(2).Text)
+        Part(Of Button)(lzForm, "cmdRemoveNoChanges").PerformClick()
+        Dim lzRow As ListViewItem = Assert.Single(lzList.Items.Cast(Of ListViewItem))
+        Assert.Equal({"BKT:GENERAL", "Updated"}, {lzRow.SubItems(3).Text, lzRow.SubItems(2).Text})
         lzRow.Selected = True
         lzForm.mnuAddOrUpdate(Nothing, EventArgs.Empty)
         Assert.Empty(ErrorsShown)
