@@ -103,6 +103,7 @@ Public Class ModellerTests
                                                                           End Sub)
         Part(Of ToolStripItem)(lzForm, "cmdValidateAll").PerformClick()
         Assert.True(lblnAnswered)
+        Part(Of ToolStripItem)(lzForm, "cmdCheckForChanges").PerformClick()
         Assert.Empty(ErrorsShown)
     End Sub
 
