@@ -31,7 +31,7 @@ Partial Class FieldControl_CustomAction
         Me.cmdCustomAction.Location = New System.Drawing.Point(3, 0)
         Me.cmdCustomAction.Name = "cmdCustomAction"
         Me.cmdCustomAction.ShowFocusRect = False
-        Me.cmdCustomAction.Size = New System.Drawing.Size(77, 21)
+        Me.cmdCustomAction.Size = New System.Drawing.Size(77, 23)
         Me.cmdCustomAction.TabIndex = 0
         Me.cmdCustomAction.Text = "Go"
         Me.cmdCustomAction.UseHotTracking = Infragistics.Win.DefaultableBoolean.[True]
@@ -42,7 +42,7 @@ Partial Class FieldControl_CustomAction
         Me.Controls.Add(Me.cmdCustomAction)
         Me.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Name = "FieldControl_CustomAction"
-        Me.Size = New System.Drawing.Size(80, 21)
+        Me.Size = New System.Drawing.Size(80, 23)
         Me.ResumeLayout(False)
 
     End Sub

@@ -80,6 +80,9 @@ Partial Public Class RequestProcessor
             If lzLink.SourceObjectID <> rzCI.ObjectID Then lzKey = lzKey.ToReverseKey
             If Not rzCI.LinkSets.Exists(lzKey) Then rzCI.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))
             rzCI.LinkSets(lzKey).CILinks.AddOriginal(lzLink)
+            ' The client's link fields show the far end from its cache, filled from the object bucket.
+            Dim lzFarEnd As CIObject = ServerStore.GetItem(mzManager, If(lzLink.SourceObjectID = rzCI.ObjectID, lzLink.TargetObjectID, lzLink.SourceObjectID))
+            If lzFarEnd IsNot Nothing AndAlso CanRead(lzFarEnd) Then mzObjectBucket.AddIfNotPresent(lzFarEnd.ToObjectSpec)
         Next
     End Sub
 

@@ -53,11 +53,11 @@ Public Class ServerTests
         Return mzServer.ProcessRequests(rzToken, "CIMERA", New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
     End Function
 
-    Private Function Query(ByVal rzToken As SecurityToken, ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Integer
-        Dim lzBucket As LiveObjects = Nothing, lzStatus As CimeraStatus = Nothing
+    Private Function Query(ByVal rzToken As SecurityToken, ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo, Optional ByRef rzBucket As LiveObjects = Nothing) As Integer
+        Dim lzStatus As CimeraStatus = Nothing
         Dim lzDbs As CimeraDbCollection = Nothing
         mzServer.GetDBList(lzDbs, "", rzErr)
-        Return New QueryServer().ProcessRequests(rzToken, lzDbs.Find("CIMERA"), New ServerRequests(rzRequest), Nothing, lzBucket, lzStatus, rzErr)
+        Return New QueryServer().ProcessRequests(rzToken, lzDbs.Find("CIMERA"), New ServerRequests(rzRequest), Nothing, rzBucket, lzStatus, rzErr)
     End Function
 
     ''' <summary>
@@ -195,9 +195,12 @@ Public Class ServerTests
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzHost), lzErr))
 
         Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full, True)
-        Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr))
+        Dim lzBucket As LiveObjects = Nothing
+        Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr, lzBucket))
         Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
         Assert.True(lzRead.LinkedItems.Exists(lzHost.ObjectID))
+        ' The far end goes back in the object bucket for the client's cache (its link fields read it there).
+        Assert.True(lzBucket.Exists(lzHost.ObjectID))
 
         Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_SECONDARYOBJID2, QueryCondition.QueryOperator.Equals, lzDisk.ObjectID)))
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
