@@ -75,6 +75,8 @@ Public Class PlugInTests
         Dim lzTray As ContextMenuStrip = Part(Of NotifyIcon)(lzMain, "StatusBarIcon").ContextMenuStrip
         lzTray.Items.OfType(Of ToolStripMenuItem).Single(Function(m) m.Text = "Samples").DropDownItems(0).PerformClick()
         Assert.Equal(2, Log.Where(Function(l) l = "Standard.Execute").Count)
+        ' The tray's fixed entries are its own alone (left in the hidden designer menu too, they showed blank).
+        Assert.Empty(Part(Of ToolStripMenuItem)(lzMain, "mnuStatusBar").DropDownItems)
         Application.DoEvents()
         Dim lzBar As Control = Part(Of Control)(lzMain, "ShortcutBar")
         AllControls(lzBar).OfType(Of Button).First(Function(b) b.Text = "Samples").PerformClick()
