@@ -129,8 +129,8 @@ Partial Public Class Form_Main
 
     Private Sub Menu_Help_UserGuide_Click(sender As Object, e As EventArgs) Handles mnuHelp_UserGuide.Click
         Try
-            ' Process.Start hands the address to the shell, which opens it in the default browser.
-            Process.Start("http://www.vendor.example/Manuals/Cimera/4.4/UserGuide")
+            ' The desktop opens the address in the default browser (xdg-open off Windows).
+            ZalvaRen.Utilities.FileOperations.OpenFile("http://www.vendor.example/Manuals/Cimera/4.4/UserGuide")
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
         End Try

@@ -124,4 +124,65 @@ Public Class MainWindowTests
         Assert.True(lzItems.Cast(Of PublishableItem).Any(Function(p) p.PublishingOptions.Name = "Servers"))
     End Sub
 
+    <Fact>
+    Public Sub OldPrivateQueriesBecomeUserQueriesAtStart()
+        gzSettings.SetString("CIMERA/QUERY_Q1", New NamedQuery("Q1", "Old servers", "find server").GetXMLFormattedString)
+        AnswerMessageBox("Yes")
+        AnswerMessageBox("OK")
+        OpenMain()
+        Dim lzSaved As PublishableItemCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetPublishableItemsByOwner(PublishableItemTypeFlags.Query, New KeyList(gzSession.User.ObjectID), lzSaved, New ErrorInfo))
+        Dim lzQuery As UserQuery = lzSaved.Cast(Of UserQuery).Single
+        Assert.Equal({"Old servers", "find server"}, {lzQuery.PublishingOptions.Name, lzQuery.QueryString})
+        Assert.Null(gzSettings.GetString("CIMERA/QUERY_Q1", Nothing))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub HomeGroupSelectorOffersMyWorkflowGroupsAndKeepsThePick()
+        LogOn()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:WORKER", "Worker", "", 0), Nothing, lzErr))
+        Dim lzPrivs As MemberPrivileges = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        For Each lstrGroup As String In {"OPS", "NET"}
+            Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:" & lstrGroup, lstrGroup, "", True, New KeyList, 0), New MemberPrivileges, Nothing, lzErr))
+            lzPrivs.GroupMemberships.Add("GRP:" & lstrGroup, "ROL:WORKER")
+        Next
+        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzSelector As ToolStripDropDownItem = Part(Of ToolStripDropDownItem)(lzMain, "HomeGroupSelector")
+        Assert.Equal({"NET", "OPS"}, lzSelector.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text).OrderBy(Function(t) t).ToArray)
+        Assert.Equal(gzSession.Cache.Groups.Item(HomeGroupId).Name, lzSelector.Text)
+        Dim lzOther As ToolStripItem = lzSelector.DropDownItems.Cast(Of ToolStripItem).First(Function(i) CStr(i.Tag) <> HomeGroupId)
+        lzOther.PerformClick()
+        Assert.Equal({CStr(lzOther.Tag), lzOther.Text}, {HomeGroupId, lzSelector.Text})
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub MessageArchiveAndOnlineGuideOpenThroughTheDesktop()
+        Dim lzMain As Form_Main = OpenMain()
+        ' A stand-in desktop opener that writes down what it is asked to open.
+        Dim lstrBin As String = IO.Path.Combine(mstrDir, "bin")
+        IO.Directory.CreateDirectory(lstrBin)
+        IO.File.WriteAllText(IO.Path.Combine(lstrBin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & IO.Path.Combine(mstrDir, "opened") & """" & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(lstrBin, "xdg-open")).WaitForExit()
+        Dim lstrPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", lstrBin & ":" & lstrPath)
+        Try
+            Click(lzMain, "mnuFile_OpenMessageArchive")
+            Click(lzMain, "mnuHelp_UserGuide")
+            Threading.Thread.Sleep(1000)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", lstrPath)
+        End Try
+        Dim lstrArchive As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Cimera Message Archive")
+        Assert.True(IO.Directory.Exists(lstrArchive))
+        Dim lzOpened As String() = IO.File.ReadAllLines(IO.Path.Combine(mstrDir, "opened"))
+        Assert.Equal(lstrArchive, lzOpened(0))
+        Assert.StartsWith("http", lzOpened(1))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
 End Class

@@ -113,4 +113,50 @@ Public Class StartTests
         Assert.Empty(ErrorsShown)
     End Sub
 
+    <Fact>
+    Public Sub WindowsLogonTakesTheAccountsUserAndRefusesAnAccountWithNone()
+        LogOn()
+        Dim lzErr As New ErrorInfo
+        gzSession.Logout()
+        WhenShown(Of Form_ErrorDisplay)(Sub(f)
+                                            ErrorsShown.Add(AllText(f))
+                                            f.Close()
+                                        End Sub)
+        Assert.Equal(DialogResult.Abort, Form_LogonDomain.DisplayModal(mzComm, New CommandLineParameters("")))
+        Assert.Contains("no databases accessible", Assert.Single(ErrorsShown))
+
+        LogOn()
+        Dim lzUser As New User("", Environment.UserName.ToUpper, "Win", "User", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
+        Assert.True(gzSession.CreateUser(lzUser, New MemberPrivileges, "", Nothing, lzErr) = RC_OK, lzErr.ToString)
+        gzSession.Logout()
+        gzSettings.SetString("DBID", "")
+        Assert.Equal(DialogResult.OK, Form_LogonDomain.DisplayModal(mzComm, New CommandLineParameters("")))
+        Assert.Equal(Environment.UserName.ToUpper, gzSession.User.Userid)
+        Assert.Equal("CIMERA", gzSettings.GetString("DBID", ""))
+
+        ' With several databases the user picks one; the last one used is offered first.
+        Dim lzDBs As New CimeraDbCollection
+        For Each lstrDB As String In {"ARCHIVE", "CIMERA"}
+            lzDBs.Add(New CimeraDb(lstrDB, "", Nothing, Nothing, False, True, False, "", "", "", Nothing))
+        Next
+        Dim lzPicked As CimeraDb = Nothing
+        WhenShown(Of Form_SelectDB)(Sub(f) Part(Of Infragistics.Win.Misc.UltraButton)(f, "cmdLogon").PerformClick())
+        Assert.Equal(DialogResult.OK, Form_SelectDB.DisplayModal(lzDBs, lzPicked))
+        Assert.Equal("CIMERA", lzPicked.DBID)
+    End Sub
+
+    <Fact>
+    Public Sub UnhandledErrorIsShownAsCIG014AndEndsTheProgram()
+        Dim lzShown As String = ""
+        WhenShown(Of Form_ErrorDisplay)(Sub(f)
+                                            lzShown = AllText(f)
+                                            f.Close()
+                                        End Sub)
+        Dim lzOpen As New Form
+        lzOpen.Show()
+        Reflection.Assembly.Load("CimeraGUI").GetType("Cimera_GUI.CimeraVanillaGUI").GetMethod("CimeraUnhandledException").Invoke(Nothing, {New InvalidOperationException("boom")})
+        Assert.Contains("A serious error has occurred", lzShown)
+        Assert.False(lzOpen.Visible)
+    End Sub
+
 End Class
