@@ -6,6 +6,9 @@ Partial Public Class Form_Main
         ' InitializeComponent must run before anything else in the constructor; until it does,
         ' every WithEvents field here is Nothing.
         Me.InitializeComponent()
+        ' Initialize sizes the window from the screen or the saved layout; scaling that again at
+        ' load for a font whose metrics differ from the designer's grew it at every start.
+        Me.AutoScale = False
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -97,6 +97,7 @@ Public Class StartTests
     Public Sub MainWindowOpensWithMenusStatusBarAndExplorerAndExitDisconnects()
         Dim lzMain As Form_Main = OpenMain()
         Assert.True(lzMain.Visible)
+        Assert.Equal(Screen.PrimaryScreen.WorkingArea.Width - 80, lzMain.Width)
         Assert.Equal("User: ADMIN (USR:ADMIN)", Part(Of ToolStripItem)(lzMain, "StatusUser").Text)
         Assert.Equal("Database: CIMERA", Part(Of ToolStripItem)(lzMain, "StatusDatabase").Text)
         Assert.True(Part(Of ToolStripItem)(lzMain, "mnuAdmin").Available)
