@@ -52,6 +52,9 @@ Public MustInherit Class CimeraMenuItem
                 Return DirectCast(MenuItem.Tag, CimeraContextMenu)
             ElseIf TypeOf (MenuItem.GetCurrentParent) Is CimeraContextMenu Then
                 Return MenuItem.GetCurrentParent
+            ElseIf MenuItem.GetCurrentParent Is Nothing AndAlso TypeOf (MenuItem.Owner) Is CimeraContextMenu Then
+                ' Under Mono an item of a menu not shown yet (a list's default action) has only its owner.
+                Return MenuItem.Owner
             Else
                 Return GetParent(MenuItem.GetCurrentParent)
             End If

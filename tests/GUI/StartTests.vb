@@ -31,6 +31,19 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ListDoubleClickOpensTheRowThroughItsMenusDefaultActionBeforeTheMenuWasShown()
+        LogOn()
+        Dim lzMenu As New CimeraContextMenu
+        lzMenu.Items.Add(New MenuItem_DisplayItem)
+        lzMenu.DefaultItem = 0
+        Dim lblnHandled As Boolean
+        lzMenu.DefaultAction(New ArrayList From {gzSession.User}, lblnHandled)
+        Assert.True(lblnHandled)
+        Assert.Single(Application.OpenForms.OfType(Of Form_Admin_User))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
     Public Sub SplashShowsThePictureUntilClosed()
         Dim lzSplash As New Form_SplashImage(New Bitmap(40, 20), "1.2.3")
         lzSplash.Splash()
