@@ -352,6 +352,8 @@ Public Class Form_DisplayItem
             Else
                 mzDisplayItemActionContextMenu.ReQueryToRefreshLiveObjectsBeforePrintOrReport = False
             End If
+            ' Built once now: Mono raises no DropDownOpening for a drop-down that has no items yet.
+            mnuActions_Click(mnuActions, EventArgs.Empty)
 
             'update the recent items list
             If meMode <> DisplayMode.Create Then

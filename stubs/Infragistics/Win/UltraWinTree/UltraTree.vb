@@ -147,23 +147,26 @@ Namespace Win.UltraWinTree
 
         Protected Overrides Sub OnDrawNode(ByVal e As DrawTreeNodeEventArgs)
             Dim lzNode As UltraTreeNode = TryCast(e.Node, UltraTreeNode)
-            If Not HasGlyph(lzNode) OrElse e.Bounds.IsEmpty Then
+            If lzNode Is Nothing OrElse e.Bounds.IsEmpty Then
                 e.DrawDefault = True
                 MyBase.OnDrawNode(e)
                 Return
             End If
+            ' The text is drawn here for every node: Mono's default drawing leaves a selected node's text blank.
+            Dim lintGlyph As Integer = If(HasGlyph(lzNode), GlyphWidth + 2, 0)
             Dim lzGlyph As New Point(e.Bounds.X + 1, e.Bounds.Y + (e.Bounds.Height - 13) \ 2)
-            If lzNode.NodeStyleResolved = NodeStyle.OptionButton Then
+            If lintGlyph = 0 Then
+            ElseIf lzNode.NodeStyleResolved = NodeStyle.OptionButton Then
                 RadioButtonRenderer.DrawRadioButton(e.Graphics, lzGlyph, If(lzNode.CheckedState = CheckState.Checked, RadioButtonState.CheckedNormal, RadioButtonState.UncheckedNormal))
             Else
                 CheckBoxRenderer.DrawCheckBox(e.Graphics, lzGlyph, If(lzNode.CheckedState = CheckState.Checked, CheckBoxState.CheckedNormal,
                     If(lzNode.CheckedState = CheckState.Indeterminate, CheckBoxState.MixedNormal, CheckBoxState.UncheckedNormal)))
             End If
             Dim lzFont As Font = If(lzNode.NodeFont, Font)
-            Dim lzText As New Rectangle(e.Bounds.X + GlyphWidth + 2, e.Bounds.Y, TextRenderer.MeasureText(lzNode.Text, lzFont).Width + 2, e.Bounds.Height)
+            Dim lzText As New Rectangle(e.Bounds.X + lintGlyph, e.Bounds.Y, TextRenderer.MeasureText(lzNode.Text, lzFont).Width + 2, e.Bounds.Height)
             Dim lblnSelected As Boolean = (e.State And TreeNodeStates.Selected) <> 0
             Dim lzFore As Color = If(lblnSelected AndAlso Focused, SystemColors.HighlightText, If(lzNode.ForeColor.IsEmpty, ForeColor, lzNode.ForeColor))
-            Using lzBack As New SolidBrush(If(lblnSelected AndAlso Focused, SystemColors.Highlight, If(lzNode.BackColor.IsEmpty, BackColor, lzNode.BackColor)))
+            Using lzBack As New SolidBrush(If(lblnSelected AndAlso Focused, SystemColors.Highlight, If(lblnSelected, SystemColors.Control, If(lzNode.BackColor.IsEmpty, BackColor, lzNode.BackColor))))
                 e.Graphics.FillRectangle(lzBack, lzText)
             End Using
             TextRenderer.DrawText(e.Graphics, lzNode.Text, lzFont, lzText, lzFore, TextFormatFlags.VerticalCenter Or TextFormatFlags.Left)
