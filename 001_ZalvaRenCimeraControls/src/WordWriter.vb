@@ -52,7 +52,7 @@ Public Class WordWriter
             Else
                 File.WriteAllText(lstrTarget, Fill(File.ReadAllText(lstrTarget), rhshData, False))
             End If
-            If reAction = Action.Display Then Process.Start(lstrTarget)
+            If reAction = Action.Display Then FileOperations.OpenFile(lstrTarget)
         Catch ex As Exception
             rzErr.AddError(CimeraGUIError.CIG101(ex))
         End Try

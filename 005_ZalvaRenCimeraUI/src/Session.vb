@@ -1783,11 +1783,11 @@ Public Class Session
 
             'Copy the link fields defs into the link...
             For Each oFieldDef As FieldDef In zLink.Fields
-                ' System fields are left out. The remaining link fields start empty and read-only
-                ' until the rules below run.
+                ' System fields are left out. The remaining link fields start empty and open to
+                ' the user making the link; the rules below grey out the read-only ones.
                 If Not FieldDef.IsSystemField(oFieldDef.ID) Then
                     ' The link will contain some fields - do not copy system fields.
-                    Dim oFieldData As New FieldData(oFieldDef.ID, "", ge_AccessLevel.eRead, Nothing)
+                    Dim oFieldData As New FieldData(oFieldDef.ID, "", ge_AccessLevel.eUpdate, Nothing)
                     rzNewCILink.Fields.Add(oFieldData)
                 End If
             Next

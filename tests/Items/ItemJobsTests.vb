@@ -384,6 +384,93 @@ Public Class ItemJobsTests
         Assert.Equal(lstrServer, lzLinks(1).CILink.TargetObjectID)
     End Sub
 
+    <Fact>
+    Public Sub AttachmentRenamedRemovedAndItsProperties()
+        Dim lzType As New ItemType("", "Document", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
+        lzType.CIFields.Add(New FieldDef("FLD:TFILES", FieldDef.FieldType.FileAttachments, "Files"))
+        lzType.CISections.Add(New FormSection("SEC:DOC", "Document"))
+        lzType.CIDisplayItems.Add(New FormDisplayItem("SEC:DOC", "FLD:TFILES", 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                      FormDisplayItem.InheritableHorizontalAlignment.Left, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lzCI As CIObject = Nothing, lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.GetNewCI(CreateObject(lzType), "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "doc2")
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzField As FieldControl_FileAttachments = AllControls(lzForm).OfType(Of FieldControl_FileAttachments).Single
+        Dim lzFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        For Each lstrName As String In {"a.txt", "b.txt"}
+            File.WriteAllText(Path.Combine(mstrDir, lstrName), lstrName)
+            lzField.GetType.GetMethod("AddFile", lzFlags, Nothing, {GetType(String)}, Nothing).Invoke(lzField, {Path.Combine(mstrDir, lstrName)})
+        Next
+        Dim lzList As ListView = AllControls(lzField).OfType(Of ListView).Single
+        ' Properties of the selected file (b.txt, the last added).
+        Click(lzField, "mnuProperties_Click")
+        Assert.Contains(Application.OpenForms.OfType(Of Form_AttachmentProperties), Function(f) f.Text.Contains("b.txt"))
+        ' Renamed as the list's label edit does (the extension is kept), then a.txt removed.
+        lzField.GetType.GetMethod("lvwAttachments_AfterLabelEdit", lzFlags).Invoke(lzField, {lzList, New LabelEditEventArgs(1, "report")})
+        lzList.SelectedItems.Clear()
+        lzList.Items(0).Selected = True
+        Click(lzField, "mnuRemove_Click")
+        Click(lzForm, "Save_Click")
+        Dim lzSaved As LiveObjects = Nothing
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Document WHERE name = 'doc2'", gzSession.Cache).Query, lzSaved, lzErr) <= RC_WARNING, String.Join(vbLf, mzSeen))
+        Dim lzEntry As FileAttachmentsEntry = New FileAttachmentCollection(New SerializedData(lzSaved.GetCIObject(1).Fields.GetValue("FLD:TFILES"))).Single
+        Assert.Equal("report.txt", lzEntry.Name)
+        Assert.StartsWith("FIL:", lzEntry.ItemLibraryID)
+    End Sub
+
+    <Fact>
+    Public Sub LinkWithAFieldPastedAndEdited()
+        ' Hosting links carry a Port field; the Server form shows its hosts as a link field.
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzLink As New Link("", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 0)
+        lzLink.Fields.Add(New FieldDef("FLD:PORT", FieldDef.FieldType.AlphaNumeric, "Port"))
+        lzLink.Sections.Add(New FormSection("SEC:HOST", "Hosting"))
+        lzLink.DisplayItems.Add(New FormDisplayItem("SEC:HOST", "FLD:PORT", 0, 0, "Port", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                    FormDisplayItem.InheritableHorizontalAlignment.Left, -2, -2, -2, 1, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lstrValidLink As String = CreateObject(New ValidLink("", "Server hosts server", "", CreateObject(lzLink), ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0))
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzServer.CIDisplayItems.Add(New FormDisplayItem("SEC:SERVER", lstrValidLink & ":F", 0, 0, "Hosts", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                        FormDisplayItem.InheritableHorizontalAlignment.Left, -2, -2, -2, 1, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lstrGuest As String = CreateServer("rho")
+        CimeraCommonFunctions.CopyItemsToCimeraClipboard(Find("rho"))
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(NewServer("tau"), Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzField As FieldControl_Links = AllControls(lzForm).OfType(Of FieldControl_Links).Single
+        ' Paste opens the new link's form (it has a field), Edit link opens it again: each types a port and saves.
+        Dim lstrPort As String = "8080"
+        mzDialog = Sub(f)
+                       If TypeOf f Is Form_DisplayItem Then
+                           Dim lzPort As FieldControl_AlphaNum = AllControls(f).OfType(Of FieldControl_AlphaNum).Single
+                           lzPort.TextBox.Text = lstrPort
+                           Click(lzPort, "AlphanumTextBox_Leave")
+                           Click(f, "Save_Click")
+                       End If
+                   End Sub
+        Click(lzField, "Paste_Click")
+        Dim lzLinkList As ListView = AllControls(lzField).OfType(Of ListView).Single
+        Assert.True(lzLinkList.Items.Count = 1, String.Join(vbLf, mzSeen))
+        lzLinkList.Items(0).Selected = True
+        lstrPort = "9090"
+        Click(lzField, "UpdateLink")
+        Click(lzForm, "Save_Click")
+        Dim lstrHost As String = Find("tau").GetLiveObject(1).ObjectID
+        Dim lzKey As New ValidLinkKey(lstrValidLink, ValidLink.Direction.Forward)
+        Dim lzLinks As CILinkDataCollection = Nothing
+        Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrHost, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(lstrGuest, lzLinks(1).CILink.TargetObjectID)
+        Assert.Equal("9090", lzLinks(1).CILink.Fields("FLD:PORT").Value)
+    End Sub
+
+    <Fact>
+    Public Sub PrintWritesTheItemsReport()
+        CreateServer("phi")
+        Form_DisplayItem.PrintItems(New KeyList(Find("phi").GetLiveObject(1).ObjectID))
+        Dim lstrReport As String = Path.Combine(CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir("Printing"), "Report_Print Item Template.htm")
+        Assert.Contains("phi", File.ReadAllText(lstrReport))
+    End Sub
+
     Public Class RecordingAction
         Inherits CimeraPlugInCustomAction
         Public Shared Called As CimeraObject
