@@ -114,6 +114,15 @@ Public Module CimeraCommonFunctions
     ''' it was attached with, and opens it. Returns the session's code; the error is shown here.
     ''' </summary>
     Public Function DisplayAttachment(ByVal rstrFileName As String, ByVal rstrItemLibraryID As String) As Integer
+        ' An entry not uploaded yet holds the local file's path as its ID (as SaveFiles copies it).
+        If Not rstrItemLibraryID.StartsWith("FIL:") Then
+            If File.Exists(rstrItemLibraryID) Then
+                CimeraOpenFile(rstrItemLibraryID)
+                Return RC_OK
+            End If
+            Form_ErrorDisplay.Display(CimeraGUIError.CIG024(rstrItemLibraryID, New FileNotFoundException(Nothing, rstrItemLibraryID).Message))
+            Return RC_ERROR
+        End If
         Dim lstrDir As String = CreateCimeraTempDirectoryAndSubDir(Path.Combine("Attachments", rstrItemLibraryID.Replace(":"c, "_"c)))
         Dim lstrLocalPath As String = Path.Combine(lstrDir, Path.GetFileName(rstrFileName))
         Dim lintRC As Integer = RC_OK

@@ -469,13 +469,15 @@ Partial Public Class RequestProcessor
     End Sub
 
     ''' <summary>
-    ''' The valid link keys of the links an item has.
+    ''' The valid link keys of the links an item has, as seen from the item.
     ''' </summary>
     Private Sub GetCILinkValidLinkKeys(ByVal rzRequest As ServerRequest_GetCILinkValidLinkKeys, ByVal rzErr As ErrorInfo)
         If ReadableItem(rzRequest.CIObjID, rzErr) Is Nothing Then Return
         Dim lzKeys As New KeyList
         For Each lzLink As CILink In ServerStore.GetLinks(mzManager, rzRequest.CIObjID)
-            lzKeys.AddIfNotPresent(lzLink.ValidLinkKey)
+            Dim lzKey As New ValidLinkKey(lzLink.ValidLinkKey)
+            If lzLink.SourceObjectID <> rzRequest.CIObjID Then lzKey = lzKey.ToReverseKey
+            lzKeys.AddIfNotPresent(lzKey.ToString)
         Next
         rzRequest.ValidLinkKeys = lzKeys
     End Sub

@@ -287,6 +287,10 @@ Public Class ItemJobsTests
         Dim lzLinks As CILinkDataCollection = Nothing, lzErr As New ErrorInfo
         Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrGuest, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
         Assert.Equal(lstrHost, lzLinks(1).CILink.TargetObjectID)
+        ' From the host's end the link is of the reverse key (the explorer's branch there).
+        Dim lzTypes As Strings = Nothing
+        Assert.True(gzSession.GetCILinkTypes(lstrHost, lzTypes, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(lzKey.ToReverseKey.ToString, lzTypes.Cast(Of String).Single)
         ' The same link again is not added twice.
         Dim lblnContains As Boolean
         Assert.True(CimeraCommonFunctions.CreateLink(lstrGuest, lstrHost, lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
@@ -331,6 +335,11 @@ Public Class ItemJobsTests
         ' Opening it brings it down from the item library under its own name.
         CimeraCommonFunctions.DisplayAttachment(lzEntry.Name, lzEntry.ItemLibraryID)
         Assert.Equal("hello", File.ReadAllText(Path.Combine(CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir(Path.Combine("Attachments", lzEntry.ItemLibraryID.Replace(":"c, "_"c))), "note.txt")))
+        ' A file gone from the item library, or a not yet uploaded one gone from disk: each its own message.
+        mzSeen.Clear()
+        Assert.True(CimeraCommonFunctions.DisplayAttachment("gone.txt", "FIL:gone.txt") > RC_WARNING)
+        Assert.True(CimeraCommonFunctions.DisplayAttachment("gone.txt", Path.Combine(mstrDir, "gone.txt")) > RC_WARNING)
+        Assert.True(mzSeen.Count = 2 AndAlso mzSeen(0).Contains("CIU320") AndAlso mzSeen(1).Contains("CIG024"), String.Join(vbLf, mzSeen))
     End Sub
 
     <Fact>
@@ -461,6 +470,17 @@ Public Class ItemJobsTests
         Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrHost, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
         Assert.Equal(lstrGuest, lzLinks(1).CILink.TargetObjectID)
         Assert.Equal("9090", lzLinks(1).CILink.Fields("FLD:PORT").Value)
+        ' The link deleted in the host's form is gone once it is saved.
+        CimeraCommonFunctions.UpdateCI(lstrHost, Nothing)
+        lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        lzField = AllControls(lzForm).OfType(Of FieldControl_Links).Single
+        ' Selecting in code raises no SelectedIndexChanged here, which enables the Delete button on a click.
+        AllControls(lzField).OfType(Of ListView).Single.Items(0).Selected = True
+        Click(lzField, "lvwLinks_SelectedIndexChanged")
+        Click(lzField, "DeleteLink_Click")
+        Click(lzForm, "Save_Click")
+        Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrHost, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(lzLinks.Count = 0, String.Join(vbLf, mzSeen))
     End Sub
 
     <Fact>
