@@ -287,10 +287,13 @@ Public Class ItemJobsTests
         Dim lzLinks As CILinkDataCollection = Nothing, lzErr As New ErrorInfo
         Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrGuest, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
         Assert.Equal(lstrHost, lzLinks(1).CILink.TargetObjectID)
-        ' From the host's end the link is of the reverse key (the explorer's branch there).
+        ' From the host's end the link is of the reverse key and leads to the guest (the explorer's branch there).
         Dim lzTypes As Strings = Nothing
         Assert.True(gzSession.GetCILinkTypes(lstrHost, lzTypes, lzErr) <= RC_WARNING, lzErr.ToString)
         Assert.Equal(lzKey.ToReverseKey.ToString, lzTypes.Cast(Of String).Single)
+        Dim lzBack As CILinkDataCollection = Nothing
+        Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrHost, lzKey.ToReverseKey, True, lzBack, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(lstrGuest, lzBack(1).CILink.TargetObjectID)
         ' The same link again is not added twice.
         Dim lblnContains As Boolean
         Assert.True(CimeraCommonFunctions.CreateLink(lstrGuest, lstrHost, lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
