@@ -197,7 +197,8 @@ Public Class ServerTests
         Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full, True)
         Dim lzBucket As LiveObjects = Nothing
         Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr, lzBucket))
-        Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
+        ' The disk's link set holds the link as seen from the disk: the host is its far end.
+        Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.TargetObjectID)
         Assert.True(lzRead.LinkedItems.Exists(lzHost.ObjectID))
         ' The far end goes back in the object bucket for the client's cache (its link fields read it there).
         Assert.True(lzBucket.Exists(lzHost.ObjectID))
