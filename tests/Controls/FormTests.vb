@@ -1,0 +1,83 @@
+Imports System.Reflection
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports ZalvaRen.Cimera.UI
+Imports Infragistics.Win.Misc
+
+''' <summary>
+''' The modeller's editor forms opened from their callers (menu items, lists, other forms) and doing their job
+''' against the starter database.
+''' </summary>
+Public Class FormTests
+    Inherits GuiTest
+
+    Private Shared Function Opened(Of T As Form)() As T
+        Application.DoEvents()
+        Return Application.OpenForms.OfType(Of T).Single
+    End Function
+
+    Private Shared Sub Invoke(rzOwner As Object, rstrMethod As String, ParamArray rzArgs() As Object)
+        rzOwner.GetType.GetMethod(rstrMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(rzOwner, rzArgs)
+    End Sub
+
+    Private Sub Status(rstrID As String, rstrName As String)
+        Dim lzErr As New ErrorInfo, lzStatus As CacheObject = New Status(rstrID, rstrName, "", False, False, False, False, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzStatus, Nothing, lzErr))
+    End Sub
+
+    <Fact>
+    Public Sub StatusEditorCreatesAStatusFromItsMenuItemAndUpdatesIt()
+        OpenMain()
+        Call New MenuItem_CreateStatus().PerformClick()
+        Dim lzForm As Form_StatusEditor = Opened(Of Form_StatusEditor)()
+        Part(Of Control)(lzForm, "txtId").Text = "draft"
+        Part(Of Control)(lzForm, "txtName").Text = "Draft"
+        Part(Of CheckBox)(lzForm, "chkWorkflow").Checked = True
+        Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.True(gzSession.Cache.Statuses("STA:DRAFT").IsWorkFlow)
+
+        lzForm = Form_StatusEditor.Display("STA:DRAFT", DisplayMode.Update)
+        Part(Of Control)(lzForm, "txtName").Text = "Live"
+        Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("Live", gzSession.Cache.Statuses("STA:DRAFT").Name)
+    End Sub
+
+    <Fact>
+    Public Sub LifecycleEditorDrawsChosenStatusesAndSavesATransitionAddedOnItsGraph()
+        OpenMain()
+        Status("STA:DRAFT", "Draft")
+        Status("STA:LIVE", "Live")
+        Call New MenuItem_CreateLifeCycle().PerformClick()
+        Dim lzForm As Form_LifecycleEditor = Opened(Of Form_LifecycleEditor)()
+        WhenShown(Of Form_Admin_SelectSTA)(
+            Sub(f)
+                Dim lzList As ListView = Part(Of ListView)(f, "mlvwStatuses")
+                For Each lzItem As ListViewItem In lzList.Items
+                    lzItem.Selected = lzItem.Text.StartsWith("Draft") OrElse lzItem.Text.StartsWith("Live")
+                Next
+                GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Part(Of ToolStripMenuItem)(lzForm, "mnuAddStatus").PerformClick()
+        Dim lzGraph As ZalvaRen.NetworkDiagram.NetworkGraph = Part(Of ZalvaRen.NetworkDiagram.NetworkGraph)(lzForm, "NetworkDiagram")
+        Assert.Equal(2, lzGraph.Nodes.Count)
+
+        ' A click on the Draft node, then its menu's "Add transition to status" > Live.
+        Invoke(lzGraph, "SelectItem", lzGraph.Nodes("STA:DRAFT"))
+        Dim lzMenu As LifecycleEditor_ContextMenu = CType(lzGraph.DrawingContextMenu, LifecycleEditor_ContextMenu)
+        lzMenu.Show(lzGraph, 10, 10)
+        Dim lzAdd As ToolStripMenuItem = CType(lzMenu.Items(LifecycleEditor_ContextMenu.MenuItemEntry.ITEM_ADD_STATUS_SUBMENU), ToolStripMenuItem)
+        lzAdd.ShowDropDown()
+        lzAdd.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text.StartsWith("Live")).PerformClick()
+        Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+
+        Dim lzLifecycle As LifeCycle = gzSession.Cache.LifeCycles.Cast(Of LifeCycle).Single(Function(l) l.Name = "New Lifecycle")
+        Assert.Equal("STA:DRAFT", lzLifecycle.InitialStatusObjectID)
+        Dim lzTransition As LifeCycleTransition = Assert.Single(lzLifecycle.TransitionSets.GetTransitionsAll.Cast(Of LifeCycleTransition))
+        Assert.Equal("STA:DRAFT>STA:LIVE", lzTransition.FromStatusObjectID & ">" & lzTransition.ToStatusObjectID)
+    End Sub
+
+End Class
