@@ -80,4 +80,39 @@ Public Class FormTests
         Assert.Equal("STA:DRAFT>STA:LIVE", lzTransition.FromStatusObjectID & ">" & lzTransition.ToStatusObjectID)
     End Sub
 
+    <Fact>
+    Public Sub ItemTypeGetsASectionAndAFieldRuleThroughTheirForms()
+        OpenMain()
+        Form_Admin_ItemType.Display("TYP:SERVER", Form_Admin_ItemType.Mode.eUpdate)
+        Dim lzForm As Form_Admin_ItemType = Opened(Of Form_Admin_ItemType)()
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzForm, "UltraTabControl1")
+        lzTabs.SelectedTab = lzTabs.Tabs("ITEM")
+        Dim lzSet As Object = Part(Of Object)(lzForm, "mUC_CIFieldSectionSet")
+        WhenShown(Of Form_Admin_FormSection)(
+            Sub(f)
+                Part(Of Control)(f, "cboID").Text = "NOTES"
+                Part(Of Control)(f, "txtName").Text = "Notes"
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        ' "Create a new Form Section" on the create button's menu.
+        Part(Of UltraButton)(Part(Of Object)(lzSet, "mUC_FormSections_Local"), "cmdCreateFormSection").ContextMenu.MenuItems(0).PerformClick()
+        WhenShown(Of Form_Admin_FieldRule)(
+            Sub(f)
+                Dim lzField As ComboBox = Part(Of ComboBox)(f, "cboField")
+                lzField.SelectedItem = lzField.Items.Cast(Of Object).First(Function(i) i.ToString.Contains("FLD:O$CIOWNER"))
+                Part(Of Control)(f, "txtDefaultValue").Text = "ADMIN"
+                Part(Of Control)(f, "txtMandatory").Text = "1 = 1"
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Part(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)(lzSet, "UltraExplorerBar1").Groups("FIELDRULESLOCAL").Expanded = True
+        Part(Of UltraButton)(Part(Of Object)(lzSet, "mUC_FieldRules_Local"), "cmdCreateFieldRule").PerformClick()
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Application.DoEvents()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+
+        Dim lzType As ItemType = gzSession.Cache.CITypes("TYP:SERVER")
+        Assert.Equal("Notes", lzType.CISections("NOTES").Name)
+        Assert.Equal("ADMIN", lzType.CIFieldRules("FLD:O$CIOWNER").DefaultValue)
+    End Sub
+
 End Class
