@@ -115,4 +115,58 @@ Public Class FormTests
         Assert.Equal("ADMIN", lzType.CIFieldRules("FLD:O$CIOWNER").DefaultValue)
     End Sub
 
+    ''' <summary>Adds a criteria for servers to a valid link part through Form_Admin_ValidTypeCriteria.</summary>
+    Private Sub AddServerCriteria(rzPart As Object)
+        WhenShown(Of Form_Admin_ValidTypeCriteria)(
+            Sub(f)
+                Dim lzType As ComboBox = Part(Of ComboBox)(f, "cboItemType")
+                lzType.SelectedItem = lzType.Items.Cast(Of Object).Single(Function(i) i.ToString = "Server")
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Part(Of UltraButton)(rzPart, "cmdAddValidTypeCriteria").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ValidLinkIsCreatedWithTypeCriteriaAndIsPickedForADisplayItem()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzLink As CacheObject = New Link("LNK:HOSTS", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Call New MenuItem_CreateValidLink().PerformClick()
+        Dim lzForm As Form_Admin_ValidLink = Opened(Of Form_Admin_ValidLink)()
+        Part(Of Control)(lzForm, "txtObjID").Text = "hosting"
+        Part(Of Control)(lzForm, "txtName").Text = "Server hosts server"
+        Dim lzLinks As ComboBox = Part(Of ComboBox)(lzForm, "cboLink")
+        lzLinks.SelectedItem = lzLinks.Items.Cast(Of Object).First(Function(i) i.ToString.StartsWith("Hosting"))
+        AddServerCriteria(Part(Of Object)(lzForm, "ucPart1"))
+        AddServerCriteria(Part(Of Object)(lzForm, "ucPart2"))
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Dim lzValidLink As ValidLink = gzSession.Cache.ValidLinks("VLK:HOSTING")
+        Assert.Equal("TYP:SERVER>TYP:SERVER", lzValidLink.Part1.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID & ">" & lzValidLink.Part2.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
+
+        ' The item type's layout offers it, by direction, for a new display item.
+        Form_Admin_ItemType.Display("TYP:SERVER", Form_Admin_ItemType.Mode.eUpdate)
+        Dim lzType As Form_Admin_ItemType = Opened(Of Form_Admin_ItemType)()
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzType, "UltraTabControl1")
+        lzTabs.SelectedTab = lzTabs.Tabs("ITEM")
+        Dim lstrPicked As String = Nothing
+        WhenShown(Of Form_Admin_FormDisplayItem)(
+            Sub(f)
+                WhenShown(Of Form_Admin_SelectVLKKey)(
+                    Sub(k)
+                        Part(Of ListView)(k, "lvwKeys").Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "VLK:HOSTING:F").Selected = True
+                        Part(Of UltraButton)(k, "cmdOK").PerformClick()
+                    End Sub)
+                WhenShown(Of Form_Admin_FormDisplayItem)(
+                    Sub(f2)
+                        lstrPicked = Part(Of usercontrol_admin_attributeMaintain)(f2, "uc_Att_FieldName").TextBox_Value
+                        Part(Of UltraButton)(f2, "cmdCancel").PerformClick()
+                    End Sub)
+                Part(Of UltraButton)(f, "cmdValidLinkSelect").PerformClick()
+            End Sub)
+        Dim lzMenu As ContextMenu = Part(Of UltraButton)(Part(Of Object)(Part(Of Object)(lzType, "mUC_CIFieldSectionSet"), "mUC_FormDisplayItems_Local"), "cmdCreateFormDisplayItem").ContextMenu
+        lzMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text.Contains("Valid Link")).PerformClick()
+        Assert.Contains("Server hosts server", lstrPicked)
+    End Sub
+
 End Class
