@@ -169,4 +169,32 @@ Public Class FormTests
         Assert.Contains("Server hosts server", lstrPicked)
     End Sub
 
+    <Fact>
+    Public Sub QuerySymbolicIsAddedThroughNewSymbolic()
+        LogOn()
+        WhenShown(Of Form_QuerySymbolics)(
+            Sub(f)
+                WhenShown(Of Form_QuerySymbolicEditor)(
+                    Sub(e)
+                        Part(Of Control)(e, "txtName").Text = "Host"
+                        Part(Of Control)(e, "txtPrompt").Text = "Which server?"
+                        Part(Of ComboBox)(e, "cboType").SelectedItem = QuerySymbolic.SymbolicType.Item
+                        Dim lzType As ComboBox = Part(Of ComboBox)(e, "cboItemType")
+                        lzType.SelectedItem = lzType.Items.Cast(Of Object).Single(Function(i) i.ToString = "Server")
+                        Part(Of Control)(e, "txtWhere").Text = "CINAME LIKE 'web%'"
+                        Part(Of UltraButton)(e, "cmdOK").PerformClick()
+                    End Sub)
+                Dim lzList As Control = Part(Of Control)(f, "lvwSymbolics")
+                lzList.ContextMenuStrip.Show(lzList, 5, 5)
+                lzList.ContextMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = "New Symbolic").PerformClick()
+                ' Mono raises the closing events as the button sets the dialog result, before its click sets the
+                ' close flag, so the form asks whether to keep the changes.
+                AnswerMessageBox("Yes")
+                Part(Of UltraButton)(f, "cmdApply").PerformClick()
+            End Sub)
+        Dim lzSymbolics As New QuerySymbolicCollection
+        Assert.Equal(DialogResult.OK, Form_QuerySymbolics.DisplayModal(lzSymbolics))
+        Assert.Equal("TYP:SERVER WHERE CINAME LIKE 'web%'", lzSymbolics("Host").WhereCondition)
+    End Sub
+
 End Class
