@@ -51,4 +51,76 @@ Public Class ControlTests
         Assert.Equal("2 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
     End Sub
 
+    Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
+        Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>Runs an event handler of a control (or of its base classes) as its event would.</summary>
+    Private Shared Sub Raise(rzOwner As Object, rstrHandler As String)
+        Dim lzType As Type = rzOwner.GetType
+        While lzType.GetMethod(rstrHandler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly) Is Nothing
+            lzType = lzType.BaseType
+        End While
+        lzType.GetMethod(rstrHandler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly).Invoke(rzOwner, {rzOwner, EventArgs.Empty})
+    End Sub
+
+    Private Function CreateObject(rzObject As CacheObject) As String
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.CreateCacheObject(rzObject, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Return rzObject.ObjectID
+    End Function
+
+    Private Shared Function Item(rstrSection As String, rstrID As String, rstrFormat As String) As FormDisplayItem
+        Return New FormDisplayItem(rstrSection, rstrID, 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                   FormDisplayItem.InheritableHorizontalAlignment.Left, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, rstrFormat, "")
+    End Function
+
+    <Fact>
+    Public Sub NumericSelectionListAndLinkedItemsFieldsTakeAndShowTheirValues()
+        OpenMainWithServers()
+        ' A rack type: units (numeric), door (selection list) and the servers it holds, listed as linked items.
+        Dim lstrType As String = CreateObject(New ItemType("", "Rack", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0))
+        Dim lzRack As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False), lzServer As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzRack.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, lstrType, Nothing))
+        lzServer.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lstrLink As String = CreateObject(New Link("", "Holding", "", "holds", "held in", Link.LinkType.PeerPeer, 0))
+        Dim lstrValidLink As String = CreateObject(New ValidLink("", "Rack holds server", "", lstrLink, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzRack, lzServer, 0))
+        Dim lzType As ItemType = DirectCast(gzSession.Cache.CITypes.RawItemTypes(lstrType), ItemType)
+        lzType.CIFields.Add(New FieldDef("FLD:FUNITS", "Units", "", FieldDef.FieldType.Numeric, 0, "", "", False, False, False, False, ""))
+        lzType.CIFields.Add(New FieldDef("FLD:LDOOR", "Door", "", FieldDef.FieldType.StandardSelectionList, 0, "open,closed", "", False, False, False, False, ""))
+        lzType.CISections.Add(New FormSection("SEC:RACK", "Rack"))
+        lzType.CIDisplayItems.Add(Item("SEC:RACK", "FLD:FUNITS", ""))
+        lzType.CIDisplayItems.Add(Item("SEC:RACK", "FLD:LDOOR", ""))
+        lzType.CIDisplayItems.Add(Item("SEC:RACK", lstrValidLink & ":F", "LinksCIObjectID"))
+        Dim lzErr As New ErrorInfo, lzServers As LiveObjects = Nothing
+        Assert.True(gzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Server WHERE name = 'web01'", gzSession.Cache).Query, lzServers, lzErr) <= RC_WARNING, lzErr.ToString)
+        CimeraCommonFunctions.CopyItemsToCimeraClipboard(lzServers)
+
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI(lstrType, "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "rack1")
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzUnits As FieldControl_Numeric = AllControls(lzForm).OfType(Of FieldControl_Numeric).Single
+        Part(Of Control)(lzUnits, "NumericEditor").Text = "42"
+        Raise(lzUnits, "NumericEditor_Leave")
+        Dim lzDoor As FieldControl_SelectionList = AllControls(lzForm).OfType(Of FieldControl_SelectionList).Single
+        Dim lzList As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzDoor, "cboList")
+        Assert.Equal(", open, closed", String.Join(", ", lzList.Items.Cast(Of Infragistics.Win.ValueListItem).Select(Function(i) i.DisplayText)))
+        lzList.SelectedIndex = 2
+        Raise(lzDoor, "Combo_SelectionChangeCommitted")
+        Raise(AllControls(lzForm).OfType(Of FieldControl_LinkedItems).Single, "Paste_Click")
+        Raise(lzForm, "Save_Click")
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+
+        Dim lzRacks As LiveObjects = Nothing
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Rack WHERE name = 'rack1'", gzSession.Cache).Query, lzRacks, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzSaved As CIObject = lzRacks.GetCIObject(1)
+        Assert.Equal("42|closed", lzSaved.Fields.GetValue("FLD:FUNITS") & "|" & lzSaved.Fields.GetValue("FLD:LDOOR"))
+        CimeraCommonFunctions.DisplayCimeraObject(lzSaved.ObjectID, Nothing)
+        lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed AndAlso f.Visible)
+        Dim lzItems As ListView = Part(Of ListView)(AllControls(lzForm).OfType(Of FieldControl_LinkedItems).Single, "lvwItems")
+        Assert.Equal("web01", Assert.Single(lzItems.Items.Cast(Of ListViewItem)).Text)
+    End Sub
+
 End Class
