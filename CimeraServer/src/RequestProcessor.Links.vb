@@ -77,7 +77,12 @@ Partial Public Class RequestProcessor
         rzCI.LinkSets = New LinkSetCollection
         For Each lzLink As CILink In ServerStore.GetLinks(mzManager, rzCI.ObjectID)
             Dim lzKey As New ValidLinkKey(lzLink.ValidLinkKey)
-            If lzLink.SourceObjectID <> rzCI.ObjectID Then lzKey = lzKey.ToReverseKey
+            If lzLink.SourceObjectID <> rzCI.ObjectID Then
+                ' Seen from this item, as the link fields list them: the item is the source, the far end the target.
+                lzKey = lzKey.ToReverseKey
+                lzLink = New CILink(lzLink) With {.TargetObjectID = lzLink.SourceObjectID, .SourceObjectID = rzCI.ObjectID, .ValidLinkKey = lzKey.ToString}
+                lzLink.Fields.AcceptChanges()
+            End If
             If Not rzCI.LinkSets.Exists(lzKey) Then rzCI.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))
             rzCI.LinkSets(lzKey).CILinks.AddOriginal(lzLink)
         Next

@@ -94,6 +94,10 @@ Public Class ControlTests
         lzType.CIDisplayItems.Add(Item("SEC:RACK", lstrValidLink & ":F", "LinksCIObjectID"))
         Dim lzErr As New ErrorInfo, lzServers As LiveObjects = Nothing
         Assert.True(gzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        ' Servers show the racks holding them as links.
+        lzType = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzType.CIDisplayItems.Add(Item("SEC:SERVER", lstrValidLink & ":B", ""))
+        Assert.True(gzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
         Assert.True(gzSession.Query(CQLParser.Parse("FIND Server WHERE name = 'web01'", gzSession.Cache).Query, lzServers, lzErr) <= RC_WARNING, lzErr.ToString)
         CimeraCommonFunctions.CopyItemsToCimeraClipboard(lzServers)
 
@@ -121,6 +125,10 @@ Public Class ControlTests
         lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed AndAlso f.Visible)
         Dim lzItems As ListView = Part(Of ListView)(AllControls(lzForm).OfType(Of FieldControl_LinkedItems).Single, "lvwItems")
         Assert.Equal("web01", Assert.Single(lzItems.Items.Cast(Of ListViewItem)).Text)
+        CimeraCommonFunctions.DisplayCimeraObject(lzServers.GetLiveObject(1).ObjectID, Nothing)
+        lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Last(Function(f) Not f.IsDisposed AndAlso f.Visible)
+        Dim lzLinks As CILinkListView = Part(Of CILinkListView)(AllControls(lzForm).OfType(Of FieldControl_Links).Single, "lvwLinks")
+        Assert.Equal("[Rack] rack1 (Exists)", Assert.Single(lzLinks.Items.Cast(Of ListViewItem)).Text)
     End Sub
 
 End Class
