@@ -131,4 +131,29 @@ Public Class ControlTests
         Assert.Equal("[Rack] rack1 (Exists)", Assert.Single(lzLinks.Items.Cast(Of ListViewItem)).Text)
     End Sub
 
+    <Fact>
+    Public Sub FormLayoutMovesADisplayItemDraggedOntoAnotherSectionsSeparator()
+        OpenMain()
+        Dim lzType As ItemType = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType), lzErr As New ErrorInfo
+        lzType.CISections.Add(New FormSection("SEC:NOTES", "Notes"))
+        Assert.True(gzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Application.DoEvents()
+        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")
+        Dim lzName As uc_FDI = AllControls(lzLayout).OfType(Of uc_FDI).Single(Function(f) f.Fdi.ObjectID = "FLD:A$CINAME")
+        Dim lzNotes As uc_Section = AllControls(lzLayout).OfType(Of uc_Section).Single(Function(s) s.Section.ID = "SEC:NOTES")
+        Dim lzSeparator As uc_SeparatorFDI = AllControls(lzNotes).OfType(Of uc_SeparatorFDI).First
+        ' Pressed on the name's tile, moved onto the separator in Notes, released.
+        Dim lzOver As Point = lzName.PointToClient(lzSeparator.PointToScreen(New Point(lzSeparator.Width \ 2, lzSeparator.Height \ 2)))
+        lzLayout.Control_MouseDown(lzName, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        lzLayout.Control_MouseMove(lzName, New MouseEventArgs(MouseButtons.Left, 0, lzOver.X, lzOver.Y, 0))
+        lzLayout.Control_MouseUp(lzName, New MouseEventArgs(MouseButtons.Left, 1, lzOver.X, lzOver.Y, 0))
+        Assert.Contains(lzName, AllControls(lzNotes))
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.Equal("SEC:NOTES", gzSession.Cache.CITypes("TYP:SERVER").CIDisplayItems("FLD:A$CINAME").SectionID)
+    End Sub
+
 End Class
