@@ -132,7 +132,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub FormLayoutMovesADisplayItemDraggedOntoAnotherSectionsSeparator()
+    Public Sub FormLayoutMovesADisplayItemAndASectionDraggedOntoSeparators()
         OpenMain()
         Dim lzType As ItemType = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType), lzErr As New ErrorInfo
         lzType.CISections.Add(New FormSection("SEC:NOTES", "Notes"))
@@ -151,9 +151,18 @@ Public Class ControlTests
         lzLayout.Control_MouseMove(lzName, New MouseEventArgs(MouseButtons.Left, 0, lzOver.X, lzOver.Y, 0))
         lzLayout.Control_MouseUp(lzName, New MouseEventArgs(MouseButtons.Left, 1, lzOver.X, lzOver.Y, 0))
         Assert.Contains(lzName, AllControls(lzNotes))
+        ' The Notes section, dragged by its header (it shrinks to it once the drag starts) onto the separator above Server.
+        Dim lzTop As uc_SeparatorSection = AllControls(lzLayout).OfType(Of uc_SeparatorSection).Where(Function(c) c.Visible).OrderBy(Function(c) c.PointToScreen(Point.Empty).Y).First
+        lzLayout.Control_MouseDown(lzNotes, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        lzLayout.Control_MouseMove(lzNotes, New MouseEventArgs(MouseButtons.Left, 0, 30, 30, 0))
+        Application.DoEvents()
+        lzOver = lzTop.PointToScreen(New Point(lzTop.Width \ 2, lzTop.Height \ 2)) - New Size(lzNotes.PointToScreen(Point.Empty))
+        lzLayout.Control_MouseMove(lzNotes, New MouseEventArgs(MouseButtons.Left, 0, lzOver.X, lzOver.Y, 0))
+        lzLayout.Control_MouseUp(lzNotes, New MouseEventArgs(MouseButtons.Left, 1, lzOver.X, lzOver.Y, 0))
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
         Assert.Equal("SEC:NOTES", gzSession.Cache.CITypes("TYP:SERVER").CIDisplayItems("FLD:A$CINAME").SectionID)
+        Assert.Equal("SEC:NOTES", gzSession.Cache.CITypes("TYP:SERVER").CISections.Cast(Of FormSection).First.ID)
     End Sub
 
 End Class
