@@ -165,4 +165,28 @@ Public Class ControlTests
         Assert.Equal("SEC:NOTES", gzSession.Cache.CITypes("TYP:SERVER").CISections.Cast(Of FormSection).First.ID)
     End Sub
 
+    <Fact>
+    Public Sub ValidLinkEditorShowsItsPartsAndRenamesItThroughItsPropertyManager()
+        OpenMain()
+        Dim lzPart1 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False), lzPart2 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart1.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        lzPart2.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lstrLink As String = CreateObject(New Link("", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 0))
+        CreateObject(New ValidLink("", "Server feeds server", "", lstrLink, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart1, lzPart2, 0))
+        Dim lstrID As String = CreateObject(New ValidLink("", "Server hosts server", "", lstrLink, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart1, lzPart2, 0))
+        Dim lzEditor As Form_ValidLinkEditor = Form_ValidLinkEditor.Display(lstrID, DisplayMode.Update)
+        Dim lzValues As List(Of uc_PropValue) = AllControls(Part(Of Control)(lzEditor, "ValidLinkProperties")).OfType(Of uc_PropValue).ToList
+        Assert.Equal("Server", Part(Of TextBox)(lzValues.Single(Function(v) v.Prop.Title = "Parent Item Types"), "txtValue").Text)
+        Dim lzName As uc_PropValue = lzValues.Single(Function(v) v.Prop.Title = "Name")
+        ' A name another valid link has is refused; a new one is taken.
+        Part(Of TextBox)(lzName, "txtValue").Text = "Server feeds server"
+        lzName.CheckValid()
+        Assert.False(lzName.IsValid)
+        Part(Of TextBox)(lzName, "txtValue").Text = "Server runs server"
+        lzName.CheckValid()
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.Equal("Server runs server", gzSession.Cache.ValidLinks(lstrID).Name)
+    End Sub
+
 End Class
