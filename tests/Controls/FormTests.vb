@@ -197,4 +197,33 @@ Public Class FormTests
         Assert.Equal("TYP:SERVER WHERE CINAME LIKE 'web%'", lzSymbolics("Host").WhereCondition)
     End Sub
 
+    <Fact>
+    Public Sub FieldIsPickedFromTheFieldDefinitionsListForANewDisplayItem()
+        OpenMain()
+        Form_Admin_ItemType.Display("TYP:SERVER", Form_Admin_ItemType.Mode.eUpdate)
+        Dim lzType As Form_Admin_ItemType = Opened(Of Form_Admin_ItemType)()
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzType, "UltraTabControl1")
+        lzTabs.SelectedTab = lzTabs.Tabs("ITEM")
+        Dim lstrPicked As String = Nothing
+        WhenShown(Of Form_Admin_FormDisplayItem)(
+            Sub(f)
+                WhenShown(Of Form_Admin_SelectFieldDef)(
+                    Sub(s)
+                        Dim lzList As ListView = Part(Of ListView)(Part(Of Object)(s, "uc_FieldDefs"), "lvwList")
+                        lzList.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Owner").Selected = True
+                        GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                        Part(Of UltraButton)(s, "cmdOK").PerformClick()
+                    End Sub)
+                WhenShown(Of Form_Admin_FormDisplayItem)(
+                    Sub(f2)
+                        lstrPicked = Part(Of usercontrol_admin_attributeMaintain)(f2, "uc_Att_FieldName").TextBox_Value
+                        Part(Of UltraButton)(f2, "cmdCancel").PerformClick()
+                    End Sub)
+                Part(Of UltraButton)(f, "cmdSelectFieldInherited").PerformClick()
+            End Sub)
+        Dim lzMenu As ContextMenu = Part(Of UltraButton)(Part(Of Object)(Part(Of Object)(lzType, "mUC_CIFieldSectionSet"), "mUC_FormDisplayItems_Local"), "cmdCreateFormDisplayItem").ContextMenu
+        lzMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text.Contains("for a Field")).PerformClick()
+        Assert.Equal("Owner", lstrPicked)
+    End Sub
+
 End Class
