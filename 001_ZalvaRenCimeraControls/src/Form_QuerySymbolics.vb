@@ -89,9 +89,9 @@ Public Class Form_QuerySymbolics
 
         Try
 
-            DialogResult = Windows.Forms.DialogResult.Cancel
             ' Escape also comes here through CancelButton, so it discards edits without a prompt.
             mblnOkToClose = True
+            DialogResult = Windows.Forms.DialogResult.Cancel
 
         Catch Ex As Exception
 
@@ -106,10 +106,10 @@ Public Class Form_QuerySymbolics
 
         Try
 
-            DialogResult = Windows.Forms.DialogResult.OK
             ' The flag lets FormClosing pass without asking, since Apply already keeps the
-            ' changes.
+            ' changes. It is set first: Mono raises the closing events as the result is set.
             mblnOkToClose = True
+            DialogResult = Windows.Forms.DialogResult.OK
 
         Catch Ex As Exception
 

@@ -187,9 +187,6 @@ Public Class FormTests
                 Dim lzList As Control = Part(Of Control)(f, "lvwSymbolics")
                 lzList.ContextMenuStrip.Show(lzList, 5, 5)
                 lzList.ContextMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = "New Symbolic").PerformClick()
-                ' Mono raises the closing events as the button sets the dialog result, before its click sets the
-                ' close flag, so the form asks whether to keep the changes.
-                AnswerMessageBox("Yes")
                 Part(Of UltraButton)(f, "cmdApply").PerformClick()
             End Sub)
         Dim lzSymbolics As New QuerySymbolicCollection
