@@ -160,7 +160,8 @@ Public Class FormTests
                 WhenShown(Of Form_Admin_FormDisplayItem)(
                     Sub(f2)
                         lstrPicked = Part(Of usercontrol_admin_attributeMaintain)(f2, "uc_Att_FieldName").TextBox_Value
-                        Part(Of UltraButton)(f2, "cmdCancel").PerformClick()
+                        Part(Of usercontrol_admin_attributeMaintain)(f2, "muc_Att_Section_Local").Combo_Sections = "SEC:SERVER"
+                        Part(Of UltraButton)(f2, "cmdOK").PerformClick()
                     End Sub)
                 Part(Of UltraButton)(f, "cmdValidLinkSelect").PerformClick()
             End Sub)
@@ -195,7 +196,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub FieldIsPickedFromTheFieldDefinitionsListForANewDisplayItem()
+    Public Sub FieldPickedFromTheFieldDefinitionsListBecomesADisplayItemOfTheType()
         OpenMain()
         Form_Admin_ItemType.Display("TYP:SERVER", Form_Admin_ItemType.Mode.eUpdate)
         Dim lzType As Form_Admin_ItemType = Opened(Of Form_Admin_ItemType)()
@@ -214,13 +215,18 @@ Public Class FormTests
                 WhenShown(Of Form_Admin_FormDisplayItem)(
                     Sub(f2)
                         lstrPicked = Part(Of usercontrol_admin_attributeMaintain)(f2, "uc_Att_FieldName").TextBox_Value
-                        Part(Of UltraButton)(f2, "cmdCancel").PerformClick()
+                        Part(Of usercontrol_admin_attributeMaintain)(f2, "muc_Att_Section_Local").Combo_Sections = "SEC:SERVER"
+                        Part(Of UltraButton)(f2, "cmdOK").PerformClick()
                     End Sub)
                 Part(Of UltraButton)(f, "cmdSelectFieldInherited").PerformClick()
             End Sub)
         Dim lzMenu As ContextMenu = Part(Of UltraButton)(Part(Of Object)(Part(Of Object)(lzType, "mUC_CIFieldSectionSet"), "mUC_FormDisplayItems_Local"), "cmdCreateFormDisplayItem").ContextMenu
         lzMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text.Contains("for a Field")).PerformClick()
         Assert.Equal("Owner", lstrPicked)
+        Part(Of UltraButton)(lzType, "cmdOK").PerformClick()
+        Application.DoEvents()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.Equal("SEC:SERVER", gzSession.Cache.CITypes("TYP:SERVER").CIDisplayItems("FLD:O$CIOWNER").SectionID)
     End Sub
 
 End Class
