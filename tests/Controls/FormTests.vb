@@ -127,7 +127,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub ValidLinkIsCreatedWithTypeCriteriaAndIsPickedForADisplayItem()
+    Public Sub ValidLinkIsCreatedWithTypeCriteriaAndPickedForADisplayItemOfTheType()
         OpenMain()
         Dim lzErr As New ErrorInfo, lzLink As CacheObject = New Link("LNK:HOSTS", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 0)
         Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
@@ -168,6 +168,10 @@ Public Class FormTests
         Dim lzMenu As ContextMenu = Part(Of UltraButton)(Part(Of Object)(Part(Of Object)(lzType, "mUC_CIFieldSectionSet"), "mUC_FormDisplayItems_Local"), "cmdCreateFormDisplayItem").ContextMenu
         lzMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text.Contains("Valid Link")).PerformClick()
         Assert.Contains("Server hosts server", lstrPicked)
+        Part(Of UltraButton)(lzType, "cmdOK").PerformClick()
+        Application.DoEvents()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.True(gzSession.Cache.CITypes("TYP:SERVER").CIDisplayItems.Exists("VLK:HOSTING:F"))
     End Sub
 
     <Fact>
