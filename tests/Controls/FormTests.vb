@@ -26,7 +26,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub StatusEditorCreatesAStatusFromItsMenuItemAndUpdatesIt()
+    Public Sub StatusEditorCreatesAStatusFromItsMenuItemUpdatesItAndRefusesADuplicateName()
         OpenMain()
         Call New MenuItem_CreateStatus().PerformClick()
         Dim lzForm As Form_StatusEditor = Opened(Of Form_StatusEditor)()
@@ -42,6 +42,14 @@ Public Class FormTests
         Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
         Assert.Empty(ErrorsShown)
         Assert.Equal("Live", gzSession.Cache.Statuses("STA:DRAFT").Name)
+
+        ' A second status of that name is refused on the form and not sent.
+        Call New MenuItem_CreateStatus().PerformClick()
+        lzForm = Application.OpenForms.OfType(Of Form_StatusEditor).Single(Function(f) Not f.IsDisposed)
+        Part(Of Control)(lzForm, "txtName").Text = "live"
+        Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
+        Assert.Equal("Name is already in use", Part(Of ErrorProvider)(lzForm, "ErrorProvider1").GetError(Part(Of Control)(lzForm, "txtName")))
+        Assert.Equal(1, gzSession.Cache.Statuses.Cast(Of Status).Count(Function(st) st.Name.ToUpper = "LIVE"))
     End Sub
 
     <Fact>
