@@ -197,7 +197,7 @@ Public Class ServerTests
         Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full, True)
         Dim lzBucket As LiveObjects = Nothing
         Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr, lzBucket))
-        Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.SourceObjectID)
+        Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.TargetObjectID)
         Assert.True(lzRead.LinkedItems.Exists(lzHost.ObjectID))
         ' The far end goes back in the object bucket for the client's cache (its link fields read it there).
         Assert.True(lzBucket.Exists(lzHost.ObjectID))
