@@ -13,7 +13,7 @@ Public Class uc_FDI_Field
         ' This call is required by the designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
-        IconBox.Load(String.Format("{0}\resources\Attribute.png", System.Environment.CurrentDirectory))
+        IconBox.Load(IO.Path.Combine(System.Environment.CurrentDirectory, "resources", "Attribute.png"))
     End Sub
 
     Public Overrides Sub SetTitle()

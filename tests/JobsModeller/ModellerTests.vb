@@ -32,6 +32,43 @@ Public Class ModellerTests
         Return gzSession.Cache.CITypes.BuiltItemTypes.ToList.FirstOrDefault(Function(t) t.Name = rstrName)
     End Function
 
+    ''' <summary>Adds a section and a field to the Item Fields layout of an open editor, as its context menu does.</summary>
+    Private Sub AddSectionAndField(rzEditor As Form_ItemTypeEditor, rstrSection As String, rstrField As String)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(rzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Dim lzArea As uc_FormArea = Part(Of uc_FormArea)(Part(Of uc_FormLayout)(rzEditor, "ItemFieldsLayout"), "MiddleArea")
+        WhenShown(Of Form_NewSection)(Sub(f)
+                                          Part(Of Control)(f, "txtSectionName").Text = rstrSection
+                                          Part(Of Button)(f, "cmdCreate").PerformClick()
+                                      End Sub)
+        lzArea.AddNewSection()
+        Dim lzSection As uc_Section = Part(Of Control)(lzArea, "Sections").Controls.OfType(Of uc_Section).Last
+        WhenShown(Of Form_NewField)(Sub(f)
+                                        Part(Of Control)(f, "txtFieldName").Text = rstrField
+                                        Part(Of Button)(f, "cmdCreate").PerformClick()
+                                    End Sub)
+        Part(Of uc_SectionArea)(lzSection, "SectionMiddle").AddNewField()
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeEditorAddsAFieldInANewSectionAndClonesTheType()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(lzType.ObjectID, DisplayMode.Update)
+        AddSectionAndField(lzEditor, "Hardware details", "Serial number")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzRaw As ItemType = gzSession.Cache.CITypes.RawItemTypes(lzType.ObjectID)
+        Dim lzField As FieldDef = lzRaw.CIFields.FindByName("Serial number")
+        Assert.NotNull(lzField)
+        Assert.Equal(lzRaw.CISections.FindByName("Hardware details").ID, lzRaw.CIDisplayItems(lzField.ID).SectionID)
+        AnswerMessageBox("No")
+        Part(Of ToolStripMenuItem)(Form_ItemTypeEditor.Display(CType(lzRaw.CreateClone, ItemType), DisplayMode.Create), "mnuSave").PerformClick()
+        Dim lzClone As ItemType = gzSession.Cache.CITypes.BuiltItemTypes.ToList.Single(Function(t) t.Name = "Copy of Rack")
+        Assert.NotNull(lzClone.CIFields.FindByName("Serial number"))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
