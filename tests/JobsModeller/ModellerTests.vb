@@ -69,6 +69,41 @@ Public Class ModellerTests
         Assert.Empty(ErrorsShown)
     End Sub
 
+    ''' <summary>Clicks an entry of a list's context menu with these objects selected (the entry finds its menu by its Tag, since the menu is not shown).</summary>
+    Private Shared Sub ClickMenu(rzMenu As CimeraContextMenu, rintEntry As Integer, ParamArray rzSelected As Object())
+        rzMenu.SelectedItems = New ArrayList(rzSelected)
+        rzMenu.Items(rintEntry).Tag = rzMenu
+        rzMenu.Items(rintEntry).PerformClick()
+    End Sub
+
+    ''' <summary>Keeps the text of the next message box (Mono's message box draws it, from a field) and presses its first button.</summary>
+    Private Sub KeepMessageBox(rzTexts As List(Of String))
+        WhenShown(Of Form)(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
+                                                                               rzTexts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
+                                                                               f.Controls.OfType(Of Button).First.PerformClick()
+                                                                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeToolsValidateWriteTheBuiltTypeAndRefreshSpecs()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Dim lzMenu As New ContextMenu_Listview_ItemTypes
+        Dim lzTexts As New List(Of String)
+        KeepMessageBox(lzTexts)
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_VALIDATEItemType, lzType)
+        Assert.Contains("successfully completed with zero errors", String.Join("|", lzTexts))
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "BuiltTypes")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_DISPLAY_BuiltItemType, lzType)
+        Assert.Contains(lzType.ObjectID, IO.File.ReadAllText(Assert.Single(IO.Directory.GetFiles(lstrDir, "Rack_*"))))
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_REFRESH_OBJECT_SPEC_AllItems, lzType)
+        KeepMessageBox(lzTexts)
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_CHECKINTEGRITY, lzType)
+        Assert.Contains("No link min/max violations found", String.Join("|", lzTexts))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
