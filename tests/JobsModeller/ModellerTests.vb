@@ -104,6 +104,50 @@ Public Class ModellerTests
         Assert.Empty(ErrorsShown)
     End Sub
 
+    ''' <summary>Creates a status through its editor; the name error the editor shows, if any.</summary>
+    Private Function CreateStatus(rstrName As String) As String
+        Dim lzEditor As Form_StatusEditor = Form_StatusEditor.Display(CType(Nothing, Status), DisplayMode.Create)
+        Part(Of TextBox)(lzEditor, "txtName").Text = rstrName
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Return Part(Of ErrorProvider)(lzEditor, "ErrorProvider1").GetError(Part(Of TextBox)(lzEditor, "txtName"))
+    End Function
+
+    <Fact>
+    Public Sub LifecycleEditorJoinsTwoNewStatusesByATransition()
+        OpenMain()
+        Assert.Equal("", CreateStatus("Ordered"))
+        Assert.Equal("", CreateStatus("Installed"))
+        Assert.Equal("Name is already in use", CreateStatus("ordered"))
+        Dim lzEditor As Form_LifecycleEditor = Form_LifecycleEditor.Display(CType(Nothing, LifeCycle), DisplayMode.Create)
+        Dim lzName As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzEditor, "LifecycleProperties")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Name")
+        Part(Of TextBox)(lzName, "txtValue").Text = "Server purchase"
+        lzName.CheckValid()
+        WhenShown(Of Form_Admin_SelectSTA)(Sub(f)
+                                               For Each lzItem As ListViewItem In Part(Of ListView)(f, "mlvwStatuses").Items
+                                                   lzItem.Selected = lzItem.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(c) c.Text = "Ordered" OrElse c.Text = "Installed")
+                                               Next
+                                               ' The list passes a selection on at the mouse-up of the click.
+                                               GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Part(Of ListView)(f, "mlvwStatuses"), {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                                               Part(Of Button)(f, "cmdOK").PerformClick()
+                                           End Sub)
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuAddStatus").PerformClick()
+        Dim lzGraph As ZalvaRen.NetworkDiagram.NetworkGraph = Part(Of ZalvaRen.NetworkDiagram.NetworkGraph)(lzEditor, "NetworkDiagram")
+        Dim lzOrdered As ZalvaRen.NetworkDiagram.Node = lzGraph.Nodes.Values.Single(Function(n) n.Text.StartsWith("Ordered"))
+        GetType(ZalvaRen.NetworkDiagram.NetworkGraph).GetMethod("SelectItem", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzGraph, {lzOrdered})
+        Dim lzMenu As ContextMenuStrip = lzGraph.DrawingContextMenu
+        lzMenu.Show(lzGraph, New Drawing.Point(5, 5))
+        lzMenu.Items(LifecycleEditor_ContextMenu.MenuItemEntry.ITEM_SET_AS_INITIAL_STATE).PerformClick()
+        lzMenu.Show(lzGraph, New Drawing.Point(5, 5))
+        Dim lzAdd As ToolStripMenuItem = CType(lzMenu.Items(LifecycleEditor_ContextMenu.MenuItemEntry.ITEM_ADD_STATUS_SUBMENU), ToolStripMenuItem)
+        lzAdd.ShowDropDown()
+        lzAdd.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text.StartsWith("Installed")).PerformClick()
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzLifecycle As LifeCycle = gzSession.Cache.LifeCycles.Cast(Of LifeCycle).Single(Function(l) l.Name = "Server purchase")
+        Assert.Equal(lzOrdered.Name, lzLifecycle.InitialStatusObjectId)
+        Assert.Equal(1, lzLifecycle.TransitionSets.Count)
+    End Sub
+
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
