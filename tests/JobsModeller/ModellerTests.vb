@@ -122,14 +122,7 @@ Public Class ModellerTests
         Dim lzName As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzEditor, "LifecycleProperties")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Name")
         Part(Of TextBox)(lzName, "txtValue").Text = "Server purchase"
         lzName.CheckValid()
-        WhenShown(Of Form_Admin_SelectSTA)(Sub(f)
-                                               For Each lzItem As ListViewItem In Part(Of ListView)(f, "mlvwStatuses").Items
-                                                   lzItem.Selected = lzItem.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(c) c.Text = "Ordered" OrElse c.Text = "Installed")
-                                               Next
-                                               ' The list passes a selection on at the mouse-up of the click.
-                                               GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Part(Of ListView)(f, "mlvwStatuses"), {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-                                               Part(Of Button)(f, "cmdOK").PerformClick()
-                                           End Sub)
+        WhenShown(Of Form_Admin_SelectSTA)(Sub(f) PickInList(f, "mlvwStatuses", "Ordered", "Installed"))
         Part(Of ToolStripMenuItem)(lzEditor, "mnuAddStatus").PerformClick()
         Dim lzGraph As ZalvaRen.NetworkDiagram.NetworkGraph = Part(Of ZalvaRen.NetworkDiagram.NetworkGraph)(lzEditor, "NetworkDiagram")
         Dim lzOrdered As ZalvaRen.NetworkDiagram.Node = lzGraph.Nodes.Values.Single(Function(n) n.Text.StartsWith("Ordered"))
@@ -146,6 +139,55 @@ Public Class ModellerTests
         Dim lzLifecycle As LifeCycle = gzSession.Cache.LifeCycles.Cast(Of LifeCycle).Single(Function(l) l.Name = "Server purchase")
         Assert.Equal(lzOrdered.Name, lzLifecycle.InitialStatusObjectId)
         Assert.Equal(1, lzLifecycle.TransitionSets.Count)
+    End Sub
+
+    ''' <summary>Selects the rows showing these texts in a select dialog's list, as clicks do, and presses OK.</summary>
+    Private Shared Sub PickInList(rzForm As Form, rstrList As String, ParamArray rstrTexts As String())
+        Dim lzList As ListView = Part(Of ListView)(rzForm, rstrList)
+        For Each lzItem As ListViewItem In lzList.Items
+            lzItem.Selected = lzItem.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(c) rstrTexts.Contains(c.Text))
+        Next
+        ' The list passes a selection on at the mouse-up of the click.
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Part(Of Button)(rzForm, "cmdOK").PerformClick()
+    End Sub
+
+    ''' <summary>Creates a link through its editor as Create Parent-Child Link opens it; the name error the grid shows, if any.</summary>
+    Private Function CreateLink(rstrName As String) As String
+        Dim lzEditor As Form_LinkEditor = Form_LinkEditor.Display(New Link("", "New Link", "", "", "", Link.LinkType.ParentChild, 0), DisplayMode.Create)
+        Dim lzValues As uc_PropValue() = AllControls(Part(Of uc_PropertyGrid)(lzEditor, "LinkProperties")).OfType(Of uc_PropValue).ToArray
+        For Each lzEntry In {({"Name", rstrName}), ({"Forward Text", "contains"}), ({"Backward Text", "is in"})}
+            Dim lzValue As uc_PropValue = lzValues.First(Function(v) v.Prop.Title = lzEntry(0))
+            Part(Of TextBox)(lzValue, "txtValue").Text = lzEntry(1)
+            lzValue.CheckValid()
+        Next
+        Dim lzName As uc_PropValue = lzValues.First(Function(v) v.Prop.Title = "Name")
+        Dim lstrError As String = Part(Of ErrorProvider)(lzName, "mErrorControl").GetError(Part(Of Control)(lzName, "txtValue"))
+        If lstrError <> "" Then AnswerMessageBox("OK")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Return lstrError
+    End Function
+
+    <Fact>
+    Public Sub ValidLinkExplorerMenuMakesAValidLinkBetweenTwoTypes()
+        OpenMain()
+        Dim lzRack As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Dim lzDisk As ItemType = CreateItemType("Disk", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Assert.Equal("", CreateLink("Holds"))
+        Assert.Equal("Name is already in use", CreateLink("holds"))
+        Dim lzMenu As New ContextMenu_ValidLinkExplorer_ItemType
+        CType(lzMenu.Items(ContextMenu_ValidLinkExplorer_ItemType.MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK), MenuItem_CreateValidLinkBase).SourceItemTypeKey = New ItemTypeKey(lzRack.ObjectID, False)
+        WhenShown(Of Form_Admin_SelectLNK)(Sub(f) PickInList(f, "mlvwLinks", "Holds"))
+        WhenShown(Of Form_ValidLinkTypesSelector)(Sub(f)
+                                                      Part(Of Infragistics.Win.UltraWinTree.UltraTree)(f, "TypeAndStatusTree").Nodes(New ItemTypeKey(lzDisk.ObjectID, False).ToString).CheckedState = CheckState.Checked
+                                                      Part(Of Button)(f, "cmdOk").PerformClick()
+                                                  End Sub)
+        ClickMenu(lzMenu, ContextMenu_ValidLinkExplorer_ItemType.MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK)
+        Part(Of ToolStripMenuItem)(Application.OpenForms.OfType(Of Form_ValidLinkEditor).Single, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzValidLink As ValidLink = gzSession.Cache.ValidLinks.Cast(Of ValidLink).Single(Function(v) v.Name = "New Valid Link")
+        Assert.Equal(lzRack.ObjectID, lzValidLink.Part1.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
+        Assert.Equal(lzDisk.ObjectID, lzValidLink.Part2.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
     End Sub
 
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)

@@ -564,10 +564,13 @@ Public Class ValidLinkPart
         End Get
     End Property
 
-    Public ReadOnly Property ValidLinkTypes() As ValidLinkTypes
+    Public Property ValidLinkTypes() As ValidLinkTypes
         Get
             Return mzValidLinkTypes
         End Get
+        Set(ByVal value As ValidLinkTypes)
+            mzValidLinkTypes = value
+        End Set
     End Property
 
     ''' <summary>True when an item of this type, kind and status may stand at this end.</summary>
