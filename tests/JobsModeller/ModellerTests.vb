@@ -20,14 +20,15 @@ Public Class ModellerTests
     End Sub
 
     ''' <summary>Creates a type through the editor's property grid and Save, as the Create menus do.</summary>
-    Private Function CreateItemType(rstrName As String, rstrParent As String, reCategory As ItemType.CategoryType, rblnVersionable As Boolean) As ItemType
+    Private Function CreateItemType(rstrName As String, rstrParent As String, reCategory As ItemType.CategoryType, rblnVersionable As Boolean, Optional rstrBucket As String = Nothing) As ItemType
         Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(New ItemType(rblnVersionable, reCategory, rstrParent), DisplayMode.Create)
         Dim lzGrid As uc_PropertyGrid = Part(Of uc_PropertyGrid)(lzEditor, "ItemTypeProperties")
         Dim lzName As uc_PropValue = AllControls(lzGrid).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Name")
         Part(Of TextBox)(lzName, "txtValue").Text = rstrName
         lzName.CheckValid()
         ErrorsShown.AddRange(AllControls(lzGrid).OfType(Of uc_PropValue).Where(Function(v) Not v.IsValid).Select(Function(v) Part(Of ErrorProvider)(v, "mErrorControl").GetError(Part(Of Control)(v, "txtValue"))))
-        If reCategory = ItemType.CategoryType.eCreatable Then AnswerMessageBox("No")
+        If reCategory = ItemType.CategoryType.eCreatable Then AnswerMessageBox(If(rstrBucket Is Nothing, "No", "Yes"))
+        If rstrBucket IsNot Nothing Then WhenShown(Of Form_Admin_SelectBKT)(Sub(f) PickInList(f, "mlvwBuckets", rstrBucket))
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Return gzSession.Cache.CITypes.BuiltItemTypes.ToList.FirstOrDefault(Function(t) t.Name = rstrName)
     End Function
@@ -143,13 +144,17 @@ Public Class ModellerTests
 
     ''' <summary>Selects the rows showing these texts in a select dialog's list, as clicks do, and presses OK.</summary>
     Private Shared Sub PickInList(rzForm As Form, rstrList As String, ParamArray rstrTexts As String())
-        Dim lzList As ListView = Part(Of ListView)(rzForm, rstrList)
+        SelectInList(rzForm, rstrList, rstrTexts)
+        Part(Of Button)(rzForm, "cmdOK").PerformClick()
+    End Sub
+
+    Private Shared Sub SelectInList(rzOwner As Control, rstrList As String, rstrTexts As String())
+        Dim lzList As ListView = Part(Of ListView)(rzOwner, rstrList)
         For Each lzItem As ListViewItem In lzList.Items
             lzItem.Selected = lzItem.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(c) rstrTexts.Contains(c.Text))
         Next
         ' The list passes a selection on at the mouse-up of the click.
         GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-        Part(Of Button)(rzForm, "cmdOK").PerformClick()
     End Sub
 
     ''' <summary>Creates a link through its editor as Create Parent-Child Link opens it; the name error the grid shows, if any.</summary>
@@ -188,6 +193,28 @@ Public Class ModellerTests
         Dim lzValidLink As ValidLink = gzSession.Cache.ValidLinks.Cast(Of ValidLink).Single(Function(v) v.Name = "New Valid Link")
         Assert.Equal(lzRack.ObjectID, lzValidLink.Part1.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
         Assert.Equal(lzDisk.ObjectID, lzValidLink.Part2.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
+    End Sub
+
+    <Fact>
+    Public Sub BucketsTabCreatesABucketThatANewTypeJoins()
+        OpenMain()
+        Dim lzRack As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        ClickMenu(New ContextMenu_Listview_Buckets, ContextMenu_Listview_Buckets.MenuItemEntry.ITEM_NEWBucket)
+        Dim lzForm As Form_Admin_Bucket = Application.OpenForms.OfType(Of Form_Admin_Bucket).Single
+        Part(Of TextBox)(lzForm, "txtName").Text = "Data centre"
+        WhenShown(Of Form_Admin_SelectTYPList)(Sub(f)
+                                                   Dim lzPicker As Control = Part(Of Control)(f, "muc_admin_SelectTYP1")
+                                                   SelectInList(lzPicker, "mlvwType_Candidates", {"Rack"})
+                                                   Part(Of Button)(lzPicker, "cmdAddSelected").PerformClick()
+                                                   Part(Of Button)(f, "cmdOK").PerformClick()
+                                               End Sub)
+        Part(Of Button)(lzForm, "cmdItemTypes").PerformClick()
+        Part(Of Button)(lzForm, "cmdOK").PerformClick()
+        Dim lzBucket As Bucket = gzSession.Cache.Buckets.Cast(Of Bucket).Single(Function(b) b.Name = "Data centre")
+        Assert.Equal({lzRack.ObjectID}, lzBucket.ValidItemTypes.Cast(Of String).ToArray)
+        Dim lzDisk As ItemType = CreateItemType("Disk", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False, "Data centre")
+        Assert.Contains(lzDisk.ObjectID, gzSession.Cache.Buckets(lzBucket.ObjectID).ValidItemTypes.Cast(Of String))
+        Assert.Empty(ErrorsShown)
     End Sub
 
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
