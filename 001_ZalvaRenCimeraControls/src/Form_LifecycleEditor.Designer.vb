@@ -77,11 +77,11 @@ Partial Class Form_LifecycleEditor
         Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SplitContainer1.Location = New System.Drawing.Point(0, 24)
         Me.SplitContainer1.Name = "SplitContainer1"
-        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Vertical
         Me.SplitContainer1.Panel1.Controls.Add(Me.LifecycleProperties)
         Me.SplitContainer1.Panel2.Controls.Add(Me.NetworkDiagram)
         Me.SplitContainer1.Size = New System.Drawing.Size(784, 537)
-        Me.SplitContainer1.SplitterDistance = 110
+        Me.SplitContainer1.SplitterDistance = 330
         Me.SplitContainer1.TabIndex = 1
         '
         'LifecycleProperties
@@ -89,7 +89,7 @@ Partial Class Form_LifecycleEditor
         Me.LifecycleProperties.Dock = System.Windows.Forms.DockStyle.Fill
         Me.LifecycleProperties.Location = New System.Drawing.Point(0, 0)
         Me.LifecycleProperties.Name = "LifecycleProperties"
-        Me.LifecycleProperties.Size = New System.Drawing.Size(784, 110)
+        Me.LifecycleProperties.Size = New System.Drawing.Size(330, 537)
         Me.LifecycleProperties.TabIndex = 0
         '
         'NetworkDiagram
@@ -97,7 +97,7 @@ Partial Class Form_LifecycleEditor
         Me.NetworkDiagram.Dock = System.Windows.Forms.DockStyle.Fill
         Me.NetworkDiagram.Location = New System.Drawing.Point(0, 0)
         Me.NetworkDiagram.Name = "NetworkDiagram"
-        Me.NetworkDiagram.Size = New System.Drawing.Size(784, 423)
+        Me.NetworkDiagram.Size = New System.Drawing.Size(450, 537)
         Me.NetworkDiagram.TabIndex = 0
         '
         'Form_LifecycleEditor

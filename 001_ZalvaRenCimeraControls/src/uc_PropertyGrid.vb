@@ -228,6 +228,7 @@ Public Class uc_PropertyGrid
         AddHandler pl.Enter, AddressOf Label_Click
         AddHandler pl.Clicked, AddressOf Label_Clicked
         AddHandler pl.Resize, AddressOf Label_Resize
+        AddHandler pv.Resize, AddressOf Label_Resize
         AddHandler pv.Enter, AddressOf Value_Enter
         AddHandler pv.PropChanged, AddressOf Value_PropChanged
     End Sub
@@ -327,6 +328,11 @@ Public Class uc_PropertyGrid
     ''' the scrolling panel shows bars when the rows are taller than the view.
     ''' </summary>
     Private Sub SetPropsHeight()
+        ' Each label takes its value's height, so the rows stay level where the two controls scale
+        ' apart (Mono scales an inherited value control twice).
+        For Each rControl As Control In pnlFieldValues.Controls
+            If TypeOf rControl Is uc_PropValue Then CType(rControl, uc_PropValue).LabelControl.Height = rControl.Height
+        Next
         'set all panels to be the total height of the children
         Dim tallestChildHeight As Integer = 0
         For Each rControl As Control In pnlFieldNames.Controls
