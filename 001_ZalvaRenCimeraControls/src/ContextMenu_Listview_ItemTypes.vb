@@ -109,7 +109,7 @@ Public Class ContextMenu_Listview_ItemTypes
           Select Case .Category
             Case ItemType.CategoryType.Root
               Items(ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_REFRESH_OBJECT_SPEC_AllItems).Visible = gbAdmin
-            Case ItemType.CategoryType.Creatable
+            Case ItemType.CategoryType.Container
               ' Only for non-root version-category types; IsVersionable decides whether the plain
               ' or the versionable new items are offered.
               If Not .IsRoot Then   'if this is version only show new root versionable

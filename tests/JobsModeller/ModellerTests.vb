@@ -217,6 +217,29 @@ Public Class ModellerTests
         Assert.Empty(ErrorsShown)
     End Sub
 
+    <Fact>
+    Public Sub ItemTypesListOffersNewInheritedTypesOnAContainer()
+        OpenMain()
+        Dim lzList As New ListView_Admin_ItemTypes With {.ContextMenuStrip = New ContextMenu_Listview_ItemTypes}
+        Dim lzHost As New Form
+        lzHost.Controls.Add(lzList)
+        lzHost.Show()
+        lzList.Load(gzSession.Cache.CITypes)
+        Dim lzMenu As ContextMenuStrip = lzList.ContextMenuStrip
+        For Each lstrType As String In {"TYP:SERVER", ItemType.ROOT_UNVERSIONED}
+            lzList.SelectedItems.Clear()
+            lzList.Items.Cast(Of ListViewItem).Single(Function(i) CType(i.Tag, ItemType).ObjectID = lstrType).Selected = True
+            ' A right-click names the list as the menu's source before showing it.
+            GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzMenu, {lzList})
+            lzMenu.Show(lzList, New Drawing.Point(5, 5))
+            Assert.Equal(lstrType = ItemType.ROOT_UNVERSIONED, lzMenu.Items(ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_NewCreatableItemType).Available)
+            If lstrType = "TYP:SERVER" Then lzMenu.Close()
+        Next
+        lzMenu.Items(ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_NewCreatableItemType).PerformClick()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("Create Item Type: ", Application.OpenForms.OfType(Of Form_ItemTypeEditor).Single.Text)
+    End Sub
+
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
