@@ -193,6 +193,10 @@ Public Class ModellerTests
         Dim lzValidLink As ValidLink = gzSession.Cache.ValidLinks.Cast(Of ValidLink).Single(Function(v) v.Name = "New Valid Link")
         Assert.Equal(lzRack.ObjectID, lzValidLink.Part1.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
         Assert.Equal(lzDisk.ObjectID, lzValidLink.Part2.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
+        Dim lzCanvas As New uc_ValidLinkExplorerCanvas
+        lzCanvas.Draw(New ItemTypeKey(lzRack.ObjectID, False))
+        Assert.Contains(lzCanvas.Controls.Cast(Of Control), Function(c) c.Text = "Disk")
+        Assert.Empty(ErrorsShown)
     End Sub
 
     <Fact>

@@ -410,6 +410,13 @@ Public Class ValidLinkTypes
         Return New ValidTypeCriteria(rzSO)
     End Function
 
+    ''' <summary>Counted from 0, unlike the other model collections: the valid link explorer takes the first criteria as (0).</summary>
+    Default Public Overrides ReadOnly Property Item(ByVal rintIndex As Int32) As ValidTypeCriteria
+        Get
+            Return mzList(rintIndex)
+        End Get
+    End Property
+
     Public Overloads Sub Remove(ByVal rzCriteria As ValidTypeCriteria)
         RemoveIfExists(rzCriteria.Key)
     End Sub
