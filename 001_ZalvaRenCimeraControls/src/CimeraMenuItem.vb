@@ -48,12 +48,15 @@ Public MustInherit Class CimeraMenuItem
     Private Function GetParent(ByVal rzItem As Object) As Object
         If TypeOf rzItem Is ToolStripItem Then
             Dim MenuItem As ToolStripItem = DirectCast(rzItem, ToolStripItem)
+            ' Mono sets the current parent only while the menu is shown, so a default action
+            ' (a double-click clicks an item of a menu never shown) goes by the owner.
+            Dim lzParent As ToolStrip = If(MenuItem.GetCurrentParent, MenuItem.Owner)
             If TypeOf (MenuItem.Tag) Is CimeraContextMenu Then
                 Return DirectCast(MenuItem.Tag, CimeraContextMenu)
-            ElseIf TypeOf (MenuItem.GetCurrentParent) Is CimeraContextMenu Then
-                Return MenuItem.GetCurrentParent
+            ElseIf TypeOf (lzParent) Is CimeraContextMenu Then
+                Return lzParent
             Else
-                Return GetParent(MenuItem.GetCurrentParent)
+                Return GetParent(lzParent)
             End If
         ElseIf TypeOf rzItem Is ToolStripDropDown Then
             Return GetParent(DirectCast(rzItem, ToolStripDropDown).OwnerItem)

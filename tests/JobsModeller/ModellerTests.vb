@@ -70,10 +70,9 @@ Public Class ModellerTests
         Assert.Empty(ErrorsShown)
     End Sub
 
-    ''' <summary>Clicks an entry of a list's context menu with these objects selected (the entry finds its menu by its Tag, since the menu is not shown).</summary>
+    ''' <summary>Clicks an entry of a list's context menu with these objects selected, as a double-click runs the default entry of a menu not shown.</summary>
     Private Shared Sub ClickMenu(rzMenu As CimeraContextMenu, rintEntry As Integer, ParamArray rzSelected As Object())
         rzMenu.SelectedItems = New ArrayList(rzSelected)
-        rzMenu.Items(rintEntry).Tag = rzMenu
         rzMenu.Items(rintEntry).PerformClick()
     End Sub
 
