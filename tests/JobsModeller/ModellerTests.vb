@@ -63,6 +63,8 @@ Public Class ModellerTests
         Dim lzField As FieldDef = lzRaw.CIFields.FindByName("Serial number")
         Assert.NotNull(lzField)
         Assert.Equal(lzRaw.CISections.FindByName("Hardware details").ID, lzRaw.CIDisplayItems(lzField.ID).SectionID)
+        ' -2 is the default title width; 0 would show the field without its label.
+        Assert.Equal(-2, lzRaw.CIDisplayItems(lzField.ID).LabelWidth)
         AnswerMessageBox("No")
         Part(Of ToolStripMenuItem)(Form_ItemTypeEditor.Display(CType(lzRaw.CreateClone, ItemType), DisplayMode.Create), "mnuSave").PerformClick()
         Dim lzClone As ItemType = gzSession.Cache.CITypes.BuiltItemTypes.ToList.Single(Function(t) t.Name = "Copy of Rack")

@@ -538,7 +538,7 @@ Public Class FormDisplayItem
     ''' <summary>A new local display item with default layout, placed in no section yet.</summary>
     Public Shared Function NewSkeleton(ByVal rstrObjectID As String) As FormDisplayItem
         Return New FormDisplayItem("", rstrObjectID, 0, 0, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
-                                   InheritableBoolean.No, InheritableHorizontalAlignment.Left, 0, 0, 0, 1, InheritableBoolean.No, "", "", "")
+                                   InheritableBoolean.No, InheritableHorizontalAlignment.Left, -2, -2, -2, 1, InheritableBoolean.No, "", "", "")
     End Function
 
     ''' <summary>An override that inherits every setting, and keeps the inherited section ("#I").</summary>
