@@ -141,6 +141,11 @@ Public Class ModellerTests
         Dim lzLifecycle As LifeCycle = gzSession.Cache.LifeCycles.Cast(Of LifeCycle).Single(Function(l) l.Name = "Server purchase")
         Assert.Equal(lzOrdered.Name, lzLifecycle.InitialStatusObjectId)
         Assert.Equal(1, lzLifecycle.TransitionSets.Count)
+        ' The older lifecycle form shows the same lifecycle.
+        Form_Admin_LifeCycle.Display(lzLifecycle.ObjectID, Form_Admin_LifeCycle.Mode.eDisplay)
+        Dim lzOld As Form_Admin_LifeCycle = Application.OpenForms.OfType(Of Form_Admin_LifeCycle).Single
+        Assert.Equal(1, Part(Of ListView)(lzOld, "lvwTransitions").Items.Count)
+        Assert.Empty(ErrorsShown)
     End Sub
 
     ''' <summary>Selects the rows showing these texts in a select dialog's list, as clicks do, and presses OK.</summary>
