@@ -48,15 +48,15 @@ Public MustInherit Class CimeraMenuItem
     Private Function GetParent(ByVal rzItem As Object) As Object
         If TypeOf rzItem Is ToolStripItem Then
             Dim MenuItem As ToolStripItem = DirectCast(rzItem, ToolStripItem)
-            ' Mono sets the current parent only while the menu is shown, so a default action
-            ' (a double-click clicks an item of a menu never shown) goes by the owner.
-            Dim lzParent As ToolStrip = If(MenuItem.GetCurrentParent, MenuItem.Owner)
             If TypeOf (MenuItem.Tag) Is CimeraContextMenu Then
                 Return DirectCast(MenuItem.Tag, CimeraContextMenu)
-            ElseIf TypeOf (lzParent) Is CimeraContextMenu Then
-                Return lzParent
+            ElseIf TypeOf (MenuItem.GetCurrentParent) Is CimeraContextMenu Then
+                Return MenuItem.GetCurrentParent
+            ElseIf MenuItem.GetCurrentParent Is Nothing AndAlso TypeOf (MenuItem.Owner) Is CimeraContextMenu Then
+                ' Under Mono an item of a menu not shown yet (a list's default action) has only its owner.
+                Return MenuItem.Owner
             Else
-                Return GetParent(lzParent)
+                Return GetParent(MenuItem.GetCurrentParent)
             End If
         ElseIf TypeOf rzItem Is ToolStripDropDown Then
             Return GetParent(DirectCast(rzItem, ToolStripDropDown).OwnerItem)

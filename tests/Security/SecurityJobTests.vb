@@ -126,9 +126,11 @@ Public Class SecurityJobTests
         Dim lzPrivileges As New MemberPrivileges
         lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
         Dim lzJane As User = NewUser("JANE", "pw1", lzPrivileges)
-        Dim lzUsing As MemberGroupPairCollection = Nothing
-        Assert.Equal(RC_OK, gzSession.GetMembersUsingARole("ROL:READER", lzUsing, lzErr))
-        Assert.Equal(lzJane.ObjectID, Assert.Single(lzUsing.Cast(Of MemberGroupPair)).MemberID)
+        ' Who uses the role: the Roles tab's summary of it.
+        Dim lzSummary As New UserControl_Admin_Role_Summary
+        Assert.Equal(0, lzSummary.Initialise("ROL:READER"))
+        Dim lzRow As ListViewItem = Assert.Single(Part(Of ListView)(lzSummary, "lvwMemberGroupPairs").Items.Cast(Of ListViewItem))
+        Assert.Equal({lzJane.CacheObjectName, "Reader", "Operations"}, lzRow.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))
     End Sub
 
 
@@ -197,6 +199,172 @@ Public Class SecurityJobTests
             Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
         Finally
             lzJane.Disconnect()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ItemsProfileMadeOnItsScreenGovernsTheItemTypeOnTheServer()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web1")
+        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        NewUser("JANE", "pw1")
+        Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display("", Form_SecurityProfile.Mode.eAdd)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboClass").Value = ResourceAccessProfile.ITEMS
+        Part(Of Control)(lzForm, "txtResourceMask").Text = "TYP:SERVER.CI"
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eRead)
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+
+        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzSeen As LiveObjects = Nothing
+            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzJane.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzJane.Disconnect()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ProfileIsUpdatedItsHistoryShownAndItIsDeletedFromTheProfileList()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzACL As New ResourceACL
+        lzACL.Add(New ResourceACLEntry("", "", ge_AccessLevel.eRead))
+        Dim lzProfile As New ResourceAccessProfile("", "BUCKETS", "BKT:GENERAL", ge_AccessLevel.eRead, lzACL, 0)
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(lzProfile, Nothing, lzErr))
+        ' The entry's access alone is changed through its own screen.
+        WhenShown(Of Form_AccessListEntry)(
+            Sub(f)
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboAccess").Value = CInt(ge_AccessLevel.eUpdate)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display(lzProfile.ObjectID, Form_SecurityProfile.Mode.eUpdate)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eNone)
+        Dim lzEntries As ListView = Part(Of ListView)(lzForm, "lvwAccessList")
+        lzEntries.Items(0).Selected = True
+        lzEntries.ContextMenuStrip.Items(AccessListContextMenu.MenuItemEntry.ITEM_UPDATE).PerformClick()
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal(RC_OK, gzSession.GetSecurityProfile(lzProfile.ObjectID, lzProfile, lzErr))
+        Assert.Equal({ge_AccessLevel.eNone, ge_AccessLevel.eUpdate}, {lzProfile.UACC, Assert.Single(lzProfile.AccessList.Cast(Of ResourceACLEntry)).AccessLevel})
+
+        Dim lzProfiles As Form_SecurityProfiles = Form_SecurityProfiles.Display()
+        Dim lzList As ListView = Part(Of ListView)(lzProfiles, "lvwProfiles")
+        Dim lzMenu As SecProfileContextMenu = Part(Of SecProfileContextMenu)(lzProfiles, "ProfileContextMenu")
+        lzList.Items(0).Selected = True
+        lzMenu.BuildMenu(lzList.SelectedItems)
+        lzMenu.Items(SecProfileContextMenu.MenuItemEntry.ITEM_HISTORY).PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayHistory))
+        AnswerMessageBox("Yes")
+        lzMenu.Items(SecProfileContextMenu.MenuItemEntry.ITEM_DELETE).PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Dim lzLeft As ResourceAccessProfileCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetSecurityProfiles(lzLeft, lzErr))
+        Assert.Equal(0, lzLeft.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GroupPickerOffersTheUsersWithARoleOnTheChosenGroup()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:READER", "Reader", "", 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", False, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivileges As New MemberPrivileges
+        lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
+        Dim lzJane As User = NewUser("JANE", "pw1", lzPrivileges)
+        NewUser("BOB", "pw2")
+
+        Dim lstrOffered As String = ""
+        WhenShown(Of Form_Admin_GroupUser)(
+            Sub(f)
+                Pick(Part(Of ListView)(f, "lvwGroups"), Function(o) CType(o, Group).ObjectID = "GRP:OPS")
+                Dim lzUsers As ListView = Part(Of ListView)(f, "lvwUsers")
+                lstrOffered = String.Join(",", lzUsers.Items.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, User).Userid))
+                Pick(lzUsers, Function(o) True)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Dim lzGroup As Group = Nothing, lzChosen As UserCollection = Nothing
+        Assert.Equal(DialogResult.OK, Form_Admin_GroupUser.DisplayModal(True, lzGroup, lzChosen))
+        Assert.Equal("JANE", lstrOffered)
+        Assert.Equal("GRP:OPS", lzGroup.ObjectID)
+        Assert.Equal(lzJane.ObjectID, Assert.Single(lzChosen.Cast(Of User)).ObjectID)
+    End Sub
+
+    <Fact>
+    Public Sub MailOfACustomRequestIsRefusedWithTheServersMessageWhereNoMailServerIs()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzAlex As New User("", "ALEX", "Alex", "Dev", "", "", "", "", "", "", "", "", "", True, True, User.eAccessLevel.FullAccess, 0)
+        Assert.Equal(RC_OK, gzSession.CreateUser(lzAlex, New MemberPrivileges, "pw", Nothing, lzErr))
+        gzSession.Disconnect()
+        Assert.True(gzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(RC_OK, gzSession.Logon("CIMERA", "ALEX", "pw", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr))
+        ' The button sits on a tab page not shown, where PerformClick does nothing; its click is raised as a click on it would.
+        Dim lzButton As UltraButton = Part(Of UltraButton)(Form_Admin_Mickey.Display, "cmdSendEmail")
+        Dim lzClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        lzClick.Invoke(lzButton, {EventArgs.Empty})
+        Pump()
+        Assert.Contains("CIS120E", Assert.Single(ErrorsShown))
+        Dim lzListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        lzListener.Start()
+        Dim lintPort As Integer = CType(lzListener.LocalEndpoint, Net.IPEndPoint).Port
+        lzListener.Stop()
+        Try
+            ZalvaRen.Cimera.Server.ServerServicesSettings.SMTPServer = "127.0.0.1:" & lintPort
+            lzClick.Invoke(lzButton, {EventArgs.Empty})
+            Pump()
+            Assert.Contains("CIS121E", ErrorsShown(1))
+        Finally
+            ZalvaRen.Cimera.Server.ServerServicesSettings.SMTPServer = ""
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GroupAndMemberPickerListsTheWorkflowGroupsWithTheirMembers()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:READER", "Reader", "", 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", True, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:CLUB", "Club", "", False, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivileges As New MemberPrivileges
+        lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
+        lzPrivileges.GroupMemberships.Add("GRP:CLUB", "ROL:READER")
+        Dim lzJane As User = NewUser("JANE", "pw1", lzPrivileges)
+
+        Dim lzPicker As New UserControl_SelectGroupUser
+        lzPicker.InitialiseControl()
+        Dim lzList As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzPicker, "cboGroupUserList")
+        Assert.Equal({"GRP:OPS/", "GRP:OPS/" & lzJane.ObjectID}, lzList.Items.Cast(Of Infragistics.Win.ValueListItem).Select(Function(i) CStr(i.DataValue)))
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorSetsAUsersPasswordWhichTheUserMayNotDoForAnother()
+        OpenMain()
+        Dim lzJane As User = NewUser("JANE", "pw1")
+        WhenShown(Of Form_SetPassword)(
+            Sub(f)
+                Part(Of TextBox)(f, "txtNewPassword").Text = "pw2"
+                Part(Of TextBox)(f, "txtConfirmPassword").Text = "pw2"
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Assert.Equal(DialogResult.OK, Form_SetPassword.DisplayModal(lzJane.ObjectID))
+        Dim lzErr As New ErrorInfo
+        Dim lzSession As Session = Logon("JANE", "pw2", lzErr)
+        Try
+            Assert.Equal(RC_OK, lzErr.RC)
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzSession.SetPassword("USR:ADMIN", "", "x", lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzSession.Disconnect()
         End Try
     End Sub
 
