@@ -1,9 +1,9 @@
 Imports ZalvaRen.Cimera.Common
 
 ''' <summary>
-''' Builds the property rows for one valid link. The name and description can be changed (and the
-''' Id while creating); the link, its kind and the two parts are shown read-only. Each accepted edit
-''' is written straight into the ValidLink.
+''' Builds the property rows for one valid link. The name, description, the limits and list flag of
+''' each part can be changed (and the Id while creating); the link, its kind and the parts' types
+''' are shown read-only. Each accepted edit is written straight into the ValidLink.
 ''' </summary>
 Public Class PropertyManager_ValidLink
     Inherits PropertyManager
@@ -38,7 +38,7 @@ Public Class PropertyManager_ValidLink
     End Sub
 
     ''' <summary>
-    ''' The read-only rows of one end of the link: the item types it takes and its limits.
+    ''' The rows of one end of the link: the item types it takes (read-only) and its limits.
     ''' </summary>
     Private Sub AddPart(ByVal rstrTitle As String, ByVal rzPart As ValidLinkPart, ByVal reTypesHelp As HelpTextElement, ByVal reAccessHelp As HelpTextElement,
                         ByVal reMinHelp As HelpTextElement, ByVal reMaxHelp As HelpTextElement, ByVal reListHelp As HelpTextElement, ByVal reInheritHelp As HelpTextElement)
@@ -52,9 +52,18 @@ Public Class PropertyManager_ValidLink
         End If
         PropertyGroup.Properties.Add(New PropString(rstrTitle & " Item Types", String.Join(", ", lzTypeNames), "", True, reTypesHelp))
         PropertyGroup.Properties.Add(New PropNewSelectionListEnum(Of ge_AccessLevel)(rstrTitle & " Access Required", rzPart.AccessRequired, ge_AccessLevel.eUpdate, True, reAccessHelp))
-        PropertyGroup.Properties.Add(New PropInteger(rstrTitle & " Minimum Links", rzPart.MinLinks, 0, True, reMinHelp))
-        PropertyGroup.Properties.Add(New PropInteger(rstrTitle & " Maximum Links", rzPart.MaxLinks, 0, True, reMaxHelp))
-        PropertyGroup.Properties.Add(New PropSelectionListBoolean(rstrTitle & " List Link", rzPart.ListLink, False, True, reListHelp))
+        ' The limits and the list flag are set here; a minimum above the maximum is left for the
+        ' cache validation of the save to refuse.
+        Dim lblnReadOnly As Boolean = (Mode = DisplayMode.Display)
+        PropertyGroup.Properties.Add(New PropInteger(rstrTitle & " Minimum Links", rzPart.MinLinks, 0, lblnReadOnly, reMinHelp,
+                                                     Function(p, v) LimitChanged(v, Sub(n) rzPart.MinLinks = n)))
+        PropertyGroup.Properties.Add(New PropInteger(rstrTitle & " Maximum Links", rzPart.MaxLinks, 0, lblnReadOnly, reMaxHelp,
+                                                     Function(p, v) LimitChanged(v, Sub(n) rzPart.MaxLinks = n)))
+        PropertyGroup.Properties.Add(New PropSelectionListBoolean(rstrTitle & " List Link", rzPart.ListLink, False, lblnReadOnly, reListHelp,
+                                                                  Function(p, v)
+                                                                      rzPart.ListLink = v
+                                                                      Return ""
+                                                                  End Function))
         PropertyGroup.Properties.Add(New PropSelectionListBoolean(rstrTitle & " Inherit Link", rzPart.RevisionInheritLinks, False, True, reInheritHelp))
     End Sub
 
@@ -68,6 +77,12 @@ Public Class PropertyManager_ValidLink
         If zErrorString <> "" Then Return zErrorString
         If gzSession.Cache.ValidLinks.Exists(rProposedValue) Then Return "Id is already in use"
         mValidLink.SetObjectID(rProposedValue)
+        Return ""
+    End Function
+
+    Private Function LimitChanged(ByVal rintValue As Integer, ByVal rzSet As Action(Of Integer)) As String
+        If rintValue < 0 Then Return "A number of links cannot be negative"
+        rzSet(rintValue)
         Return ""
     End Function
 

@@ -137,6 +137,7 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS047(rzObject.ObjectID))
             Return
         End If
+        If Not IsValidInCache(rzObject, rzErr) Then Return
         If TypeOf rzObject Is User Then
             If ServerStore.FindUserSecurity(mzManager, CType(rzObject, User).Userid.ToUpper) IsNot Nothing Then
                 rzErr.AddError(CimeraServerError.CIS047(CType(rzObject, User).Userid))
@@ -160,6 +161,7 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS060(rzObject.ObjectID))
             Return
         End If
+        If Not IsValidInCache(rzObject, rzErr) Then Return
         If TypeOf rzObject Is User Then
             Dim lzOther As UserSecurityRecord = ServerStore.FindUserSecurity(mzManager, CType(rzObject, User).Userid.ToUpper)
             If lzOther IsNot Nothing AndAlso lzOther.UserObjectID <> rzObject.ObjectID Then
@@ -173,6 +175,26 @@ Partial Public Class RequestProcessor
         ServerStore.SaveMemberPrivileges(mzManager, rzObject.ObjectID, rzPrivileges)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Update, rzObject.ObjectID, rzObject.Name, mzReason)
     End Sub
+
+    ''' <summary>
+    ''' Checks a new or changed object against the stored metadata as the model defines it (its own
+    ''' rules, a name its kind already uses, what it refers to); False, with the model's messages,
+    ''' when it may not be stored. Kinds the cache does not hold are checked on their own.
+    ''' </summary>
+    Private Function IsValidInCache(ByVal rzObject As CacheObject, ByVal rzErr As ErrorInfo) As Boolean
+        Dim lzCache As New CacheBase(Nothing)
+        For Each lzObject As CacheObject In ServerStore.GetCacheObjects(mzManager, -1)
+            If lzObject.ObjectID <> rzObject.ObjectID AndAlso IsHeldInCache(lzObject) Then lzCache.AddCacheObject(lzObject)
+        Next
+        If IsHeldInCache(rzObject) Then lzCache.AddCacheObject(rzObject)
+        Return rzObject.CacheValidation(lzCache, Nothing, rzErr) <= RC_WARNING
+    End Function
+
+    Private Shared Function IsHeldInCache(ByVal rzObject As CacheObject) As Boolean
+        Return TypeOf rzObject Is Bucket OrElse TypeOf rzObject Is ItemType OrElse TypeOf rzObject Is Link OrElse TypeOf rzObject Is ValidLink OrElse
+               TypeOf rzObject Is LifeCycle OrElse TypeOf rzObject Is Status OrElse TypeOf rzObject Is User OrElse TypeOf rzObject Is Group OrElse
+               TypeOf rzObject Is Role
+    End Function
 
     ''' <summary>
     ''' Deletes a cache object; the system's own objects, the user's own account and an item type

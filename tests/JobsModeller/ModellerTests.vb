@@ -163,6 +163,13 @@ Public Class ModellerTests
         GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
     End Sub
 
+    ''' <summary>Types a value into a property grid row and leaves it, as a user does.</summary>
+    Private Shared Sub SetProperty(rzGrid As uc_PropertyGrid, rstrTitle As String, rstrValue As String)
+        Dim lzValue As uc_PropValue = AllControls(rzGrid).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = rstrTitle)
+        Part(Of TextBox)(lzValue, "txtValue").Text = rstrValue
+        lzValue.CheckValid()
+    End Sub
+
     ''' <summary>Creates a link through its editor as Create Parent-Child Link opens it; the name error the grid shows, if any.</summary>
     Private Function CreateLink(rstrName As String) As String
         Dim lzEditor As Form_LinkEditor = Form_LinkEditor.Display(New Link("", "New Link", "", "", "", Link.LinkType.ParentChild, 0), DisplayMode.Create)
@@ -194,11 +201,20 @@ Public Class ModellerTests
                                                       Part(Of Button)(f, "cmdOk").PerformClick()
                                                   End Sub)
         ClickMenu(lzMenu, ContextMenu_ValidLinkExplorer_ItemType.MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK)
-        Part(Of ToolStripMenuItem)(Application.OpenForms.OfType(Of Form_ValidLinkEditor).Single, "mnuSave").PerformClick()
+        Dim lzEditor As Form_ValidLinkEditor = Application.OpenForms.OfType(Of Form_ValidLinkEditor).Single
+        Dim lzGrid As uc_PropertyGrid = Part(Of uc_PropertyGrid)(lzEditor, "ValidLinkProperties")
+        SetProperty(lzGrid, "Child Minimum Links", "2")
+        SetProperty(lzGrid, "Child Maximum Links", "1")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Contains("a minimum number of links is above the maximum", String.Join("|", ErrorsShown))
+        ErrorsShown.Clear()
+        SetProperty(lzGrid, "Child Maximum Links", "3")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.Empty(ErrorsShown)
         Dim lzValidLink As ValidLink = gzSession.Cache.ValidLinks.Cast(Of ValidLink).Single(Function(v) v.Name = "New Valid Link")
         Assert.Equal(lzRack.ObjectID, lzValidLink.Part1.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
         Assert.Equal(lzDisk.ObjectID, lzValidLink.Part2.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
+        Assert.Equal(3, lzValidLink.Part2.MaxLinks)
         Dim lzCanvas As New uc_ValidLinkExplorerCanvas
         lzCanvas.Draw(New ItemTypeKey(lzRack.ObjectID, False))
         Assert.Contains(lzCanvas.Controls.Cast(Of Control), Function(c) c.Text = "Disk")
