@@ -113,7 +113,7 @@ Public Class ContextMenu_ItemTypeHierarchy
                 ' A root-category type only offers the non-versionable root abstract entry.
                 Case ItemType.CategoryType.Root
                     Items(MenuItemEntry.ITEM_NewRootAbstractItemType).Visible = lIsAdmin
-                Case ItemType.CategoryType.Creatable
+                Case ItemType.CategoryType.Container
                     ' A creatable type that is itself a root gets no new-child entries.
                     If Not rItemType.IsRoot Then
                         Items(MenuItemEntry.ITEM_NEWItemType_SEP).Visible = lIsAdmin  ' Subrootable

@@ -266,6 +266,20 @@ Public Class ModellerTests
         Assert.Equal("Create Item Type: ", Application.OpenForms.OfType(Of Form_ItemTypeEditor).Single.Text)
     End Sub
 
+    <Fact>
+    Public Sub ItemTypeHierarchyNestsANewContainerAndOffersNewTypesInIt()
+        OpenMain()
+        Dim lzParent As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        CreateItemType("Disk", lzParent.ObjectID, ItemType.CategoryType.eCreatable, False)
+        Dim lzHierarchy As New uc_ItemTypeHierarchy
+        lzHierarchy.Initialise()
+        Dim lzHardware As uc_ItemTypeContainer = AllControls(lzHierarchy).OfType(Of uc_ItemTypeContainer).Single(Function(c) Part(Of Control)(c, "lblName").Text = "Hardware")
+        Assert.Contains(AllControls(lzHardware), Function(c) c.Text = "Disk")
+        Dim lzMenu As New ContextMenu_ItemTypeHierarchy
+        lzMenu.BuildMenu(lzParent)
+        Assert.True(lzMenu.Items(ContextMenu_ItemTypeHierarchy.MenuItemEntry.ITEM_NewCreatableItemType).Available)
+    End Sub
+
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function

@@ -185,6 +185,7 @@ End Class
 <Serializable()>
 Public Class ItemType
     Inherits CacheObject
+    Implements IComparable
 
     Public Const ROOT As String = "TYP:$ROOT"
     Public Const ROOT_VERSIONED As String = "TYP:$VER"
@@ -196,8 +197,9 @@ Public Class ItemType
         Supplemental = 2
         Creatable = 3
         eRoot = Root : eCategoryRoot = Root
-        Branch = Container : eSubContainer = Container : eContainerState = Container : eVersion = Container
-        AbstractCIType = Supplemental : Link = Supplemental
+        eSubContainer = Container : eContainerState = Container : eVersion = Container
+        ' The hierarchy leaves Branch types out of the nested container boxes (they have a panel of their own).
+        AbstractCIType = Supplemental : Link = Supplemental : Branch = Supplemental
         eCreatable = Creatable : eCategoryCreatable = Creatable : Item = Creatable : eUserDefinedItemType = Creatable
         Core = Creatable : Common = Creatable : None = Creatable
     End Enum
@@ -706,6 +708,11 @@ Public Class ItemType
         Return lintRC
     End Function
 #End Region
+
+    ''' <summary>Item types sort by name (the hierarchy's boxes and stacks).</summary>
+    Public Function CompareTo(ByVal rzOther As Object) As Integer Implements IComparable.CompareTo
+        Return String.Compare(mstrName, CType(rzOther, ItemType).Name, StringComparison.CurrentCultureIgnoreCase)
+    End Function
 
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, meCategory, mstrContainerTypeObjId, mzSupplementalTypesObjIds,
