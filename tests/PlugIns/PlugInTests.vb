@@ -51,6 +51,9 @@ Public Class PlugInTests
     Public Sub ServerPlugInsReachTheClientLoadAndShowInTheInfoForm()
         Directory.CreateDirectory(mstrClientPlugIns)
         File.WriteAllText(Path.Combine(mstrClientPlugIns, "Gone.dll"), "")
+        ' A stale copy of a server plug-in (another date) is replaced before it is loaded.
+        File.WriteAllText(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll"), "old")
+        File.SetLastWriteTime(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll"), New Date(2020, 1, 1))
         Dim lzMain As Form_Main = OpenMainWithSample()
         Assert.True(File.Exists(Path.Combine(mstrClientPlugIns, "SamplePlugIns.dll")))
         Assert.False(File.Exists(Path.Combine(mstrClientPlugIns, "Gone.dll")))
@@ -72,6 +75,8 @@ Public Class PlugInTests
         Dim lzTray As ContextMenuStrip = Part(Of NotifyIcon)(lzMain, "StatusBarIcon").ContextMenuStrip
         lzTray.Items.OfType(Of ToolStripMenuItem).Single(Function(m) m.Text = "Samples").DropDownItems(0).PerformClick()
         Assert.Equal(2, Log.Where(Function(l) l = "Standard.Execute").Count)
+        ' The tray's fixed entries are its own alone (left in the hidden designer menu too, they showed blank).
+        Assert.Empty(Part(Of ToolStripMenuItem)(lzMain, "mnuStatusBar").DropDownItems)
         Application.DoEvents()
         Dim lzBar As Control = Part(Of Control)(lzMain, "ShortcutBar")
         AllControls(lzBar).OfType(Of Button).First(Function(b) b.Text = "Samples").PerformClick()
@@ -95,6 +100,19 @@ Public Class PlugInTests
         lzMenu.Show(gzMainForm, Point.Empty)
         lzMenu.Items.OfType(Of MenuItem_PlugIn).Single(Function(m) m.Text = "Sample object action").PerformClick()
         Assert.Contains("ObjectAction.Execute|" & lzCI.ObjectID, Log)
+    End Sub
+
+    <Fact>
+    Public Sub ObjectActionRunsFromTheExplorerTreeMenuOnTheNode()
+        OpenMainWithSample()
+        Dim lzCI As CIObject = NewItem("web01")
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, New ErrorInfo))
+        Dim lzTree As ConfigExplorerTreeView = Part(Of ConfigExplorerTreeView)(Form_ConfigExplorer.Display(lzCI.ObjectID), "utvwConfigExplorer")
+        Dim lzMenu As ConfigExplorerContextMenu = Part(Of ConfigExplorerContextMenu)(lzTree, "ConfigExplorerMenu")
+        lzMenu.BuildMenu(lzTree.Nodes(0))
+        lzMenu.Items.OfType(Of MenuItem_PlugIn).Single(Function(m) m.Text = "Sample object action").PerformClick()
+        Assert.Contains("ObjectAction.Execute|" & lzCI.ObjectID, Log)
+        Assert.Empty(ErrorsShown)
     End Sub
 
     <Fact>
@@ -132,6 +150,18 @@ Public Class PlugInTests
         Assert.DoesNotContain(Log, Function(l) l.StartsWith("PostCreate"))
     End Sub
 
+    <Fact>
+    Public Sub AFailingPlugInIsReportedAndStopsTheUpdate()
+        OpenMainWithSample()
+        Dim lzErr As New ErrorInfo
+        Dim lzCI As CIObject = NewItem("web01")
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzCI, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzCI.ObjectID, lzCI, lzErr))
+        Assert.Equal(20, CimeraCommonFunctions.UpdateItem(lzCI, New ReasonInfo("fail", Nothing), lzErr))
+        Assert.Contains(ErrorsShown, Function(e) e.Contains("Unhandled exception occurred in Plug-In"))
+        Assert.DoesNotContain(Log, Function(l) l.StartsWith("PostUpdate"))
+    End Sub
+
     Private Shared Function DisplayItem(rstrControlFormat As String) As FormDisplayItem
         Return New FormDisplayItem("SEC:1", "FDI:1", 1, 80, "", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind,
                                    FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableHorizontalAlignment.None, 0, 0, 0, 1,
@@ -150,15 +180,19 @@ Public Class PlugInTests
     End Sub
 
     <Fact>
-    Public Sub ValidLinkAddItemsPlugInIsAskedForTheTargets()
+    Public Sub ValidLinkAddItemsPlugInSuppliesTheTargets()
         OpenMainWithSample()
-        Dim lzCI As CIObject = NewItem("web01")
+        Dim lzWeb As CIObject = NewItem("web02"), lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(lzWeb, Nothing, lzErr))
+        Assert.Equal(RC_OK, CimeraCommonFunctions.CreateItem(NewItem("db01"), Nothing, lzErr))
+        Dim lzCI As CIObject = NewItem("rack1")
         Dim lzControl As New FieldControl_LinkedItems
         GetType(FieldControl_LinkBase).GetField("mzCI", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzControl, lzCI)
         Dim lzArgs As Object() = {"SamplePlugIns.SampleValidLinkAddItems", New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", New KeyList), New KeyList, Nothing}
         Dim leStatus = GetType(FieldControl_LinkBase).GetMethod("GetTargetItemsFromAPlugIn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzControl, lzArgs)
-        Assert.Equal(CimeraPlugInValidLinkAddItemsListAllowed.PluginReturnStatus.NotComplete_UseSimpleQuery, leStatus)
-        Assert.Contains("ValidLinkAddItems.Execute|" & lzCI.ObjectID & "|TYP:SERVER", Log)
+        Assert.Equal(CimeraPlugInValidLinkAddItemsListAllowed.PluginReturnStatus.Completed_OK, leStatus)
+        Assert.Equal({lzWeb.ObjectID}, CType(lzArgs(3), LiveObjects).Cast(Of LiveObject).Select(Function(o) o.ObjectID).ToArray)
+        Assert.Contains("ValidLinkAddItems.Execute||TYP:SERVER", Log)
     End Sub
 
 End Class
