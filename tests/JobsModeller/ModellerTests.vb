@@ -280,6 +280,17 @@ Public Class ModellerTests
         Assert.True(lzMenu.Items(ContextMenu_ItemTypeHierarchy.MenuItemEntry.ITEM_NewCreatableItemType).Available)
     End Sub
 
+    <Fact>
+    Public Sub VersionableTypeGetsTheVersionFieldsTab()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Software", ItemType.ROOT_VERSIONED, ItemType.CategoryType.eCreatable, True)
+        Assert.True(lzType.IsVersionable)
+        Assert.True(lzType.CIVFields.Exists("FLD:A$CIVERSIONNAME"))
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(lzType.ObjectID, DisplayMode.Display)
+        Assert.True(Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields").Tabs(2).Visible)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
