@@ -35,6 +35,20 @@ Public Class CimeraForm
         Me.Font = CimeraGlobal.CimeraDefaultFont
     End Sub
 
+    ''' <summary>
+    ''' The designers' base size is what Segoe UI measured where they were drawn (height 15). Where a
+    ''' shorter font stands in for it, scaling to it would squeeze every button below the height that
+    ''' shows its caption, so the scaling takes no height from a font shorter than the base.
+    ''' </summary>
+    Public Overrides Property AutoScaleBaseSize() As System.Drawing.Size
+        Get
+            Return New System.Drawing.Size(MyBase.AutoScaleBaseSize.Width, Math.Min(MyBase.AutoScaleBaseSize.Height, Font.Height))
+        End Get
+        Set(ByVal value As System.Drawing.Size)
+            MyBase.AutoScaleBaseSize = value
+        End Set
+    End Property
+
     Private Sub CimeraForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' The guard keeps the form from being listed twice.
