@@ -86,7 +86,7 @@ Public Class AccessListListView
         rlviNew.SubItems.Add(strUser)
 
         'Handle Access Level
-        rlviNew.SubItems.Add(rzALE.AccessLevel.ToString)
+        rlviNew.SubItems.Add(rzALE.AccessLevel.GetDescription)
         ' GetSelectedUsers returns these Tag entries.
         rlviNew.Tag = rzALE
 

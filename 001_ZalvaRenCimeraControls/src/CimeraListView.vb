@@ -169,7 +169,8 @@ Partial Public Class CimeraListView
 
     Public Sub ResizeColumnsToFit()
 
-        Visible = False
+        ' Layout waits while the columns are sized (hiding the list instead loses its header under Mono).
+        SuspendLayout()
         For Each mclhHeader As ColumnHeader In Columns
 
             ' Size the column to match subitems.
@@ -183,7 +184,7 @@ Partial Public Class CimeraListView
                 mclhHeader.Width = CInt(mFloatColWidth)
             End If
         Next
-        Visible = True
+        ResumeLayout()
         CalculateRequiredHeight()
     End Sub
     Public Property MaximumRowsToShow As Integer

@@ -71,6 +71,12 @@ Public Module StringExtensions
         Return FieldDef.GetDescription(reType)
     End Function
 
+    ''' <summary>The level as the access combos show it: its name without the "e" (eRead is "Read").</summary>
+    <Extension()>
+    Public Function GetDescription(ByVal reLevel As ge_AccessLevel) As String
+        Return reLevel.ToString.Substring(1)
+    End Function
+
     <Extension()>
     Public Function GetDescription(ByVal reType As QuerySymbolic.SymbolicType) As String
         Select Case reType
