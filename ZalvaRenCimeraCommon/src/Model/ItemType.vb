@@ -185,6 +185,7 @@ End Class
 <Serializable()>
 Public Class ItemType
     Inherits CacheObject
+    Implements IComparable(Of ItemType)
 
     Public Const ROOT As String = "TYP:$ROOT"
     Public Const ROOT_VERSIONED As String = "TYP:$VER"
@@ -195,8 +196,10 @@ Public Class ItemType
         Container = 1
         Supplemental = 2
         Creatable = 3
+        ''' <summary>A category of its own, not Container: the type hierarchy nests a box for every other non-creatable child.</summary>
+        Branch = 4
         eRoot = Root : eCategoryRoot = Root
-        Branch = Container : eSubContainer = Container : eContainerState = Container : eVersion = Container
+        eSubContainer = Container : eContainerState = Container : eVersion = Container
         AbstractCIType = Supplemental : Link = Supplemental
         eCreatable = Creatable : eCategoryCreatable = Creatable : Item = Creatable : eUserDefinedItemType = Creatable
         Core = Creatable : Common = Creatable : None = Creatable
@@ -714,6 +717,11 @@ Public Class ItemType
                                     mstrCIVSortFields, mzThresholds.ToString, meUniqueness, mzReasonTypeObjectIDs,
                                     mzCIFields, mzCIFieldRules, mzCISections, mzCIDisplayItems,
                                     mzCIVFields, mzCIVFieldRules, mzCIVSections, mzCIVDisplayItems, mzReasonRules)
+    End Function
+
+    ''' <summary>Types sort by name, as the hierarchy's boxes and stacks list them.</summary>
+    Public Function CompareTo(ByVal rzOther As ItemType) As Integer Implements IComparable(Of ItemType).CompareTo
+        Return String.Compare(mstrName, rzOther.Name, StringComparison.CurrentCultureIgnoreCase)
     End Function
 
 End Class
