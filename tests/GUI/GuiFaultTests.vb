@@ -1,0 +1,42 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+
+''' <summary>Faults seen on screen under Mono: what the screens show, not how they are drawn.</summary>
+Public Class GuiFaultTests
+    Inherits GuiTest
+
+    <Fact>
+    Public Sub HierarchyNestsTheRootsSubContainersWithTheirTypes()
+        LogOn()
+        Dim lzHierarchy As New uc_ItemTypeHierarchy
+        lzHierarchy.Initialise()
+        Dim lstrShown As String = AllText(lzHierarchy)
+        Assert.Contains("Non-versionable item", lstrShown)
+        Assert.Contains("Versionable item", lstrShown)
+        Assert.Contains("Server", lstrShown)
+    End Sub
+
+    <Fact>
+    Public Sub AccessListNamesLevelsAsTheAccessCombosDo()
+        LogOn()
+        Dim lzErr As New ErrorInfo
+        Dim lzACL As New ResourceACL
+        lzACL.Add(New ResourceACLEntry("", "", ge_AccessLevel.eRead))
+        Dim lzProfile As New ResourceAccessProfile("", "BUCKETS", "BKT:GENERAL", ge_AccessLevel.eNone, lzACL, 0)
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(lzProfile, Nothing, lzErr))
+        Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display(lzProfile.ObjectID, Form_SecurityProfile.Mode.eDisplay)
+        Assert.Equal("Read", Part(Of ListView)(lzForm, "lvwAccessList").Items(0).SubItems(2).Text)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateXmlReopensWhereItWasClosed()
+        LogOn()
+        Dim lstrID As String = "USR:ADMIN"
+        Dim lzForm As Form_UpdateXML = Form_UpdateXML.Display(lstrID, DisplayMode.Display)
+        Dim lzWhere As Point = lzForm.Location
+        lzForm.Close()
+        lzForm = Form_UpdateXML.Display(lstrID, DisplayMode.Display)
+        Assert.Equal(lzWhere, lzForm.Location)
+    End Sub
+
+End Class
