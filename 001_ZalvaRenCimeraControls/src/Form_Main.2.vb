@@ -18,6 +18,9 @@ Partial Public Class Form_Main
             If Not (Me.components Is Nothing) Then
                 Me.components.Dispose()
             End If
+            ' Mono's NotifyIcon does not join the container it is given; left undisposed, its balloon
+            ' is closed by the finalizer after the windowing system has gone.
+            If StatusBarIcon IsNot Nothing Then StatusBarIcon.Dispose()
         End If
         ' The base call runs on both paths so the base form always releases its own resources and
         ' child controls.

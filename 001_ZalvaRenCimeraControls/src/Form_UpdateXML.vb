@@ -166,32 +166,32 @@ Public Class Form_UpdateXML
 
         Try
             ' The first matching TypeOf branch wins. XML that cannot be parsed is reported as
-            ' CIG007 and returns 8. The notification label uses the name from before the edit.
+            ' CIG007 and returns 8. The notification names the object as the XML gives it.
             Select Case True
                 Case TypeOf mzObject Is Bucket
                     lzObject = New Bucket(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Bucket '" & DirectCast(mzObject, Bucket).Name & "'"
+                    lstrObjectType = "Bucket '" & lzObject.Name & "'"
                 Case TypeOf mzObject Is ItemType
                     lzObject = New ItemType(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Item Type '" & DirectCast(mzObject, ItemType).Name & "'"
+                    lstrObjectType = "Item Type '" & lzObject.Name & "'"
                 Case TypeOf mzObject Is Link
                     lzObject = New Link(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Link '" & DirectCast(mzObject, Link).Name & "'"
+                    lstrObjectType = "Link '" & lzObject.Name & "'"
                 Case TypeOf mzObject Is ValidLink
                     lzObject = New ValidLink(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Valid Link '" & DirectCast(mzObject, ValidLink).Name & "'"
+                    lstrObjectType = "Valid Link '" & lzObject.Name & "'"
                 Case TypeOf mzObject Is LifeCycle
                     lzObject = New LifeCycle(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Lifecycle '" & DirectCast(mzObject, LifeCycle).Name & "'"
+                    lstrObjectType = "Lifecycle '" & lzObject.Name & "'"
                 Case TypeOf mzObject Is Status
                     lzObject = New Status(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Status '" & DirectCast(mzObject, Status).Name & "'"
+                    lstrObjectType = "Status '" & lzObject.Name & "'"
                 Case TypeOf mzObject Is Group
                     lzObject = New Group(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Group '" & DirectCast(mzObject, Group).Name & "'"
+                    lstrObjectType = "Group '" & lzObject.Name & "'"
                 Case TypeOf mzObject Is Role
                     lzObject = New Role(New XMLSerializedObject(rstrXML))
-                    lstrObjectType = "Role '" & DirectCast(mzObject, Role).Name & "'"
+                    lstrObjectType = "Role '" & lzObject.Name & "'"
             End Select
         Catch pException As Exception
             Form_ErrorDisplay.Display(CimeraGUIError.CIG007(pException))

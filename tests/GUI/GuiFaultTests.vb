@@ -39,4 +39,14 @@ Public Class GuiFaultTests
         Assert.Equal(lzWhere, lzForm.Location)
     End Sub
 
+    <Fact>
+    Public Sub MainWindowDisposesItsTrayIcon()
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lblnDisposed As Boolean
+        AddHandler Part(Of NotifyIcon)(lzMain, "StatusBarIcon").Disposed, Sub() lblnDisposed = True
+        lzMain.DisplayNotification("Process Modeller", "Bucket created")
+        lzMain.Dispose()
+        Assert.True(lblnDisposed)
+    End Sub
+
 End Class
