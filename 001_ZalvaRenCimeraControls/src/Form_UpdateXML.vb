@@ -95,6 +95,8 @@ Public Class Form_UpdateXML
             Dim Values As String() = strLocation.Split(","c)
             ' Without a manual start position the saved place is ignored and the system's next default place is saved instead.
             Me.StartPosition = FormStartPosition.Manual
+            ' The saved size was scaled when it was shown; scaling it again would widen the form at each opening.
+            Me.AutoScale = False
             Me.Top = Convert.ToInt32(Values(0))
             Me.Left = Convert.ToInt32(Values(1))
             Me.ClientSize = New Size(Convert.ToInt32(Values(2)), Convert.ToInt32(Values(3)))

@@ -33,10 +33,10 @@ Public Class GuiFaultTests
         LogOn()
         Dim lstrID As String = "USR:ADMIN"
         Dim lzForm As Form_UpdateXML = Form_UpdateXML.Display(lstrID, DisplayMode.Display)
-        Dim lzWhere As Point = lzForm.Location
+        Dim lzWhere As Rectangle = lzForm.Bounds
         lzForm.Close()
         lzForm = Form_UpdateXML.Display(lstrID, DisplayMode.Display)
-        Assert.Equal(lzWhere, lzForm.Location)
+        Assert.Equal(lzWhere, lzForm.Bounds)
     End Sub
 
     <Fact>
