@@ -107,7 +107,8 @@ Partial Public Class CimeraListView
         Try
 
 
-            Visible = False
+            ' The list is not redrawn while it fills (hiding it instead loses its header under Mono).
+            BeginUpdate()
 
             CimeraGlobal.SetCursorBusy()
 
@@ -150,9 +151,9 @@ Partial Public Class CimeraListView
 
             Sort()
         Finally
-            ' This runs even when an exception escapes, so the control is not left hidden and the
+            ' This runs even when an exception escapes, so the control is not left frozen and the
             ' cursor is not left busy.
-            Visible = True
+            EndUpdate()
             CimeraGlobal.SetCursorNotBusy()
         End Try
 
@@ -179,7 +180,8 @@ Partial Public Class CimeraListView
             ' A width of -1 sizes the column to its widest cell, and the header text plus 15
             ' pixels is then the minimum. Example: a header measuring 60.4 pixels gives 75.4, so a
             ' column that its cells sized to 50 is widened to 75.
-            Dim mFloatColWidth As Single = CreateGraphics().MeasureString(mclhHeader.Text, CimeraGlobal.CimeraDefaultFont).Width + 15
+            ' The text is measured without the list's handle: made before its form's, it loses its header under Mono.
+            Dim mFloatColWidth As Single = TextRenderer.MeasureText(mclhHeader.Text, CimeraGlobal.CimeraDefaultFont).Width + 15
             If mclhHeader.Width < mFloatColWidth Then
                 mclhHeader.Width = CInt(mFloatColWidth)
             End If
