@@ -160,6 +160,8 @@ Public Class CimeraForm
 
         If mFormLocation.IsSet AndAlso IsFormSizeFixed() = False Then
             Me.ClientSize = New Size(mFormLocation.Width, mFormLocation.Height)
+            ' The saved size was scaled when it was shown; scaling it again at load would grow the form at each opening.
+            Me.AutoScale = False
             ' The saved window state is the enum name, as written by SavePosition with
             ' WindowState.ToString.
             If mFormLocation.WindowState = FormWindowState.Maximized.ToString Then

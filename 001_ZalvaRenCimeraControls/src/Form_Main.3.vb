@@ -33,6 +33,8 @@ Partial Public Class Form_Main
         'Make sure we are full screen!
         Width = Screen.PrimaryScreen.WorkingArea.Width - 80
         Height = Screen.PrimaryScreen.WorkingArea.Height - 80
+        ' The size is the screen's already; scaling it at load would take the window past the screen.
+        AutoScale = False
 
         'Load automatic size of controls from last time , if we had automatic size..
         LoadLocationAndSize()

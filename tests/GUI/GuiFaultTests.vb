@@ -40,6 +40,20 @@ Public Class GuiFaultTests
     End Sub
 
     <Fact>
+    Public Sub FormReopensAtItsSavedSize()
+        LogOn()
+        Dim lzForm As Form_ExternalDataSources = Form_ExternalDataSources.Display()
+        Dim lzWhere As Rectangle = lzForm.Bounds
+        lzForm.Close()
+        Assert.Equal(lzWhere, Form_ExternalDataSources.Display().Bounds)
+    End Sub
+
+    <Fact>
+    Public Sub MainWindowFitsTheScreen()
+        Assert.InRange(OpenMain().Right, 0, Screen.PrimaryScreen.WorkingArea.Right)
+    End Sub
+
+    <Fact>
     Public Sub MainWindowDisposesItsTrayIcon()
         Dim lzMain As Form_Main = OpenMain()
         Dim lblnDisposed As Boolean
