@@ -31,6 +31,19 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ListDoubleClickOpensTheRowThroughItsMenusDefaultActionBeforeTheMenuWasShown()
+        LogOn()
+        Dim lzMenu As New CimeraContextMenu
+        lzMenu.Items.Add(New MenuItem_DisplayItem)
+        lzMenu.DefaultItem = 0
+        Dim lblnHandled As Boolean
+        lzMenu.DefaultAction(New ArrayList From {gzSession.User}, lblnHandled)
+        Assert.True(lblnHandled)
+        Assert.Single(Application.OpenForms.OfType(Of Form_Admin_User))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
     Public Sub SplashShowsThePictureUntilClosed()
         Dim lzSplash As New Form_SplashImage(New Bitmap(40, 20), "1.2.3")
         lzSplash.Splash()
@@ -97,6 +110,7 @@ Public Class StartTests
     Public Sub MainWindowOpensWithMenusStatusBarAndExplorerAndExitDisconnects()
         Dim lzMain As Form_Main = OpenMain()
         Assert.True(lzMain.Visible)
+        Assert.Equal(Screen.PrimaryScreen.WorkingArea.Width - 80, lzMain.Width)
         Assert.Equal("User: ADMIN (USR:ADMIN)", Part(Of ToolStripItem)(lzMain, "StatusUser").Text)
         Assert.Equal("Database: CIMERA", Part(Of ToolStripItem)(lzMain, "StatusDatabase").Text)
         Assert.True(Part(Of ToolStripItem)(lzMain, "mnuAdmin").Available)
@@ -111,6 +125,52 @@ Public Class StartTests
         Part(Of ToolStripItem)(lzMain, "mnuFile_Exit").PerformClick()
         Assert.False(gzSession.IsConnected)
         Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub WindowsLogonTakesTheAccountsUserAndRefusesAnAccountWithNone()
+        LogOn()
+        Dim lzErr As New ErrorInfo
+        gzSession.Logout()
+        WhenShown(Of Form_ErrorDisplay)(Sub(f)
+                                            ErrorsShown.Add(AllText(f))
+                                            f.Close()
+                                        End Sub)
+        Assert.Equal(DialogResult.Abort, Form_LogonDomain.DisplayModal(mzComm, New CommandLineParameters("")))
+        Assert.Contains("no databases accessible", Assert.Single(ErrorsShown))
+
+        LogOn()
+        Dim lzUser As New User("", Environment.UserName.ToUpper, "Win", "User", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
+        Assert.True(gzSession.CreateUser(lzUser, New MemberPrivileges, "", Nothing, lzErr) = RC_OK, lzErr.ToString)
+        gzSession.Logout()
+        gzSettings.SetString("DBID", "")
+        Assert.Equal(DialogResult.OK, Form_LogonDomain.DisplayModal(mzComm, New CommandLineParameters("")))
+        Assert.Equal(Environment.UserName.ToUpper, gzSession.User.Userid)
+        Assert.Equal("CIMERA", gzSettings.GetString("DBID", ""))
+
+        ' With several databases the user picks one; the last one used is offered first.
+        Dim lzDBs As New CimeraDbCollection
+        For Each lstrDB As String In {"ARCHIVE", "CIMERA"}
+            lzDBs.Add(New CimeraDb(lstrDB, "", Nothing, Nothing, False, True, False, "", "", "", Nothing))
+        Next
+        Dim lzPicked As CimeraDb = Nothing
+        WhenShown(Of Form_SelectDB)(Sub(f) Part(Of Infragistics.Win.Misc.UltraButton)(f, "cmdLogon").PerformClick())
+        Assert.Equal(DialogResult.OK, Form_SelectDB.DisplayModal(lzDBs, lzPicked))
+        Assert.Equal("CIMERA", lzPicked.DBID)
+    End Sub
+
+    <Fact>
+    Public Sub UnhandledErrorIsShownAsCIG014AndEndsTheProgram()
+        Dim lzShown As String = ""
+        WhenShown(Of Form_ErrorDisplay)(Sub(f)
+                                            lzShown = AllText(f)
+                                            f.Close()
+                                        End Sub)
+        Dim lzOpen As New Form
+        lzOpen.Show()
+        Reflection.Assembly.Load("CimeraGUI").GetType("Cimera_GUI.CimeraVanillaGUI").GetMethod("CimeraUnhandledException").Invoke(Nothing, {New InvalidOperationException("boom")})
+        Assert.Contains("A serious error has occurred", lzShown)
+        Assert.False(lzOpen.Visible)
     End Sub
 
 End Class
