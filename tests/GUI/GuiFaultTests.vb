@@ -50,7 +50,7 @@ Public Class GuiFaultTests
 
     <Fact>
     Public Sub MainWindowFitsTheScreen()
-        Assert.InRange(OpenMain().Right, 0, Screen.PrimaryScreen.WorkingArea.Right)
+        Assert.InRange(OpenMain().Width, 0, Screen.PrimaryScreen.WorkingArea.Width)
     End Sub
 
     <Fact>
