@@ -23,6 +23,14 @@ Public Module CimeraCommonFunctions
         Local = 1
     End Enum
 
+    ''' <summary>The modes of the admin forms that create, clone, display and update one object.</summary>
+    Public Enum eAdminFormMode
+        eDisplay = 0
+        eAdd = 1
+        eClone = 2
+        eUpdate = 3
+    End Enum
+
     ''' <summary>How date columns are grouped when a chart counts items.</summary>
     Public Enum eDateGroupingPeriod
         eDay = 0
@@ -823,6 +831,142 @@ Public Module CimeraCommonFunctions
                 Return ldtmValue.ToString("yyyy")
         End Select
     End Function
+
+#End Region
+
+#Region " Admin forms "
+
+    ''' <summary>
+    ''' Sets up an admin form for its mode: the title ("Create New Bucket", "Update Bucket ..."), the
+    ''' text lengths, the buttons (in display mode Close, update mode for an administrator, on a
+    ''' system object only for the system user, and the XML view; otherwise Create or Update and
+    ''' Cancel) and what may be typed (the ID only by an administrator adding or cloning).
+    ''' rzObject may be Nothing only in eAdd mode.
+    ''' </summary>
+    Public Sub ShowAdminFormMode(ByVal rzForm As Form, ByVal reMode As eAdminFormMode, ByVal rstrWhat As String, ByVal rzObject As CimeraObject,
+                                 ByVal rzObjID As TextBox, ByVal rzName As TextBox, ByVal rzDescription As TextBox,
+                                 ByVal rzOK As Control, ByVal rzCancel As Control, ByVal rzUpdateMode As Control, ByVal rzXML As Control)
+        rzObjID.MaxLength = CimeraObject.MaxObjectIdLength
+        rzName.MaxLength = CacheObject.MaxNameLength
+        rzDescription.MaxLength = CacheObject.MaxDescriptionLength
+
+        Select Case reMode
+            Case eAdminFormMode.eAdd
+                rzForm.Text = "Create New " & rstrWhat
+            Case eAdminFormMode.eClone
+                rzForm.Text = "Clone " & rstrWhat & " " & rzObject.ToString
+            Case eAdminFormMode.eDisplay
+                rzForm.Text = "Display " & rstrWhat & " " & rzObject.ToString
+            Case eAdminFormMode.eUpdate
+                rzForm.Text = "Update " & rstrWhat & " " & rzObject.ToString
+        End Select
+
+        If reMode = eAdminFormMode.eDisplay Then
+            rzOK.Visible = False
+            rzCancel.Text = "&Close"
+            rzName.ReadOnly = True
+            rzDescription.ReadOnly = True
+            rzUpdateMode.Visible = gzSession.User.IsAdministrator AndAlso
+                                   (Not CimeraObject.IsCimeraSystemObjectId(rzObject.ObjectID) OrElse gzSession.User.IsSystemUser)
+            rzXML.Visible = gzSession.User.IsAdministrator
+        Else
+            rzOK.Visible = True
+            rzOK.Text = If(reMode = eAdminFormMode.eUpdate, "&Update", "Cre&ate")
+            rzCancel.Text = "&Cancel"
+            rzUpdateMode.Visible = False
+        End If
+
+        rzObjID.ReadOnly = Not ((reMode = eAdminFormMode.eAdd OrElse reMode = eAdminFormMode.eClone) AndAlso gzSession.User.IsAdministrator)
+    End Sub
+
+    ''' <summary>
+    ''' The ID typed on an admin form: " sales " with "BKT:" becomes "BKT:SALES"; blank stays blank
+    ''' and the server gives the ID.
+    ''' </summary>
+    Public Function AdminFormObjectID(ByVal rzObjID As TextBox, ByVal rstrPrefix As String) As String
+        Dim lstrObjID As String = rzObjID.Text.Trim(" "c).ToUpper
+        If lstrObjID = "" OrElse lstrObjID.StartsWith(rstrPrefix) Then Return lstrObjID
+        Return rstrPrefix & lstrObjID
+    End Function
+
+    ''' <summary>
+    ''' Clears the form's errors; a name the server would refuse is shown on rzName and gives False.
+    ''' </summary>
+    Public Function ValidateNameOnScreen(ByVal rzErrorProvider As ErrorProvider, ByVal rzName As Control, ByVal rstrName As String) As Boolean
+        rzErrorProvider.Clear()
+        Dim lstrMsg As String = CacheObject.ValidateName(rstrName)
+        If lstrMsg <> "" Then rzErrorProvider.SetError(rzName, lstrMsg)
+        Return lstrMsg = ""
+    End Function
+
+    ''' <summary>
+    ''' Creates or updates the object on the server and reports it as ShowSaveResult does.
+    ''' </summary>
+    Public Function SaveCacheObject(ByVal rzObject As CacheObject, ByVal rblnUpdate As Boolean, ByVal rstrWhat As String) As Integer
+        Dim lzError As New ErrorInfo
+        Dim lintRC As Integer
+        If rblnUpdate Then
+            lintRC = gzSession.UpdateCacheObject(rzObject, Nothing, lzError)
+        Else
+            lintRC = gzSession.CreateCacheObject(rzObject, Nothing, lzError)
+        End If
+        Return ShowSaveResult(lintRC, lzError, "Process Modeller", rstrWhat, rzObject.Name, rblnUpdate, rzObject.ObjectID)
+    End Function
+
+    ''' <summary>
+    ''' After a create or update: shows results 1 to 4 and gives 0 with the notice
+    ''' "Bucket 'name' created" (or updated); shows and gives a result above 4.
+    ''' </summary>
+    Public Function ShowSaveResult(ByVal rintRC As Integer, ByVal rzError As ErrorInfo, ByVal rstrTitle As String, ByVal rstrWhat As String,
+                                   ByVal rstrName As String, ByVal rblnUpdate As Boolean, ByVal rstrObjID As String) As Integer
+        If rintRC > RC_OK Then Form_ErrorDisplay.Display(rzError)
+        If rintRC > RC_WARNING Then Return rintRC
+        gzMainForm.DisplayNotification(rstrTitle, rstrWhat & " '" & rstrName & If(rblnUpdate, "' updated", "' created"), rstrObjID)
+        Return RC_OK
+    End Function
+
+    ''' <summary>
+    ''' The OK button of an admin form: closes it once its changes are saved (0 to 4).
+    ''' </summary>
+    Public Sub SaveChangesAndClose(ByVal rzForm As Form, ByVal rzSaveChanges As Func(Of Integer))
+        Try
+            If rzSaveChanges() <= RC_WARNING Then rzForm.Close()
+        Catch zE As Exception
+            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' On closing an admin form: with nothing left to save it closes (OK); with unsaved changes it
+    ''' asks first: Yes saves (a result above 4 keeps the form open), No closes without saving,
+    ''' Cancel keeps the form open.
+    ''' </summary>
+    Public Sub AskSaveChangesOnClosing(ByVal rzForm As Form, ByVal rblnNothingToSave As Boolean, ByVal rzIsChanged As Func(Of Boolean),
+                                       ByVal rzSaveChanges As Func(Of Integer), ByVal e As System.ComponentModel.CancelEventArgs)
+        Try
+            If rblnNothingToSave Then
+                rzForm.DialogResult = DialogResult.OK
+                Return
+            End If
+            If Not rzIsChanged() Then Return
+
+            rzForm.Activate()
+            Select Case MsgBox("Do you want to save the changes before closing?", MsgBoxStyle.YesNoCancel, "Unsaved changes")
+                Case MsgBoxResult.Yes
+                    If rzSaveChanges() > RC_WARNING Then
+                        e.Cancel = True
+                    Else
+                        rzForm.DialogResult = DialogResult.OK
+                    End If
+                Case MsgBoxResult.No
+                    rzForm.DialogResult = DialogResult.Cancel
+                Case MsgBoxResult.Cancel
+                    e.Cancel = True
+            End Select
+        Catch zE As Exception
+            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
+        End Try
+    End Sub
 
 #End Region
 

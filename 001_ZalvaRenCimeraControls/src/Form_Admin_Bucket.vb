@@ -69,9 +69,7 @@ Public Class Form_Admin_Bucket
         meMode = reMode
         mzBucket = rzBucket
 
-        txtObjID.MaxLength = CimeraObject.MaxObjectIdLength
-        txtName.MaxLength = CacheObject.MaxNameLength
-        txtDescription.MaxLength = CacheObject.MaxDescriptionLength
+        ShowAdminFormMode(Me, meMode, "Bucket", rzBucket, txtObjID, txtName, txtDescription, cmdOK, cmdCancel, cmdUpdateMode, cmdXML)
 
         If meMode = Mode.eAdd Then
             txtObjID.Text = ""
@@ -86,36 +84,7 @@ Public Class Form_Admin_Bucket
             mzValidItemTypes = rzBucket.ValidItemTypes.Clone
         End If
         ShowValidItemTypes()
-
-        Select Case meMode
-            Case Mode.eAdd
-                Me.Text = "Create New Bucket"
-            Case Mode.eClone
-                Me.Text = "Clone Bucket " & rzBucket.ToString
-            Case Mode.eDisplay
-                Me.Text = "Display Bucket " & rzBucket.ToString
-            Case Mode.eUpdate
-                Me.Text = "Update Bucket " & rzBucket.ToString
-        End Select
-
-        If meMode = Mode.eDisplay Then
-            cmdOK.Visible = False
-            cmdCancel.Text = "&Close"
-            txtName.ReadOnly = True
-            txtDescription.ReadOnly = True
-            cmdItemTypes.Visible = False
-            cmdUpdateMode.Visible = gzSession.User.IsAdministrator AndAlso
-                                    (Not CimeraObject.IsCimeraSystemObjectId(mzBucket.ObjectID) OrElse gzSession.User.IsSystemUser)
-            cmdXML.Visible = gzSession.User.IsAdministrator
-        Else
-            cmdOK.Visible = True
-            cmdOK.Text = If(meMode = Mode.eUpdate, "&Update", "Cre&ate")
-            cmdCancel.Text = "&Cancel"
-            cmdUpdateMode.Visible = False
-        End If
-
-        ' Only an administrator adding or cloning a bucket may choose its ID.
-        txtObjID.ReadOnly = Not ((meMode = Mode.eAdd OrElse meMode = Mode.eClone) AndAlso gzSession.User.IsAdministrator)
+        If meMode = Mode.eDisplay Then cmdItemTypes.Visible = False
 
         mzBucketPostInitialise = GetBucketFromScreen()
 
@@ -162,41 +131,12 @@ Public Class Form_Admin_Bucket
     End Sub
 
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
-        Try
-            If meMode = Mode.eDisplay OrElse mblnUpdateOrCreateSuccessful Then
-                DialogResult = DialogResult.OK
-                Return
-            End If
-
-            If mzBucketPostInitialise.IsChanged(GetBucketFromScreen()) Then
-                Me.Activate()
-                Select Case MsgBox("Do you want to save the changes before closing?", MsgBoxStyle.YesNoCancel, "Unsaved changes")
-                    Case MsgBoxResult.Yes
-                        If SaveChanges() > 4 Then
-                            e.Cancel = True
-                            Return
-                        End If
-                        DialogResult = DialogResult.OK
-                    Case MsgBoxResult.No
-                        DialogResult = DialogResult.Cancel
-                    Case MsgBoxResult.Cancel
-                        e.Cancel = True
-                End Select
-            End If
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        AskSaveChangesOnClosing(Me, meMode = Mode.eDisplay OrElse mblnUpdateOrCreateSuccessful,
+                                Function() mzBucketPostInitialise.IsChanged(GetBucketFromScreen()), AddressOf SaveChanges, e)
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        Try
-            If SaveChanges() <= 4 Then
-                Me.Close()
-                Me.Dispose()
-            End If
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        SaveChangesAndClose(Me, AddressOf SaveChanges)
     End Sub
 
     ''' <summary>
@@ -207,33 +147,15 @@ Public Class Form_Admin_Bucket
 
         Dim lzBucket As Bucket = GetBucketFromScreen()
 
-        ErrorProvider1.Clear()
-        Dim lstrMsg As String = CacheObject.ValidateName(lzBucket.Name)
-        If lstrMsg <> "" Then
-            ErrorProvider1.SetError(txtName, lstrMsg)
-            Return 8
-        End If
+        If Not ValidateNameOnScreen(ErrorProvider1, txtName, lzBucket.Name) Then Return 8
         If meMode = Mode.eUpdate AndAlso Not mzBucket.IsChanged(lzBucket) Then
             MsgBox("No changes made!")
             Return 8
         End If
 
-        Dim lzError As New ErrorInfo
-        Dim lzCacheObject As CacheObject = lzBucket
-        Dim lintRC As Integer
-        If meMode = Mode.eUpdate Then
-            lintRC = gzSession.UpdateCacheObject(lzCacheObject, Nothing, lzError)
-        Else
-            lintRC = gzSession.CreateCacheObject(lzCacheObject, Nothing, lzError)
-        End If
-
-        If lintRC > 0 Then Form_ErrorDisplay.Display(lzError)
-        If lintRC > 4 Then Return lintRC
-
-        gzMainForm.DisplayNotification("Process Modeller", "Bucket '" & lzCacheObject.Name & If(meMode = Mode.eUpdate, "' updated", "' created"),
-                                       lzCacheObject.ObjectID)
-        mblnUpdateOrCreateSuccessful = True
-        Return 0
+        Dim lintRC As Integer = SaveCacheObject(lzBucket, meMode = Mode.eUpdate, "Bucket")
+        mblnUpdateOrCreateSuccessful = (lintRC = 0)
+        Return lintRC
     End Function
 
     Private Function GetBucketFromScreen() As Bucket
@@ -242,17 +164,8 @@ Public Class Form_Admin_Bucket
                 Return New Bucket(mzBucket.ObjectID, txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c),
                                   mzValidItemTypes.Clone, mzBucket.CacheUpdateLevel)
             Case Else
-                Return New Bucket(GetBucketID(), txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c), mzValidItemTypes.Clone, 0)
+                Return New Bucket(AdminFormObjectID(txtObjID, "BKT:"), txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c), mzValidItemTypes.Clone, 0)
         End Select
-    End Function
-
-    ''' <summary>
-    ''' " sales " becomes "BKT:SALES"; blank stays blank and the server gives the ID.
-    ''' </summary>
-    Private Function GetBucketID() As String
-        Dim lstrObjID As String = txtObjID.Text.Trim(" "c).ToUpper
-        If lstrObjID = "" OrElse lstrObjID.StartsWith("BKT:") Then Return lstrObjID
-        Return "BKT:" & lstrObjID
     End Function
 
     Private Sub cmdUpdateMode_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateMode.Click

@@ -75,9 +75,7 @@ Public Class Form_Admin_Group
         meMode = reMode
         mzGroup = rzGroup
 
-        txtObjID.MaxLength = CimeraObject.MaxObjectIdLength
-        txtName.MaxLength = CacheObject.MaxNameLength
-        txtDescription.MaxLength = CacheObject.MaxDescriptionLength
+        ShowAdminFormMode(Me, meMode, "Group", rzGroup, txtObjID, txtName, txtDescription, cmdOK, cmdCancel, cmdUpdateMode, cmdXML)
 
         ' The roles this group holds on other groups; a new group starts with none, a clone with
         ' those of its pattern.
@@ -115,36 +113,10 @@ Public Class Form_Admin_Group
                                       UserControl_Admin_MemberGroupRole.eMemberType.Group)
         If lintRC > 4 Then Return lintRC
 
-        Select Case meMode
-            Case Mode.eAdd
-                Me.Text = "Create New Group"
-            Case Mode.eClone
-                Me.Text = "Clone Group " & rzGroup.ToString
-            Case Mode.eDisplay
-                Me.Text = "Display Group " & rzGroup.ToString
-            Case Mode.eUpdate
-                Me.Text = "Update Group " & rzGroup.ToString
-        End Select
-
         If meMode = Mode.eDisplay Then
-            cmdOK.Visible = False
-            cmdCancel.Text = "&Close"
-            txtName.ReadOnly = True
-            txtDescription.ReadOnly = True
             txtNotifyees.ReadOnly = True
             chkWorkflow.Enabled = False
-            cmdUpdateMode.Visible = gzSession.User.IsAdministrator AndAlso
-                                    (Not CimeraObject.IsCimeraSystemObjectId(mzGroup.ObjectID) OrElse gzSession.User.IsSystemUser)
-            cmdXML.Visible = gzSession.User.IsAdministrator
-        Else
-            cmdOK.Visible = True
-            cmdOK.Text = If(meMode = Mode.eUpdate, "&Update", "Cre&ate")
-            cmdCancel.Text = "&Cancel"
-            cmdUpdateMode.Visible = False
         End If
-
-        ' Only an administrator adding or cloning a group may choose its ID.
-        txtObjID.ReadOnly = Not ((meMode = Mode.eAdd OrElse meMode = Mode.eClone) AndAlso gzSession.User.IsAdministrator)
 
         mzGroupPostInitialise = GetGroupFromScreen()
 
@@ -171,41 +143,11 @@ Public Class Form_Admin_Group
     End Function
 
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
-        Try
-            If meMode = Mode.eDisplay OrElse mblnUpdateOrCreateSuccessful Then
-                DialogResult = DialogResult.OK
-                Return
-            End If
-
-            If IsScreenChanged() Then
-                Me.Activate()
-                Select Case MsgBox("Do you want to save the changes before closing?", MsgBoxStyle.YesNoCancel, "Unsaved changes")
-                    Case MsgBoxResult.Yes
-                        If SaveChanges() > 4 Then
-                            e.Cancel = True
-                            Return
-                        End If
-                        DialogResult = DialogResult.OK
-                    Case MsgBoxResult.No
-                        DialogResult = DialogResult.Cancel
-                    Case MsgBoxResult.Cancel
-                        e.Cancel = True
-                End Select
-            End If
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        AskSaveChangesOnClosing(Me, meMode = Mode.eDisplay OrElse mblnUpdateOrCreateSuccessful, AddressOf IsScreenChanged, AddressOf SaveChanges, e)
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        Try
-            If SaveChanges() <= 4 Then
-                Me.Close()
-                Me.Dispose()
-            End If
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        SaveChangesAndClose(Me, AddressOf SaveChanges)
     End Sub
 
     ''' <summary>
@@ -217,12 +159,7 @@ Public Class Form_Admin_Group
         Dim lzGroup As Group = GetGroupFromScreen()
         Dim lzPrivileges As MemberPrivileges = ucRolesOnGroups.GetMemberPrivileges()
 
-        ErrorProvider1.Clear()
-        Dim lstrMsg As String = CacheObject.ValidateName(lzGroup.Name)
-        If lstrMsg <> "" Then
-            ErrorProvider1.SetError(txtName, lstrMsg)
-            Return 8
-        End If
+        If Not ValidateNameOnScreen(ErrorProvider1, txtName, lzGroup.Name) Then Return 8
         For Each lstrAddress As String In lzGroup.Notifyees
             Try
                 Dim lzAddress As New System.Net.Mail.MailAddress(lstrAddress)
@@ -244,13 +181,9 @@ Public Class Form_Admin_Group
             lintRC = gzSession.CreateGroup(lzGroup, lzPrivileges, Nothing, lzError)
         End If
 
-        If lintRC > 0 Then Form_ErrorDisplay.Display(lzError)
-        If lintRC > 4 Then Return lintRC
-
-        gzMainForm.DisplayNotification("Process Modeller", "Group '" & lzGroup.Name & If(meMode = Mode.eUpdate, "' updated", "' created"),
-                                       lzGroup.ObjectID)
-        mblnUpdateOrCreateSuccessful = True
-        Return 0
+        lintRC = ShowSaveResult(lintRC, lzError, "Process Modeller", "Group", lzGroup.Name, meMode = Mode.eUpdate, lzGroup.ObjectID)
+        mblnUpdateOrCreateSuccessful = (lintRC = 0)
+        Return lintRC
     End Function
 
     ''' <summary>
@@ -267,17 +200,8 @@ Public Class Form_Admin_Group
                 Return New Group(mzGroup.ObjectID, txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c),
                                  chkWorkflow.Checked, lzNotifyees, mzGroup.CacheUpdateLevel)
             Case Else
-                Return New Group(GetGroupID(), txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c), chkWorkflow.Checked, lzNotifyees, 0)
+                Return New Group(AdminFormObjectID(txtObjID, "GRP:"), txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c), chkWorkflow.Checked, lzNotifyees, 0)
         End Select
-    End Function
-
-    ''' <summary>
-    ''' " sales " becomes "GRP:SALES"; blank stays blank and the server gives the ID.
-    ''' </summary>
-    Private Function GetGroupID() As String
-        Dim lstrObjID As String = txtObjID.Text.Trim(" "c).ToUpper
-        If lstrObjID = "" OrElse lstrObjID.StartsWith("GRP:") Then Return lstrObjID
-        Return "GRP:" & lstrObjID
     End Function
 
     Private Sub cmdUpdateMode_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateMode.Click

@@ -48,10 +48,7 @@ Public Class Form_Admin_ValidLink
         LoadLocationAndSize()
         meMode = reMode
         mzValidLink = rzValidLink
-
-        txtObjID.MaxLength = CimeraObject.MaxObjectIdLength
-        txtName.MaxLength = CacheObject.MaxNameLength
-        txtDescription.MaxLength = CacheObject.MaxDescriptionLength
+        ShowAdminFormMode(Me, meMode, "Valid Link", rzValidLink, txtObjID, txtName, txtDescription, cmdOK, cmdCancel, cmdUpdateMode, cmdXML)
 
         For Each lzLink As Link In gzSession.Cache.Links
             cboLink.Items.Add(New LinkEntry(lzLink))
@@ -78,34 +75,11 @@ Public Class Form_Admin_ValidLink
             ucPart2.Initialise(rzValidLink.Part2, "Part 2 (target when read forward)", lblnReadOnly)
         End If
 
-        Select Case meMode
-            Case Mode.eAdd
-                Me.Text = "Create New Valid Link"
-            Case Mode.eClone
-                Me.Text = "Clone Valid Link " & rzValidLink.ToString
-            Case Mode.eDisplay
-                Me.Text = "Display Valid Link " & rzValidLink.ToString
-            Case Mode.eUpdate
-                Me.Text = "Update Valid Link " & rzValidLink.ToString
-        End Select
-
         If lblnReadOnly Then
-            cmdOK.Visible = False
-            cmdCancel.Text = "&Close"
-            txtName.ReadOnly = True
-            txtDescription.ReadOnly = True
             cboLink.Enabled = False
             cboType.Enabled = False
             chkMultipleLinks.Enabled = False
-            cmdUpdateMode.Visible = gzSession.User.IsAdministrator AndAlso
-                                    (Not CimeraObject.IsCimeraSystemObjectId(mzValidLink.ObjectID) OrElse gzSession.User.IsSystemUser)
-            cmdXML.Visible = gzSession.User.IsAdministrator
-        Else
-            cmdOK.Text = If(meMode = Mode.eUpdate, "&Update", "Cre&ate")
-            cmdCancel.Text = "&Cancel"
-            cmdUpdateMode.Visible = False
         End If
-        txtObjID.ReadOnly = Not ((meMode = Mode.eAdd OrElse meMode = Mode.eClone) AndAlso gzSession.User.IsAdministrator)
 
         mzValidLinkPostInitialise = GetValidLinkFromScreen()
     End Sub
@@ -118,19 +92,10 @@ Public Class Form_Admin_ValidLink
         Dim leInterTypeObjType As CIObject.CIObjectType = If(mzValidLink Is Nothing, CIObject.CIObjectType.None, mzValidLink.InterTypeObjType)
         Dim lstrMatchingField As String = If(mzValidLink Is Nothing, "", mzValidLink.MatchingField)
         Dim lblnExisting As Boolean = (meMode = Mode.eDisplay OrElse meMode = Mode.eUpdate)
-        Return New ValidLink(If(lblnExisting, mzValidLink.ObjectID, GetValidLinkID()), txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c),
+        Return New ValidLink(If(lblnExisting, mzValidLink.ObjectID, AdminFormObjectID(txtObjID, "VLK:")), txtName.Text.Trim(" "c), txtDescription.Text.Trim(" "c),
                              lstrLinkID, CType(cboType.SelectedItem, ValidLink.LinkType), chkMultipleLinks.Checked,
                              leInterTypeObjType, lstrMatchingField, ucPart1.GetValidLinkPart(), ucPart2.GetValidLinkPart(),
                              If(lblnExisting, mzValidLink.CacheUpdateLevel, 0))
-    End Function
-
-    ''' <summary>
-    ''' " owner " becomes "VLK:OWNER"; blank stays blank and the server gives the ID.
-    ''' </summary>
-    Private Function GetValidLinkID() As String
-        Dim lstrObjID As String = txtObjID.Text.Trim(" "c).ToUpper
-        If lstrObjID = "" OrElse lstrObjID.StartsWith("VLK:") Then Return lstrObjID
-        Return "VLK:" & lstrObjID
     End Function
 
     ''' <summary>
@@ -140,12 +105,7 @@ Public Class Form_Admin_ValidLink
         If meMode = Mode.eDisplay Then Return 0
 
         Dim lzValidLink As ValidLink = GetValidLinkFromScreen()
-        ErrorProvider1.Clear()
-        Dim lstrMsg As String = CacheObject.ValidateName(lzValidLink.Name)
-        If lstrMsg <> "" Then
-            ErrorProvider1.SetError(txtName, lstrMsg)
-            Return 8
-        End If
+        If Not ValidateNameOnScreen(ErrorProvider1, txtName, lzValidLink.Name) Then Return 8
         If lzValidLink.LinkObjectID = "" Then
             ErrorProvider1.SetError(cboLink, "The link is required.")
             Return 8
@@ -155,46 +115,18 @@ Public Class Form_Admin_ValidLink
             Return 8
         End If
 
-        Dim lzError As New ErrorInfo
-        Dim lzCacheObject As CacheObject = lzValidLink
-        Dim lintRC As Integer
-        If meMode = Mode.eUpdate Then
-            lintRC = gzSession.UpdateCacheObject(lzCacheObject, Nothing, lzError)
-        Else
-            lintRC = gzSession.CreateCacheObject(lzCacheObject, Nothing, lzError)
-        End If
-        If lintRC > 0 Then Form_ErrorDisplay.Display(lzError)
-        If lintRC > 4 Then Return lintRC
-
-        gzMainForm.DisplayNotification("Process Modeller", "Valid Link '" & lzCacheObject.Name & If(meMode = Mode.eUpdate, "' updated", "' created"),
-                                       lzCacheObject.ObjectID)
-        mblnUpdateOrCreateSuccessful = True
-        Return 0
+        Dim lintRC As Integer = SaveCacheObject(lzValidLink, meMode = Mode.eUpdate, "Valid Link")
+        mblnUpdateOrCreateSuccessful = (lintRC = 0)
+        Return lintRC
     End Function
 
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
-        Try
-            If meMode = Mode.eDisplay OrElse mblnUpdateOrCreateSuccessful Then Return
-            If Not mzValidLinkPostInitialise.IsChanged(GetValidLinkFromScreen()) Then Return
-
-            Me.Activate()
-            Select Case MsgBox("Do you want to save the changes before closing?", MsgBoxStyle.YesNoCancel, "Unsaved changes")
-                Case MsgBoxResult.Yes
-                    If SaveChanges() > 4 Then e.Cancel = True
-                Case MsgBoxResult.Cancel
-                    e.Cancel = True
-            End Select
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        AskSaveChangesOnClosing(Me, meMode = Mode.eDisplay OrElse mblnUpdateOrCreateSuccessful,
+                                Function() mzValidLinkPostInitialise.IsChanged(GetValidLinkFromScreen()), AddressOf SaveChanges, e)
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        Try
-            If SaveChanges() <= 4 Then Me.Close()
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        SaveChangesAndClose(Me, AddressOf SaveChanges)
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click

@@ -118,12 +118,7 @@ Public Class Form_ScheduledJob
     ''' Shows the first problem on the screen and returns False, or True when the job may be sent.
     ''' </summary>
     Private Function ValidateScreen() As Boolean
-        ErrorProvider1.Clear()
-        Dim lstrMsg As String = CacheObject.ValidateName(txtName.Text.Trim)
-        If lstrMsg <> "" Then
-            ErrorProvider1.SetError(txtName, lstrMsg)
-            Return False
-        End If
+        If Not ValidateNameOnScreen(ErrorProvider1, txtName, txtName.Text.Trim) Then Return False
         If txtJobClass.Text.Trim = "" Then
             ErrorProvider1.SetError(txtJobClass, "The class the job runs is required.")
             Return False
@@ -162,21 +157,13 @@ Public Class Form_ScheduledJob
         Else
             lintRC = gzSession.UpdateScheduledJob(lzJob, Nothing, lzError)
         End If
-        If lintRC > 0 Then Form_ErrorDisplay.Display(lzError)
-        If lintRC > 4 Then Return lintRC
-
-        gzMainForm.DisplayNotification("Job Scheduler", "Job '" & lzJob.Name & If(meMode = Mode.eAdd, "' created", "' updated"), lzJob.ObjectID)
-        mblnSaved = True
-        Return 0
+        lintRC = ShowSaveResult(lintRC, lzError, "Job Scheduler", "Job", lzJob.Name, meMode <> Mode.eAdd, lzJob.ObjectID)
+        mblnSaved = (lintRC = 0)
+        Return lintRC
     End Function
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        Try
-            If SaveChanges() > 4 Then Exit Sub
-            If mblnSaved Then Me.Close()
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        SaveChangesAndClose(Me, AddressOf SaveChanges)
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
@@ -197,26 +184,18 @@ Public Class Form_ScheduledJob
     End Sub
 
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
-        Try
-            If meMode = Mode.eDisplay OrElse mblnSaved Then Exit Sub
-            ' A time still being typed cannot be compared; it counts as a change.
-            Dim lblnChanged As Boolean
-            Try
-                lblnChanged = GetJobFromScreen().SerializeObject.ToString <> mstrJobPostInitialise
-            Catch ex As FormatException
-                lblnChanged = True
-            End Try
-            If Not lblnChanged Then Exit Sub
-
-            Select Case MsgBox("Do you want to save the changes before closing?", MsgBoxStyle.YesNoCancel, "Unsaved changes")
-                Case MsgBoxResult.Yes
-                    If SaveChanges() > 0 Then e.Cancel = True
-                Case MsgBoxResult.Cancel
-                    e.Cancel = True
-            End Select
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        AskSaveChangesOnClosing(Me, meMode = Mode.eDisplay OrElse mblnSaved, AddressOf IsScreenChanged, AddressOf SaveChanges, e)
     End Sub
+
+    ''' <summary>
+    ''' A time still being typed cannot be compared; it counts as a change.
+    ''' </summary>
+    Private Function IsScreenChanged() As Boolean
+        Try
+            Return GetJobFromScreen().SerializeObject.ToString <> mstrJobPostInitialise
+        Catch ex As FormatException
+            Return True
+        End Try
+    End Function
 
 End Class
