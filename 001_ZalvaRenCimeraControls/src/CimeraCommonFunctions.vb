@@ -642,33 +642,26 @@ Public Module CimeraCommonFunctions
     End Sub
 
     Public Sub QueryItems_Buckets(ByVal rzBuckets As BucketCollection, ByVal rzContextList As ContextList)
-        Dim lzCondition As New QueryCondition(CIObject.FLD_BUCKET, QueryCondition.QueryOperator.IsAnyOf)
-        Dim lzNames As New Strings
-        For Each lzBucket As Bucket In rzBuckets
-            lzCondition.AddValue(lzBucket.ObjectID)
-            lzNames.Add(lzBucket.Name)
-        Next
-        ListQueryResults(lzCondition, "Items in bucket " & lzNames.ToString(", "))
+        ListItemsWithFieldAnyOf(CIObject.FLD_BUCKET, rzBuckets, "Items in bucket ")
     End Sub
 
     Public Sub QueryItems_ItemType(ByVal rzItemTypes As ItemTypeCollection, ByVal rzContextList As ContextList)
-        Dim lzCondition As New QueryCondition(CIObject.FLD_TYPE, QueryCondition.QueryOperator.IsAnyOf)
-        Dim lzNames As New Strings
-        For Each lzItemType As ItemType In rzItemTypes
-            lzCondition.AddValue(lzItemType.ObjectID)
-            lzNames.Add(lzItemType.Name)
-        Next
-        ListQueryResults(lzCondition, "Items of type " & lzNames.ToString(", "))
+        ListItemsWithFieldAnyOf(CIObject.FLD_TYPE, rzItemTypes, "Items of type ")
     End Sub
 
     Public Sub QueryItems_StatusesItems(ByVal rzStatuses As StatusCollection, ByVal rzContextList As ContextList)
-        Dim lzCondition As New QueryCondition(CIObject.FLD_STATUS, QueryCondition.QueryOperator.IsAnyOf)
+        ListItemsWithFieldAnyOf(CIObject.FLD_STATUS, rzStatuses, "Items at status ")
+    End Sub
+
+    ''' <summary>The items whose field holds any of the objects, titled with the objects' names.</summary>
+    Private Sub ListItemsWithFieldAnyOf(ByVal rstrFieldID As String, ByVal rzObjects As IEnumerable, ByVal rstrTitle As String)
+        Dim lzCondition As New QueryCondition(rstrFieldID, QueryCondition.QueryOperator.IsAnyOf)
         Dim lzNames As New Strings
-        For Each lzStatus As Status In rzStatuses
-            lzCondition.AddValue(lzStatus.ObjectID)
-            lzNames.Add(lzStatus.Name)
+        For Each lzObject As CacheObject In rzObjects
+            lzCondition.AddValue(lzObject.ObjectID)
+            lzNames.Add(lzObject.Name)
         Next
-        ListQueryResults(lzCondition, "Items at status " & lzNames.ToString(", "))
+        ListQueryResults(lzCondition, rstrTitle & lzNames.ToString(", "))
     End Sub
 
     ''' <summary>Items owned by or assigned to the groups (any member).</summary>
@@ -929,12 +922,39 @@ Public Module CimeraCommonFunctions
     ''' The OK button of an admin form: closes it once its changes are saved (0 to 4).
     ''' </summary>
     Public Sub SaveChangesAndClose(ByVal rzForm As Form, ByVal rzSaveChanges As Func(Of Integer))
+        RunShowingError(Sub() If rzSaveChanges() <= RC_WARNING Then rzForm.Close())
+    End Sub
+
+    ''' <summary>
+    ''' A button's work: an exception it throws is shown (CIM001) and the form stays as it is.
+    ''' </summary>
+    Public Sub RunShowingError(ByVal rzWork As System.Action)
         Try
-            If rzSaveChanges() <= RC_WARNING Then rzForm.Close()
+            rzWork()
         Catch zE As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
         End Try
     End Sub
+
+    ''' <summary>Closes a dialog with the result given.</summary>
+    Public Sub CloseDialog(ByVal rzForm As Form, ByVal reResult As DialogResult)
+        RunShowingError(Sub()
+                            rzForm.DialogResult = reResult
+                            rzForm.Close()
+                        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' True when the password and its confirmation are the same; otherwise the message is shown
+    ''' and the confirmation cleared to be typed again.
+    ''' </summary>
+    Public Function IsPasswordConfirmed(ByVal rzPassword As TextBox, ByVal rzConfirmation As TextBox, ByVal rstrMessage As String, ByVal rstrTitle As String) As Boolean
+        If rzPassword.Text = rzConfirmation.Text Then Return True
+        MsgBox(rstrMessage, MsgBoxStyle.OkOnly, rstrTitle)
+        rzConfirmation.Text = ""
+        rzConfirmation.Focus()
+        Return False
+    End Function
 
     ''' <summary>
     ''' On closing an admin form: with nothing left to save it closes (OK); with unsaved changes it

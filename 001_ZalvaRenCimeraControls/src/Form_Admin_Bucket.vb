@@ -123,11 +123,7 @@ Public Class Form_Admin_Bucket
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.Close()
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        RunShowingError(AddressOf Me.Close)
     End Sub
 
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
@@ -178,12 +174,8 @@ Public Class Form_Admin_Bucket
     End Sub
 
     Private Sub cmdXML_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdXML.Click
-        Try
-            FileOperations.String_To_Tempfile(GetBucketFromScreen.GetXMLFormattedString,
-                                              "Cimera\Admin", "Bucket", "txt", True)
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        RunShowingError(Sub() FileOperations.String_To_Tempfile(GetBucketFromScreen.GetXMLFormattedString,
+                                              "Cimera\Admin", "Bucket", "txt", True))
     End Sub
 
 End Class

@@ -199,20 +199,11 @@ Public Class Form_Admin_FormSection
     End Function
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        Try
-            If Not ValidateScreen() Then Exit Sub
-            Me.DialogResult = DialogResult.OK
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        RunShowingError(Sub() If ValidateScreen() Then Me.DialogResult = DialogResult.OK)
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.Close()
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        RunShowingError(AddressOf Me.Close)
     End Sub
 
 End Class

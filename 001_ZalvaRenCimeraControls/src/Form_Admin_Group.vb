@@ -130,11 +130,7 @@ Public Class Form_Admin_Group
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.Close()
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        RunShowingError(AddressOf Me.Close)
     End Sub
 
     Private Function IsScreenChanged() As Boolean
@@ -214,12 +210,8 @@ Public Class Form_Admin_Group
     End Sub
 
     Private Sub cmdXML_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdXML.Click
-        Try
-            FileOperations.String_To_Tempfile(GetGroupFromScreen.GetXMLFormattedString,
-                                              "Cimera\Admin", "Group", "txt", True)
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        RunShowingError(Sub() FileOperations.String_To_Tempfile(GetGroupFromScreen.GetXMLFormattedString,
+                                              "Cimera\Admin", "Group", "txt", True))
     End Sub
 
 End Class

@@ -130,11 +130,7 @@ Public Class Form_Admin_ValidLink
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.Close()
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        RunShowingError(AddressOf Me.Close)
     End Sub
 
     Private Sub cmdUpdateMode_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateMode.Click
@@ -147,11 +143,7 @@ Public Class Form_Admin_ValidLink
     End Sub
 
     Private Sub cmdXML_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdXML.Click
-        Try
-            FileOperations.String_To_Tempfile(GetValidLinkFromScreen.GetXMLFormattedString, "Cimera\Admin", "ValidLink", "txt", True)
-        Catch zE As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(zE))
-        End Try
+        RunShowingError(Sub() FileOperations.String_To_Tempfile(GetValidLinkFromScreen.GetXMLFormattedString, "Cimera\Admin", "ValidLink", "txt", True))
     End Sub
 
     ''' <summary>

@@ -112,12 +112,7 @@ Public Class Form_QuerySymbolicEditor
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.DialogResult = DialogResult.Cancel
-            Me.Close()
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        CloseDialog(Me, DialogResult.Cancel)
     End Sub
 
     ''' <summary>

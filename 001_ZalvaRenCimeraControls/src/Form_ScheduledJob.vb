@@ -167,11 +167,7 @@ Public Class Form_ScheduledJob
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.Close()
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        RunShowingError(AddressOf Me.Close)
     End Sub
 
     Private Sub cmdUpdateMode_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateMode.Click

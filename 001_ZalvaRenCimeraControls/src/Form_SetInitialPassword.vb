@@ -24,26 +24,15 @@ Public Class Form_SetInitialPassword
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
         Try
-            If txtNewPassword.Text <> txtConfirmPassword.Text Then
-                MsgBox("The password and its confirmation differ", MsgBoxStyle.OkOnly, "Set Initial Password")
-                txtConfirmPassword.Text = ""
-                txtConfirmPassword.Focus()
-                Exit Sub
-            End If
-            Me.DialogResult = DialogResult.OK
-            Me.Close()
+            If Not IsPasswordConfirmed(txtNewPassword, txtConfirmPassword, "The password and its confirmation differ", "Set Initial Password") Then Exit Sub
+            CloseDialog(Me, DialogResult.OK)
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
         End Try
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.DialogResult = DialogResult.Cancel
-            Me.Close()
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        CloseDialog(Me, DialogResult.Cancel)
     End Sub
 
 End Class

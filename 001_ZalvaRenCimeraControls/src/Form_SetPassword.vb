@@ -39,12 +39,7 @@ Public Class Form_SetPassword
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
         Try
-            If txtNewPassword.Text <> txtConfirmPassword.Text Then
-                MsgBox("The new password and its confirmation differ", MsgBoxStyle.OkOnly, "Set Password")
-                txtConfirmPassword.Text = ""
-                txtConfirmPassword.Focus()
-                Exit Sub
-            End If
+            If Not IsPasswordConfirmed(txtNewPassword, txtConfirmPassword, "The new password and its confirmation differ", "Set Password") Then Exit Sub
 
             Dim lzErr As New ErrorInfo
             Dim lintRC As Integer = gzSession.SetPassword(mstrUserObjID, If(mblnOwnPassword, txtOldPassword.Text, ""), txtNewPassword.Text, lzErr)
@@ -63,12 +58,7 @@ Public Class Form_SetPassword
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
-        Try
-            Me.DialogResult = DialogResult.Cancel
-            Me.Close()
-        Catch ex As Exception
-            Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
-        End Try
+        CloseDialog(Me, DialogResult.Cancel)
     End Sub
 
 End Class
