@@ -140,6 +140,14 @@ Public MustInherit Class CacheObject
         Return ""
     End Function
 
+    ''' <summary>True when no object of rzOthers but the one with ID rstrObjectID has the name.</summary>
+    Protected Shared Function IsNameUniqueAmong(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzOthers As IEnumerable) As Boolean
+        For Each lzOther As CacheObject In rzOthers
+            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
+        Next
+        Return True
+    End Function
+
     Protected Shared Function ValidationError(ByVal rstrText As String) As CimeraError
         Return New CimeraError("CIM200E", rstrText, "", RC_ERROR, 0)
     End Function

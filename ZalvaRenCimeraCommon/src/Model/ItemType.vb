@@ -656,10 +656,7 @@ Public Class ItemType
 
     ''' <summary>True when no other held itemtype (another ID) has the name.</summary>
     Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
-        For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
-            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
-        Next
-        Return True
+        Return IsNameUniqueAmong(rstrName, rstrObjectID, rzCache.CITypes.RawItemTypes)
     End Function
 
     Public Overloads Shared Function ValidateObjectId(ByVal rstrObjectID As String) As String

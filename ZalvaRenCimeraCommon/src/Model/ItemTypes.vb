@@ -275,32 +275,20 @@ Public Class ItemTypes
 
     ''' <summary>The raw type that defines an item field, or Nothing.</summary>
     Public Function GetItemTypeUsingFieldDefId(ByVal rstrFieldID As String) As ItemType
-        For Each lzType As ItemType In mzRaw
-            If lzType.CIFields.Exists(rstrFieldID) Then Return lzType
-        Next
-        Return Nothing
+        Return GetItemTypeUsingFieldDefId(rstrFieldID, Nothing)
     End Function
 
     ''' <summary>The raw type that defines a version field, or Nothing.</summary>
     Public Function GetItemTypeVersionUsingFieldDefId(ByVal rstrFieldID As String) As ItemType
-        For Each lzType As ItemType In mzRaw
-            If lzType.CIVFields.Exists(rstrFieldID) Then Return lzType
-        Next
-        Return Nothing
+        Return GetItemTypeVersionUsingFieldDefId(rstrFieldID, Nothing)
     End Function
 
     Public Function GetItemTypeUsingSectionId(ByVal rstrSectionID As String) As ItemType
-        For Each lzType As ItemType In mzRaw
-            If lzType.CISections.Exists(rstrSectionID) Then Return lzType
-        Next
-        Return Nothing
+        Return GetItemTypeUsingSectionId(rstrSectionID, Nothing)
     End Function
 
     Public Function GetItemTypeVersionUsingSectionId(ByVal rstrSectionID As String) As ItemType
-        For Each lzType As ItemType In mzRaw
-            If lzType.CIVSections.Exists(rstrSectionID) Then Return lzType
-        Next
-        Return Nothing
+        Return GetItemTypeVersionUsingSectionId(rstrSectionID, Nothing)
     End Function
 
     Public Function GetItemTypeNames(ByVal rzItemTypeIDs As KeyList) As KeyList
@@ -408,33 +396,26 @@ Public Class ItemTypes
 
     ''' <summary>The raw type that defines an item field, or Nothing; types listed in rzExcludedIDs are passed over.</summary>
     Public Function GetItemTypeUsingFieldDefId(ByVal rstrFieldID As String, ByVal rzExcludedIDs As KeyList) As ItemType
-        For Each lzType As ItemType In mzRaw
-            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
-            If lzType.CIFields.Exists(rstrFieldID) Then Return lzType
-        Next
-        Return Nothing
+        Return FirstRawType(rzExcludedIDs, Function(lzType) lzType.CIFields.Exists(rstrFieldID))
     End Function
 
     Public Function GetItemTypeVersionUsingFieldDefId(ByVal rstrFieldID As String, ByVal rzExcludedIDs As KeyList) As ItemType
-        For Each lzType As ItemType In mzRaw
-            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
-            If lzType.CIVFields.Exists(rstrFieldID) Then Return lzType
-        Next
-        Return Nothing
+        Return FirstRawType(rzExcludedIDs, Function(lzType) lzType.CIVFields.Exists(rstrFieldID))
     End Function
 
     Public Function GetItemTypeUsingSectionId(ByVal rstrSectionID As String, ByVal rzExcludedIDs As KeyList) As ItemType
-        For Each lzType As ItemType In mzRaw
-            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
-            If lzType.CISections.Exists(rstrSectionID) Then Return lzType
-        Next
-        Return Nothing
+        Return FirstRawType(rzExcludedIDs, Function(lzType) lzType.CISections.Exists(rstrSectionID))
     End Function
 
     Public Function GetItemTypeVersionUsingSectionId(ByVal rstrSectionID As String, ByVal rzExcludedIDs As KeyList) As ItemType
+        Return FirstRawType(rzExcludedIDs, Function(lzType) lzType.CIVSections.Exists(rstrSectionID))
+    End Function
+
+    ''' <summary>The first raw type, not listed in rzExcludedIDs (may be Nothing), that passes the test; or Nothing.</summary>
+    Private Function FirstRawType(ByVal rzExcludedIDs As KeyList, ByVal rzTest As Func(Of ItemType, Boolean)) As ItemType
         For Each lzType As ItemType In mzRaw
             If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzType.ObjectID) Then Continue For
-            If lzType.CIVSections.Exists(rstrSectionID) Then Return lzType
+            If rzTest(lzType) Then Return lzType
         Next
         Return Nothing
     End Function

@@ -327,10 +327,7 @@ Public Class LifeCycle
 
     ''' <summary>True when no other held lifecycle (another ID) has the name.</summary>
     Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
-        For Each lzOther As LifeCycle In rzCache.LifeCycles
-            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
-        Next
-        Return True
+        Return IsNameUniqueAmong(rstrName, rstrObjectID, rzCache.LifeCycles)
     End Function
 
     Public Overloads Shared Function ValidateObjectId(ByVal rstrObjectID As String) As String

@@ -206,10 +206,7 @@ Public Class Link
 
     ''' <summary>True when no other held link (another ID) has the name.</summary>
     Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
-        For Each lzOther As Link In rzCache.Links
-            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
-        Next
-        Return True
+        Return IsNameUniqueAmong(rstrName, rstrObjectID, rzCache.Links)
     End Function
 
     Public Overloads Shared Function ValidateObjectId(ByVal rstrObjectID As String) As String

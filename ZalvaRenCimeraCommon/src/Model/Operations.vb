@@ -413,21 +413,18 @@ End Class
 ''' <summary>The mails an update gives rise to, sent by the server once the update is committed.</summary>
 <Serializable()>
 Public Class NotificationList
-    Inherits List(Of CimeraMailMessage)
-    Implements ICimeraSerializable
+    Inherits SerializableList(Of CimeraMailMessage)
 
     Public Sub New()
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        For lintIndex As Int32 = 0 To rzSO.Count - 1
-            Add(New CimeraMailMessage(rzSO.GetSO(lintIndex)))
-        Next
+        MyBase.New(rzSO)
     End Sub
 
-    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Return New SerializedObject(Me.GetType.Name, Nothing, ToArray)
-    End Function
+    Protected Overrides Sub NewMember(ByVal rzSO As SerializedObject)
+        Add(New CimeraMailMessage(rzSO))
+    End Sub
 
 End Class
 

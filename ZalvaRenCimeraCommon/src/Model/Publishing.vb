@@ -501,21 +501,18 @@ End Class
 ''' <summary>The panels of a dashboard, top to bottom.</summary>
 <Serializable()>
 Public Class DashboardElementList
-    Inherits List(Of DashboardElement)
-    Implements ICimeraSerializable
+    Inherits SerializableList(Of DashboardElement)
 
     Public Sub New()
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        For lintIndex As Int32 = 0 To rzSO.Count - 1
-            Add(New DashboardElement(rzSO.GetSO(lintIndex)))
-        Next
+        MyBase.New(rzSO)
     End Sub
 
-    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Return New SerializedObject(Me.GetType.Name, Nothing, ToArray)
-    End Function
+    Protected Overrides Sub NewMember(ByVal rzSO As SerializedObject)
+        Add(New DashboardElement(rzSO))
+    End Sub
 
 End Class
 
