@@ -278,17 +278,14 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class ActivityCollection
-    Implements ICimeraSerializable, IEnumerable(Of Activity)
-
-    Private ReadOnly mzList As New List(Of Activity)
+    Inherits ListCollection(Of Activity)
+    Implements ICimeraSerializable
 
     Public Sub New()
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        For lintSlot As Integer = 0 To rzSO.Count - 1
-            Add(New Activity(rzSO.GetSO(lintSlot)))
-        Next
+        ReadSlots(rzSO, Function(lzSO) New Activity(lzSO))
     End Sub
 
     Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As Activity
@@ -303,30 +300,12 @@ Public Class ActivityCollection
         End Get
     End Property
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return mzList.Count
-        End Get
-    End Property
-
     Public Sub Add(ByVal rzActivity As Activity)
         mzList.Add(rzActivity)
     End Sub
 
-    Public Function GetEnumerator() As IEnumerator(Of Activity) Implements IEnumerable(Of Activity).GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
-    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Dim lzSO As New SerializedObject(Me.GetType.Name, Nothing)
-        For Each lzActivity As Activity In mzList
-            lzSO.Add(lzActivity)
-        Next
-        Return lzSO
+        Return SerializeSlots()
     End Function
 
 End Class

@@ -36,9 +36,7 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class FileAttachmentCollection
-    Implements IEnumerable(Of FileAttachmentsEntry)
-
-    Private ReadOnly mzList As New List(Of FileAttachmentsEntry)
+    Inherits ListCollection(Of FileAttachmentsEntry)
 
     Public Sub New()
     End Sub
@@ -61,12 +59,6 @@ Public Class FileAttachmentCollection
         End Get
     End Property
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return mzList.Count
-        End Get
-    End Property
-
     Public Function Exists(ByVal rstrItemLibraryID As String) As Boolean
         Return mzList.Any(Function(lzEntry) lzEntry.ItemLibraryID = rstrItemLibraryID)
     End Function
@@ -84,13 +76,6 @@ Public Class FileAttachmentCollection
         Return New SerializedData(mzList.Select(Function(lzEntry) lzEntry.SerializeData.ToString).ToArray)
     End Function
 
-    Public Function GetEnumerator() As IEnumerator(Of FileAttachmentsEntry) Implements IEnumerable(Of FileAttachmentsEntry).GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
-    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
 
 End Class
 

@@ -55,18 +55,15 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class CILinkDataCollection
-    Implements ICimeraSerializable, IEnumerable(Of CILinkData)
-
-    Private ReadOnly mzList As New List(Of CILinkData)
+    Inherits ListCollection(Of CILinkData)
+    Implements ICimeraSerializable
     Private mintNewLinks As Integer
 
     Public Sub New()
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        For lintSlot As Integer = 0 To rzSO.Count - 1
-            mzList.Add(New CILinkData(rzSO.GetSO(lintSlot)))
-        Next
+        ReadSlots(rzSO, Function(lzSO) New CILinkData(lzSO))
     End Sub
 
     Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As CILinkData
@@ -78,12 +75,6 @@ Public Class CILinkDataCollection
     Default Public ReadOnly Property Item(ByVal rstrObjectID As String) As CILinkData
         Get
             Return mzList.First(Function(lzData) lzData.ObjectID = rstrObjectID)
-        End Get
-    End Property
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return mzList.Count
         End Get
     End Property
 
@@ -179,20 +170,8 @@ Public Class CILinkDataCollection
         Return New KeyList(mzList.Select(Function(lzData) lzData.CILink.TargetObjectID))
     End Function
 
-    Public Function GetEnumerator() As IEnumerator(Of CILinkData) Implements IEnumerable(Of CILinkData).GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
-    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Dim lzSO As New SerializedObject(Me.GetType.Name, Nothing)
-        For Each lzData As CILinkData In mzList
-            lzSO.Add(lzData)
-        Next
-        Return lzSO
+        Return SerializeSlots()
     End Function
 
 End Class
@@ -242,17 +221,14 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class LinkSetCollection
-    Implements ICimeraSerializable, IEnumerable(Of LinkSet)
-
-    Private ReadOnly mzList As New List(Of LinkSet)
+    Inherits ListCollection(Of LinkSet)
+    Implements ICimeraSerializable
 
     Public Sub New()
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        For lintSlot As Integer = 0 To rzSO.Count - 1
-            mzList.Add(New LinkSet(rzSO.GetSO(lintSlot)))
-        Next
+        ReadSlots(rzSO, Function(lzSO) New LinkSet(lzSO))
     End Sub
 
     Default Public ReadOnly Property Item(ByVal rzValidLinkKey As Object) As LinkSet
@@ -272,26 +248,8 @@ Public Class LinkSetCollection
         mzList.Add(rzLinkSet)
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return mzList.Count
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator(Of LinkSet) Implements IEnumerable(Of LinkSet).GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
-    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Dim lzSO As New SerializedObject(Me.GetType.Name, Nothing)
-        For Each lzSet As LinkSet In mzList
-            lzSO.Add(lzSet)
-        Next
-        Return lzSO
+        Return SerializeSlots()
     End Function
 
 

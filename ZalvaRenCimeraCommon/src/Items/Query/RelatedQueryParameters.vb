@@ -38,17 +38,14 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class RelatedQueryParametersCollection
-    Implements ICimeraSerializable, IEnumerable(Of RelatedQueryParameters)
-
-    Private ReadOnly mzList As New List(Of RelatedQueryParameters)
+    Inherits ListCollection(Of RelatedQueryParameters)
+    Implements ICimeraSerializable
 
     Public Sub New()
     End Sub
 
     Public Sub New(ByVal rzSO As SerializedObject)
-        For lintSlot As Integer = 0 To rzSO.Count - 1
-            mzList.Add(New RelatedQueryParameters(rzSO.GetSO(lintSlot)))
-        Next
+        ReadSlots(rzSO, Function(lzSO) New RelatedQueryParameters(lzSO))
     End Sub
 
     Public Sub Add(ByVal rzRQP As RelatedQueryParameters)
@@ -106,20 +103,8 @@ Public Class RelatedQueryParametersCollection
         Return lzText.ToString
     End Function
 
-    Public Function GetEnumerator() As IEnumerator(Of RelatedQueryParameters) Implements IEnumerable(Of RelatedQueryParameters).GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
-    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return mzList.GetEnumerator
-    End Function
-
     Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
-        Dim lzSO As New SerializedObject(Me.GetType.Name, Nothing)
-        For Each lzRQP As RelatedQueryParameters In mzList
-            lzSO.Add(lzRQP)
-        Next
-        Return lzSO
+        Return SerializeSlots()
     End Function
 
 End Class
