@@ -67,15 +67,13 @@ End Class
 ''' <summary>A job the scheduler runs (JOB:...): a plug-in class with its parameters, on a daily schedule.</summary>
 <Serializable()>
 Public Class ScheduledJob
-    Inherits CimeraObject
-    Implements ICimeraSerializable, ISerializable
+    Inherits StoredCimeraObject
 
     Public Enum JobStatus
         Disabled = 0
         Enabled = 1
     End Enum
 
-    Private mstrObjectID As String
     Private mstrName As String
     Private mstrDescription As String
     Private mstrJobClass As String
@@ -103,16 +101,6 @@ Public Class ScheduledJob
 
     Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
         Me.New(New SerializedObject(info.GetString("BASE")))
-    End Sub
-
-    Public Overrides ReadOnly Property ObjectID() As String
-        Get
-            Return mstrObjectID
-        End Get
-    End Property
-
-    Public Sub SetObjectID(ByVal rstrObjectID As String)
-        mstrObjectID = rstrObjectID
     End Sub
 
     Public ReadOnly Property Name() As String
@@ -166,14 +154,10 @@ Public Class ScheduledJob
         Return mzSchedule.GetNextRunTime(rdtmAfter)
     End Function
 
-    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+    Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrObjectID, mstrName, mstrDescription, mstrJobClass, mstrParameters,
                                     meStatus, mzSchedule, mintUpdateLevel)
     End Function
-
-    Public Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
-        info.AddValue("BASE", Me.SerializeObject.ToString, GetType(String))
-    End Sub
 
 End Class
 
@@ -204,8 +188,7 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class ExternalDataSource
-    Inherits CimeraObject
-    Implements ICimeraSerializable, ISerializable
+    Inherits StoredCimeraObject
 
     Public Enum DataSourceType
         ODBC = 0
@@ -220,7 +203,6 @@ Public Class ExternalDataSource
         eCreateNew = 1
     End Enum
 
-    Private mstrObjectID As String
     Private mstrName As String
     Private mstrDescription As String
     Private meType As DataSourceType
@@ -256,16 +238,6 @@ Public Class ExternalDataSource
 
     Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
         Me.New(New SerializedObject(info.GetString("BASE")))
-    End Sub
-
-    Public Overrides ReadOnly Property ObjectID() As String
-        Get
-            Return mstrObjectID
-        End Get
-    End Property
-
-    Public Sub SetObjectID(ByVal rstrObjectID As String)
-        mstrObjectID = rstrObjectID
     End Sub
 
     Public ReadOnly Property Name() As String
@@ -332,18 +304,10 @@ Public Class ExternalDataSource
         End Get
     End Property
 
-    Public Function IsChanged(ByVal rzOther As ExternalDataSource) As Boolean
-        Return rzOther Is Nothing OrElse rzOther.SerializeObject.ToString <> Me.SerializeObject.ToString
-    End Function
-
-    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+    Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrObjectID, mstrName, mstrDescription, meType, mstrConnectionString, mstrSQL,
                                     mstrItemType, meOptions, mdtmLastSuccessfulRunUTC, mintTimeZoneIndex, mintUpdateLevel)
     End Function
-
-    Public Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
-        info.AddValue("BASE", Me.SerializeObject.ToString, GetType(String))
-    End Sub
 
 End Class
 

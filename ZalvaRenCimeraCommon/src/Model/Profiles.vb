@@ -125,8 +125,7 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class ResourceAccessProfile
-    Inherits CimeraObject
-    Implements ICimeraSerializable, ISerializable
+    Inherits StoredCimeraObject
 
     Public Const ITEMS As String = "ITEMS"
 
@@ -163,7 +162,6 @@ Public Class ResourceAccessProfile
         End Function
     End Class
 
-    Private mstrObjectID As String
     Private mstrClassName As String
     Private mstrProfileName As String
     Private meUACC As ge_AccessLevel
@@ -190,16 +188,6 @@ Public Class ResourceAccessProfile
     End Sub
 
 #Region " Accessors "
-    Public Overrides ReadOnly Property ObjectID() As String
-        Get
-            Return mstrObjectID
-        End Get
-    End Property
-
-    Public Sub SetObjectID(ByVal rstrObjectID As String)
-        mstrObjectID = rstrObjectID
-    End Sub
-
     Public ReadOnly Property ClassName() As String
         Get
             Return mstrClassName
@@ -329,22 +317,15 @@ Public Class ResourceAccessProfile
         Return If(lblnCovered, leLevel, meUACC)
     End Function
 
-    Public Function IsChanged(ByVal rzOther As ResourceAccessProfile) As Boolean
-        Return rzOther Is Nothing OrElse rzOther.SerializeObject.ToString <> Me.SerializeObject.ToString
-    End Function
 #End Region
 
     Public Overrides Function ToString() As String
         Return mstrClassName & " " & mstrProfileName
     End Function
 
-    Public Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+    Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrObjectID, mstrClassName, mstrProfileName, meUACC, mzAccessList, mintUpdateLevel)
     End Function
-
-    Public Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
-        info.AddValue("BASE", Me.SerializeObject.ToString, GetType(String))
-    End Sub
 
 End Class
 

@@ -111,10 +111,8 @@ End Class
 ''' <summary>A published query or dashboard (QRY:...). The base record holds ID and publishing options.</summary>
 <Serializable()>
 Public MustInherit Class PublishableItem
-    Inherits CimeraObject
-    Implements ICimeraSerializable, ISerializable
+    Inherits StoredCimeraObject
 
-    Private mstrObjectID As String
     Private mzPublishingOptions As PublishingOptions
 
     Protected Sub New(ByVal rstrObjectID As String, ByVal rzPublishingOptions As PublishingOptions)
@@ -136,16 +134,6 @@ Public MustInherit Class PublishableItem
         Throw New FormatException("Unknown publishable item " & rzSO.ClassName)
     End Function
 
-    Public Overrides ReadOnly Property ObjectID() As String
-        Get
-            Return mstrObjectID
-        End Get
-    End Property
-
-    Public Sub SetObjectID(ByVal rstrObjectID As String)
-        mstrObjectID = rstrObjectID
-    End Sub
-
     Public Property PublishingOptions() As PublishingOptions
         Get
             Return mzPublishingOptions
@@ -161,17 +149,9 @@ Public MustInherit Class PublishableItem
         Return mzPublishingOptions.IsVisibleToUser(rstrUserObjectID, rzGroupObjectIDs)
     End Function
 
-    Public Function IsChanged(ByVal rzOther As PublishableItem) As Boolean
-        Return rzOther Is Nothing OrElse rzOther.SerializeObject.ToString <> Me.SerializeObject.ToString
-    End Function
-
-    Public Overridable Function SerializeObject() As SerializedObject Implements ICimeraSerializable.SerializeObject
+    Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject("PublishableItem", Nothing, mstrObjectID, mzPublishingOptions)
     End Function
-
-    Public Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
-        info.AddValue("BASE", Me.SerializeObject.ToString, GetType(String))
-    End Sub
 
 End Class
 
