@@ -598,10 +598,7 @@ Public Class FieldDefCollection
     End Function
 
     Public Function FindByName(ByVal rstrName As String) As FieldDef
-        For Each lzField As FieldDef In mzList
-            If String.Equals(lzField.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzField
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzField) lzField.Name)
     End Function
 
     Public ReadOnly Property FieldObjIDs() As KeyList

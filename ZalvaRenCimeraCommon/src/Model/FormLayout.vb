@@ -331,10 +331,7 @@ Public Class FormSectionCollection
     End Function
 
     Public Function FindByName(ByVal rstrName As String) As FormSection
-        For Each lzSection As FormSection In mzList
-            If String.Equals(lzSection.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzSection
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzSection) lzSection.Name)
     End Function
 
     ''' <summary>The sections that meet the criteria, in order.</summary>

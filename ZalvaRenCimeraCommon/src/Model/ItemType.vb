@@ -735,10 +735,7 @@ Public Class ItemTypeCollection
     End Function
 
     Public Function FindByName(ByVal rstrName As String) As ItemType
-        For Each lzType As ItemType In mzList
-            If String.Equals(lzType.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzType
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzType) lzType.Name)
     End Function
 
     Public Function GetNames() As KeyList

@@ -373,18 +373,11 @@ Public Class LifeCycleCollection
 
 
     Public Function GetLifeCyclesFromLifeCycleIDs(ByVal rzLifeCycleIDs As KeyList) As LifeCycleCollection
-        Dim lzResult As New LifeCycleCollection
-        For Each lstrID As String In If(rzLifeCycleIDs, New KeyList)
-            If Exists(lstrID) AndAlso Not lzResult.Exists(lstrID) Then lzResult.Add(Me.Item(lstrID))
-        Next
-        Return lzResult
+        Return AddMembersTo(New LifeCycleCollection, rzLifeCycleIDs)
     End Function
 
     Public Function FindByName(ByVal rstrName As String) As LifeCycle
-        For Each lzLifeCycle As LifeCycle In mzList
-            If String.Equals(lzLifeCycle.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzLifeCycle
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzLifeCycle) lzLifeCycle.Name)
     End Function
 
     Public Function GetAllLifeCyclesUsingStatus(ByVal rstrStatusObjectID As String) As LifeCycleCollection

@@ -79,11 +79,7 @@ Public Class BucketCollection
 
     ''' <summary>The held buckets among the IDs, in the IDs' order.</summary>
     Public Function GetBucketsFromBucketIDs(ByVal rzBucketIDs As KeyList) As BucketCollection
-        Dim lzResult As New BucketCollection
-        For Each lstrID As String In If(rzBucketIDs, New KeyList)
-            If Exists(lstrID) AndAlso Not lzResult.Exists(lstrID) Then lzResult.Add(Me.Item(lstrID))
-        Next
-        Return lzResult
+        Return AddMembersTo(New BucketCollection, rzBucketIDs)
     End Function
 
 End Class
@@ -279,33 +275,27 @@ Public Class LinkCollection
 
 
     Public Function GetLinksFromLinkIDs(ByVal rzLinkIDs As KeyList) As LinkCollection
-        Dim lzResult As New LinkCollection
-        For Each lstrID As String In If(rzLinkIDs, New KeyList)
-            If Exists(lstrID) AndAlso Not lzResult.Exists(lstrID) Then lzResult.Add(Me.Item(lstrID))
-        Next
-        Return lzResult
+        Return AddMembersTo(New LinkCollection, rzLinkIDs)
     End Function
 
     Public Function FindByName(ByVal rstrName As String) As Link
-        For Each lzLink As Link In mzList
-            If String.Equals(lzLink.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzLink
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzLink) lzLink.Name)
     End Function
 
     ''' <summary>The link that defines the field, or Nothing; links listed in rzExcludedIDs are passed over.</summary>
     Public Function GetLinkUsingFieldDefId(ByVal rstrFieldID As String, ByVal rzExcludedIDs As KeyList) As Link
-        For Each lzLink As Link In mzList
-            If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzLink.ObjectID) Then Continue For
-            If lzLink.Fields.Exists(rstrFieldID) Then Return lzLink
-        Next
-        Return Nothing
+        Return FirstLink(rzExcludedIDs, Function(lzLink) lzLink.Fields.Exists(rstrFieldID))
     End Function
 
     Public Function GetLinkUsingSectionId(ByVal rstrSectionID As String, ByVal rzExcludedIDs As KeyList) As Link
+        Return FirstLink(rzExcludedIDs, Function(lzLink) lzLink.Sections.Exists(rstrSectionID))
+    End Function
+
+    ''' <summary>The first link, not listed in rzExcludedIDs (may be Nothing), that passes the test; or Nothing.</summary>
+    Private Function FirstLink(ByVal rzExcludedIDs As KeyList, ByVal rzTest As Func(Of Link, Boolean)) As Link
         For Each lzLink As Link In mzList
             If rzExcludedIDs IsNot Nothing AndAlso rzExcludedIDs.Contains(lzLink.ObjectID) Then Continue For
-            If lzLink.Sections.Exists(rstrSectionID) Then Return lzLink
+            If rzTest(lzLink) Then Return lzLink
         Next
         Return Nothing
     End Function

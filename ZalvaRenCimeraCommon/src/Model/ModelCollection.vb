@@ -142,6 +142,22 @@ Public MustInherit Class ModelCollection(Of T)
         Return -1
     End Function
 
+    ''' <summary>Adds to rzResult, once each and in the keys' order, the members held under the keys (may be Nothing).</summary>
+    Protected Function AddMembersTo(Of TCollection As ModelCollection(Of T))(ByVal rzResult As TCollection, ByVal rzKeys As KeyList) As TCollection
+        For Each lstrKey As String In If(rzKeys, New KeyList)
+            If Exists(lstrKey) AndAlso Not rzResult.Exists(lstrKey) Then rzResult.Add(Me.Item(lstrKey))
+        Next
+        Return rzResult
+    End Function
+
+    ''' <summary>The first member with the name (as rzName reads it), case ignored; or Nothing.</summary>
+    Protected Function FindFirstNamed(ByVal rstrName As String, ByVal rzName As Func(Of T, String)) As T
+        For Each lzItem As T In mzList
+            If String.Equals(rzName(lzItem), rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzItem
+        Next
+        Return Nothing
+    End Function
+
 #End Region
 
 #Region " ICimeraSerializable "

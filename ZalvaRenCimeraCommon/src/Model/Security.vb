@@ -388,10 +388,7 @@ Public Class GroupCollection
 
 
     Public Function FindByName(ByVal rstrName As String) As Group
-        For Each lzGroup As Group In mzList
-            If String.Equals(lzGroup.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzGroup
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzGroup) lzGroup.Name)
     End Function
 
     ''' <summary>The group with the ID, else the group with the name, or Nothing.</summary>
@@ -446,10 +443,7 @@ Public Class RoleCollection
 
 
     Public Function FindByName(ByVal rstrName As String) As Role
-        For Each lzRole As Role In mzList
-            If String.Equals(lzRole.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzRole
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzRole) lzRole.Name)
     End Function
 
 End Class
