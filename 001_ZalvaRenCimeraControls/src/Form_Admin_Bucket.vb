@@ -47,16 +47,7 @@ Public Class Form_Admin_Bucket
 
         frmScreen.Initialise(rzBucket, reMode)
         frmScreen.Show()
-
-        Select Case reMode
-            Case Mode.eAdd, Mode.eClone
-                frmScreen.txtName.Focus()
-            Case Mode.eDisplay
-                frmScreen.cmdCancel.Focus()
-            Case Mode.eUpdate
-                frmScreen.txtName.Focus()
-        End Select
-
+        If reMode = Mode.eDisplay Then frmScreen.cmdCancel.Focus() Else frmScreen.txtName.Focus()
         Return frmScreen
     End Function
 
