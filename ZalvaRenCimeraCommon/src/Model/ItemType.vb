@@ -658,10 +658,7 @@ Public Class ItemType
 
     ''' <summary>True when no other held itemtype (another ID) has the name.</summary>
     Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
-        For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
-            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
-        Next
-        Return True
+        Return IsNameUniqueAmong(rstrName, rstrObjectID, rzCache.CITypes.RawItemTypes)
     End Function
 
     Public Overloads Shared Function ValidateObjectId(ByVal rstrObjectID As String) As String
@@ -745,10 +742,7 @@ Public Class ItemTypeCollection
     End Function
 
     Public Function FindByName(ByVal rstrName As String) As ItemType
-        For Each lzType As ItemType In mzList
-            If String.Equals(lzType.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzType
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzType) lzType.Name)
     End Function
 
     Public Function GetNames() As KeyList
