@@ -166,7 +166,7 @@ Public Class ListView_Admin_ItemTypes
       loVLI.SubItemsAddTruncated(rzItemType.ThresholdsUserReadable(CimeraGlobal.gzSession.Cache).ToString, 50)
     End If
 
-    loVLI.SubItems.Add(rzItemType.Category.ToString)
+    loVLI.SubItems.Add(rzItemType.CategoryName)
     loVLI.SubItems.Add(rzItemType.IsVersionable.ToStringYesBlank)
     loVLI.SubItems.Add(rzItemType.IsFile.ToStringYesBlank)
     loVLI.SubItems.Add(rzItemType.IsChangeAgent.ToStringYesBlank)

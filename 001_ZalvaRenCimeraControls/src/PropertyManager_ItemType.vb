@@ -78,7 +78,7 @@ Public Class PropertyManager_ItemType
 
         PropertyGroup.Properties.Add(New PropString(
             "Category",
-            mItemType.Category.ToString,
+            mItemType.CategoryName,
             "",
             True,
             HelpTextElement.TYP_CategoryType,

@@ -55,37 +55,51 @@ Partial Public Class RequestProcessor
     End Sub
 
     ''' <summary>
-    ''' With the Links check: links whose items no longer exist, and items holding more links of
-    ''' a valid link than the valid link allows at their end. Only the given valid links and
-    ''' items are looked at when some are given.
+    ''' With the Links check: links whose items no longer exist, and items that a valid link's end
+    ''' covers holding fewer or more links of it than that end allows. Valid link keys (VLK:n:F the
+    ''' Part1 end, VLK:n:R the Part2 end, VLK:n:N both), item type keys (TYP:x its items, TYP:x:V
+    ''' its versions) and item IDs narrow what is looked at when some are given.
     ''' </summary>
     Private Sub CheckItemIntegrity(ByVal rzRequest As ServerRequest_CheckItemIntegrity)
         rzRequest.Errors = New ItemIntegrityErrorsCollection
         If (rzRequest.CheckRequired And ItemIntegrityCheckFlags.Links) = 0 Then Return
+        Dim lzEnds As New Dictionary(Of String, String)
+        For Each lstrKey As String In rzRequest.ValidLinkKeys
+            Dim lintAt As Integer = lstrKey.LastIndexOf(":"c)
+            Dim lstrEnd As String = If(lintAt > 3, lstrKey.Substring(lintAt + 1).ToUpper, "N")
+            Dim lstrID As String = If(lintAt > 3, lstrKey.Substring(0, lintAt), lstrKey)
+            lzEnds(lstrID) = If(lzEnds.ContainsKey(lstrID), lzEnds(lstrID), "") & If(lstrEnd = "F", "0", If(lstrEnd = "R" OrElse lstrEnd = "B", "1", "01"))
+        Next
         Dim lzCounts As New Dictionary(Of String, Integer)
         For Each lzLink As CILink In ServerStore.GetLinks(mzManager, Nothing)
-            If rzRequest.ValidLinkKeys.Count = 0 OrElse rzRequest.ValidLinkKeys.Contains(lzLink.ValidLinkKey) Then
-                Dim lzEnds() As String = {lzLink.SourceObjectID, lzLink.TargetObjectID}
+            If rzRequest.ValidLinkKeys.Count = 0 OrElse lzEnds.ContainsKey(lzLink.ValidLinkObjectID) Then
+                ' The source stands at Part1 of a link made forward, at Part2 of one made backward.
+                Dim lstrItems() As String = If(lzLink.Direction = ValidLink.Direction.Forward, {lzLink.SourceObjectID, lzLink.TargetObjectID}, {lzLink.TargetObjectID, lzLink.SourceObjectID})
                 For lintEnd As Integer = 0 To 1
-                    If rzRequest.ItemIds.Count = 0 OrElse rzRequest.ItemIds.Contains(lzEnds(lintEnd)) Then
-                        If ServerStore.GetItem(mzManager, lzEnds(lintEnd)) Is Nothing Then
-                            rzRequest.Errors.AddError(lzLink.ObjectID, lzLink.ValidLinkKey, "The link leads to " & lzEnds(lintEnd) & ", which does not exist")
-                        End If
-                        Dim lstrKey As String = lzEnds(lintEnd) & "|" & lzLink.ValidLinkObjectID & "|" & lintEnd
-                        lzCounts(lstrKey) = If(lzCounts.ContainsKey(lstrKey), lzCounts(lstrKey), 0) + 1
+                    If ServerStore.GetItem(mzManager, lstrItems(lintEnd)) Is Nothing Then
+                        rzRequest.Errors.AddError(lzLink.ObjectID, lzLink.ValidLinkKey, "The link leads to " & lstrItems(lintEnd) & ", which does not exist")
                     End If
+                    Dim lstrKey As String = lstrItems(lintEnd) & "|" & lzLink.ValidLinkObjectID & "|" & lintEnd
+                    lzCounts(lstrKey) = If(lzCounts.ContainsKey(lstrKey), lzCounts(lstrKey), 0) + 1
                 Next
             End If
         Next
-        For Each lzCount As KeyValuePair(Of String, Integer) In lzCounts
-            Dim lstrParts() As String = lzCount.Key.Split("|"c)
-            Dim lzValidLink As ValidLink = TryCast(ServerStore.GetCacheObject(mzManager, lstrParts(1)), ValidLink)
-            If lzValidLink IsNot Nothing Then
-                Dim lintMax As Integer = If(lstrParts(2) = "0", lzValidLink.Part1, lzValidLink.Part2).MaxLinks
-                If lintMax > 0 AndAlso lzCount.Value > lintMax Then
-                    rzRequest.Errors.AddError(lstrParts(0), ObjectNameOf(lstrParts(0)), "The item has " & lzCount.Value & " links of " & lzValidLink.Name & "; at most " & lintMax & " are allowed")
-                End If
-            End If
+        ItemTypeOf("") ' loads mzItemTypes, which MatchesItem reads
+        Dim lzItems As List(Of CIObject) = ServerStore.GetItems(mzManager, Nothing)
+        For Each lzValidLink As ValidLink In ServerStore.GetCacheObjectsOfClass(Of ValidLink)(mzManager)
+            If rzRequest.ValidLinkKeys.Count > 0 AndAlso Not lzEnds.ContainsKey(lzValidLink.ObjectID) Then Continue For
+            For lintEnd As Integer = 0 To 1
+                If rzRequest.ValidLinkKeys.Count > 0 AndAlso Not lzEnds(lzValidLink.ObjectID).Contains(CStr(lintEnd)) Then Continue For
+                Dim lzPart As ValidLinkPart = If(lintEnd = 0, lzValidLink.Part1, lzValidLink.Part2)
+                For Each lzCI As CIObject In lzItems
+                    If rzRequest.ItemIds.Count > 0 AndAlso Not rzRequest.ItemIds.Contains(lzCI.ObjectID) Then Continue For
+                    If rzRequest.ItemTypeKeys.Count > 0 AndAlso Not rzRequest.ItemTypeKeys.Contains(lzCI.CIType & If(TypeOf lzCI Is CIVersion, ":V", "")) Then Continue For
+                    If Not lzPart.MatchesItem(lzCI.CIType, lzCI.ObjType, lzCI.CIStatus, mzItemTypes) Then Continue For
+                    Dim lstrKey As String = lzCI.ObjectID & "|" & lzValidLink.ObjectID & "|" & lintEnd
+                    Dim lstrError As String = lzPart.ValidateLinkCount(If(lzCounts.ContainsKey(lstrKey), lzCounts(lstrKey), 0))
+                    If lstrError <> "" Then rzRequest.Errors.AddError(lzCI.ObjectID, lzCI.ToString, lzValidLink.Name & ": " & lstrError)
+                Next
+            Next
         Next
     End Sub
 

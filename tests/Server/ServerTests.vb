@@ -273,6 +273,29 @@ Public Class ServerTests
         Assert.Equal("Server web01", lzSpec.ObjectSpec.ToString)
     End Sub
 
+    ''' <summary>
+    ''' A server that needs at least one "runs on" link finds one server without it, but not
+    ''' through a valid link key of the other end.
+    ''' </summary>
+    <Fact>
+    Public Sub ItemBelowAValidLinksMinimumIsReported()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Update(lzToken, New ServerRequest_CreateCacheObject(New Link("LNK:T", "Runs on", "", "runs on", "runs", Link.LinkType.PeerPeer, 0)), lzErr)
+        Dim lzPart1 As New ValidLinkPart(ge_AccessLevel.eUpdate, 1, 0, False, False)
+        lzPart1.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.None, "TYP:SERVER", Nothing))
+        Dim lzPart2 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 0, False, False)
+        lzPart2.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.None, "TYP:SERVER", Nothing))
+        Update(lzToken, New ServerRequest_CreateCacheObject(New ValidLink("VLK:T", "Server runs on", "", "LNK:T", ValidLink.LinkType.Normal, False, CIObject.CIObjectType.None, "", lzPart1, lzPart2, 0)), lzErr)
+        Dim lzItem As CIObject = NewItem(lzToken, "alone", lzErr)
+        Dim lzCheck As New ServerRequest_CheckItemIntegrity(ItemIntegrityCheckFlags.Links, New KeyList("VLK:T:F"))
+        Assert.Equal(RC_OK, Query(lzToken, lzCheck, lzErr))
+        Assert.Contains("At least 1 link(s) are required", lzCheck.Errors(lzItem.ObjectID).Errors.Single)
+        lzCheck = New ServerRequest_CheckItemIntegrity(ItemIntegrityCheckFlags.Links, New KeyList("VLK:T:R"))
+        Assert.Equal(RC_OK, Query(lzToken, lzCheck, lzErr))
+        Assert.Equal(0, lzCheck.Errors.Count)
+    End Sub
+
     <Fact>
     Public Sub QueryOfAnotherUserIsHiddenAndMustBeSavedAsNew()
         Dim lzErr As New ErrorInfo

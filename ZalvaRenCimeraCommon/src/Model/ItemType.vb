@@ -335,6 +335,13 @@ Public Class ItemType
         End Set
     End Property
 
+    ''' <summary>The category's own name (its value's ToString may give one of the aliases).</summary>
+    Public ReadOnly Property CategoryName() As String
+        Get
+            Return {"Root", "Container", "Supplemental", "Creatable"}(meCategory)
+        End Get
+    End Property
+
     Public ReadOnly Property IsRoot() As Boolean
         Get
             Return meCategory = CategoryType.Root
