@@ -300,6 +300,8 @@ Public Class Form_DisplayItem
 
             ' Set the Size
             MyBase.ClientSize = New Size(lnPrefWidth, Math.Min(mzDisplayControl.PreferredSize.Height + mnuMain.Height, lnPreferredHeight))
+            ' The size is taken from the screen and the built controls; scaling it again at Load would push the form past the screen.
+            Me.AutoScale = False
 
             ' Buttons (when display mode is not essentially 'updating')
             If meMode = DisplayMode.Display Then
