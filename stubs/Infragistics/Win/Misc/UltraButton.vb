@@ -12,6 +12,8 @@ Namespace Win.Misc
         Private mblnAcceptsFocus As Boolean = True
         Private mblnHot As Boolean
         Private mblnWrapText As Boolean = True
+        Private mzImage As Image
+        Private mblnPaintingFace As Boolean
 
         Public Sub New()
             UseVisualStyleBackColor = True
@@ -50,10 +52,44 @@ Namespace Win.Misc
             lzAppearance.ApplyTo(Me)
             Dim lzImage As Image = lzAppearance.GetImage(ImageList)
             If lzImage Is Nothing AndAlso lzAppearance IsNot mzAppearance AndAlso mzAppearance IsNot Nothing Then lzImage = mzAppearance.GetImage(ImageList)
-            If lzImage IsNot Nothing OrElse lzAppearance.Image Is Nothing Then MyBase.Image = lzImage
-            ImageAlign = ToContentAlignment(lzAppearance.ImageHAlign, lzAppearance.ImageVAlign, If(Text = "", ContentAlignment.MiddleCenter, ContentAlignment.MiddleLeft))
+            If lzImage IsNot Nothing OrElse lzAppearance.Image Is Nothing Then mzImage = lzImage
+            ImageAlign = ToContentAlignment(lzAppearance.ImageHAlign, lzAppearance.ImageVAlign, ContentAlignment.MiddleCenter)
             TextAlign = ToContentAlignment(lzAppearance.TextHAlign, lzAppearance.TextVAlign, ContentAlignment.MiddleCenter)
-            TextImageRelation = If(MyBase.Image IsNot Nothing AndAlso Text <> "", If(lzAppearance.ImageHAlign = HAlign.Right, TextImageRelation.TextBeforeImage, TextImageRelation.ImageBeforeText), TextImageRelation.Overlay)
+            Invalidate()
+        End Sub
+
+        ''' <summary>Empty while the base class paints the face: Mono's Button leaves a caption out below about 22 px, so OnPaint draws it.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return If(mblnPaintingFace, "", MyBase.Text)
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+            End Set
+        End Property
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            mblnPaintingFace = True
+            Try
+                MyBase.OnPaint(e)
+            Finally
+                mblnPaintingFace = False
+            End Try
+            Dim lzRect As Rectangle = Rectangle.Inflate(ClientRectangle, -3, -2)
+            If mzImage IsNot Nothing Then
+                Dim liAlign As Integer = CInt(ImageAlign)
+                If Text <> "" AndAlso (liAlign And &H444) = 0 Then liAlign = CInt(ContentAlignment.MiddleLeft)
+                Dim liX As Integer = If((liAlign And &H111) <> 0, lzRect.Left, If((liAlign And &H444) <> 0, lzRect.Right - mzImage.Width, lzRect.Left + (lzRect.Width - mzImage.Width) \ 2))
+                Dim liY As Integer = If((liAlign And 7) <> 0, lzRect.Top, If((liAlign And &H700) <> 0, lzRect.Bottom - mzImage.Height, lzRect.Top + (lzRect.Height - mzImage.Height) \ 2))
+                If Enabled Then e.Graphics.DrawImage(mzImage, liX, liY, mzImage.Width, mzImage.Height) Else ControlPaint.DrawImageDisabled(e.Graphics, mzImage, liX, liY, BackColor)
+                If (liAlign And &H111) <> 0 Then lzRect = Rectangle.FromLTRB(liX + mzImage.Width + 2, lzRect.Top, lzRect.Right, lzRect.Bottom)
+                If (liAlign And &H444) <> 0 Then lzRect = Rectangle.FromLTRB(lzRect.Left, lzRect.Top, liX - 2, lzRect.Bottom)
+            End If
+            Dim liAlignText As Integer = CInt(TextAlign)
+            Dim leFlags As TextFormatFlags = If(WrapText, TextFormatFlags.WordBreak, TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine) Or
+                If((liAlignText And &H444) <> 0, TextFormatFlags.Right, If((liAlignText And &H111) <> 0, TextFormatFlags.Left, TextFormatFlags.HorizontalCenter)) Or
+                If((liAlignText And &H700) <> 0, TextFormatFlags.Bottom, If((liAlignText And 7) <> 0, TextFormatFlags.Top, TextFormatFlags.VerticalCenter))
+            TextRenderer.DrawText(e.Graphics, Text, Font, lzRect, If(Enabled, ForeColor, SystemColors.GrayText), leFlags)
         End Sub
 
         Public Shadows Property ImageList As ImageList
