@@ -78,9 +78,9 @@ Partial Public Class RequestProcessor
         For Each lzLink As CILink In ServerStore.GetLinks(mzManager, rzCI.ObjectID)
             Dim lzKey As New ValidLinkKey(lzLink.ValidLinkKey)
             If lzLink.SourceObjectID <> rzCI.ObjectID Then
-                ' Seen from this end, as the client reads a link set: the item is the source, the far end the target.
+                ' Seen from this item, as the link fields list them: the item is the source, the far end the target.
                 lzKey = lzKey.ToReverseKey
-                lzLink = New CILink(lzLink) With {.ValidLinkKey = lzKey.ToString, .SourceObjectID = rzCI.ObjectID, .TargetObjectID = lzLink.SourceObjectID}
+                lzLink = New CILink(lzLink) With {.TargetObjectID = lzLink.SourceObjectID, .SourceObjectID = rzCI.ObjectID, .ValidLinkKey = lzKey.ToString}
                 lzLink.Fields.AcceptChanges()
             End If
             If Not rzCI.LinkSets.Exists(lzKey) Then rzCI.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))

@@ -20,17 +20,276 @@ Public Class ModellerTests
     End Sub
 
     ''' <summary>Creates a type through the editor's property grid and Save, as the Create menus do.</summary>
-    Private Function CreateItemType(rstrName As String, rstrParent As String, reCategory As ItemType.CategoryType, rblnVersionable As Boolean) As ItemType
+    Private Function CreateItemType(rstrName As String, rstrParent As String, reCategory As ItemType.CategoryType, rblnVersionable As Boolean, Optional rstrBucket As String = Nothing) As ItemType
         Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(New ItemType(rblnVersionable, reCategory, rstrParent), DisplayMode.Create)
         Dim lzGrid As uc_PropertyGrid = Part(Of uc_PropertyGrid)(lzEditor, "ItemTypeProperties")
         Dim lzName As uc_PropValue = AllControls(lzGrid).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Name")
         Part(Of TextBox)(lzName, "txtValue").Text = rstrName
         lzName.CheckValid()
         ErrorsShown.AddRange(AllControls(lzGrid).OfType(Of uc_PropValue).Where(Function(v) Not v.IsValid).Select(Function(v) Part(Of ErrorProvider)(v, "mErrorControl").GetError(Part(Of Control)(v, "txtValue"))))
-        If reCategory = ItemType.CategoryType.eCreatable Then AnswerMessageBox("No")
+        If reCategory = ItemType.CategoryType.eCreatable Then AnswerMessageBox(If(rstrBucket Is Nothing, "No", "Yes"))
+        If rstrBucket IsNot Nothing Then WhenShown(Of Form_Admin_SelectBKT)(Sub(f) PickInList(f, "mlvwBuckets", rstrBucket))
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Return gzSession.Cache.CITypes.BuiltItemTypes.ToList.FirstOrDefault(Function(t) t.Name = rstrName)
     End Function
+
+    ''' <summary>Adds a section and a field to the Item Fields layout of an open editor, as its context menu does.</summary>
+    Private Sub AddSectionAndField(rzEditor As Form_ItemTypeEditor, rstrSection As String, rstrField As String)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(rzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Dim lzArea As uc_FormArea = Part(Of uc_FormArea)(Part(Of uc_FormLayout)(rzEditor, "ItemFieldsLayout"), "MiddleArea")
+        WhenShown(Of Form_NewSection)(Sub(f)
+                                          Part(Of Control)(f, "txtSectionName").Text = rstrSection
+                                          Part(Of Button)(f, "cmdCreate").PerformClick()
+                                      End Sub)
+        lzArea.AddNewSection()
+        Dim lzSection As uc_Section = Part(Of Control)(lzArea, "Sections").Controls.OfType(Of uc_Section).Last
+        WhenShown(Of Form_NewField)(Sub(f)
+                                        Part(Of Control)(f, "txtFieldName").Text = rstrField
+                                        Part(Of Button)(f, "cmdCreate").PerformClick()
+                                    End Sub)
+        Part(Of uc_SectionArea)(lzSection, "SectionMiddle").AddNewField()
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeEditorAddsAFieldInANewSectionAndClonesTheType()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(lzType.ObjectID, DisplayMode.Update)
+        AddSectionAndField(lzEditor, "Hardware details", "Serial number")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzRaw As ItemType = gzSession.Cache.CITypes.RawItemTypes(lzType.ObjectID)
+        Dim lzField As FieldDef = lzRaw.CIFields.FindByName("Serial number")
+        Assert.NotNull(lzField)
+        Assert.Equal(lzRaw.CISections.FindByName("Hardware details").ID, lzRaw.CIDisplayItems(lzField.ID).SectionID)
+        ' -2 is the default title width; 0 would show the field without its label.
+        Assert.Equal(-2, lzRaw.CIDisplayItems(lzField.ID).LabelWidth)
+        AnswerMessageBox("No")
+        Part(Of ToolStripMenuItem)(Form_ItemTypeEditor.Display(CType(lzRaw.CreateClone, ItemType), DisplayMode.Create), "mnuSave").PerformClick()
+        Dim lzClone As ItemType = gzSession.Cache.CITypes.BuiltItemTypes.ToList.Single(Function(t) t.Name = "Copy of Rack")
+        Assert.NotNull(lzClone.CIFields.FindByName("Serial number"))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    ''' <summary>Clicks an entry of a list's context menu with these objects selected, as a double-click runs the default entry of a menu not shown.</summary>
+    Private Shared Sub ClickMenu(rzMenu As CimeraContextMenu, rintEntry As Integer, ParamArray rzSelected As Object())
+        rzMenu.SelectedItems = New ArrayList(rzSelected)
+        rzMenu.Items(rintEntry).PerformClick()
+    End Sub
+
+    ''' <summary>Keeps the text of the next message box (Mono's message box draws it, from a field) and presses its first button.</summary>
+    Private Sub KeepMessageBox(rzTexts As List(Of String))
+        WhenShown(Of Form)(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
+                                                                               rzTexts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
+                                                                               f.Controls.OfType(Of Button).First.PerformClick()
+                                                                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeToolsValidateWriteTheBuiltTypeAndRefreshSpecs()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Dim lzMenu As New ContextMenu_Listview_ItemTypes
+        Dim lzTexts As New List(Of String)
+        KeepMessageBox(lzTexts)
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_VALIDATEItemType, lzType)
+        Assert.Contains("successfully completed with zero errors", String.Join("|", lzTexts))
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "BuiltTypes")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_DISPLAY_BuiltItemType, lzType)
+        Assert.Contains(lzType.ObjectID, IO.File.ReadAllText(Assert.Single(IO.Directory.GetFiles(lstrDir, "Rack_*"))))
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_REFRESH_OBJECT_SPEC_AllItems, lzType)
+        KeepMessageBox(lzTexts)
+        ClickMenu(lzMenu, ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_CHECKINTEGRITY, lzType)
+        Assert.Contains("No link min/max violations found", String.Join("|", lzTexts))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    ''' <summary>Creates a status through its editor; the name error the editor shows, if any.</summary>
+    Private Function CreateStatus(rstrName As String) As String
+        Dim lzEditor As Form_StatusEditor = Form_StatusEditor.Display(CType(Nothing, Status), DisplayMode.Create)
+        Part(Of TextBox)(lzEditor, "txtName").Text = rstrName
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Return Part(Of ErrorProvider)(lzEditor, "ErrorProvider1").GetError(Part(Of TextBox)(lzEditor, "txtName"))
+    End Function
+
+    <Fact>
+    Public Sub LifecycleEditorJoinsTwoNewStatusesByATransition()
+        OpenMain()
+        Assert.Equal("", CreateStatus("Ordered"))
+        Assert.Equal("", CreateStatus("Installed"))
+        Assert.Equal("Name is already in use", CreateStatus("ordered"))
+        Dim lzEditor As Form_LifecycleEditor = Form_LifecycleEditor.Display(CType(Nothing, LifeCycle), DisplayMode.Create)
+        Dim lzName As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzEditor, "LifecycleProperties")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Name")
+        Part(Of TextBox)(lzName, "txtValue").Text = "Server purchase"
+        lzName.CheckValid()
+        WhenShown(Of Form_Admin_SelectSTA)(Sub(f) PickInList(f, "mlvwStatuses", "Ordered", "Installed"))
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuAddStatus").PerformClick()
+        Dim lzGraph As ZalvaRen.NetworkDiagram.NetworkGraph = Part(Of ZalvaRen.NetworkDiagram.NetworkGraph)(lzEditor, "NetworkDiagram")
+        Dim lzOrdered As ZalvaRen.NetworkDiagram.Node = lzGraph.Nodes.Values.Single(Function(n) n.Text.StartsWith("Ordered"))
+        GetType(ZalvaRen.NetworkDiagram.NetworkGraph).GetMethod("SelectItem", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzGraph, {lzOrdered})
+        Dim lzMenu As ContextMenuStrip = lzGraph.DrawingContextMenu
+        lzMenu.Show(lzGraph, New Drawing.Point(5, 5))
+        lzMenu.Items(LifecycleEditor_ContextMenu.MenuItemEntry.ITEM_SET_AS_INITIAL_STATE).PerformClick()
+        lzMenu.Show(lzGraph, New Drawing.Point(5, 5))
+        Dim lzAdd As ToolStripMenuItem = CType(lzMenu.Items(LifecycleEditor_ContextMenu.MenuItemEntry.ITEM_ADD_STATUS_SUBMENU), ToolStripMenuItem)
+        lzAdd.ShowDropDown()
+        lzAdd.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text.StartsWith("Installed")).PerformClick()
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzLifecycle As LifeCycle = gzSession.Cache.LifeCycles.Cast(Of LifeCycle).Single(Function(l) l.Name = "Server purchase")
+        Assert.Equal(lzOrdered.Name, lzLifecycle.InitialStatusObjectId)
+        Assert.Equal(1, lzLifecycle.TransitionSets.Count)
+        ' The older lifecycle form shows the same lifecycle.
+        Form_Admin_LifeCycle.Display(lzLifecycle.ObjectID, Form_Admin_LifeCycle.Mode.eDisplay)
+        Dim lzOld As Form_Admin_LifeCycle = Application.OpenForms.OfType(Of Form_Admin_LifeCycle).Single
+        Assert.Equal(1, Part(Of ListView)(lzOld, "lvwTransitions").Items.Count)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    ''' <summary>Selects the rows showing these texts in a select dialog's list, as clicks do, and presses OK.</summary>
+    Private Shared Sub PickInList(rzForm As Form, rstrList As String, ParamArray rstrTexts As String())
+        SelectInList(rzForm, rstrList, rstrTexts)
+        Part(Of Button)(rzForm, "cmdOK").PerformClick()
+    End Sub
+
+    Private Shared Sub SelectInList(rzOwner As Control, rstrList As String, rstrTexts As String())
+        Dim lzList As ListView = Part(Of ListView)(rzOwner, rstrList)
+        For Each lzItem As ListViewItem In lzList.Items
+            lzItem.Selected = lzItem.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(c) rstrTexts.Contains(c.Text))
+        Next
+        ' The list passes a selection on at the mouse-up of the click.
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+    End Sub
+
+    ''' <summary>Types a value into a property grid row and leaves it, as a user does.</summary>
+    Private Shared Sub SetProperty(rzGrid As uc_PropertyGrid, rstrTitle As String, rstrValue As String)
+        Dim lzValue As uc_PropValue = AllControls(rzGrid).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = rstrTitle)
+        Part(Of TextBox)(lzValue, "txtValue").Text = rstrValue
+        lzValue.CheckValid()
+    End Sub
+
+    ''' <summary>Creates a link through its editor as Create Parent-Child Link opens it; the name error the grid shows, if any.</summary>
+    Private Function CreateLink(rstrName As String) As String
+        Dim lzEditor As Form_LinkEditor = Form_LinkEditor.Display(New Link("", "New Link", "", "", "", Link.LinkType.ParentChild, 0), DisplayMode.Create)
+        Dim lzValues As uc_PropValue() = AllControls(Part(Of uc_PropertyGrid)(lzEditor, "LinkProperties")).OfType(Of uc_PropValue).ToArray
+        For Each lzEntry In {({"Name", rstrName}), ({"Forward Text", "contains"}), ({"Backward Text", "is in"})}
+            Dim lzValue As uc_PropValue = lzValues.First(Function(v) v.Prop.Title = lzEntry(0))
+            Part(Of TextBox)(lzValue, "txtValue").Text = lzEntry(1)
+            lzValue.CheckValid()
+        Next
+        Dim lzName As uc_PropValue = lzValues.First(Function(v) v.Prop.Title = "Name")
+        Dim lstrError As String = Part(Of ErrorProvider)(lzName, "mErrorControl").GetError(Part(Of Control)(lzName, "txtValue"))
+        If lstrError <> "" Then AnswerMessageBox("OK")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Return lstrError
+    End Function
+
+    <Fact>
+    Public Sub ValidLinkExplorerMenuMakesAValidLinkBetweenTwoTypes()
+        OpenMain()
+        Dim lzRack As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Dim lzDisk As ItemType = CreateItemType("Disk", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Assert.Equal("", CreateLink("Holds"))
+        Assert.Equal("Name is already in use", CreateLink("holds"))
+        Dim lzMenu As New ContextMenu_ValidLinkExplorer_ItemType
+        CType(lzMenu.Items(ContextMenu_ValidLinkExplorer_ItemType.MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK), MenuItem_CreateValidLinkBase).SourceItemTypeKey = New ItemTypeKey(lzRack.ObjectID, False)
+        WhenShown(Of Form_Admin_SelectLNK)(Sub(f) PickInList(f, "mlvwLinks", "Holds"))
+        WhenShown(Of Form_ValidLinkTypesSelector)(Sub(f)
+                                                      Part(Of Infragistics.Win.UltraWinTree.UltraTree)(f, "TypeAndStatusTree").Nodes(New ItemTypeKey(lzDisk.ObjectID, False).ToString).CheckedState = CheckState.Checked
+                                                      Part(Of Button)(f, "cmdOk").PerformClick()
+                                                  End Sub)
+        ClickMenu(lzMenu, ContextMenu_ValidLinkExplorer_ItemType.MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK)
+        Dim lzEditor As Form_ValidLinkEditor = Application.OpenForms.OfType(Of Form_ValidLinkEditor).Single
+        Dim lzGrid As uc_PropertyGrid = Part(Of uc_PropertyGrid)(lzEditor, "ValidLinkProperties")
+        SetProperty(lzGrid, "Child Minimum Links", "2")
+        SetProperty(lzGrid, "Child Maximum Links", "1")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Contains("a minimum number of links is above the maximum", String.Join("|", ErrorsShown))
+        ErrorsShown.Clear()
+        SetProperty(lzGrid, "Child Maximum Links", "3")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzValidLink As ValidLink = gzSession.Cache.ValidLinks.Cast(Of ValidLink).Single(Function(v) v.Name = "New Valid Link")
+        Assert.Equal(lzRack.ObjectID, lzValidLink.Part1.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
+        Assert.Equal(lzDisk.ObjectID, lzValidLink.Part2.ValidLinkTypes.Cast(Of ValidTypeCriteria).Single.CITypeID)
+        Assert.Equal(3, lzValidLink.Part2.MaxLinks)
+        Dim lzCanvas As New uc_ValidLinkExplorerCanvas
+        lzCanvas.Draw(New ItemTypeKey(lzRack.ObjectID, False))
+        Assert.Contains(lzCanvas.Controls.Cast(Of Control), Function(c) c.Text = "Disk")
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub BucketsTabCreatesABucketThatANewTypeJoins()
+        OpenMain()
+        Dim lzRack As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        ClickMenu(New ContextMenu_Listview_Buckets, ContextMenu_Listview_Buckets.MenuItemEntry.ITEM_NEWBucket)
+        Dim lzForm As Form_Admin_Bucket = Application.OpenForms.OfType(Of Form_Admin_Bucket).Single
+        Part(Of TextBox)(lzForm, "txtName").Text = "Data centre"
+        WhenShown(Of Form_Admin_SelectTYPList)(Sub(f)
+                                                   Dim lzPicker As Control = Part(Of Control)(f, "muc_admin_SelectTYP1")
+                                                   SelectInList(lzPicker, "mlvwType_Candidates", {"Rack"})
+                                                   Part(Of Button)(lzPicker, "cmdAddSelected").PerformClick()
+                                                   Part(Of Button)(f, "cmdOK").PerformClick()
+                                               End Sub)
+        Part(Of Button)(lzForm, "cmdItemTypes").PerformClick()
+        Part(Of Button)(lzForm, "cmdOK").PerformClick()
+        Dim lzBucket As Bucket = gzSession.Cache.Buckets.Cast(Of Bucket).Single(Function(b) b.Name = "Data centre")
+        Assert.Equal({lzRack.ObjectID}, lzBucket.ValidItemTypes.Cast(Of String).ToArray)
+        Dim lzDisk As ItemType = CreateItemType("Disk", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False, "Data centre")
+        Assert.Contains(lzDisk.ObjectID, gzSession.Cache.Buckets(lzBucket.ObjectID).ValidItemTypes.Cast(Of String))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypesListOffersNewInheritedTypesOnAContainer()
+        OpenMain()
+        Dim lzList As New ListView_Admin_ItemTypes With {.ContextMenuStrip = New ContextMenu_Listview_ItemTypes}
+        Dim lzHost As New Form
+        lzHost.Controls.Add(lzList)
+        lzHost.Show()
+        lzList.Load(gzSession.Cache.CITypes)
+        Dim lzMenu As ContextMenuStrip = lzList.ContextMenuStrip
+        For Each lstrType As String In {"TYP:SERVER", ItemType.ROOT_UNVERSIONED}
+            lzList.SelectedItems.Clear()
+            lzList.Items.Cast(Of ListViewItem).Single(Function(i) CType(i.Tag, ItemType).ObjectID = lstrType).Selected = True
+            ' A right-click names the list as the menu's source before showing it.
+            GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzMenu, {lzList})
+            lzMenu.Show(lzList, New Drawing.Point(5, 5))
+            Assert.Equal(lstrType = ItemType.ROOT_UNVERSIONED, lzMenu.Items(ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_NewCreatableItemType).Available)
+            If lstrType = "TYP:SERVER" Then lzMenu.Close()
+        Next
+        lzMenu.Items(ContextMenu_Listview_ItemTypes.MenuItemEntry.ITEM_NewCreatableItemType).PerformClick()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("Create Item Type: ", Application.OpenForms.OfType(Of Form_ItemTypeEditor).Single.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeHierarchyNestsANewContainerAndOffersNewTypesInIt()
+        OpenMain()
+        Dim lzParent As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        CreateItemType("Disk", lzParent.ObjectID, ItemType.CategoryType.eCreatable, False)
+        Dim lzHierarchy As New uc_ItemTypeHierarchy
+        lzHierarchy.Initialise()
+        Dim lzHardware As uc_ItemTypeContainer = AllControls(lzHierarchy).OfType(Of uc_ItemTypeContainer).Single(Function(c) Part(Of Control)(c, "lblName").Text = "Hardware")
+        Assert.Contains(AllControls(lzHardware), Function(c) c.Text = "Disk")
+        Dim lzMenu As New ContextMenu_ItemTypeHierarchy
+        lzMenu.BuildMenu(lzParent)
+        Assert.True(lzMenu.Items(ContextMenu_ItemTypeHierarchy.MenuItemEntry.ITEM_NewCreatableItemType).Available)
+    End Sub
+
+    <Fact>
+    Public Sub VersionableTypeGetsTheVersionFieldsTab()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Software", ItemType.ROOT_VERSIONED, ItemType.CategoryType.eCreatable, True)
+        Assert.True(lzType.IsVersionable)
+        Assert.True(lzType.CIVFields.Exists("FLD:A$CIVERSIONNAME"))
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(lzType.ObjectID, DisplayMode.Display)
+        Assert.True(Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields").Tabs(2).Visible)
+        Assert.Empty(ErrorsShown)
+    End Sub
 
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)
         Return rzControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))

@@ -197,7 +197,6 @@ Public Class ServerTests
         Dim lzRead As New ServerRequest_GetReadOnlyCI(lzDisk.ObjectID, ge_CIDetail.Full, True)
         Dim lzBucket As LiveObjects = Nothing
         Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr, lzBucket))
-        ' The disk's link set holds the link as seen from the disk: the host is its far end.
         Assert.Equal(lzHost.ObjectID, lzRead.CI.LinkSets(lzKey.ToReverseKey).CILinks(1).CILink.TargetObjectID)
         Assert.True(lzRead.LinkedItems.Exists(lzHost.ObjectID))
         ' The far end goes back in the object bucket for the client's cache (its link fields read it there).
@@ -272,6 +271,29 @@ Public Class ServerTests
         Dim lzSpec As New ServerRequest_GetObjectSpec(lzItem.ObjectID)
         Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
         Assert.Equal("Server web01", lzSpec.ObjectSpec.ToString)
+    End Sub
+
+    ''' <summary>
+    ''' A server that needs at least one "runs on" link finds one server without it, but not
+    ''' through a valid link key of the other end.
+    ''' </summary>
+    <Fact>
+    Public Sub ItemBelowAValidLinksMinimumIsReported()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Update(lzToken, New ServerRequest_CreateCacheObject(New Link("LNK:T", "Runs on", "", "runs on", "runs", Link.LinkType.PeerPeer, 0)), lzErr)
+        Dim lzPart1 As New ValidLinkPart(ge_AccessLevel.eUpdate, 1, 0, False, False)
+        lzPart1.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.None, "TYP:SERVER", Nothing))
+        Dim lzPart2 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 0, False, False)
+        lzPart2.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.None, "TYP:SERVER", Nothing))
+        Update(lzToken, New ServerRequest_CreateCacheObject(New ValidLink("VLK:T", "Server runs on", "", "LNK:T", ValidLink.LinkType.Normal, False, CIObject.CIObjectType.None, "", lzPart1, lzPart2, 0)), lzErr)
+        Dim lzItem As CIObject = NewItem(lzToken, "alone", lzErr)
+        Dim lzCheck As New ServerRequest_CheckItemIntegrity(ItemIntegrityCheckFlags.Links, New KeyList("VLK:T:F"))
+        Assert.Equal(RC_OK, Query(lzToken, lzCheck, lzErr))
+        Assert.Contains("At least 1 link(s) are required", lzCheck.Errors(lzItem.ObjectID).Errors.Single)
+        lzCheck = New ServerRequest_CheckItemIntegrity(ItemIntegrityCheckFlags.Links, New KeyList("VLK:T:R"))
+        Assert.Equal(RC_OK, Query(lzToken, lzCheck, lzErr))
+        Assert.Equal(0, lzCheck.Errors.Count)
     End Sub
 
     <Fact>

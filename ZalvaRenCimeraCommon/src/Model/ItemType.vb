@@ -185,6 +185,7 @@ End Class
 <Serializable()>
 Public Class ItemType
     Inherits CacheObject
+    Implements IComparable
 
     Public Const ROOT As String = "TYP:$ROOT"
     Public Const ROOT_VERSIONED As String = "TYP:$VER"
@@ -196,8 +197,9 @@ Public Class ItemType
         Supplemental = 2
         Creatable = 3
         eRoot = Root : eCategoryRoot = Root
-        Branch = Container : eSubContainer = Container : eContainerState = Container : eVersion = Container
-        AbstractCIType = Supplemental : Link = Supplemental
+        eSubContainer = Container : eContainerState = Container : eVersion = Container
+        ' The hierarchy leaves Branch types out of the nested container boxes (they have a panel of their own).
+        AbstractCIType = Supplemental : Link = Supplemental : Branch = Supplemental
         eCreatable = Creatable : eCategoryCreatable = Creatable : Item = Creatable : eUserDefinedItemType = Creatable
         Core = Creatable : Common = Creatable : None = Creatable
     End Enum
@@ -331,6 +333,13 @@ Public Class ItemType
         Set(ByVal value As CategoryType)
             meCategory = value
         End Set
+    End Property
+
+    ''' <summary>The category's own name (its value's ToString may give one of the aliases).</summary>
+    Public ReadOnly Property CategoryName() As String
+        Get
+            Return {"Root", "Container", "Supplemental", "Creatable"}(meCategory)
+        End Get
     End Property
 
     Public ReadOnly Property IsRoot() As Boolean
@@ -656,10 +665,7 @@ Public Class ItemType
 
     ''' <summary>True when no other held itemtype (another ID) has the name.</summary>
     Public Shared Function IsNameUnique(ByVal rstrName As String, ByVal rstrObjectID As String, ByVal rzCache As CacheBase) As Boolean
-        For Each lzOther As ItemType In rzCache.CITypes.RawItemTypes
-            If lzOther.ObjectID <> rstrObjectID AndAlso String.Equals(lzOther.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return False
-        Next
-        Return True
+        Return IsNameUniqueAmong(rstrName, rstrObjectID, rzCache.CITypes.RawItemTypes)
     End Function
 
     Public Overloads Shared Function ValidateObjectId(ByVal rstrObjectID As String) As String
@@ -707,6 +713,11 @@ Public Class ItemType
     End Function
 #End Region
 
+    ''' <summary>Item types sort by name (the hierarchy's boxes and stacks).</summary>
+    Public Function CompareTo(ByVal rzOther As Object) As Integer Implements IComparable.CompareTo
+        Return String.Compare(mstrName, CType(rzOther, ItemType).Name, StringComparison.CurrentCultureIgnoreCase)
+    End Function
+
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, meCategory, mstrContainerTypeObjId, mzSupplementalTypesObjIds,
                                     mblnIsVersionable, mblnIsListAllowed, mblnIsChangeAgent, mblnIsFile, mstrLifeCycleObjectId,
@@ -738,10 +749,7 @@ Public Class ItemTypeCollection
     End Function
 
     Public Function FindByName(ByVal rstrName As String) As ItemType
-        For Each lzType As ItemType In mzList
-            If String.Equals(lzType.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzType
-        Next
-        Return Nothing
+        Return FindFirstNamed(rstrName, Function(lzType) lzType.Name)
     End Function
 
     Public Function GetNames() As KeyList
