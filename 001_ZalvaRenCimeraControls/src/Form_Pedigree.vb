@@ -116,7 +116,7 @@ Public Partial Class Form_Pedigree
   Public Function Draw(ByVal rblnScrollHighlitNodeIntoView As Boolean) As Integer
 
     Dim lzCondition As New QueryCondition("FLD:A$CIVCIID", QueryCondition.QueryOperator.Equals, mstrCIStemID)
-    Dim lzCIVersionQuery As New CIQuery(CIObject.CIObjectType.Version, ge_CIDetail.ID, ge_CIDetail.Summary, ge_CIDetail.Standard, lzCondition, False, False, Nothing, False)
+    Dim lzCIVersionQuery As New CIQuery(CIObject.CIObjectType.Version, ge_CIDetail.ID, ge_CIDetail.WithLinks, ge_CIDetail.Standard, lzCondition, False, False, Nothing, False)
     Dim lzCIVersions As LiveObjects = Nothing
     Dim lzError As New ErrorInfo
     Dim lintReturn As Integer = gzSession.Query(lzCIVersionQuery, lzCIVersions, lzError)

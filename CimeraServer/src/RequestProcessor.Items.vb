@@ -9,6 +9,7 @@ Partial Public Class RequestProcessor
     Public Const FLD_UPDATED As String = "FLD:A$CIUPDATED"
     Public Const FLD_OWNER As String = "FLD:O$CIOWNER"
     Private Const mcstrDateFormat As String = "yyyy-MM-dd HH:mm:ss"
+    Public Const HISTORY_VALIDLINK As String = "VLK:$HISTORY"
 
     Private Function ProcessItemRequest(ByVal rzRequest As ServerRequest, ByVal rzErr As ErrorInfo) As Boolean
         Select Case True
@@ -101,6 +102,9 @@ Partial Public Class RequestProcessor
         Dim lzType As ItemType = ItemTypeOf(lzFrom.CIType)
         If lzType IsNot Nothing Then lzVersion.Fields.SetValue(CIObject.FLD_STATUS, InitialStatusOf(lzType))
         GrantFields(lzVersion, ge_AccessLevel.eCreate)
+        ' A version made from a version is created with its history link to it (VLK:$HISTORY:F, to the predecessor).
+        Dim lzHistory As New ValidLinkKey(HISTORY_VALIDLINK, ValidLink.Direction.Forward)
+        If TypeOf lzFrom Is CIVersion AndAlso lzVersion.LinkSets.Exists(lzHistory) Then lzVersion.LinkSets(lzHistory).CILinks.Add(New CILink("", ge_CILinkDetail.Editable, lzHistory, "", lzFrom.ObjectID, Nothing, Nothing))
         rzRequest.NewCIVersion = lzVersion
         If rzRequest.LinkedItemsRequired Then rzRequest.LinkedItems = LinkedItemsOf(lzFrom, Nothing, False, Nothing)
     End Sub
@@ -502,6 +506,7 @@ Partial Public Class RequestProcessor
                 rzRequest.Results = lzQuery.Run(lzItems, lzResolver)
                 Dim lzStems As New LiveObjects
                 For Each lzResult As LiveObject In rzRequest.Results
+                    If If(TypeOf lzResult Is CIVersion, lzQuery.RequiredCIVDetail, lzQuery.RequiredCIDetail) >= ge_CIDetail.WithLinks Then AttachLinkSets(CType(lzResult, CIObject))
                     If TypeOf lzResult Is CIVersion Then
                         Dim lzStem As CIObject = lzItems.Find(Function(rzCI) rzCI.ObjectID = CType(lzResult, CIVersion).CIStem)
                         If lzStem IsNot Nothing Then lzStems.AddIfNotPresent(lzStem)

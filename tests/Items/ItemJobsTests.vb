@@ -216,8 +216,20 @@ Public Class ItemJobsTests
         CimeraCommonFunctions.ListVersionsOfStem(New KeyList(lstrStem), "payroll", False)
         Assert.Single(Application.OpenForms.OfType(Of Form_CIList))
         mzSeen.Clear()
-        CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, lzVersions.GetLiveObject(1).ObjectID)
-        Assert.True(Application.OpenForms.OfType(Of Form_Pedigree).Count = 1, String.Join(vbLf, mzSeen))
+        ' 2.0 made from 1.0: the pedigree draws 1.0 as its predecessor (the history link).
+        Dim lstrV1 As String = lzVersions.GetLiveObject(1).ObjectID
+        CimeraCommonFunctions.CreateCIVersion(lstrV1, Nothing)
+        lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        DirectCast(lzForm.Object, CIVersion).CIVersionName = "2.0"
+        Click(lzForm, "Save_Click")
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Dim lstrV2 As String = lzVersions.Cast(Of LiveObject).Single(Function(v) v.ObjectID <> lstrV1).ObjectID
+        CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, lstrV1)
+        Dim lzPedigree As Form_Pedigree = Application.OpenForms.OfType(Of Form_Pedigree).Single
+        Dim lzDiagram As Object = GetType(Form_Pedigree).GetProperty("NetworkDiagram1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzPedigree)
+        Dim lzNodes As ZalvaRen.NetworkDiagram.NetworkNodeCollection = GetType(ZalvaRen.NetworkDiagram.NetworkDiagram).GetField("mzNodes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzDiagram)
+        Assert.Equal(lstrV1, lzNodes(lstrV2).Predecessors(0).NodeID)
+        Assert.Empty(lzNodes(lstrV1).Predecessors)
     End Sub
 
     <Fact>
