@@ -676,7 +676,7 @@ Partial Public Class Form_Admin_FormDisplayItem
         ' Therefore this line is added to add the VLK IF the Host is an AI
         ' See PopulateItemType for an explanation of some difficulties in generating the GetAllValidLinksKeysReferencingItemTypes
         If meItemVersionLink = CimeraCommonFunctions.eItemVersionLink.Version Then
-            lzKeys.Add(ValidLink.BuildKeyFromIDandDirection("VLK:$HISTORY", ValidLink.Direction.Backward))
+            lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection("VLK:$HISTORY", ValidLink.Direction.Backward))
         End If
 
         Dim lzSelectedKey As KeyList
