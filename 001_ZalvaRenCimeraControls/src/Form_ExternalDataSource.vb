@@ -743,7 +743,7 @@ Public Class Form_ExternalDataSource
     End Sub
 
 
-    Private Sub Form_ExternalDataSource_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Form_ExternalDataSource_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize, Me.Layout
         Dim iWidth As Integer
 
         Try
