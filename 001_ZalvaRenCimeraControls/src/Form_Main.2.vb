@@ -24,6 +24,11 @@ Partial Public Class Form_Main
             ' Mono's NotifyIcon does not join the container it is given; left undisposed, its balloon
             ' is closed by the finalizer after the windowing system has gone.
             If StatusBarIcon IsNot Nothing Then StatusBarIcon.Dispose()
+            ' The panes that the View menu takes off the form are not among its controls then; left
+            ' to the finalizer, they would be disposed on its thread after their fonts were freed.
+            For Each lzPane As Control In New Control() {pnlCIExplorer, pnlGroupQueue, pnlMyQueue, ShortcutBar, ShortcutSplitter}
+                If lzPane IsNot Nothing Then lzPane.Dispose()
+            Next
         End If
         ' The base call runs on both paths so the base form always releases its own resources and
         ' child controls.

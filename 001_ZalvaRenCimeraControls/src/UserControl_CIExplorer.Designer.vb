@@ -8,6 +8,11 @@ Partial Class UserControl_CiExplorer
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' The labels are kept off the panel while not shown.
+        If disposing Then
+            lblNothingSelected.Dispose()
+            lblRetrieving.Dispose()
+        End If
         MyBase.Dispose(disposing)
     End Sub
     Friend WithEvents pnlMain As System.Windows.Forms.Panel

@@ -10,6 +10,13 @@ Partial Class UserControl_CIsTabbedByType
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' Controls.Clear leaves two of these off the control; undisposed, the finalizer would dispose
+        ' them (and the list's text box) on its own thread.
+        If disposing Then
+            TypesTab.Dispose()
+            CIsAndVersionsList.Dispose()
+            lblNoItems.Dispose()
+        End If
         MyBase.Dispose(disposing)
     End Sub
 

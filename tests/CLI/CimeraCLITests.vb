@@ -13,13 +13,19 @@ Public Class CimeraCLITests
 
     Private ReadOnly mstrDir As String = Path.Combine(Path.GetTempPath, "CimeraCLITests", Guid.NewGuid.ToString("N"))
     Private mstrInput As String = ""
+    ' CimeraCLI's machine-wide client cache: one that an earlier run left is put aside for the test.
+    Private ReadOnly mstrCache As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "ZalvaRen", "Cimera", "Client", "LocalCache.db")
+    Private ReadOnly mstrCacheKept As String = mstrCache & "." & Guid.NewGuid.ToString("N")
 
     Public Sub New()
         CimeraServerSettings.ServerDir = mstrDir
+        If File.Exists(mstrCache) Then File.Move(mstrCache, mstrCacheKept)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CimeraServerSettings.ServerDir = Nothing
+        If File.Exists(mstrCache) Then File.Delete(mstrCache)
+        If File.Exists(mstrCacheKept) Then File.Move(mstrCacheKept, mstrCache)
         Directory.Delete(mstrDir, True)
     End Sub
 
@@ -59,8 +65,8 @@ Public Class CimeraCLITests
         Assert.Contains("svr""one", lstrOut)
         Dim lstrLines() As String = File.ReadAllLines(lstrCSV)
         Assert.Equal(2, lstrLines.Length)
-        ' The starter type has no form fields, so only the item's own column.
-        Assert.Equal("CI", lstrLines(0))
+        ' The item's own column, then one for each labelled field on the type's form (Server: Name).
+        Assert.Equal("CI,Name", lstrLines(0))
         ' Values are quoted, with their quotes doubled.
         Assert.StartsWith("""", lstrLines(1))
         Assert.Contains("svr""""one", lstrLines(1))

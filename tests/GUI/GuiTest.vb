@@ -26,6 +26,9 @@ Public MustInherit Class GuiTest
 
     Public Sub New()
         CimeraServerSettings.ServerDir = mstrDir
+        ' The client's settings and plug-in folders (ApplicationData, LocalApplicationData) of this test alone.
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(mstrDir, "config"))
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(mstrDir, "client"))
         gzOpenForms = New List(Of CimeraForm)
         gzUpdateHandlers = New List(Of IUpdateHandler)
         gzSettings = New CimeraSettings(mstrDir, "CimeraClient.config")
@@ -38,7 +41,8 @@ Public MustInherit Class GuiTest
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each lzForm As Form In Application.OpenForms.Cast(Of Form).ToList
+        ' With the dialogs that closed (ShowDialog hides them): undisposed, the finalizer would dispose them on its own thread.
+        For Each lzForm As Form In Application.OpenForms.Cast(Of Form).Concat(mzSeen.Keys).ToList
             lzForm.Dispose()
         Next
         mzTimer.Dispose()
@@ -46,6 +50,8 @@ Public MustInherit Class GuiTest
         Application.DoEvents()
         If gzSession.IsConnected Then gzSession.Disconnect()
         CimeraServerSettings.ServerDir = Nothing
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Nothing)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
         Try
             Directory.Delete(mstrDir, True)
         Catch ex As IOException

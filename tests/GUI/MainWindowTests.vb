@@ -69,6 +69,10 @@ Public Class MainWindowTests
         Assert.Null(Part(Of Control)(lzMain, "pnlCIExplorer").Parent)
         Click(lzMain, "mnuView_AllowFullColumnWidths")
         Assert.True(CimeraCommonFunctions.Settings_GetBoolean("CIExplorer_LeaveUnformattedForExporting", False))
+        ' The panes off the form (and the queue's list, off its tabs) go with it, not to the finalizer.
+        lzMain.Dispose()
+        Assert.True(Part(Of Control)(lzMain, "pnlCIExplorer").IsDisposed And Part(Of Control)(lzMain, "ShortcutBar").IsDisposed)
+        Assert.True(Part(Of Control)(Part(Of Control)(Part(Of Control)(lzMain, "MyWorkflowQueue"), "QueueResults"), "CIsAndVersionsList").IsDisposed)
     End Sub
 
     <Fact>

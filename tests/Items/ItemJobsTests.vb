@@ -19,6 +19,7 @@ Public Class ItemJobsTests
 
     Public Sub New()
         CimeraServerSettings.ServerDir = mstrDir
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(mstrDir, "client"))
         Dim lzErr As New ErrorInfo
         gzSession = New Session
         Assert.True(gzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
@@ -33,11 +34,12 @@ Public Class ItemJobsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         RemoveHandler Application.Idle, AddressOf OnIdle
-        For Each lzForm As Form In Application.OpenForms.Cast(Of Form).ToList
+        For Each lzForm As Form In Application.OpenForms.Cast(Of Form).Concat(mzHandled).ToList
             lzForm.Dispose()
         Next
         gzSession.Disconnect()
         CimeraServerSettings.ServerDir = Nothing
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
         Directory.Delete(mstrDir, True)
     End Sub
 

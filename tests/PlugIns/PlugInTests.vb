@@ -15,7 +15,6 @@ Public Class PlugInTests
 
     Public Sub New()
         AppDomain.CurrentDomain.SetData("SamplePlugInLog", Log)
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(mstrDir, "client"))
         mstrClientPlugIns = Path.Combine(mstrDir, "client", "ZalvaRen", "Cimera", "Client", "CIMERA", "PlugIns")
     End Sub
 
@@ -36,7 +35,6 @@ Public Class PlugInTests
 
     Private Overloads Sub Dispose() Implements IDisposable.Dispose
         AppDomain.CurrentDomain.SetData("SamplePlugInLog", Nothing)
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
         MyBase.Dispose()
     End Sub
 
