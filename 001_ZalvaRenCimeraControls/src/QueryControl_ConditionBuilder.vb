@@ -82,6 +82,8 @@ Public Class QueryControl_ConditionBuilder
     ''' </summary>
     Private Sub FieldChosen()
         cboOperator.Items.Clear()
+        ' Disposed here, not left to the finalizer, which would dispose it on its own thread.
+        If mzValueControl IsNot Nothing Then mzValueControl.Dispose()
         pnlValue.Controls.Clear()
         mzValueControl = Nothing
         If cboField.SelectedItem Is Nothing Then Return
