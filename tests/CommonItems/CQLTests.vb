@@ -73,6 +73,14 @@ Public Class CQLTests
     End Sub
 
     <Fact>
+    Public Sub UniqueFieldNameAsTheHelpNamesIt()
+        ' The starter fields are named by their label text; CIName and CIStatus come from the ID.
+        mzCache.CITypes("TYP:SERVER").CIFields(CIObject.FLD_NAME).Name = "Name"
+        mzCache.CITypes("TYP:SERVER").CIFields(CIObject.FLD_STATUS).Name = "Status"
+        Assert.Equal("CI:1,CI:2", Run("FIND server WHERE CINAME LIKE 'svr%' AND CISTATUS in ('in use', 'out of service')"))
+    End Sub
+
+    <Fact>
     Public Sub UnknownItemTypeIsRefused()
         Dim lzEx As CQLParserException = Assert.Throws(Of CQLParserException)(Sub() CQLParser.Parse("FIND spaceship WHERE name='x'", mzCache))
         Assert.Contains("Unknown item type 'spaceship'", lzEx.Message)

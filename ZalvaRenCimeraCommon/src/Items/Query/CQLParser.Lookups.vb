@@ -29,6 +29,10 @@ Partial Public Class CQLParser
         For Each lzField As FieldDef In lzFields
             If String.Equals(lzField.ID, rstrName, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(lzField.Name, rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzField.ID
         Next
+        ' The unique field name: the ID after "FLD:", its format character and a system field's "$" (CIName).
+        For Each lzField As FieldDef In lzFields
+            If lzField.ID.Length > 5 AndAlso String.Equals(lzField.ID.Substring(If(FieldDef.IsSystemField(lzField.ID), 6, 5)), rstrName, StringComparison.OrdinalIgnoreCase) Then Return lzField.ID
+        Next
         Dim lzMatches As New KeyList
         For Each lzItem As FormDisplayItem In If(rblnVersion, rzItemType.CIVDisplayItems, rzItemType.CIDisplayItems)
             If lzItem.ObjectID.StartsWith("FLD:", StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(lzItem.LabelText, rstrName, StringComparison.OrdinalIgnoreCase) Then lzMatches.AddIfNotPresent(lzItem.ObjectID)
