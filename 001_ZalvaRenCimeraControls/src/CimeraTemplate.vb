@@ -6,7 +6,7 @@ Imports ZalvaRen.Cimera.Common
 ''' </summary>
 Public Class CimeraTemplate
 
-    Private mstrObjectKey As String        'can also contain 4 qualifeirs/#V for versions
+    Private mstrObjectKey As String        'can also contain 4 qualifeirs/:V for versions (#V in the file name)
     Private mstrDesc As String
     Private mstrFilepath As String
     Public Const TEMPLATE_PREFIX As String = "TEMPLATE#"
@@ -48,7 +48,7 @@ Public Class CimeraTemplate
             Const gblnIsTRUE As Boolean = True
             Select Case gblnIsTRUE
                 Case TypeOf lzCimeraObject Is CIVersion
-                    If Not mstrObjectKey.EndsWith("#V") Then Return False
+                    If Not mstrObjectKey.EndsWith(":V") Then Return False
                     Dim lstrObjectKey As String = mstrObjectKey.Substring(0, mstrObjectKey.Length - 2)
                     If Not gzSession.Cache.CITypes.GetAncestors(CType(lzCimeraObject, CIObject).CIType).Contains(lstrObjectKey) Then Return False
 

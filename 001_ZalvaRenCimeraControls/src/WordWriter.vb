@@ -29,7 +29,14 @@ Public Class WordWriter
         Try
             Dim lstrTarget As String = rstrSaveAs
             If lstrTarget = "" Then
-                lstrTarget = Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(rstrTemplatePath) & Now.ToString(" yyyyMMdd-HHmmss") & Path.GetExtension(rstrTemplatePath))
+                Dim lstrStem As String = Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(rstrTemplatePath) & Now.ToString(" yyyyMMdd-HHmmss"))
+                lstrTarget = lstrStem & Path.GetExtension(rstrTemplatePath)
+                ' A copy made in the same second gets a number, so that each object keeps its own document.
+                Dim lintCopy As Integer = 1
+                While File.Exists(lstrTarget)
+                    lintCopy += 1
+                    lstrTarget = lstrStem & "-" & lintCopy & Path.GetExtension(rstrTemplatePath)
+                End While
             End If
             File.Copy(rstrTemplatePath, lstrTarget, True)
             FileOperations.File_ReadOnlyOff(lstrTarget)

@@ -278,6 +278,53 @@ Public Class ItemJobsTests
         End Try
     End Sub
 
+    ''' <summary>Fills a template put in the server's plug-ins folder with the objects, as its menu item does; gives back the documents written.</summary>
+    Private Function FillTemplate(ByVal rstrFile As String, ByVal rstrText As String, ByVal rzObjects As CimeraObjects) As String()
+        Directory.CreateDirectory(Path.Combine(mstrDir, "PlugIns"))
+        File.WriteAllText(Path.Combine(mstrDir, "PlugIns", rstrFile), rstrText)
+        Try
+            Dim lzErr As New ErrorInfo
+            Assert.True(gzPlugInManager.LoadPlugIns(lzErr) <= RC_WARNING, lzErr.ToString)
+            Dim lzTemplate As CimeraTemplate = gzPlugInManager.Templates.Cast(Of CimeraTemplate).Single
+            Assert.True(lzTemplate.IsSupporting(rzObjects))
+            Dim lstrPattern As String = Path.GetFileNameWithoutExtension(rstrFile) & " *" & Path.GetExtension(rstrFile)
+            Dim lzBefore As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath, lstrPattern))
+            Assert.Equal(RC_OK, CimeraCommonFunctions.FillTemplate(lzTemplate, rzObjects))
+            Dim lstrNew() As String = Directory.GetFiles(Path.GetTempPath, lstrPattern).Where(Function(f) Not lzBefore.Contains(f)).ToArray
+            Dim lstrTexts() As String = lstrNew.Select(Function(f) File.ReadAllText(f)).OrderBy(Function(t) t).ToArray
+            Array.ForEach(lstrNew, AddressOf File.Delete)
+            Return lstrTexts
+        Finally
+            File.Delete(Path.Combine(PlugInManager.GetPluginsDirectoryName.Replace("\"c, Path.DirectorySeparatorChar), rstrFile))
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub WordTemplateOfAVersionOfferedOnTheVersion()
+        Dim lstrStem As String = CreateApplication("payroll")
+        CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        DirectCast(lzForm.Object, CIVersion).CIVersionName = "1.0"
+        Click(lzForm, "Save_Click")
+        Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Assert.Equal(RC_OK, gzSession.GetCI(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr, ge_CIDetail.Summary))
+        Dim lzObjects As New CimeraObjects
+        lzObjects.Add(lzVersion)
+        ' "TEMPLATE#TYP#n#V ...": a template for the versions of type TYP:n.
+        Assert.Equal({"Version: 1.0"}, FillTemplate("TEMPLATE#" & lzVersion.CIType.Replace(":"c, "#"c) & "#V Doc version.txt", "Version: [[ITEM.FLD:A$CIVERSIONNAME]]", lzObjects))
+    End Sub
+
+    <Fact>
+    Public Sub WordTemplateWritesOneDocumentForEachSelectedItem()
+        CreateServer("iota")
+        CreateServer("kappa")
+        Dim lzObjects As New CimeraObjects
+        lzObjects.Add(Find("iota").GetLiveObject(1))
+        lzObjects.Add(Find("kappa").GetLiveObject(1))
+        Assert.Equal({"Name: iota", "Name: kappa"}, FillTemplate("TEMPLATE#TYP#SERVER Server sheet.txt", "Name: [[ITEM.FLD:A$CINAME]]", lzObjects))
+    End Sub
+
     ''' <summary>A valid link "Server hosts Server"; returns its forward key.</summary>
     Private Function CreateHostsLink() As ValidLinkKey
         Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
