@@ -350,7 +350,7 @@ Public Class CimeraListControl
 			Dim wdtbData As DataTable
 			Dim wListView As CIListView
 
-			wdtbData = lvwDisplay.ToDataTable
+			lvwDisplay.sToDataTable(wdtbData, wKeyList, wzDescriptions)
 
 			' Cast the current list to a CIListView
 			wListView = lvwDisplay

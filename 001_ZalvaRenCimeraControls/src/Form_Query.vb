@@ -39,6 +39,7 @@ Public Class Form_Query
         meMode = PublishableItemDisplayMode.Edit
         Me.Initialise(UserQuery.QueryType.querybuilder)
         mzPublishingOptions = New PublishingOptions("", "", "", gzSession.User.ObjectID, Nothing)
+        mzSymbolics = New QuerySymbolicCollection
         Me.ReadOnly = False
         Me.QueryEditor.Initialise(rstrTypeObjID, rstrBucketObjID, reObjType, rzQueryBlock)
         Me.ShowCriteria()

@@ -39,7 +39,7 @@ Partial Public Class RequestProcessor
                 Dim lzRequest As ServerRequest_GetOwnedPublishableItems = CType(rzRequest, ServerRequest_GetOwnedPublishableItems)
                 lzRequest.PublishableItems = New PublishableItemCollection
                 For Each lzItem As PublishableItem In PublishableItemsOf(lzRequest.Types)
-                    If (lzRequest.OwnerIds Is Nothing OrElse lzRequest.OwnerIds.Contains(lzItem.PublishingOptions.Owner)) AndAlso CanSee(lzItem) Then lzRequest.PublishableItems.Add(lzItem)
+                    If (lzRequest.OwnerIds Is Nothing OrElse lzRequest.OwnerIds.Count = 0 OrElse lzRequest.OwnerIds.Contains(lzItem.PublishingOptions.Owner)) AndAlso CanSee(lzItem) Then lzRequest.PublishableItems.Add(lzItem)
                 Next
 
             Case TypeOf rzRequest Is ServerRequest_CreateScheduledJob

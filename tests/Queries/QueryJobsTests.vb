@@ -412,6 +412,51 @@ Public Class QueryJobsTests
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
+    <Fact>
+    Public Sub AdvancedFromASimpleQueryOpensAQueryBuilderWhoseRunMenuRunsIt()
+        OpenMainWithServers()
+        Dim lzQueryControl As UserControl_QueryWithinType = Part(Of UserControl_QueryWithinType)(Form_QueryType.Display("BKT:GENERAL", "TYP:SERVER"), "QueryControl")
+        Part(Of TextBox)(lzQueryControl, "txtSearch").Text = "web"
+        Part(Of Button)(lzQueryControl, "cmdSearch").PerformClick()
+        Part(Of Button)(lzQueryControl, "cmdAdvanced").PerformClick()
+        Dim lzForm As Form_Query = Application.OpenForms.OfType(Of Form_Query).Single
+        Dim lzRun As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzForm, "mnuRun")
+        lzRun.ShowDropDown()
+        lzRun.PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal("2 rows", ResultCount(lzForm))
+    End Sub
+
+    <Fact>
+    Public Sub ShowAllListsEveryDashboardAndEveryQuery()
+        LogOn()
+        For Each lstrName As String In {"One", "Two"}
+            Assert.Equal(RC_OK, gzSession.CreatePublishableItem(New Dashboard(New PublishingOptions(lstrName, "", "", gzSession.User.ObjectID, Nothing), New DashboardElementList), Nothing, New ErrorInfo))
+            Assert.Equal(RC_OK, gzSession.CreatePublishableItem(New UserQuery(New PublishingOptions(lstrName, "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, mcstrWeb, Nothing, "", UserQuery.ViewType.Grid, Nothing), Nothing, New ErrorInfo))
+        Next
+        Dim lzBoards As Form_Dashboards = Form_Dashboards.Display()
+        Part(Of Object)(lzBoards, "chkShowAllDashboards").Checked = True
+        Dim lzQueries As Form_Queries = Form_Queries.Display()
+        Part(Of Object)(lzQueries, "chkShowAllQueries").Checked = True
+        Assert.Equal({2, 2}, {Part(Of ListView)(lzBoards, "lvwDashboards"), Part(Of ListView)(lzQueries, "lvwQueries")}.Select(Function(l) l.Items.Count))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub ItemListGridAndExcelExportHeadersAreTheListsColumnNames()
+        OpenMainWithServers()
+        Dim lzActions As CimeraListControl = FindAll(Of CimeraListControl)(Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")).Last
+        Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayGrid").PerformClick()
+        Dim lzGrid As UserControl_Grid = Part(Of UserControl_Grid)(Application.OpenForms.OfType(Of Form_Grid).Single, "uc_Grid")
+        Assert.Equal("Name|Status|Type|ID", String.Join("|", lzGrid.UltraGrid.DisplayLayout.Bands(0).Columns.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridColumn).Select(Function(c) c.Header.Caption)))
+        Dim lstrDir As String = IO.Path.GetDirectoryName(CimeraCommonFunctions.GetCimeraTempFileName("Grid Exports", "Grid", "xls"))
+        Dim lzBefore As String() = IO.Directory.GetFiles(lstrDir)
+        Part(Of ToolStripMenuItem)(lzActions, "mnuExportExcel").PerformClick()
+        Dim lstrXls As String = IO.File.ReadAllText(IO.Directory.GetFiles(lstrDir).Except(lzBefore).Single)
+        Assert.Contains(">Status<", lstrXls)
+        Assert.DoesNotContain("FLD:", lstrXls)
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function
