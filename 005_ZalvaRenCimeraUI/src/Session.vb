@@ -2031,6 +2031,8 @@ Public Class Session
             End Try
 
             LoadObjectSpecsIntoCache(zLiveObjects)
+            ' The server's read permissions, taken before the cache updates raise their events.
+            If zCimeraStatus.ReadPermittedBucketsAndItemTypes IsNot Nothing Then mzReadPermittedBucketsAndItemTypes = zCimeraStatus.ReadPermittedBucketsAndItemTypes
             eRC = mzLocalCache.CheckForCacheUpdates(zCimeraStatus.CacheLevel, rzErr)
             If eRC > RC_WARNING Then
                 Return eRC
@@ -2125,6 +2127,8 @@ Public Class Session
             End Try
 
             LoadObjectSpecsIntoCache(zLiveObjects)
+            ' The server's read permissions, taken before the cache updates raise their events.
+            If zCimeraStatus.ReadPermittedBucketsAndItemTypes IsNot Nothing Then mzReadPermittedBucketsAndItemTypes = zCimeraStatus.ReadPermittedBucketsAndItemTypes
             eRC = mzLocalCache.CheckForCacheUpdates(zCimeraStatus.CacheLevel, rzErr)
             If eRC > RC_WARNING Then
                 Return eRC

@@ -32,7 +32,7 @@ Public Class QueryServer
                 If CustomerExits.QueryServerPreProc(lzArgs, rzErr) <= RC_WARNING Then
                     lzProcessor.ProcessRequests(lzManager, rzServerRequests, lzReadPermitted, rzObjectBucket, lzExitData, rzErr)
                 End If
-                rzStatus = ServerStore.StatusOf(lzManager)
+                rzStatus = ServerStore.StatusOf(lzManager, lzReadPermitted)
             End SyncLock
             Return rzErr.RC
         Catch ex As Exception

@@ -27,8 +27,8 @@ Public NotInheritable Class ServerStore
     End Sub
 
 #Region " Status "
-    Public Shared Function StatusOf(ByVal rzManager As CimeraDBManager) As CimeraStatus
-        Return New CimeraStatus(CimeraStatus.DBStatus.OK, rzManager.CacheLevel)
+    Public Shared Function StatusOf(ByVal rzManager As CimeraDBManager, Optional ByVal rzReadPermitted As ReadPermittedBucketsAndItemTypes = Nothing) As CimeraStatus
+        Return New CimeraStatus(CimeraStatus.DBStatus.OK, rzManager.CacheLevel, rzReadPermitted)
     End Function
 #End Region
 

@@ -470,7 +470,9 @@ Public Class UpdateServer
                 If lblnCommitted Then
                     CustomerExits.UpdateServerPostCommit(New UpdateServerPostCommitExitArgs(lzCreds, lzSession.SessionID, lzManager, rzServerRequests, lzNotifications, rzReason, rzObjectBucket, lzExitData), rzErr)
                 End If
-                rzStatus = ServerStore.StatusOf(lzManager)
+                ' The read permissions go back too: a bucket or item type made here is not yet in
+                ' the set the client was given at logon.
+                rzStatus = ServerStore.StatusOf(lzManager, ServerStore.GetReadPermitted(lzManager, lzSession.UserObjectID, lzSession.IsAdministrator, ServerStore.GetMemberPrivileges(lzManager, lzSession.UserObjectID)))
             End SyncLock
             Return rzErr.RC
         Catch ex As Exception

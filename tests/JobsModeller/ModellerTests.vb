@@ -244,6 +244,26 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub ItemExplorerShowsANewBucketAndATypeAddedToGeneralWithoutANewLogon()
+        Dim lzTree As Infragistics.Win.UltraWinTree.UltraTree = Part(Of Infragistics.Win.UltraWinTree.UltraTree)(Part(Of Control)(Part(Of Control)(OpenMain(), "CIExplorer1"), "BucketTypeTree1"), "tvwBucketsTypes")
+        ClickMenu(New ContextMenu_Listview_Buckets, ContextMenu_Listview_Buckets.MenuItemEntry.ITEM_NEWBucket)
+        Dim lzForm As Form_Admin_Bucket = Application.OpenForms.OfType(Of Form_Admin_Bucket).Single
+        Part(Of TextBox)(lzForm, "txtName").Text = "Data centre"
+        WhenShown(Of Form_Admin_SelectTYPList)(Sub(f)
+                                                   SelectInList(Part(Of Control)(f, "muc_admin_SelectTYP1"), "mlvwType_Candidates", {"Server"})
+                                                   Part(Of Button)(Part(Of Control)(f, "muc_admin_SelectTYP1"), "cmdAddSelected").PerformClick()
+                                                   Part(Of Button)(f, "cmdOK").PerformClick()
+                                               End Sub)
+        Part(Of Button)(lzForm, "cmdItemTypes").PerformClick()
+        Part(Of Button)(lzForm, "cmdOK").PerformClick()
+        Dim lzBucket As Bucket = gzSession.Cache.Buckets.Cast(Of Bucket).Single(Function(b) b.Name = "Data centre")
+        Assert.Equal({"Server"}, lzTree.Nodes(lzBucket.ObjectID).Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).Select(Function(n) n.Text))
+        CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False, "General")
+        Assert.Contains("Rack", lzTree.Nodes("BKT:GENERAL").Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).Select(Function(n) n.Text))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
     Public Sub ItemTypesListOffersNewInheritedTypesOnAContainer()
         OpenMain()
         Dim lzList As New ListView_Admin_ItemTypes With {.ContextMenuStrip = New ContextMenu_Listview_ItemTypes}

@@ -757,8 +757,9 @@ Public Class GroupMemberListCollection
 End Class
 
 ''' <summary>
-''' The buckets and item types a user may read at all, worked out at logon from the security
-''' profiles and sent with every query so that the server leaves the rest out.
+''' The buckets and item types a user may read at all, worked out from the security profiles at
+''' logon and again with each request batch's status, and sent with every query so that the server
+''' leaves the rest out.
 ''' </summary>
 <Serializable()>
 Public Class ReadPermittedBucketsAndItemTypes
