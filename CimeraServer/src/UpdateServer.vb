@@ -225,8 +225,17 @@ Public Class UpdateServer
         End Try
     End Function
 
+    ''' <summary>
+    ''' The caller's Windows account: over WCF the identity of the operation's security context
+    ''' (blank when the call carries none), in the process (LOCAL mode) the process's own account.
+    ''' </summary>
     Public Function GetAuthenticatedUser(ByRef rstrWindowsUserID As String, ByRef rzErr As ErrorInfo) As Integer Implements IUpdateServer.GetAuthenticatedUser
-        rstrWindowsUserID = Environment.UserDomainName & "\" & Environment.UserName
+        If ServiceModel.OperationContext.Current Is Nothing Then
+            rstrWindowsUserID = Environment.UserDomainName & "\" & Environment.UserName
+        Else
+            Dim lzCaller As ServiceModel.ServiceSecurityContext = ServiceModel.ServiceSecurityContext.Current
+            rstrWindowsUserID = If(lzCaller Is Nothing OrElse lzCaller.WindowsIdentity Is Nothing, "", lzCaller.WindowsIdentity.Name)
+        End If
         Return RC_OK
     End Function
 

@@ -62,6 +62,17 @@ Public Class RemoteTests
     End Sub
 
     <Fact>
+    Public Sub WindowsUserIsTheCallerOverNetTcpAndTheProcessAccountInProcess()
+        Dim lzErr As New ErrorInfo, lstrLocal As String = Nothing
+        Assert.Equal(RC_OK, mzSession.Connect("127.0.0.1", mintUpdatePort, "127.0.0.1", mintQueryPort, "", 0, "", 0, lzErr))
+        Assert.Equal(RC_OK, mzSession.LogonDomain("", "", lzErr))
+        ' This channel carries no Windows identity: the host's own account is not the caller's.
+        Assert.Equal("", mzSession.AuthenticatedUser)
+        Assert.Equal(RC_OK, New UpdateServer(True, True).GetAuthenticatedUser(lstrLocal, lzErr))
+        Assert.Equal(Environment.UserDomainName & "\" & Environment.UserName, lstrLocal)
+    End Sub
+
+    <Fact>
     Public Sub ServerNotRunningGivesCIU118()
         Dim lzErr As New ErrorInfo
         Assert.True(mzSession.Connect("127.0.0.1", PortSharing.FreePort(), "127.0.0.1", mintQueryPort, "", 0, "", 0, lzErr) > RC_WARNING)
