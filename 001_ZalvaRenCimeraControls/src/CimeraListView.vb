@@ -944,14 +944,6 @@ Partial Public Class CimeraListView
         Next
 
     End Sub
-    ''' <summary>
-    ''' The table sToDataTable builds, for callers that need neither the column IDs nor the names.
-    ''' </summary>
-    Public Function ToDataTable() As DataTable
-        Dim ldtData As DataTable = Nothing
-        sToDataTable(ldtData, New KeyList, New KeyedCollection)
-        Return ldtData
-    End Function
     Public Function ToSelectedLiveObjects() As LiveObjects
         Dim mzReturn As New LiveObjects
 
