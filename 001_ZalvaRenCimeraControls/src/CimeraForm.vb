@@ -209,6 +209,8 @@ Public Class CimeraForm
 
         If IsFormSizeFixed() = False AndAlso mFormLocation.IsSet Then
             Me.ClientSize = New Size(mFormLocation.Width, Me.ClientSize.Height)
+            ' As in LoadLocationAndSize: the saved width was scaled when it was shown, so it is not scaled again at load.
+            Me.AutoScale = False
         End If
 
     End Sub

@@ -49,6 +49,19 @@ Public Class GuiFaultTests
     End Sub
 
     <Fact>
+    Public Sub ErrorBoxReopensAtItsSavedWidth()
+        Dim lzWidths As New List(Of Integer)
+        For lintShown As Integer = 1 To 2
+            WhenShown(Of Form_ErrorDisplay)(Sub(f)
+                                                lzWidths.Add(f.Width)
+                                                f.Close()
+                                            End Sub)
+            Form_ErrorDisplay.Display(CimeraGUIError.CIG019())
+        Next
+        Assert.Equal(lzWidths(0), lzWidths(1))
+    End Sub
+
+    <Fact>
     Public Sub MainWindowFitsTheScreen()
         Assert.InRange(OpenMain().Width, 0, Screen.PrimaryScreen.WorkingArea.Width)
     End Sub
