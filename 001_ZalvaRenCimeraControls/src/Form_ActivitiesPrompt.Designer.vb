@@ -66,7 +66,6 @@ Partial Class Form_ActivitiesPrompt
         '
         'cmdFindActivities
         '
-        Me.cmdFindActivities.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.cmdFindActivities.Location = New System.Drawing.Point(136, 194)
         Me.cmdFindActivities.Name = "cmdFindActivities"
         Me.cmdFindActivities.Size = New System.Drawing.Size(80, 28)

@@ -71,8 +71,8 @@ Public Class Form_ActivitiesPrompt
             'Description           : Check Users() but NOTMATCHED() rather than MATCHED()
             If mzUserFound.NotMatched.Count > 0 Then
                 MsgBox("Please provide a valid Userids or Names : " & vbNewLine & mzUserFound.NotMatched.ToStringCRLF)
-                ' The Find button's designer DialogResult is Cancel, which would close the dialog
-                ' as cancelled. Resetting to None keeps it open so the user can correct the names.
+                ' The Find button has no DialogResult of its own (under Mono, setting one closes the
+                ' dialog at once); None keeps it open so the user can correct the names.
                 Me.DialogResult = DialogResult.None
 
             Else

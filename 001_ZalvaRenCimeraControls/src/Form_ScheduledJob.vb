@@ -102,12 +102,13 @@ Public Class Form_ScheduledJob
     End Sub
 
     Private Function GetJobFromScreen() As ScheduledJob
+        ' The repeat is read from what was typed, within the box's limits: Mono's NumericUpDown may not have taken it into Value yet.
         Dim lzSchedule As New CalendarEntry_Daily With {
             .RunSunday = chkSunday.Checked, .RunMonday = chkMonday.Checked, .RunTuesday = chkTuesday.Checked,
             .RunWednesday = chkWednesday.Checked, .RunThursday = chkThursday.Checked, .RunFriday = chkFriday.Checked,
             .RunSaturday = chkSaturday.Checked,
             .StartTime = New CimeraTime(txtStartTime.Text), .EndTime = New CimeraTime(txtEndTime.Text),
-            .Minutes = CInt(numMinutes.Value)}
+            .Minutes = CInt(Math.Min(numMinutes.Maximum, Math.Max(numMinutes.Minimum, Val(numMinutes.Text))))}
         Return New ScheduledJob(If(mzJob Is Nothing, "", mzJob.ObjectID), txtName.Text.Trim, txtDescription.Text.Trim,
                                 txtJobClass.Text.Trim, txtParameters.Text.Trim,
                                 If(chkEnabled.Checked, ScheduledJob.JobStatus.Enabled, ScheduledJob.JobStatus.Disabled),

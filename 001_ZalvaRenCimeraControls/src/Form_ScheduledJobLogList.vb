@@ -89,9 +89,7 @@ Public Class Form_ScheduledJobLogList
         End If
 
         If lint_Return <= 4 Then
-            ' When TEMP is unset, both paths resolve against the current directory, so the check
-            ' still applies.
-            Dim lstrTempFolder As String = If(Environment.GetEnvironmentVariable("TEMP"), String.Empty)
+            Dim lstrTempFolder As String = CreateCimeraTempDirectoryAndSubDir("Job Logs")
             Dim lstrFileName As String = Path.Combine(lstrTempFolder, rstrLogFileName)
             ' The log name is resolved to a full path and must stay under the temp folder, so
             ' names such as "..\x.log" are rejected. The trailing separator keeps a sibling folder

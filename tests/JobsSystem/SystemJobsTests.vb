@@ -106,6 +106,39 @@ Public Class SystemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ActivitiesPromptStaysOpenAfterAnUnknownUserid()
+        LogOn()
+        WhenShown(Of Form_ActivitiesPrompt)(
+            Sub(f)
+                Dim lzFind As Button = Part(Of Button)(f, "cmdFindActivities")
+                Part(Of Control)(f, "txtUser").Text = "NOBODY"
+                AnswerMessageBox("OK")
+                lzFind.PerformClick()
+                ' The retry waits for the message loop: a prompt closed by the refusal never gets it.
+                WhenShown(Of Form_ActivitiesPrompt)(Sub(g)
+                                                        Part(Of Control)(g, "txtUser").Text = "ADMIN"
+                                                        lzFind.PerformClick()
+                                                    End Sub)
+            End Sub)
+        Dim lzUsers As UserCollection = Nothing
+        Assert.Equal(DialogResult.OK, Form_ActivitiesPrompt.DisplayModal(lzUsers, 0))
+        Assert.Equal("ADMIN", lzUsers.Cast(Of User).Single.Userid)
+    End Sub
+
+    <Fact>
+    Public Sub ScheduledJobKeepsATypedRepeat()
+        LogOn()
+        Dim lzJob As Form_ScheduledJob = Form_ScheduledJob.Display("", Form_ScheduledJob.Mode.eAdd)
+        Part(Of Control)(lzJob, "txtName").Text = "Every minute"
+        Part(Of Control)(lzJob, "txtJobClass").Text = JobScheduler.JOB_REPORTING
+        Part(Of NumericUpDown)(lzJob, "numMinutes").Controls.OfType(Of TextBox).Single.Text = "1"
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzJob, "cmdOK").PerformClick()
+        Dim lzJobs As ScheduledJobCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetScheduledJobs(lzJobs, New ErrorInfo))
+        Assert.Equal(1, lzJobs.Cast(Of ScheduledJob).Single.Schedule.Minutes)
+    End Sub
+
+    <Fact>
     Public Sub ConnectionAuditShowsTheLogonsInAGrid()
         LogOn()
         Form_Activities.DisplayConnections()
