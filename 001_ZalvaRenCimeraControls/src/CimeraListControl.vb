@@ -488,7 +488,7 @@ Public Class CimeraListControl
 			wStream.Close()
 
 			' And launch it
-			Process.Start(wstrFile)
+			ZalvaRen.Utilities.FileOperations.OpenFile(wstrFile)
 
 		Catch Ex As Exception
 			' Display an error to the user

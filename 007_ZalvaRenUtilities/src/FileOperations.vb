@@ -64,8 +64,19 @@ Public Class FileOperations
         End If
     End Sub
 
+    ''' <summary>
+    ''' Prints the file on the default printer. On Linux and the like that is the system's print
+    ''' command lp; what it says when it cannot print (no printer, no print service) is raised.
+    ''' </summary>
     Public Shared Sub PrintFile(ByVal rstrFileName As String)
-        ActionFile("print", LocalPath(rstrFileName), "")
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Dim lzPrint As Process = Process.Start(New ProcessStartInfo("lp", """" & LocalPath(rstrFileName) & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+            Dim lstrError As String = lzPrint.StandardError.ReadToEnd()
+            lzPrint.WaitForExit()
+            If lzPrint.ExitCode <> 0 Then Throw New IOException(lstrError.Trim())
+        Else
+            ActionFile("print", LocalPath(rstrFileName), "")
+        End If
     End Sub
 
     ''' <summary>Starts rstrFile (a document or a program) with the shell verb and arguments given.</summary>

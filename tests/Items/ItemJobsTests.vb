@@ -499,11 +499,20 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
-    Public Sub PrintWritesTheItemsReport()
+    Public Sub PrintWritesTheItemsReportAndHandsItToThePrintCommand()
         CreateServer("phi")
+        ' A stand-in for the system's print command that notes the file it is given.
+        Dim lstrPrint As String = Path.Combine(mstrDir, "lp")
+        File.WriteAllText(lstrPrint, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.txt""" & vbLf)
+        Process.Start("chmod", "+x " & lstrPrint).WaitForExit()
+        Dim lstrPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", mstrDir & ":" & lstrPath)
         Form_DisplayItem.PrintItems(New KeyList(Find("phi").GetLiveObject(1).ObjectID))
+        Environment.SetEnvironmentVariable("PATH", lstrPath)
         Dim lstrReport As String = Path.Combine(CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir("Printing"), "Report_Print Item Template.htm")
         Assert.Contains("phi", File.ReadAllText(lstrReport))
+        Assert.Empty(mzSeen)
+        Assert.Contains("phi", File.ReadAllText(File.ReadAllText(lstrPrint & ".txt").Trim))
     End Sub
 
     Public Class RecordingAction

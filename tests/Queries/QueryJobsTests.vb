@@ -113,15 +113,24 @@ Public Class QueryJobsTests
         Application.DoEvents()
         Dim lzActions As CimeraListControl = FindAll(Of CimeraListControl)(lzList).Last
         Assert.Equal("web01|web02", AllItems(Part(Of ListView)(lzActions, "lvwDisplay")))
-        ' Export to CSV writes the listed items (opening the file needs a desktop program: its error is expected).
+        ' Export to CSV writes the listed items and hands the file to the desktop's opener (a stand-in that notes it).
         Dim lstrCsvDir As String = IO.Path.GetDirectoryName(CimeraCommonFunctions.GetCimeraTempFileName("Export", "", "csv"))
         Dim lzBefore As String() = IO.Directory.GetFiles(lstrCsvDir)
+        Dim lstrOpener As String = IO.Path.Combine(mstrDir, "xdg-open")
+        IO.File.WriteAllText(lstrOpener, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.txt""" & vbLf)
+        Process.Start("chmod", "+x " & lstrOpener).WaitForExit()
+        Dim lstrPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", mstrDir & ":" & lstrPath)
         Part(Of ToolStripMenuItem)(lzActions, "mnuExportCsv").PerformClick()
-        Dim lstrCsv As String = IO.File.ReadAllText(IO.Directory.GetFiles(lstrCsvDir).Except(lzBefore).Single)
+        Environment.SetEnvironmentVariable("PATH", lstrPath)
+        Dim lstrCsvFile As String = IO.Directory.GetFiles(lstrCsvDir).Except(lzBefore).Single
+        Dim lstrCsv As String = IO.File.ReadAllText(lstrCsvFile)
         Assert.Contains("""web02""", lstrCsv)
         Assert.DoesNotContain("db01", lstrCsv)
         Application.DoEvents()
-        ErrorsShown.Clear()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.True(Threading.SpinWait.SpinUntil(Function() IO.File.Exists(lstrOpener & ".txt"), 5000))
+        Assert.Equal(lstrCsvFile, IO.File.ReadAllText(lstrOpener & ".txt").Trim)
         Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayChart").PerformClick()
         Assert.Single(Application.OpenForms.OfType(Of Form_Chart))
         Part(Of ToolStripMenuItem)(lzActions, "mnuDisplayGrid").PerformClick()
