@@ -208,8 +208,9 @@ Namespace Win.UltraWinGrid
                 If rblnHeader Then rzGraphics.FillRectangle(Brushes.Gainsboro, lzRect)
                 rzGraphics.DrawRectangle(Pens.Gray, lzRect)
                 Dim lzText As New RectangleF(lzRect.X + 2, lzRect.Y + 2, lzRect.Width - 4, lzRect.Height - 4)
-                Using lzFormat As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter}
-                    If lzColumn.CellMultiLine <> DefaultableBoolean.True AndAlso Not rblnHeader Then lzFormat.FormatFlags = StringFormatFlags.NoWrap
+                ' NoClip: Mono's printer graphics drop text that is clipped to its layout rectangle.
+                Using lzFormat As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter, .FormatFlags = StringFormatFlags.NoClip}
+                    If lzColumn.CellMultiLine <> DefaultableBoolean.True AndAlso Not rblnHeader Then lzFormat.FormatFlags = StringFormatFlags.NoWrap Or StringFormatFlags.NoClip
                     rzGraphics.DrawString(rzText(lzColumn), rzFont, Brushes.Black, lzText, lzFormat)
                 End Using
                 lintX += lzRect.Width
@@ -220,7 +221,7 @@ Namespace Win.UltraWinGrid
             Dim lsngSize As Single = If(rzAppearance.FontData.SizeInPoints > 0, rzAppearance.FontData.SizeInPoints, mzGrid.Font.SizeInPoints)
             Dim leStyle As FontStyle = If(rzAppearance.FontData.Bold = DefaultableBoolean.True, FontStyle.Bold, FontStyle.Regular) Or If(rzAppearance.FontData.Italic = DefaultableBoolean.True, FontStyle.Italic, FontStyle.Regular)
             Using lzFont As New Font(If(String.IsNullOrEmpty(rzAppearance.FontData.Name), mzGrid.Font.FontFamily.Name, rzAppearance.FontData.Name), lsngSize, leStyle)
-                Using lzFormat As New StringFormat With {.LineAlignment = StringAlignment.Center}
+                Using lzFormat As New StringFormat With {.LineAlignment = StringAlignment.Center, .FormatFlags = StringFormatFlags.NoClip}
                     lzFormat.Alignment = If(rzAppearance.TextHAlign = HAlign.Center, StringAlignment.Center, If(rzAppearance.TextHAlign = HAlign.Right, StringAlignment.Far, StringAlignment.Near))
                     rzGraphics.DrawString(rstrText.Replace("<#>", CStr(mintPage)), lzFont, Brushes.Black, rzRect, lzFormat)
                 End Using

@@ -756,6 +756,16 @@ Namespace Win.UltraWinGrid
                     Using lzDialog As New PrintPreviewDialog
                         lzDialog.Document = rzDocument
                         lzArgs.PrintPreviewSettings.ApplyTo(lzDialog)
+                        ' Mono's preview dialog does not print when its Print button (the first) is pressed, and
+                        ' leaves its preview controller on the document: it prints to the printer here, then closes.
+                        For Each lzBar As ToolBar In lzDialog.Controls.OfType(Of ToolBar)()
+                            AddHandler lzBar.ButtonClick, Sub(sender, e)
+                                                              If e.Button IsNot lzBar.Buttons(0) Then Return
+                                                              rzDocument.PrintController = New StandardPrintController
+                                                              rzDocument.Print()
+                                                              lzDialog.Close()
+                                                          End Sub
+                        Next
                         lzDialog.ShowDialog(FindForm)
                     End Using
                 Else
