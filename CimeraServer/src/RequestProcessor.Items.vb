@@ -171,7 +171,7 @@ Partial Public Class RequestProcessor
         Dim lstrPrefix As String = If(TypeOf lzNew Is CIVersion, "CIV", If(TypeOf lzNew Is CIStem, "CIS", "CI"))
         lzNew.SetObjectID(ServerStore.NewObjectID(mzManager, lstrPrefix))
         Dim lstrNow As String = Date.Now.ToString(mcstrDateFormat)
-        If lzNew.Fields.GetValue(FLD_OWNER) = "" Then lzNew.Fields.SetValue(FLD_OWNER, mzSession.UserObjectID)
+        If lzNew.Fields.GetValue(FLD_OWNER) = "" Then lzNew.Fields.SetValue(FLD_OWNER, DefaultOwner())
         lzNew.Fields.SetValue(FLD_CREATED, lstrNow)
         lzNew.Fields.SetValue(FLD_UPDATED, lstrNow)
 
@@ -191,6 +191,19 @@ Partial Public Class RequestProcessor
         rzRequest.CICreated = lzNew
         mzObjectBucket.AddIfNotPresent(lzNew)
     End Sub
+
+    ''' <summary>
+    ''' The session's user as owner in the group/user form that the client's owner queries match
+    ''' ("GRP:x/USR:y"), in the user's first workflow group (the client's home group when none is
+    ''' chosen); the user alone when in no workflow group.
+    ''' </summary>
+    Private Function DefaultOwner() As String
+        For Each lzMembership As GroupMembership In ServerStore.GetMemberPrivileges(mzManager, mzSession.UserObjectID).GroupMemberships
+            Dim lzGroup As Group = TryCast(ServerStore.GetCacheObject(mzManager, lzMembership.GroupObjectID), Group)
+            If lzGroup IsNot Nothing AndAlso lzGroup.IsWorkflow Then Return lzGroup.ObjectID & "/" & mzSession.UserObjectID
+        Next
+        Return mzSession.UserObjectID
+    End Function
 
     ''' <summary>
     ''' Applies the changed fields of the item sent to the stored item and logs each change with
