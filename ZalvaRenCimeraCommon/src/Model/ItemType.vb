@@ -676,7 +676,7 @@ Public Class ItemType
         If rstrPrefix Is Nothing OrElse rstrPrefix = "" Then Return ""
         If rstrPrefix.Length > 10 Then Return "The prefix may be at most 10 characters long."
         For Each lchr As Char In rstrPrefix
-            If Not (Char.IsLetterOrDigit(lchr) OrElse lchr = "-"c OrElse lchr = "_"c) Then Return "The prefix may only hold letters, digits, '-' and '_'."
+            If Not (Char.IsLetterOrDigit(lchr) OrElse lchr = "-"c OrElse lchr = "_"c OrElse lchr = "$"c) Then Return "The prefix may only hold letters, digits, '-', '_' and '$'."
         Next
         Return ""
     End Function
