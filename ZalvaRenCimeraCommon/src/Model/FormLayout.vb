@@ -910,9 +910,9 @@ Public Class FormDisplayItem
     End Function
 
 #Region " Display item type "
-    ''' <summary>VLK: valid link, CA: custom action, RI: related items, LBL: label; anything else a field.</summary>
+    ''' <summary>VLK: valid link, CA: or @CA: custom action, RI: or @RI: related items, LBL: label; anything else a field.</summary>
     Public Shared Function DisplayItemTypeOf(ByVal rstrObjectID As String) As DisplayItemType
-        Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant
+        Dim lstrID As String = If(rstrObjectID, "").ToUpperInvariant.TrimStart("@"c)
         If lstrID.StartsWith("VLK:") Then Return DisplayItemType.ValidLinkField
         If lstrID.StartsWith("CA:") Then Return DisplayItemType.CustomAction
         If lstrID.StartsWith("RI:") Then Return DisplayItemType.RelatedItems
