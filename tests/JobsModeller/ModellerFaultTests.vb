@@ -25,4 +25,33 @@ Partial Public Class ModellerTests
         Assert.Equal("Go", AllControls(lzForm).OfType(Of FieldControl_CustomAction).Single.ButtonText)
     End Sub
 
+    <Fact>
+    Public Sub HideExpressionOfAValidLinkFieldIsSaved()
+        OpenMain()
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzLink As CacheObject = New Link("", "Feeds", "", "feeds", "fed by", Link.LinkType.PeerPeer, 0)
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server feeds server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        ErrorsShown.Clear()
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")
+        Dim lzFdi As uc_FDI = AllControls(lzLayout).OfType(Of uc_FDI).First(Function(f) f.Fdi.ObjectID.StartsWith(lzValidLink.ObjectID))
+        lzLayout.ShowProperties(lzFdi)
+        ' Typed and left unconfirmed, as a user who goes straight to Save.
+        Dim lzValue As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Hide from Display Item expression")
+        Part(Of TextBox)(lzValue, "txtValue").Focus()
+        Part(Of TextBox)(lzValue, "txtValue").Text = "'FALSE'"
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        gzSession.Disconnect() ' what the database holds
+        LogOn()
+        Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)
+    End Sub
+
+
 End Class
