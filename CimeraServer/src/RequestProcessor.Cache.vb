@@ -123,8 +123,9 @@ Partial Public Class RequestProcessor
 
     ''' <summary>
     ''' Stores a new cache object (an administrator's job). An object sent without an ID gets a
-    ''' new one; an ID or userid already in use is refused (CIS047). A user's password key and a
-    ''' member's privileges are stored with it.
+    ''' new one, which it keeps only when stored (the caller's own object in LOCAL mode); an ID or
+    ''' userid already in use is refused (CIS047). A user's password key and a member's privileges
+    ''' are stored with it.
     ''' </summary>
     Private Sub CreateCacheObject(ByVal rzObject As CacheObject, ByVal rzPrivileges As MemberPrivileges, ByVal rstrPasswordKey As String, ByVal rzErr As ErrorInfo)
         If rzObject Is Nothing Then
@@ -132,15 +133,21 @@ Partial Public Class RequestProcessor
             Return
         End If
         If Not CheckAdministrator("create " & rzObject.Name, rzObject.ObjectID, rzErr) Then Return
+        Dim lstrOwnID As String = rzObject.ObjectID
         If String.IsNullOrEmpty(rzObject.ObjectID) Then rzObject.SetObjectID(ServerStore.NewObjectID(mzManager, PrefixOf(rzObject)))
         If ServerStore.CacheObjectExists(mzManager, rzObject.ObjectID) Then
             rzErr.AddError(CimeraServerError.CIS047(rzObject.ObjectID))
+            rzObject.SetObjectID(lstrOwnID)
             Return
         End If
-        If Not IsValidInCache(rzObject, rzErr) Then Return
+        If Not IsValidInCache(rzObject, rzErr) Then
+            rzObject.SetObjectID(lstrOwnID)
+            Return
+        End If
         If TypeOf rzObject Is User Then
             If ServerStore.FindUserSecurity(mzManager, CType(rzObject, User).Userid.ToUpper) IsNot Nothing Then
                 rzErr.AddError(CimeraServerError.CIS047(CType(rzObject, User).Userid))
+                rzObject.SetObjectID(lstrOwnID)
                 Return
             End If
             ServerStore.SaveUserSecurity(mzManager, CType(rzObject, User), rstrPasswordKey)

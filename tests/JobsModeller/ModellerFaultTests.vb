@@ -53,5 +53,20 @@ Partial Public Class ModellerTests
         Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)
     End Sub
 
+    <Fact>
+    Public Sub FailedCreateLeavesTheValidLinkAsItWasSoTheNextGetsItsOwnID()
+        LogOn()
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 2, 1, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server feeds server", "", "LNK:$HISTORY", ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.True(gzSession.CreateCacheObject(lzValidLink, Nothing, New ErrorInfo) > RC_WARNING)
+        Assert.Equal("", lzValidLink.ObjectID)
+        lzPart.MaxLinks = 3
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
+        Dim lzSecond As CacheObject = New ValidLink("", "Server feeds server again", "", "LNK:$HISTORY", ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.True(gzSession.CreateCacheObject(lzSecond, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Assert.NotEqual(lzValidLink.ObjectID, lzSecond.ObjectID)
+    End Sub
 
 End Class
