@@ -204,8 +204,8 @@ Partial Public Class RequestProcessor
     End Function
 
     ''' <summary>
-    ''' Deletes a cache object; the system's own objects, the user's own account and an item type
-    ''' or bucket that items use stay.
+    ''' Deletes a cache object; the system's own objects, the user's own account, an item type or
+    ''' bucket that items use and an object that another cache object of the model uses stay.
     ''' </summary>
     Private Sub DeleteCacheObject(ByVal rstrObjectID As String, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator("delete this object", rstrObjectID, rzErr) Then Return
@@ -227,12 +227,38 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS061(rstrObjectID, lintUses & " items use it"))
             Return
         End If
+        Dim lstrUser As String = CacheObjectUsing(rstrObjectID)
+        If lstrUser <> "" Then
+            rzErr.AddError(CimeraServerError.CIS061(rstrObjectID, lstrUser & " uses it"))
+            Return
+        End If
         ServerStore.DeleteCacheObject(mzManager, rstrObjectID)
         mzItemTypes = Nothing
         mzManager.Execute("DELETE FROM UserSecurity WHERE UserObjectID = @p0", rstrObjectID)
         mzManager.Execute("DELETE FROM StoredObjects WHERE Kind = 'MemberPrivileges' AND OwnerObjectID = @p0", rstrObjectID)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Delete, rstrObjectID, lzObject.Name, mzReason)
     End Sub
+
+    ''' <summary>
+    ''' The name and ID of the first other cache object that passes the model's checks with this
+    ''' object and fails them without it (a lifecycle using a status, a valid link using a link),
+    ''' or "" when none does.
+    ''' </summary>
+    Private Function CacheObjectUsing(ByVal rstrObjectID As String) As String
+        Dim lzWith As New CacheBase(Nothing), lzWithout As New CacheBase(Nothing)
+        Dim lzObjects As New List(Of CacheObject)
+        For Each lzObject As CacheObject In ServerStore.GetCacheObjects(mzManager, -1)
+            If Not IsHeldInCache(lzObject) Then Continue For
+            lzWith.AddCacheObject(lzObject)
+            If lzObject.ObjectID <> rstrObjectID Then lzWithout.AddCacheObject(lzObject) : lzObjects.Add(lzObject)
+        Next
+        For Each lzObject As CacheObject In lzObjects
+            If lzObject.CacheValidation(lzWith, Nothing, New ErrorInfo) <= RC_WARNING AndAlso lzObject.CacheValidation(lzWithout, Nothing, New ErrorInfo) > RC_WARNING Then
+                Return "'" & lzObject.Name & "' (" & lzObject.ObjectID & ")"
+            End If
+        Next
+        Return ""
+    End Function
 
     Private Sub SetUserEnabled(ByVal rstrUserObjectID As String, ByVal rblnEnabled As Boolean, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator(If(rblnEnabled, "enable", "disable") & " users", rstrUserObjectID, rzErr) Then Return

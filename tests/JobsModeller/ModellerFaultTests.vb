@@ -69,4 +69,20 @@ Partial Public Class ModellerTests
         Assert.NotEqual(lzValidLink.ObjectID, lzSecond.ObjectID)
     End Sub
 
+    <Fact>
+    Public Sub DeleteOfALinkThatAValidLinkUsesIsRefusedNamingIt()
+        LogOn()
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzLink As CacheObject = New Link("", "Relates to", "", "relates to", "related to", Link.LinkType.PeerPeer, 0)
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server relates to server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
+        Assert.True(gzSession.DeleteCacheObject(lzLink.ObjectID, Nothing, lzErr) > RC_WARNING)
+        Assert.Contains("Object '" & lzLink.ObjectID & "' cannot be changed: 'Server relates to server' (" & lzValidLink.ObjectID & ") uses it", lzErr.ToString)
+        Assert.True(gzSession.Cache.Links.Exists(lzLink.ObjectID))
+        Assert.Equal(RC_OK, gzSession.DeleteCacheObject(lzValidLink.ObjectID, Nothing, New ErrorInfo))
+    End Sub
+
 End Class
