@@ -1,0 +1,88 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Controls
+Imports ZalvaRen.Cimera.UI
+
+''' <summary>Process Modeller faults of issue 34, through the same editors and helpers as ModellerTests.</summary>
+Partial Public Class ModellerTests
+
+    <Fact>
+    Public Sub CustomActionAddedToAServerSectionIsSavedAsACustomAction()
+        OpenMain()
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        AddSectionAndField(lzEditor, "Actions", "Note")
+        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")
+        Dim lzSection As uc_Section = Part(Of Control)(Part(Of uc_FormArea)(lzLayout, "MiddleArea"), "Sections").Controls.OfType(Of uc_Section).Last
+        Part(Of uc_SectionArea)(lzSection, "SectionMiddle").AddNewCustomAction()
+        Assert.Empty(ErrorsShown)
+        SetProperty(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid"), "Button-text | cmd | args", "Go | PlugInClassName=SamplePlugIns.SampleCustomAction")
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzFdi As FormDisplayItem = gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems.Cast(Of FormDisplayItem).Single(Function(f) f.DisplaysACustomAction)
+        Assert.StartsWith("Go|", lzFdi.ControlFormat.Replace(" ", ""))
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, New ErrorInfo))
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Assert.Equal("Go", AllControls(lzForm).OfType(Of FieldControl_CustomAction).Single.ButtonText)
+    End Sub
+
+    <Fact>
+    Public Sub HideExpressionOfAValidLinkFieldIsSaved()
+        OpenMain()
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzLink As CacheObject = New Link("", "Feeds", "", "feeds", "fed by", Link.LinkType.PeerPeer, 0)
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server feeds server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        ErrorsShown.Clear()
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")
+        Dim lzFdi As uc_FDI = AllControls(lzLayout).OfType(Of uc_FDI).First(Function(f) f.Fdi.ObjectID.StartsWith(lzValidLink.ObjectID))
+        lzLayout.ShowProperties(lzFdi)
+        ' Typed and left unconfirmed, as a user who goes straight to Save.
+        Dim lzValue As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Hide from Display Item expression")
+        Part(Of TextBox)(lzValue, "txtValue").Focus()
+        Part(Of TextBox)(lzValue, "txtValue").Text = "'FALSE'"
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        gzSession.Disconnect() ' what the database holds
+        LogOn()
+        Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)
+    End Sub
+
+    <Fact>
+    Public Sub FailedCreateLeavesTheValidLinkAsItWasSoTheNextGetsItsOwnID()
+        LogOn()
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 2, 1, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server feeds server", "", "LNK:$HISTORY", ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.True(gzSession.CreateCacheObject(lzValidLink, Nothing, New ErrorInfo) > RC_WARNING)
+        Assert.Equal("", lzValidLink.ObjectID)
+        lzPart.MaxLinks = 3
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
+        Dim lzSecond As CacheObject = New ValidLink("", "Server feeds server again", "", "LNK:$HISTORY", ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.True(gzSession.CreateCacheObject(lzSecond, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Assert.NotEqual(lzValidLink.ObjectID, lzSecond.ObjectID)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteOfALinkThatAValidLinkUsesIsRefusedNamingIt()
+        LogOn()
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzLink As CacheObject = New Link("", "Relates to", "", "relates to", "related to", Link.LinkType.PeerPeer, 0)
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server relates to server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
+        Assert.True(gzSession.DeleteCacheObject(lzLink.ObjectID, Nothing, lzErr) > RC_WARNING)
+        Assert.Contains("Object '" & lzLink.ObjectID & "' cannot be changed: 'Server relates to server' (" & lzValidLink.ObjectID & ") uses it", lzErr.ToString)
+        Assert.True(gzSession.Cache.Links.Exists(lzLink.ObjectID))
+        Assert.Equal(RC_OK, gzSession.DeleteCacheObject(lzValidLink.ObjectID, Nothing, New ErrorInfo))
+    End Sub
+
+End Class
