@@ -60,7 +60,7 @@ Public Class CimeraCLITests
         Dim lstrLines() As String = File.ReadAllLines(lstrCSV)
         Assert.Equal(2, lstrLines.Length)
         ' The starter type has no form fields, so only the item's own column.
-        Assert.Equal("CI", lstrLines(0))
+        Assert.Equal("CI,Bucket,Name", lstrLines(0))
         ' Values are quoted, with their quotes doubled.
         Assert.StartsWith("""", lstrLines(1))
         Assert.Contains("svr""""one", lstrLines(1))

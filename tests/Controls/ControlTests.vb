@@ -162,7 +162,8 @@ Public Class ControlTests
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
         Assert.Equal("SEC:NOTES", gzSession.Cache.CITypes("TYP:SERVER").CIDisplayItems("FLD:A$CINAME").SectionID)
-        Assert.Equal("SEC:NOTES", gzSession.Cache.CITypes("TYP:SERVER").CISections.Cast(Of FormSection).First.ID)
+        ' The root type's General section stays first; Notes now stands above Server.
+        Assert.Equal("TAB:$GENERAL,SEC:NOTES,SEC:SERVER", String.Join(",", gzSession.Cache.CITypes("TYP:SERVER").CISections.Cast(Of FormSection).Select(Function(s) s.ID)))
     End Sub
 
     <Fact>

@@ -205,7 +205,7 @@ Public Class ItemJobsTests
         Dim lstrStem As String = CreateApplication("payroll")
         CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
         Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
-        DirectCast(lzForm.Object, CIVersion).CIVersionName = "1.0"
+        TypeName(lzForm, "1.0")
         Click(lzForm, "Save_Click")
         Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo
         Assert.True(CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr) <= RC_WARNING, String.Join(vbLf, mzSeen))
@@ -220,7 +220,7 @@ Public Class ItemJobsTests
         Dim lstrV1 As String = lzVersions.GetLiveObject(1).ObjectID
         CimeraCommonFunctions.CreateCIVersion(lstrV1, Nothing)
         lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
-        DirectCast(lzForm.Object, CIVersion).CIVersionName = "2.0"
+        TypeName(lzForm, "2.0")
         Click(lzForm, "Save_Click")
         CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
         Dim lstrV2 As String = lzVersions.Cast(Of LiveObject).Single(Function(v) v.ObjectID <> lstrV1).ObjectID
