@@ -76,6 +76,26 @@ Public Class DataLoaderTests
     End Sub
 
     <Fact>
+    Public Sub ServerTemplateFilledWithTwoRowsValidatesAndLoads()
+        LogOn()
+        Dim lstrDir As String = Path.Combine(Path.GetTempPath, "Cimera", "DataLoader")
+        Dim lzBefore As New HashSet(Of String)(If(Directory.Exists(lstrDir), Directory.GetFiles(lstrDir), {}))
+        Form_DataLoader.Display()
+        Dim lzForm As Form_DataLoader = Application.OpenForms.OfType(Of Form_DataLoader).Single
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdTemplate").ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Server").PerformClick()
+        Dim lstrFile As String = Directory.GetFiles(lstrDir, "Server_*.csv").Single(Function(f) Not lzBefore.Contains(f))
+        ' The template's columns: the general section's Bucket, then Server's Name.
+        File.AppendAllText(lstrFile, "General,host-a" & vbCrLf & "General,host-b" & vbCrLf)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboLogLevel").SelectedIndex = 0
+        Part(Of TextBox)(lzForm, "txtFilepath").Text = lstrFile
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdValidate").PerformClick()
+        Assert.Contains("> VALIDATION SUCCEEDED", Part(Of TextBox)(lzForm, "txtMessages").Text)
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdLoad").PerformClick()
+        File.Delete(lstrFile)
+        Assert.Contains("> LOAD SUCCEEDED", Part(Of TextBox)(lzForm, "txtMessages").Text)
+    End Sub
+
+    <Fact>
     Public Sub ValidateReportsTheBadRowByLine()
         LogOn()
         Dim lstrLog As String = RunLoader(String.Join(vbCrLf,

@@ -296,6 +296,46 @@ Public Class ModellerTests
     End Function
 
     <Fact>
+    Public Sub NewTypesCreateFormShowsNameAndTheItemSavesWithIt()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False, "General")
+        CimeraCommonFunctions.CreateCI("BKT:GENERAL", lzType.ObjectID, Nothing)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        ' The root type's general section: Name shown, Bucket hidden.
+        Dim lzName As FieldControl = AllControls(lzForm).OfType(Of FieldControl).Single(Function(c) c.Visible)
+        Assert.StartsWith("Name", AllText(lzName).Trim)
+        Dim lzEditor As Control = Part(Of Control)(AllControls(lzName).OfType(Of FieldControl_AlphaNum).Single, "TextEditor")
+        lzEditor.Text = "rack1"
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzEditor, {EventArgs.Empty})
+        Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Dim lzFound As LiveObjects = Nothing, lzErr As New ErrorInfo
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Rack WHERE name = 'rack1'", gzSession.Cache).Query, lzFound, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(1, lzFound.Count)
+    End Sub
+
+    <Fact>
+    Public Sub UpdatingATypeWithAValidLinkLeavesValidateAllWithoutErrors()
+        OpenMain()
+        Dim lzRack As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        Dim lzParts As ValidLinkPart() = {New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False), New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)}
+        lzParts(0).ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, lzRack.ObjectID, Nothing))
+        lzParts(1).ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzErr As New ErrorInfo, lzLink As CacheObject = New Link("", "Holding", "", "holds", "held in", Link.LinkType.PeerPeer, 0)
+        Assert.True(gzSession.CreateCacheObject(lzLink, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(gzSession.CreateCacheObject(New ValidLink("", "Rack holds server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzParts(0), lzParts(1), 0), Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        ' Opened for update, the editor gives the link a display item in TAB:$GENERAL (CIG085); Save stores it.
+        Part(Of ToolStripMenuItem)(Form_ItemTypeEditor.Display(lzRack.ObjectID, DisplayMode.Update), "mnuSave").PerformClick()
+        Assert.Equal("TAB:$GENERAL", gzSession.Cache.CITypes.RawItemTypes(lzRack.ObjectID).CIDisplayItems.Cast(Of FormDisplayItem).Single.SectionID)
+        ErrorsShown.Clear()
+        Dim lzTexts As New List(Of String)
+        KeepMessageBox(lzTexts)
+        Part(Of ToolStripItem)(Form_Admin_Main.Display(TabParameters.eTabKey.ItemTypes), "cmdValidateAll").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Assert.Contains("zero errors", String.Join("|", lzTexts))
+    End Sub
+
+    <Fact>
     Public Sub ItemTypeEditorCreatesAnInheritedTypeAndRefusesADuplicateName()
         OpenMain()
         Dim lzParent As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
