@@ -65,8 +65,9 @@ Public Class CimeraCLITests
         Assert.Contains("svr""one", lstrOut)
         Dim lstrLines() As String = File.ReadAllLines(lstrCSV)
         Assert.Equal(2, lstrLines.Length)
-        ' The item's own column, then one for each labelled field on the type's form (Server: Name).
-        Assert.Equal("CI,Name", lstrLines(0))
+        ' The item's own column, then one for each labelled field on the type's form (the general
+        ' section's Bucket and Server's Name).
+        Assert.Equal("CI,Bucket,Name", lstrLines(0))
         ' Values are quoted, with their quotes doubled.
         Assert.StartsWith("""", lstrLines(1))
         Assert.Contains("svr""""one", lstrLines(1))
