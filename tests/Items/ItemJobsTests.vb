@@ -306,7 +306,7 @@ Public Class ItemJobsTests
         Dim lstrStem As String = CreateApplication("payroll")
         CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
         Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
-        DirectCast(lzForm.Object, CIVersion).CIVersionName = "1.0"
+        TypeName(lzForm, "1.0")
         Click(lzForm, "Save_Click")
         Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
         CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
