@@ -4,6 +4,17 @@ Partial Class CimeraListControl
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
 
+	'UserControl overrides dispose to clean up the component list.
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		If disposing Then
+			If components IsNot Nothing Then components.Dispose()
+			' Mono's ToolStripTextBox leaves the text box it hosts undisposed, for the finalizer to
+			' dispose on its own thread after the box's font was freed.
+			txtFilter.Control.Dispose()
+		End If
+		MyBase.Dispose(disposing)
+	End Sub
+
 	Friend WithEvents stbStatus As System.Windows.Forms.StatusBar
 	Friend WithEvents pnlDisplay As System.Windows.Forms.Panel
 	Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip

@@ -9,6 +9,9 @@ Partial Class UserControl_BucketTypeTree
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            ' Mono's ToolStripTextBox leaves the text box it hosts undisposed, for the finalizer to
+            ' dispose on its own thread after the box's font was freed.
+            If disposing Then txtSearch.Control.Dispose()
         Finally
             MyBase.Dispose(disposing)
         End Try

@@ -9,10 +9,18 @@ Partial Class uc_PropValue
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            ' Init may have taken these off the control. They and the fonts are disposed here, not
+            ' by the finalizer, which runs on its own thread while the editors may still draw.
+            If disposing Then
+                txtReadOnly.Dispose()
+                cmdDisplayParent.Dispose()
+            End If
         Finally
             MyBase.Dispose(disposing)
-            mNormalFont.Dispose()
-            mBoldFont.Dispose()
+            If disposing Then
+                mNormalFont.Dispose()
+                mBoldFont.Dispose()
+            End If
         End Try
     End Sub
 

@@ -72,7 +72,11 @@ Public Class MainWindowTests
         ' The panes off the form (and the queue's list, off its tabs) go with it, not to the finalizer.
         lzMain.Dispose()
         Assert.True(Part(Of Control)(lzMain, "pnlCIExplorer").IsDisposed And Part(Of Control)(lzMain, "ShortcutBar").IsDisposed)
-        Assert.True(Part(Of Control)(Part(Of Control)(Part(Of Control)(lzMain, "MyWorkflowQueue"), "QueueResults"), "CIsAndVersionsList").IsDisposed)
+        Dim lzQueueList As Control = Part(Of Control)(Part(Of Control)(Part(Of Control)(lzMain, "MyWorkflowQueue"), "QueueResults"), "CIsAndVersionsList")
+        Assert.True(lzQueueList.IsDisposed)
+        ' So are the text boxes that the filters' ToolStripTextBoxes host (Mono leaves them).
+        Assert.True(Part(Of ToolStripTextBox)(Part(Of Control)(lzQueueList, "CIListControl"), "txtFilter").Control.IsDisposed)
+        Assert.True(Part(Of ToolStripTextBox)(Part(Of Control)(Part(Of Control)(lzMain, "CIExplorer1"), "BucketTypeTree1"), "txtSearch").Control.IsDisposed)
     End Sub
 
     <Fact>

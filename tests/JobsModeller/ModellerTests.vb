@@ -138,6 +138,8 @@ Public Class ModellerTests
         lzAdd.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text.StartsWith("Installed")).PerformClick()
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.Empty(ErrorsShown)
+        ' Closed, the editor leaves no box of its property values (taken off them) to the finalizer.
+        Assert.True(lzEditor.IsDisposed And Part(Of Control)(lzName, "txtReadOnly").IsDisposed)
         Dim lzLifecycle As LifeCycle = gzSession.Cache.LifeCycles.Cast(Of LifeCycle).Single(Function(l) l.Name = "Server purchase")
         Assert.Equal(lzOrdered.Name, lzLifecycle.InitialStatusObjectId)
         Assert.Equal(1, lzLifecycle.TransitionSets.Count)
