@@ -210,7 +210,7 @@ Namespace Win.UltraWinGrid
                 Dim lzText As New RectangleF(lzRect.X + 2, lzRect.Y + 2, lzRect.Width - 4, lzRect.Height - 4)
                 ' NoClip: Mono's printer graphics drop text that is clipped to its layout rectangle.
                 Using lzFormat As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter, .FormatFlags = StringFormatFlags.NoClip}
-                    If lzColumn.CellMultiLine <> DefaultableBoolean.True AndAlso Not rblnHeader Then lzFormat.FormatFlags = StringFormatFlags.NoWrap Or StringFormatFlags.NoClip
+                    If lzColumn.CellMultiLine <> DefaultableBoolean.True AndAlso Not rblnHeader Then lzFormat.FormatFlags = lzFormat.FormatFlags Or StringFormatFlags.NoWrap
                     rzGraphics.DrawString(rzText(lzColumn), rzFont, Brushes.Black, lzText, lzFormat)
                 End Using
                 lintX += lzRect.Width
