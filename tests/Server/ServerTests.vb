@@ -385,8 +385,39 @@ End Class
 
 ''' <summary>
 ''' Tests that start the in-process servers share their settings and databases, so they run one
-''' at a time and apart from the other tests. Such tests carry Collection("CimeraServer").
+''' at a time and apart from the other tests. Such tests carry Collection("CimeraServer"), and
+''' see the machine that TestMachine makes.
 ''' </summary>
 <CollectionDefinition("CimeraServer", DisableParallelization:=True)>
 Public Class CimeraServerCollection
+    Implements ICollectionFixture(Of TestMachine)
+End Class
+
+''' <summary>
+''' The same machine for every run, whatever it holds: the desktop opener (xdg-open) and the print
+''' command (lp) are scripts first on PATH that note each file they are given in xdg-open.txt and
+''' lp.txt, and Mono's printing asks a print server (CUPS_SERVER) that is not there, so it finds
+''' no printer. A test may still put its own opener before them.
+''' </summary>
+Public Class TestMachine
+    Implements IDisposable
+
+    Public Shared ReadOnly Bin As String = Path.Combine(Path.GetTempPath, "CimeraTestMachine", Guid.NewGuid.ToString("N"))
+    Private ReadOnly mstrPath As String = Environment.GetEnvironmentVariable("PATH")
+
+    Public Sub New()
+        Directory.CreateDirectory(Bin)
+        For Each lstrCommand As String In {"xdg-open", "lp"}
+            File.WriteAllText(Path.Combine(Bin, lstrCommand), "#!/bin/sh" & vbLf & "echo ""$1"" >> ""$0.txt""" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(Bin, lstrCommand) & """").WaitForExit()
+        Next
+        Environment.SetEnvironmentVariable("PATH", Bin & ":" & mstrPath)
+        Environment.SetEnvironmentVariable("CUPS_SERVER", Path.Combine(Bin, "cups.sock"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("PATH", mstrPath)
+        Environment.SetEnvironmentVariable("CUPS_SERVER", Nothing)
+        Directory.Delete(Bin, True)
+    End Sub
 End Class
