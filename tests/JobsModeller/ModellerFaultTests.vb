@@ -85,4 +85,19 @@ Partial Public Class ModellerTests
         Assert.Equal(RC_OK, gzSession.DeleteCacheObject(lzValidLink.ObjectID, Nothing, New ErrorInfo))
     End Sub
 
+    <Fact>
+    Public Sub OpeningTheItemFieldsTabLeavesTheInheritedNameTypable()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False, "General")
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(lzType.ObjectID, DisplayMode.Update)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI(lzType.ObjectID, "BKT:GENERAL", lzCI, New ErrorInfo))
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Assert.False(AllControls(lzForm).OfType(Of FieldControl_AlphaNum).First.IsReadOnly)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
 End Class

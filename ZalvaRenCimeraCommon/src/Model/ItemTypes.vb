@@ -352,14 +352,14 @@ Public Class ItemTypes
         Return lzResult
     End Function
 
-    ''' <summary>Parent rules, each merged with the child's override where there is one; then the child's own rules.</summary>
+    ''' <summary>Parent rules, each merged with the child's override where there is one; then the child's own rules, where "#I" inherits the plain field's empty setting.</summary>
     Public Shared Function MergeRules(ByVal rzParent As FieldRuleCollection, ByVal rzChild As FieldRuleCollection) As FieldRuleCollection
         Dim lzResult As New FieldRuleCollection
         For Each lzRule As FieldRule In rzParent
             lzResult.Add(If(rzChild.Exists(lzRule.FieldID), New FieldRule(lzRule, rzChild(lzRule.FieldID)), lzRule.Clone))
         Next
         For Each lzRule As FieldRule In rzChild
-            If Not lzResult.Exists(lzRule.FieldID) Then lzResult.Add(lzRule.Clone)
+            If Not lzResult.Exists(lzRule.FieldID) Then lzResult.Add(New FieldRule(FieldRule.NewSkeleton(lzRule.FieldID), lzRule))
         Next
         Return lzResult
     End Function
