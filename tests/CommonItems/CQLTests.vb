@@ -103,4 +103,10 @@ Public Class CQLTests
         Assert.Null(CQLDates.Resolve("yesterday", mdtmNow))
     End Sub
 
+    <Fact>
+    Public Sub FindOfAVersionableTypeListsItsStems()
+        Assert.Equal("CIS:10", Run("FIND application"))
+        Assert.Equal("CIS:10", Run("FIND application WHERE name like 'Bil%'"))
+    End Sub
+
 End Class

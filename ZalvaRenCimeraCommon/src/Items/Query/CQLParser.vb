@@ -196,7 +196,7 @@ Partial Public Class CQLParser
             TakeToken()
             lzRoot.QueryBlocks.Add(ParseOr(lzItemType, lblnVersion))
         End If
-        Dim leObjType As CIObject.CIObjectType = If(lblnVersion, CIObject.CIObjectType.Version, CIObject.CIObjectType.NonVersionable)
+        Dim leObjType As CIObject.CIObjectType = If(lblnVersion, CIObject.CIObjectType.Version, If(lzItemType.IsVersionable, CIObject.CIObjectType.Stem, CIObject.CIObjectType.NonVersionable))
         Return New CiQueryAndItemType(New CIQuery(leObjType, ge_CIDetail.Standard, ge_CIDetail.Standard, ge_CIDetail.Summary, lzRoot), lzItemType)
     End Function
 
