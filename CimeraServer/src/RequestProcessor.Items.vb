@@ -74,7 +74,7 @@ Partial Public Class RequestProcessor
         For Each lzValidLink As ValidLink In ServerStore.GetCacheObjectsOfClass(Of ValidLink)(mzManager)
             For Each leDirection As ValidLink.Direction In {ValidLink.Direction.Forward, ValidLink.Direction.Backward}
                 Dim lzKey As New ValidLinkKey(lzValidLink.ObjectID, leDirection)
-                Dim lzPart As ValidLinkPart = If(leDirection = ValidLink.Direction.Forward, lzValidLink.Part1, lzValidLink.Part2)
+                Dim lzPart As ValidLinkPart = lzValidLink.SourcePart(leDirection)
                 If lzPart.MatchesItem(rzCI.CIType, rzCI.ObjType, rzCI.CIStatus, mzItemTypes) AndAlso Not rzCI.LinkSets.Exists(lzKey) Then
                     rzCI.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))
                 End If

@@ -564,6 +564,24 @@ Public Class ItemJobsTests
         Assert.Contains("phi", File.ReadAllText(File.ReadAllText(lstrPrint & ".txt").Trim))
     End Sub
 
+    <Fact>
+    Public Sub PeerValidLinkTakesItsTypesAtEitherEndAndRefusesOthers()
+        ' A peer rule as New Valid Link to Peer builds it: Server in Part1, no Part2.
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 0, False, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lstrLink As String = CreateObject(New Link("", "Depends", "", "depends on", "is needed by", Link.LinkType.PeerPeer, 0))
+        Dim lzVlk As ValidLink = gzSession.Cache.ValidLinks(CreateObject(New ValidLink("", "Server depends on server", "", lstrLink, ValidLink.LinkType.MutuallyExclusive, False, CIObject.CIObjectType.None, "", lzPart, Nothing, 0)))
+        Dim lzIota As CIObject = NewServer("iota"), lzApp As CIObject = Nothing, lzErr As New ErrorInfo
+        gzSession.GetCI(CreateApplication("mu"), lzApp, lzErr, ge_CIDetail.Summary)
+        ' A Server takes Servers both ways: "depends on" and "is needed by".
+        Assert.True(lzIota.LinkSets.Exists(New ValidLinkKey(lzVlk.ObjectID, ValidLink.Direction.Backward)))
+        For Each leDirection As ValidLink.Direction In {ValidLink.Direction.Forward, ValidLink.Direction.Backward}
+            Assert.Equal(RC_OK, ValidLink.ValidateTargetCI_ValidTypeCriteria(gzSession.Cache, lzIota, NewServer("kappa"), lzVlk, leDirection, lzErr))
+        Next
+        Assert.True(ValidLink.ValidateTargetCI_ValidTypeCriteria(gzSession.Cache, lzIota, lzApp, lzVlk, ValidLink.Direction.Forward, lzErr) > RC_OK)
+        Assert.Equal("CIM201E", lzErr.Errors.Cast(Of CimeraError).Single.MessageID)
+    End Sub
+
     Public Class RecordingAction
         Inherits CimeraPlugInCustomAction
         Public Shared Called As CimeraObject

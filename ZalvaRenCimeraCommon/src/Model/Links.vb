@@ -766,12 +766,13 @@ Public Class ValidLink
         End Get
     End Property
 
+    ''' <summary>A peer rule (MutuallyExclusive) names its types in Part1 alone, which then stands at both ends.</summary>
     Public Function SourcePart(ByVal reDirection As Direction) As ValidLinkPart
-        Return If(reDirection = Direction.Forward, mzPart1, mzPart2)
+        Return If(reDirection = Direction.Forward OrElse meType = LinkType.MutuallyExclusive, mzPart1, mzPart2)
     End Function
 
     Public Function TargetPart(ByVal reDirection As Direction) As ValidLinkPart
-        Return If(reDirection = Direction.Forward, mzPart2, mzPart1)
+        Return If(reDirection = Direction.Forward AndAlso meType <> LinkType.MutuallyExclusive, mzPart2, mzPart1)
     End Function
 
     Public Function ToString_NameAndObjectID() As String
@@ -805,8 +806,9 @@ Public Class ValidLink
         Return GetTypeIDs(mzPart1, reSide)
     End Function
 
+    ''' <summary>The item types the target end (Part2; Part1 for a peer rule) accepts.</summary>
     Public Function GetAllTypeIDsPart2(ByVal reSide As ge_BasicObjectType) As KeyList
-        Return GetTypeIDs(mzPart2, reSide)
+        Return GetTypeIDs(TargetPart(Direction.Forward), reSide)
     End Function
 
     ''' <summary>Every item type either part names, whichever side.</summary>
@@ -932,7 +934,7 @@ Public Class ValidLinkCollection
             For Each lstrID As String In ValidLink.GetTypeIDs(lzValidLink.Part1, Nothing)
                 If rzItemTypeIDs.Contains(lstrID) Then lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Forward))
             Next
-            For Each lstrID As String In ValidLink.GetTypeIDs(lzValidLink.Part2, Nothing)
+            For Each lstrID As String In ValidLink.GetTypeIDs(lzValidLink.TargetPart(ValidLink.Direction.Forward), Nothing)
                 If rzItemTypeIDs.Contains(lstrID) Then lzKeys.AddIfNotPresent(ValidLink.BuildKeyFromIDandDirection(lzValidLink.ObjectID, ValidLink.Direction.Backward))
             Next
         Next
