@@ -351,7 +351,7 @@ Public Class ItemController
 
         ' An object id searches the id field, and anything else searches the name. Both
         ' searches are limited to this item type.
-        If Common.StringExtensions.GetCimeraObjectTypeFromObjectId(rStemIdOrName) = Common.CimeraObjectType.CI Then
+        If Common.StringExtensions.GetCimeraObjectTypeFromObjectId(rStemIdOrName) = Common.CimeraObjectType.CIStem Then
             'We have an object id
             zQC = New Common.QueryCondition("FLD:A$CIOBJID", Common.QueryCondition.QueryOperator.Equals, rStemIdOrName)
         Else

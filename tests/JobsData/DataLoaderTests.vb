@@ -104,4 +104,40 @@ Public Class DataLoaderTests
         Assert.Contains("000003 kdoe,Kate,Doe,kdoe@example.org,maybe,True,False,pw2" & vbCrLf & "> Invalid value 'maybe' in column 5", lstrLog)
         Assert.Contains("> VALIDATION FAILED", lstrLog)
     End Sub
+
+    Private Const mcstrVersionHeader As String = "$$VERSION,App" & vbCrLf & "#STEM,FLD:A$CIVERSIONNAME" & vbCrLf
+
+    ''' <summary>A versionable type App and its stem APP01, which is returned.</summary>
+    Private Function AppStem() As CIObject
+        LogOn()
+        Dim lzType As New ItemType("", "App", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzType, Nothing, New ErrorInfo))
+        Dim lzStem As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI(lzType.ObjectID, "BKT:GENERAL", lzStem, New ErrorInfo))
+        lzStem.Fields.SetValue(CIObject.FLD_NAME, "APP01")
+        Assert.Equal(RC_OK, gzSession.CreateCI(lzStem, Nothing, New ErrorInfo))
+        Return lzStem
+    End Function
+
+    <Fact>
+    Public Sub VersionRowsLoadOntoTheirStemAndAnUnknownStemIsRefused()
+        Dim lzStem As CIObject = AppStem()
+        Assert.Contains("> LOAD SUCCEEDED", RunLoader(mcstrVersionHeader & "APP01,1.0" & vbCrLf & "APP01,2.0", False))
+        Dim lzVersions As LiveObjects = Nothing
+        Assert.True(CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lzStem.ObjectID, False, lzVersions, New ErrorInfo) <= RC_WARNING)
+        Assert.Equal(2, lzVersions.Count)
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal({"1.0", "2.0"}, lzVersions.Cast(Of LiveObject).Select(Function(v)
+                                                                              gzSession.GetCI(v.ObjectID, lzCI, New ErrorInfo, ge_CIDetail.Standard)
+                                                                              Return CType(lzCI, CIVersion).CIVersionName
+                                                                          End Function).OrderBy(Function(n) n))
+        Application.OpenForms.OfType(Of Form_DataLoader).Single.Dispose()
+        Assert.Contains("No Item stem found 'APP02'", RunLoader(mcstrVersionHeader & "APP02,1.0", True))
+    End Sub
+
+    <Fact>
+    Public Sub VersionRowFindsItsStemByTheStemsID()
+        Dim lzStem As CIObject = AppStem()
+        Assert.Contains("> LOAD SUCCEEDED", RunLoader(mcstrVersionHeader & lzStem.ObjectID & ",1.0", False))
+    End Sub
 End Class

@@ -101,6 +101,10 @@ Public Class LiveObjects
         Return CType(lzLO, CIObject).ToObjectSpec
     End Function
 
+    Public Function GetCIStem(ByVal rintIndex As Integer) As CIStem
+        Return CType(GetLiveObject(rintIndex), CIStem)
+    End Function
+
     Public Function GetCIStem(ByVal rstrObjectID As String) As CIStem
         Return CType(GetLiveObject(rstrObjectID), CIStem)
     End Function
