@@ -36,11 +36,11 @@ Public Class MenuItem_DisplayPedigree : Inherits Controls.CimeraMenuItem
         ' The For Each casts every selected item to LiveObject, so the selection must hold
         ' only live objects.
         For Each lzLiveObject As LiveObject In rzContextMenu.SelectedItems
-            ' A CI passes its own ID as the stem with no version. A CIVersion passes its stem
+            ' A stem passes its own ID as the stem with no version. A CIVersion passes its stem
             ' and its version. An ObjectSpec passes only the version. Any other object type is
             ' skipped without a message.
             Select Case lzLiveObject.ObjectID.GetCimeraObjectTypeFromObjectId
-                Case CimeraObjectType.CI
+                Case CimeraObjectType.CIStem
                     CimeraCommonFunctions.DisplayVersionPedigree(lzLiveObject.ObjectID, String.Empty)
                 Case CimeraObjectType.CIVersion
                     If TypeOf (lzLiveObject) Is CIVersion Then

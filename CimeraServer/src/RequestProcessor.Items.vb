@@ -374,13 +374,13 @@ Partial Public Class RequestProcessor
 
     ''' <summary>
     ''' True (with CIS045) when another item of the same type has the same name, or another
-    ''' version of the same stem the same version name.
+    ''' version of the same stem the same version name, an empty one too.
     ''' </summary>
     Private Function IsDuplicateName(ByVal rzCI As CIObject, ByVal rzErr As ErrorInfo) As Boolean
         Dim lblnVersion As Boolean = TypeOf rzCI Is CIVersion
         Dim lstrField As String = If(lblnVersion, CIObject.FLD_VERSIONNAME, CIObject.FLD_NAME)
         Dim lstrName As String = rzCI.Fields.GetValue(lstrField)
-        If lstrName = "" Then Return False
+        If lstrName = "" AndAlso Not lblnVersion Then Return False
         For Each lzOther As CIObject In ServerStore.GetItems(mzManager, New KeyList(rzCI.CIType))
             If lzOther.ObjectID <> rzCI.ObjectID AndAlso (TypeOf lzOther Is CIVersion) = lblnVersion _
             AndAlso String.Equals(lzOther.Fields.GetValue(lstrField), lstrName, StringComparison.OrdinalIgnoreCase) Then

@@ -564,6 +564,22 @@ Public Class ItemJobsTests
         Assert.Contains("phi", File.ReadAllText(File.ReadAllText(lstrPrint & ".txt").Trim))
     End Sub
 
+    <Fact>
+    Public Sub VersionPedigreeOpensFromTheStemsRow()
+        Dim lstrStem As String = CreateApplication("payroll")
+        Dim lzVersion As CIVersion = Nothing, lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr))
+        lzVersion.CIVersionName = "1.0"
+        Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
+        Dim lzStem As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetCI(lstrStem, lzStem, lzErr, ge_CIDetail.Standard))
+        Dim lzMenu As New CIListViewContextMenu
+        lzMenu.BuildMenu_FromCIObject(lzStem, CIListViewContextMenu.ParentComponent.ListView)
+        lzMenu.Show(gzMainForm, Point.Empty)
+        lzMenu.Items.OfType(Of MenuItem_DisplayPedigree).Single.PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of Form_Pedigree))
+    End Sub
+
     Public Class RecordingAction
         Inherits CimeraPlugInCustomAction
         Public Shared Called As CimeraObject

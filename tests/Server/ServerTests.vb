@@ -381,6 +381,25 @@ Public Class ServerTests
         End Function
     End Class
 
+    <Fact>
+    Public Sub SecondVersionOfAStemWithAnEmptyVersionNameIsRefused()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Application", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0))
+        Update(lzToken, lzType, lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
+        Update(lzToken, lzNew, lzErr)
+        Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
+        Update(lzToken, lzStem, lzErr)
+        Dim lzVersionErr As New ErrorInfo
+        For lintTry As Integer = 1 To 2
+            Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
+            Update(lzToken, lzNewVersion, lzErr)
+            Update(lzToken, New ServerRequest_CreateCI(lzNewVersion.NewCIVersion), lzVersionErr)
+        Next
+        Assert.Equal({"CIS045E"}, lzVersionErr.Errors.Cast(Of CimeraError).Select(Function(e) e.MessageID))
+    End Sub
+
 End Class
 
 ''' <summary>
