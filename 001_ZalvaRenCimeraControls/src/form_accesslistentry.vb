@@ -59,7 +59,7 @@ Public Class Form_AccessListEntry
             If rzOwningProfile.Class = ResourceAccessProfile.ProfileClass.ITEMS Then
 
                 Dim zITypeId As String = rzOwningProfile.ITEMSResourceMask.ItemTypeID
-                Dim zObjectType As Common.CimeraObjectType = rzOwningProfile.ITEMSResourceMask.ObjectType
+                Dim zObjectType As String = rzOwningProfile.ITEMSResourceMask.ObjectType
 
                 cboGroup_Fields.Items.Clear()
                 cboGroup_Fields.SortStyle = Infragistics.Win.ValueListSortStyle.Ascending

@@ -368,4 +368,61 @@ Public Class SecurityJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ItemsProfileGetsAGroupAndRoleEntryAndAFieldEntryFromItsTypesFieldList()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web1")
+        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:READER", "Reader", "", 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", False, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivileges As New MemberPrivileges
+        lzPrivileges.GroupMemberships.Add("GRP:OPS", "ROL:READER")
+        NewUser("JANE", "pw1", lzPrivileges)
+
+        Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display("", Form_SecurityProfile.Mode.eAdd)
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboClass").Value = ResourceAccessProfile.ITEMS
+        Part(Of Control)(lzForm, "txtResourceMask").Text = "TYP:SERVER.CI.**"
+        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboDefaultAccess").Value = CInt(ge_AccessLevel.eNone)
+        Dim lzCreate As ToolStripItem = Part(Of ListView)(lzForm, "lvwAccessList").ContextMenuStrip.Items(AccessListContextMenu.MenuItemEntry.ITEM_NEW)
+        WhenShown(Of Form_AccessListEntry)(
+            Sub(f)
+                Part(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "optGroup").Value = "GRP"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboGroup_Group").Value = "GRP:OPS"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "optRoleUser").Value = "ROL"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboRoleUser_Role").Value = "ROL:READER"
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboAccess").Value = CInt(ge_AccessLevel.eRead)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        lzCreate.PerformClick()
+        ' The second entry: the item's owner, picked from the type's field list.
+        WhenShown(Of Form_AccessListEntry)(
+            Sub(f)
+                Part(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "optRoleUser").Value = "FLD"
+                Dim lzFields As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboRoleUser_Fields")
+                lzFields.Value = lzFields.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) i.DisplayText = "Item: Owner").DataValue
+                Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "cboAccess").Value = CInt(ge_AccessLevel.eUpdate)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        lzCreate.PerformClick()
+        Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Dim lzProfiles As ResourceAccessProfileCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetSecurityProfiles(lzProfiles, lzErr))
+        Assert.Equal({"GRP:OPS|ROL:READER|4", "|FLD:O$CIOWNER|16"}, Assert.Single(lzProfiles.Cast(Of ResourceAccessProfile)).AccessList.Cast(Of ResourceACLEntry).Select(Function(a) a.ToString))
+
+        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzSeen As LiveObjects = Nothing
+            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzJane.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzJane.Disconnect()
+        End Try
+    End Sub
+
 End Class
