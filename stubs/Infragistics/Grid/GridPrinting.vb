@@ -49,6 +49,7 @@ Namespace Win.UltraWinGrid
         Private mintRow As Integer
         Private mintSlice As Integer
         Private mintBlockStart As Integer
+        Private mblnPrinter As Boolean
 
         Public Sub New(ByVal rzGrid As UltraGrid, ByVal rzArgs As CancelablePrintEventArgs)
             mzGrid = rzGrid
@@ -64,6 +65,7 @@ Namespace Win.UltraWinGrid
         End Sub
 
         Private Sub Document_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+            mblnPrinter = Not mzDocument.PrintController.IsPreview
             If e.PrintAction <> PrintAction.PrintToPreview AndAlso Not mzGrid.RaiseBeforePrint(New CancelablePrintEventArgs(mzArgs.PrintLayout, mzDocument)) Then
                 e.Cancel = True
                 Return
@@ -155,6 +157,10 @@ Namespace Win.UltraWinGrid
         Private Sub Document_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
             Dim lzInfo As LogicalPageLayoutInfo = mzArgs.DefaultLogicalPageLayoutInfo
             Dim lzBounds As Rectangle = e.MarginBounds
+            ' Mono's printer graphics put shapes in the page unit but text at world coordinates read as points, in a font
+            ' sized in hundredths of an inch: in points scaled by 72/100, both land where the page's hundredths put them
+            ' (and line heights are taken at 100 per inch, as the graphics' own unit is now the point).
+            If mblnPrinter Then e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
             If mzSlices Is Nothing Then PlanSlices(lzBounds.Width)
             mintPage += 1
             Dim lintTop As Integer = lzBounds.Top
@@ -167,7 +173,7 @@ Namespace Win.UltraWinGrid
             Using lzFont As New Font(mzGrid.Font.FontFamily, CSng(Math.Max(4, mzGrid.Font.SizeInPoints * mdblScale)))
                 Using lzBold As New Font(lzFont, FontStyle.Bold)
                     Dim lzColumns As List(Of UltraGridColumn) = mzSlices(mintSlice)
-                    Dim lintHeader As Integer = CInt(lzBold.GetHeight(e.Graphics)) + 6
+                    Dim lintHeader As Integer = CInt(lzBold.GetHeight(100)) + 6
                     DrawRow(e.Graphics, lzColumns, Function(c) c.Header.Caption, lzBold, lzBounds.Left, lintTop, lintHeader, True)
                     lintTop += lintHeader
                     mintRow = mintBlockStart
@@ -192,7 +198,7 @@ Namespace Win.UltraWinGrid
         End Sub
 
         Private Function RowHeight(ByVal rzGraphics As Graphics, ByVal rzRow As UltraGridRow, ByVal rzColumns As List(Of UltraGridColumn), ByVal rzFont As Font) As Integer
-            Dim lintHeight As Integer = CInt(rzFont.GetHeight(rzGraphics)) + 4
+            Dim lintHeight As Integer = CInt(rzFont.GetHeight(100)) + 4
             For Each lzColumn As UltraGridColumn In rzColumns
                 If lzColumn.CellMultiLine <> DefaultableBoolean.True Then Continue For
                 Dim lzSize As SizeF = rzGraphics.MeasureString(rzRow.Cells(lzColumn.Key).Text, rzFont, Math.Max(1, CInt(lzColumn.Width * mdblScale) - 4))
@@ -208,7 +214,6 @@ Namespace Win.UltraWinGrid
                 If rblnHeader Then rzGraphics.FillRectangle(Brushes.Gainsboro, lzRect)
                 rzGraphics.DrawRectangle(Pens.Gray, lzRect)
                 Dim lzText As New RectangleF(lzRect.X + 2, lzRect.Y + 2, lzRect.Width - 4, lzRect.Height - 4)
-                ' NoClip: Mono's printer graphics drop text that is clipped to its layout rectangle.
                 Using lzFormat As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter, .FormatFlags = StringFormatFlags.NoClip}
                     If lzColumn.CellMultiLine <> DefaultableBoolean.True AndAlso Not rblnHeader Then lzFormat.FormatFlags = lzFormat.FormatFlags Or StringFormatFlags.NoWrap
                     rzGraphics.DrawString(rzText(lzColumn), rzFont, Brushes.Black, lzText, lzFormat)
