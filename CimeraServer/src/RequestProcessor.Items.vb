@@ -147,8 +147,8 @@ Partial Public Class RequestProcessor
 
 #Region " Create, update, delete "
     ''' <summary>
-    ''' Stores a new item under a new ID (CI:, CIS: or CIV: and a number), unless another item of
-    ''' its type already has its name (CIS045) or the user may not create it.
+    ''' Stores a new item under a new ID (CI:, CIS: or CIV: and a number), a version in its stem's
+    ''' bucket, unless another item of its type already has its name (CIS045) or the user may not create it.
     ''' </summary>
     Private Sub CreateCI(ByVal rzRequest As ServerRequest_CreateCI, ByVal rzErr As ErrorInfo)
         Dim lzCI As CIObject = rzRequest.CIToCreate
@@ -164,6 +164,7 @@ Partial Public Class RequestProcessor
             rzErr.AddError(CimeraServerError.CIS060(CType(lzCI, CIVersion).CIStem))
             Return
         End If
+        If TypeOf lzCI Is CIVersion Then lzCI.Fields.SetValue(CIObject.FLD_BUCKET, ServerStore.GetItem(mzManager, CType(lzCI, CIVersion).CIStem).CIBucket)
         If Not CheckItemAccess(lzCI, ge_AccessLevel.eCreate, "create this item", rzErr) Then Return
         If IsDuplicateName(lzCI, rzErr) Then Return
 

@@ -140,4 +140,21 @@ Public Class DataLoaderTests
         Dim lzStem As CIObject = AppStem()
         Assert.Contains("> LOAD SUCCEEDED", RunLoader(mcstrVersionHeader & lzStem.ObjectID & ",1.0", False))
     End Sub
+
+    <Fact>
+    Public Sub LoadedVersionsAreListedUnderTheirStemInTheItemExplorer()
+        Dim lzStem As CIObject = AppStem()
+        Assert.Contains("> LOAD SUCCEEDED", RunLoader(mcstrVersionHeader & "APP01,2.0" & vbCrLf & "APP01,3.0", False))
+        ' The explorer's list of the type in its bucket; the stem selected as a click selects it.
+        Using lzForm As New Form
+            Dim lzList As New UserControl_CIsAndVersions
+            lzForm.Controls.Add(lzList)
+            lzForm.Show()
+            lzList.Initialise(UserControl_CIsAndVersions.DisplayMode.CIsAndVersions, UserControl_CIsAndVersions.ActionMode.Display, lzStem.CIType, "BKT:GENERAL", False)
+            Dim lzStems As ListView = Part(Of ListView)(lzList, "lvwCIs")
+            lzStems.Items(0).Selected = True
+            GetType(CimeraListView).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzStems, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            Assert.Equal(2, Part(Of ListView)(lzList, "lvwVersions").Items.Count)
+        End Using
+    End Sub
 End Class
