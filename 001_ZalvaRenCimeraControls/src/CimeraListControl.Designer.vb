@@ -124,6 +124,9 @@ Partial Class CimeraListControl
 		'
 		Me.txtFilter.Name = "txtFilter"
 		Me.txtFilter.Size = New System.Drawing.Size(90, 25)
+		' Mono sizes a ToolStripTextBox to its text (0 px when empty); its box keeps the 90 px.
+		Me.txtFilter.TextBox.MinimumSize = New System.Drawing.Size(90, 0)
+		Me.txtFilter.TextBox.MaximumSize = New System.Drawing.Size(90, 0)
 		Me.txtFilter.ToolTipText = "Text to search for"
 		'
 		'cmdRefresh

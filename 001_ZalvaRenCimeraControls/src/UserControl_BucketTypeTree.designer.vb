@@ -140,6 +140,9 @@ Partial Class UserControl_BucketTypeTree
         Me.txtSearch.MaxLength = 30
         Me.txtSearch.Name = "txtSearch"
         Me.txtSearch.Size = New System.Drawing.Size(90, 25)
+        ' Mono sizes a ToolStripTextBox to its text (0 px when empty); its box keeps the 90 px.
+        Me.txtSearch.TextBox.MinimumSize = New System.Drawing.Size(90, 0)
+        Me.txtSearch.TextBox.MaximumSize = New System.Drawing.Size(90, 0)
         Me.txtSearch.ToolTipText = "Search for matching item types"
         '
         'ToolStripSeparator1

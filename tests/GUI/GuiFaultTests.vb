@@ -76,4 +76,13 @@ Public Class GuiFaultTests
         Assert.True(lblnDisposed)
     End Sub
 
+    <Fact>
+    Public Sub ListFilterAndTreeSearchBoxesKeepTheirWidth()
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzTree As Control = Part(Of Control)(Part(Of Control)(lzMain, "CIExplorer1"), "BucketTypeTree1")
+        Assert.Equal(90, Part(Of ToolStripTextBox)(lzTree, "txtSearch").Control.Width)
+        Dim lzQueueList As Control = Part(Of Control)(Part(Of Control)(Part(Of Control)(lzMain, "MyWorkflowQueue"), "QueueResults"), "CIsAndVersionsList")
+        Assert.Equal(90, Part(Of ToolStripTextBox)(Part(Of Control)(lzQueueList, "CIListControl"), "txtFilter").Control.Width)
+    End Sub
+
 End Class
