@@ -578,4 +578,14 @@ Public Class ItemJobsTests
         End Function
     End Class
 
+    <Fact>
+    Public Sub RightButtonReleasedAfterTheItemFormClosedIsNoError()
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(NewServer("chi"), Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzBox As TextBox = AllControls(AllControls(lzForm).OfType(Of FieldControl_AlphaNum).First.TextBox).OfType(Of TextBox).Single
+        ' Mono raises the release when the box's Undo/Cut/Copy/Paste menu ends; Escape has closed the form by then.
+        lzForm.Close()
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lzBox, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+        Assert.True(lzBox.IsDisposed)
+    End Sub
+
 End Class

@@ -145,6 +145,8 @@ Namespace Win.UltraWinEditors
         End Sub
 
         Private Sub RaiseMouse(ByVal riKind As Integer, ByVal rzInner As Control, ByVal e As MouseEventArgs) Implements IInputHost.RaiseMouse
+            ' Mono raises a right-button release when the inner box's menu ends, after its form may have disposed it.
+            If rzInner.IsDisposed Then Return
             Dim lzArgs As MouseEventArgs = MoveMouse(rzInner, Me, e)
             Select Case riKind
                 Case 0 : OnMouseDown(lzArgs)
