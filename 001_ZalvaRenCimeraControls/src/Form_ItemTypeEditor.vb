@@ -430,10 +430,6 @@ Public Class Form_ItemTypeEditor
 
         Dim vRet As Integer
 
-        ' A value still being typed in a property grid is committed first: focus leaves it, which
-        ' validates it (under Mono a click on the menu does not).
-        Me.ActiveControl = Me.PropsAndFields
-
         ' Switching to the first tab raises SelectedTabChanging. That exports the open layout tab
         ' into the edited type, or cancels the switch if the layout has errors.
         Me.PropsAndFields.SelectedTab = Me.PropsAndFields.Tabs(0)

@@ -55,6 +55,7 @@ Public Class uc_PropertyGrid
     Public Sub Clear()
         Me.TurnOffRedraw()
         Try
+            mSelectedLabel = Nothing
             Me.ClearGrid()
             ' This also removes the properties panel, leaving only the instruction text until the
             ' next Populate.
@@ -343,7 +344,13 @@ Public Class uc_PropertyGrid
         pnlProps.Height = tallestChildHeight
     End Sub
 
+    ''' <summary>
+    ''' This and FindFirstInvalidPropertyValue commit the value being typed in the selected row first:
+    ''' under Mono a click on a menu or on the layout raises no Validating on it, and Save or the next
+    ''' item would lose it.
+    ''' </summary>
     Public Function IsValid() As Boolean
+        If mSelectedLabel IsNot Nothing Then mSelectedLabel.ValueControl.CheckValid()
         For Each ctrl As Control In pnlFieldValues.Controls
             If TypeOf ctrl Is uc_PropValue Then
                 If Not (CType(ctrl, uc_PropValue).IsValid) Then
@@ -355,6 +362,7 @@ Public Class uc_PropertyGrid
     End Function
 
     Public Function FindFirstInvalidPropertyValue() As uc_PropValue
+        If mSelectedLabel IsNot Nothing Then mSelectedLabel.ValueControl.CheckValid()
         For Each ctrl As Control In pnlFieldValues.Controls
             If TypeOf ctrl Is uc_PropValue Then
                 Dim propValue As uc_PropValue = DirectCast(ctrl, uc_PropValue)

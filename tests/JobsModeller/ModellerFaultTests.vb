@@ -85,4 +85,31 @@ Partial Public Class ModellerTests
         Assert.Equal(RC_OK, gzSession.DeleteCacheObject(lzValidLink.ObjectID, Nothing, New ErrorInfo))
     End Sub
 
+    <Fact>
+    Public Sub HideExpressionTypedIsKeptWhenAnotherDisplayItemIsChosen()
+        OpenMain()
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzLink As CacheObject = New Link("", "Links to", "", "links to", "linked from", Link.LinkType.PeerPeer, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, New ErrorInfo))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server links to server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, New ErrorInfo))
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        ErrorsShown.Clear()
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")
+        Dim lzFdis As uc_FDI() = AllControls(lzLayout).OfType(Of uc_FDI).ToArray
+        Dim lzFdi As uc_FDI = lzFdis.First(Function(f) f.Fdi.ObjectID.StartsWith(lzValidLink.ObjectID))
+        lzLayout.Control_MouseDown(lzFdi, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        ' Typed, then another display item is clicked in the layout.
+        Dim lzValue As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Hide from Display Item expression")
+        Part(Of TextBox)(lzValue, "txtValue").Focus()
+        Part(Of TextBox)(lzValue, "txtValue").Text = "'FALSE'"
+        lzLayout.Control_MouseDown(lzFdis.First(Function(f) f IsNot lzFdi), New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)
+    End Sub
+
 End Class
