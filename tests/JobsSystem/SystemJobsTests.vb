@@ -286,4 +286,24 @@ Public Class SystemJobsTests
         NoErrors()
     End Sub
 
+    <Fact>
+    Public Sub DeleteAsksWithTheNameOfTheJobAndOfTheDataSourceAndDeletesThem()
+        OpenMain()
+        Assert.Equal(RC_OK, gzSession.CreateScheduledJob(New ScheduledJob("", "Weekly purge", "", JobScheduler.JOB_REPORTING, "", ScheduledJob.JobStatus.Disabled, Nothing, 0), Nothing, New ErrorInfo))
+        Assert.Equal(RC_OK, gzSession.CreateExternalDataSource(New ExternalDataSource("", "Asset feed", "", ExternalDataSource.DataSourceType.SQLITE, "", "", "TYP:SERVER", ExternalDataSource.ReconcileOptions.eNone, Date.UtcNow, 0, 0), Nothing, New ErrorInfo))
+        For Each lzCase In {(Part(Of ListView)(Form_ScheduledJobs.Display, "lvwJobs"), "Weekly purge"), (Part(Of ListView)(Form_ExternalDataSources.Display, "lvwDataSources"), "Asset feed")}
+            Dim lzRow As ListViewItem = lzCase.Item1.Items.Cast(Of ListViewItem).Single(Function(r) r.Text = lzCase.Item2)
+            Dim lstrID As String = CType(lzRow.Tag, CimeraObject).ObjectID
+            Dim lstrAsked As String = ""
+            WhenShown(Of Form)(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
+                                                                                   lstrAsked = Part(Of String)(f, "msgbox_text")
+                                                                                   f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+                                                                               End Sub)
+            ClickMenu(Of MenuItem_DeleteItem)(lzCase.Item1, CType(lzCase.Item1.ContextMenuStrip, CimeraListViewContextMenu), lstrID)
+            Assert.Contains(lzCase.Item2 & " (" & lstrID & ")", lstrAsked)
+            Assert.True(If(TypeOf lzRow.Tag Is ScheduledJob, gzSession.GetScheduledJob(lstrID, Nothing, New ErrorInfo), gzSession.GetExternalDataSource(lstrID, Nothing, New ErrorInfo)) > RC_WARNING)
+        Next
+        NoErrors()
+    End Sub
+
 End Class

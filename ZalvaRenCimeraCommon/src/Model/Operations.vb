@@ -154,6 +154,10 @@ Public Class ScheduledJob
         Return mzSchedule.GetNextRunTime(rdtmAfter)
     End Function
 
+    Public Overrides Function ToString() As String
+        Return mstrName & " (" & mstrObjectID & ")"
+    End Function
+
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrObjectID, mstrName, mstrDescription, mstrJobClass, mstrParameters,
                                     meStatus, mzSchedule, mintUpdateLevel)
@@ -303,6 +307,10 @@ Public Class ExternalDataSource
             Return mintUpdateLevel
         End Get
     End Property
+
+    Public Overrides Function ToString() As String
+        Return mstrName & " (" & mstrObjectID & ")"
+    End Function
 
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, Nothing, mstrObjectID, mstrName, mstrDescription, meType, mstrConnectionString, mstrSQL,
