@@ -113,9 +113,9 @@ Public Class QueryControl_ConditionBuilder
         For Each leOperator As QueryCondition.QueryOperator In lzOperators
             cboOperator.Items.Add(New OperatorItem(leOperator))
         Next
+        mzValueControl.Initialise(mstrTypeObjID, lzItem.ID, lzItem.FieldType)
         cboOperator.SelectedIndex = 0
 
-        mzValueControl.Initialise(mstrTypeObjID, lzItem.ID, lzItem.FieldType)
         mzValueControl.Dock = DockStyle.Top
         pnlValue.Controls.Add(mzValueControl)
         Me.Height = pnlTop.Height + mzValueControl.Height + 6

@@ -190,4 +190,25 @@ Public Class ControlTests
         Assert.Equal("Server runs server", gzSession.Cache.ValidLinks(lstrID).Name)
     End Sub
 
+    <Fact>
+    Public Sub QueryConditionOnADateTimeFieldOpensWithoutErrorsAndRuns()
+        OpenMainWithServers()
+        Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.querybuilder)
+        Dim lzEditor As QueryControl_CIQueryEditor = Part(Of QueryControl_CIQueryEditor)(lzForm, "QueryEditor")
+        Pick(Part(Of ComboBox)(lzEditor, "cboType"), "Server")
+        WhenShown(Of Form_QueryCondition)(
+            Sub(f)
+                Dim lzBuilder As QueryControl_ConditionBuilder = Part(Of QueryControl_ConditionBuilder)(f, "ConditionBuilder")
+                Pick(Part(Of ComboBox)(Part(Of Control)(lzBuilder, "cboField"), "mzCombo"), "Created")
+                Part(Of ComboBox)(lzBuilder, "cboOperator").SelectedIndex = Part(Of ComboBox)(lzBuilder, "cboOperator").FindStringExact("is greater than or equal to")
+                CType(Part(Of Control)(lzBuilder, "pnlValue").Controls(0), QueryControl_DateTime).DateBox.Value = Today.AddDays(-1)
+                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+            End Sub)
+        Part(Of Button)(lzEditor, "cmdAdd").PerformClick()
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Application.DoEvents()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
+    End Sub
+
 End Class

@@ -21,6 +21,7 @@ Namespace Win.UltraWinMaskedEdit
 
         Private WithEvents mzBox As New MaskedTextBox
         Private mstrInputMask As String = ""
+        Private mblnMasking As Boolean
 
         Public Sub New()
             mzBox.TextMaskFormat = MaskFormat.IncludeLiterals
@@ -48,7 +49,10 @@ Namespace Win.UltraWinMaskedEdit
                 For Each lstrPart As String In {"hh", "mm", "ss", "dd", "yyyy", "yy"}
                     lstrMask = lstrMask.Replace(lstrPart, New String("0"c, lstrPart.Length))
                 Next
+                ' A new mask shows its literals; the value is unchanged, so no ValueChanged.
+                mblnMasking = True
                 mzBox.Mask = lstrMask
+                mblnMasking = False
             End Set
         End Property
 
@@ -92,7 +96,7 @@ Namespace Win.UltraWinMaskedEdit
         End Property
 
         Private Sub mzBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mzBox.TextChanged
-            OnValueChanged(e)
+            If Not mblnMasking Then OnValueChanged(e)
         End Sub
     End Class
 
