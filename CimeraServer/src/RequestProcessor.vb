@@ -51,8 +51,13 @@ Partial Public Class RequestProcessor
     ''' that name the resource decide; with none, every access is granted.
     ''' </summary>
     Public Function CheckAccess(ByVal rzUserCreds As UserCredentials, ByVal rstrClass As String, ByVal rstrResource As String, ByRef reDesiredAccess As ge_AccessLevel, ByRef reUserAccessGranted As ge_AccessLevel, ByRef rzMatchingProfile As ResourceAccessProfile, ByRef rstrAccessMsg As String, ByVal rzErr As ErrorInfo) As Integer Implements IProcessUpdateServerRequests.CheckAccess
+        Return CheckAccess(rzUserCreds, rstrClass, rstrResource, reDesiredAccess, reUserAccessGranted, rzMatchingProfile, rstrAccessMsg, rzErr, Nothing)
+    End Function
+
+    ''' <summary>As above; rzFieldUsers (field ID to the IDs that field of the item names) serves the access-list entries by field.</summary>
+    Private Function CheckAccess(ByVal rzUserCreds As UserCredentials, ByVal rstrClass As String, ByVal rstrResource As String, ByRef reDesiredAccess As ge_AccessLevel, ByRef reUserAccessGranted As ge_AccessLevel, ByRef rzMatchingProfile As ResourceAccessProfile, ByRef rstrAccessMsg As String, ByVal rzErr As ErrorInfo, ByVal rzFieldUsers As IDictionary(Of String, KeyList)) As Integer
         Dim lzPrivileges As MemberPrivileges = ServerStore.GetMemberPrivileges(mzManager, rzUserCreds.UserObjectID)
-        reUserAccessGranted = SecurityRules.AccessGranted(ServerStore.GetProfiles(mzManager), rstrClass, rstrResource, rzUserCreds.UserObjectID, lzPrivileges, rzMatchingProfile)
+        reUserAccessGranted = SecurityRules.AccessGranted(ServerStore.GetProfiles(mzManager), rstrClass, rstrResource, rzUserCreds.UserObjectID, lzPrivileges, rzMatchingProfile, rzFieldUsers)
         If reUserAccessGranted >= reDesiredAccess Then
             rstrAccessMsg = ""
             Return RC_OK
@@ -116,7 +121,8 @@ Partial Public Class RequestProcessor
 
     ''' <summary>
     ''' An item may be changed when the user's access level allows changes, the item may be read,
-    ''' and the profiles of its item type and bucket grant the access.
+    ''' and the profiles of its item type and bucket grant the access. Entries by field see the IDs
+    ''' the item's fields name ("GRP:g/USR:x" names GRP:g and USR:x).
     ''' </summary>
     Private Function CheckItemAccess(ByVal rzCI As CIObject, ByVal reAccess As ge_AccessLevel, ByVal rstrAction As String, ByVal rzErr As ErrorInfo) As Boolean
         If mzSession.IsAdministrator Then Return True
@@ -129,7 +135,11 @@ Partial Public Class RequestProcessor
         Dim leGranted As ge_AccessLevel
         Dim lzProfile As ResourceAccessProfile = Nothing
         Dim lstrMsg As String = Nothing
-        If CheckAccess(lzCreds, ResourceAccessProfile.ITEMS, rzCI.CIType, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
+        Dim lzFieldUsers As New Dictionary(Of String, KeyList)
+        For Each lzField As FieldData In rzCI.Fields
+            lzFieldUsers(lzField.FieldObjectID) = New KeyList(If(lzField.Value, "").Split("/"c))
+        Next
+        If CheckAccess(lzCreds, ResourceAccessProfile.ITEMS, rzCI.CIType, reAccess, leGranted, lzProfile, lstrMsg, rzErr, lzFieldUsers) > RC_WARNING Then Return False
         If Not String.IsNullOrEmpty(rzCI.CIBucket) Then
             If CheckAccess(lzCreds, "BUCKETS", rzCI.CIBucket, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
         End If

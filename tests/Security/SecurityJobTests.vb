@@ -425,4 +425,33 @@ Public Class SecurityJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ItemsProfileEntryByTheOwnerFieldLetsTheItemsOwnerUpdateItAlone()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Dim lzJane As User = NewUser("JANE", "pw1")
+        For Each lstrOwner As String In {"GRP:OPS/" & lzJane.ObjectID, "USR:ADMIN"}
+            Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lstrOwner)
+            lzCI.Fields.SetValue("FLD:O$CIOWNER", lstrOwner)
+            Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Next
+        Dim lzACL As New ResourceACL
+        lzACL.Add(New ResourceACLEntry("", "", ge_AccessLevel.eRead))
+        lzACL.Add(New ResourceACLEntry("", "FLD:O$CIOWNER", ge_AccessLevel.eUpdate))
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(New ResourceAccessProfile("", ResourceAccessProfile.ITEMS, "TYP:SERVER.CI.**", ge_AccessLevel.eNone, lzACL, 0), Nothing, lzErr))
+
+        Dim lzSession As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzSeen As LiveObjects = Nothing
+            Assert.Equal(RC_OK, lzSession.Query(CQLParser.Parse("FIND Server", lzSession.Cache).Query, lzSeen, lzErr))
+            Dim lzOwn As New ErrorInfo, lzOther As New ErrorInfo
+            Assert.True(lzSession.GetCIForUpdate(lzSeen.Cast(Of CIObject).Single(Function(c) c.Fields.GetValue("FLD:O$CIOWNER") <> "USR:ADMIN").ObjectID, lzCI, lzOwn) = RC_OK, lzOwn.ToString)
+            Assert.True(lzSession.GetCIForUpdate(lzSeen.Cast(Of CIObject).Single(Function(c) c.Fields.GetValue("FLD:O$CIOWNER") = "USR:ADMIN").ObjectID, lzCI, lzOther) > RC_WARNING)
+            Assert.Equal("CIS050E", lzOther.Errors(0).MessageID)
+        Finally
+            lzSession.Disconnect()
+        End Try
+    End Sub
+
 End Class

@@ -2,8 +2,8 @@ Imports System.Runtime.Serialization
 
 ''' <summary>
 ''' One line of a profile's access list. The first ID is a group (GRP:) or a user-reference field
-''' (FLD:, optionally "TYP:x/FLD:y"); the second a user (USR:) or role (ROL:). An empty ID stands
-''' for any. For example (GRP:A, ROL:B) means "members holding role B on group A".
+''' (FLD:, optionally "TYP:x/FLD:y"); the second a user (USR:), role (ROL:) or user-reference
+''' field. An empty ID stands for any. For example (GRP:A, ROL:B) means "members holding role B on group A".
 ''' </summary>
 <Serializable()>
 Public Class ResourceACLEntry
@@ -43,15 +43,14 @@ Public Class ResourceACLEntry
 
     ''' <summary>
     ''' True when the entry covers the user. Field entries cover the users named in that field of
-    ''' the item (rzFieldUsers, field ID to user IDs); with no item given they cover no one.
+    ''' the item (rzFieldUsers: the entry's field ID, "FLD:y" or a parent's "TYP:x/FLD:y", to the IDs
+    ''' the field names); with no item given they cover no one.
     ''' </summary>
     Public Function AppliesTo(ByVal rstrUserObjectID As String, ByVal rzPrivileges As MemberPrivileges,
                               Optional ByVal rzFieldUsers As IDictionary(Of String, KeyList) = Nothing) As Boolean
         Dim lstrGroup As String = mstrGroupObjectID
         If lstrGroup <> "" AndAlso Not lstrGroup.StartsWith("GRP:", StringComparison.Ordinal) Then
-            Dim lstrType As String = "", lstrField As String = ""
-            SeparateTypeAndFieldFromString(lstrGroup, lstrType, lstrField)
-            If rzFieldUsers Is Nothing OrElse Not rzFieldUsers.ContainsKey(lstrField) OrElse Not rzFieldUsers(lstrField).Contains(rstrUserObjectID) Then Return False
+            If Not IsNamedInField(lstrGroup, rstrUserObjectID, rzFieldUsers) Then Return False
             lstrGroup = ""
         End If
         If lstrGroup <> "" AndAlso (rzPrivileges Is Nothing OrElse Not rzPrivileges.IsMemberOf(lstrGroup)) Then Return False
@@ -64,7 +63,12 @@ Public Class ResourceACLEntry
             Next
             Return False
         End If
+        If mstrUserObjectID.StartsWith("FLD:", StringComparison.Ordinal) OrElse mstrUserObjectID.StartsWith("TYP:", StringComparison.Ordinal) Then Return IsNamedInField(mstrUserObjectID, rstrUserObjectID, rzFieldUsers)
         Return String.Equals(mstrUserObjectID, rstrUserObjectID, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    Private Shared Function IsNamedInField(ByVal rstrFieldID As String, ByVal rstrUserObjectID As String, ByVal rzFieldUsers As IDictionary(Of String, KeyList)) As Boolean
+        Return rzFieldUsers IsNot Nothing AndAlso rzFieldUsers.ContainsKey(rstrFieldID) AndAlso rzFieldUsers(rstrFieldID).Contains(rstrUserObjectID)
     End Function
 
     ''' <summary>"TYP:x/FLD:y" gives TYP:x and FLD:y; "FLD:y" alone gives an empty type.</summary>
@@ -368,10 +372,10 @@ Public Module SecurityRules
     ''' </summary>
     Public Function AccessGranted(ByVal rzProfiles As IEnumerable, ByVal rstrClassName As String, ByVal rstrResource As String,
                                   ByVal rstrUserObjectID As String, ByVal rzPrivileges As MemberPrivileges,
-                                  ByRef rzMatchingProfile As ResourceAccessProfile) As ge_AccessLevel
+                                  ByRef rzMatchingProfile As ResourceAccessProfile, Optional ByVal rzFieldUsers As IDictionary(Of String, KeyList) = Nothing) As ge_AccessLevel
         rzMatchingProfile = FindProfile(rzProfiles, rstrClassName, rstrResource)
         If rzMatchingProfile Is Nothing Then Return ge_AccessLevel.eDelete
-        Return rzMatchingProfile.GetAccessLevel(rstrUserObjectID, rzPrivileges)
+        Return rzMatchingProfile.GetAccessLevel(rstrUserObjectID, rzPrivileges, rzFieldUsers)
     End Function
 
     ''' <summary>The resources of the class (e.g. bucket IDs) the user may at least read.</summary>
