@@ -121,8 +121,9 @@ Partial Public Class RequestProcessor
 
     ''' <summary>
     ''' An item may be changed when the user's access level allows changes, the item may be read,
-    ''' and the profiles of its item type and bucket grant the access. Entries by field see the IDs
-    ''' the item's fields name ("GRP:g/USR:x" names GRP:g and USR:x).
+    ''' and the profiles of its item type and bucket grant the access. The item is the ITEMS resource
+    ''' "item type.CI, CIS or CIV.*.status"; entries by field see the IDs its fields name
+    ''' ("GRP:g/USR:x" names GRP:g and USR:x).
     ''' </summary>
     Private Function CheckItemAccess(ByVal rzCI As CIObject, ByVal reAccess As ge_AccessLevel, ByVal rstrAction As String, ByVal rzErr As ErrorInfo) As Boolean
         If mzSession.IsAdministrator Then Return True
@@ -139,7 +140,8 @@ Partial Public Class RequestProcessor
         For Each lzField As FieldData In rzCI.Fields
             lzFieldUsers(lzField.FieldObjectID) = New KeyList(If(lzField.Value, "").Split("/"c))
         Next
-        If CheckAccess(lzCreds, ResourceAccessProfile.ITEMS, rzCI.CIType, reAccess, leGranted, lzProfile, lstrMsg, rzErr, lzFieldUsers) > RC_WARNING Then Return False
+        Dim lstrResource As String = rzCI.CIType & "." & If(TypeOf rzCI Is CIVersion, "CIV", If(TypeOf rzCI Is CIStem, "CIS", "CI")) & ".*." & rzCI.CIStatus
+        If CheckAccess(lzCreds, ResourceAccessProfile.ITEMS, lstrResource, reAccess, leGranted, lzProfile, lstrMsg, rzErr, lzFieldUsers) > RC_WARNING Then Return False
         If Not String.IsNullOrEmpty(rzCI.CIBucket) Then
             If CheckAccess(lzCreds, "BUCKETS", rzCI.CIBucket, reAccess, leGranted, lzProfile, lstrMsg, rzErr) > RC_WARNING Then Return False
         End If

@@ -454,4 +454,26 @@ Public Class SecurityJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ItemsProfileNamingAStatusGovernsTheItemsInThatStatus()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web1")
+        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        NewUser("JANE", "pw1")
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(New ResourceAccessProfile("", ResourceAccessProfile.ITEMS, "TYP:SERVER.CI.*.STA:$EXISTS", ge_AccessLevel.eRead, New ResourceACL, 0), Nothing, lzErr))
+
+        Dim lzSession As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzSeen As LiveObjects = Nothing
+            Assert.Equal(RC_OK, lzSession.Query(CQLParser.Parse("FIND Server", lzSession.Cache).Query, lzSeen, lzErr))
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzSession.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzSession.Disconnect()
+        End Try
+    End Sub
+
 End Class
