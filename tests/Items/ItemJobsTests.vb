@@ -622,4 +622,25 @@ Public Class ItemJobsTests
         Assert.True(lzBox.IsDisposed)
     End Sub
 
+    <Fact>
+    Public Sub DateFieldPlacedByTheModellerIsARowHighOnTheUpdateFormAndSavesItsDate()
+        ' The modeller places a new field with a skeleton display item, whose control height is 0.
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzServer.CIFields.Add(New FieldDef("FLD:DCOMMISSIONED", FieldDef.FieldType.Date, "Commissioned"))
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:DCOMMISSIONED")
+        lzFdi.SectionID = "SEC:SERVER"
+        lzServer.CIDisplayItems.Add(lzFdi)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        CimeraCommonFunctions.DisplayCI(CreateServer("omega"), Nothing)
+        Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        Dim lzDate As FieldControl_DateTime = AllControls(lzForm).OfType(Of FieldControl_DateTime).Single
+        Assert.True(lzDate.DateBox.Height >= lzDate.Font.Height, "date editor " & lzDate.DateBox.Height & " px high")
+        lzDate.DateBoxValue = New CimeraDate("2019-03-15")
+        Click(lzDate, "DateTime_Leave")
+        Click(lzForm, "Save_Click")
+        Assert.Equal("2019-03-15", Find("omega").GetCIObject(1).Fields.GetValue("FLD:DCOMMISSIONED"))
+    End Sub
+
 End Class

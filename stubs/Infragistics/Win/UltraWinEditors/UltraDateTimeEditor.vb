@@ -31,6 +31,11 @@ Namespace Win.UltraWinEditors
             End Get
         End Property
 
+        ' Sized to its content as the real editor (AutoSize): a docked or shrunk editor keeps the picker's height.
+        Protected Overrides Sub SetBoundsCore(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal specified As BoundsSpecified)
+            MyBase.SetBoundsCore(x, y, width, mzPicker.PreferredSize.Height, specified)
+        End Sub
+
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public Property Value As Object
             Get
