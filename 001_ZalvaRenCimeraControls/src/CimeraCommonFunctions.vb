@@ -449,7 +449,7 @@ Public Module CimeraCommonFunctions
         If rzObjects.Count = 0 Then Exit Sub
         Dim lzNames As New Strings
         For Each lzObject As CimeraObject In rzObjects
-            lzNames.Add(gzSession.Cache.ResolveObjectReferences(lzObject.ToString))
+            lzNames.Add(lzObject.ToString)
         Next
         If MsgBox("Are you sure that you want to delete:" & vbCrLf & lzNames.ToStringCRLF, MsgBoxStyle.YesNo, "Confirm Delete") <> MsgBoxResult.Yes Then Exit Sub
 
