@@ -50,6 +50,7 @@ Namespace Win.UltraWinGrid
         Private mintSlice As Integer
         Private mintBlockStart As Integer
         Private mblnPrinter As Boolean
+        Private ReadOnly mzMeasure As Graphics = Graphics.FromImage(New Bitmap(1, 1))
 
         Public Sub New(ByVal rzGrid As UltraGrid, ByVal rzArgs As CancelablePrintEventArgs)
             mzGrid = rzGrid
@@ -159,7 +160,8 @@ Namespace Win.UltraWinGrid
             Dim lzBounds As Rectangle = e.MarginBounds
             ' Mono's printer graphics put shapes in the page unit but text at world coordinates read as points, in a font
             ' sized in hundredths of an inch: in points scaled by 72/100, both land where the page's hundredths put them
-            ' (and line heights are taken at 100 per inch, as the graphics' own unit is now the point).
+            ' (and line heights are taken at 100 per inch, as the graphics' own unit is now the point). Rows are measured
+            ' on a bitmap's graphics, as the preview's page is, so the printed pages break where the preview's do.
             If mblnPrinter Then e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
             If mzSlices Is Nothing Then PlanSlices(lzBounds.Width)
             mintPage += 1
@@ -179,7 +181,7 @@ Namespace Win.UltraWinGrid
                     mintRow = mintBlockStart
                     Do While mintRow < mzRows.Count
                         Dim lzRow As UltraGridRow = mzRows(mintRow)
-                        Dim lintHeight As Integer = RowHeight(e.Graphics, lzRow, lzColumns, lzFont)
+                        Dim lintHeight As Integer = RowHeight(If(mblnPrinter, mzMeasure, e.Graphics), lzRow, lzColumns, lzFont)
                         If lintTop + lintHeight > lintBottom AndAlso mintRow > mintBlockStart Then Exit Do
                         DrawRow(e.Graphics, lzColumns, Function(c) lzRow.Cells(c.Key).Text, lzFont, lzBounds.Left, lintTop, lintHeight, False)
                         lintTop += lintHeight
