@@ -63,6 +63,7 @@ Namespace Win.UltraWinGrid
         Public Sub Detach()
             RemoveHandler mzDocument.BeginPrint, AddressOf Document_BeginPrint
             RemoveHandler mzDocument.PrintPage, AddressOf Document_PrintPage
+            mzMeasure.Dispose()
         End Sub
 
         Private Sub Document_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
