@@ -1,5 +1,5 @@
 ' Stands in for Infragistics.Win.UltraWinEditors.UltraDateTimeEditor: a date (and time) picker whose
-' Value is Nothing while no date is set.
+' Value is Nothing while no date is set; it then shows an empty box.
 Imports System.ComponentModel
 Imports System.Globalization
 Imports Infragistics.Win
@@ -14,12 +14,12 @@ Namespace Win.UltraWinEditors
         Private mstrFormatString As String = ""
         Private meDropDownButtonDisplayStyle As ButtonDisplayStyle
         Private mblnReadOnly As Boolean
+        Private mblnNoDate As Boolean
 
         Public Event AfterDropDown As EventHandler
         Public Event AfterCloseUp As EventHandler
 
         Public Sub New()
-            mzPicker.ShowCheckBox = True
             mzPicker.Format = DateTimePickerFormat.Short
             AttachInner()
             Size = New Size(144, 21)
@@ -39,19 +39,22 @@ Namespace Win.UltraWinEditors
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public Property Value As Object
             Get
-                If Not mzPicker.Checked Then Return Nothing
+                If mblnNoDate Then Return Nothing
                 Return mzPicker.Value
             End Get
             Set(ByVal value As Object)
                 If value Is Nothing OrElse IsDBNull(value) OrElse (TypeOf value Is String AndAlso CStr(value) = "") Then
-                    mzPicker.Checked = False
+                    ' The picker keeps today's date, where its drop-down opens.
+                    mblnNoDate = True
+                    mzPicker.Value = Date.Today
                 Else
                     Dim ldValue As Date = CDate(value)
                     If ldValue < mzPicker.MinDate Then ldValue = mzPicker.MinDate
                     If ldValue > mzPicker.MaxDate Then ldValue = mzPicker.MaxDate
+                    mblnNoDate = False
                     mzPicker.Value = ldValue
-                    mzPicker.Checked = True
                 End If
+                ApplyFormat()
             End Set
         End Property
 
@@ -87,15 +90,21 @@ Namespace Win.UltraWinEditors
 
         Private Sub ApplyFormat()
             Dim lzFormat As DateTimeFormatInfo = CultureInfo.CurrentCulture.DateTimeFormat
-            If mstrFormatString <> "" Then
+            If mblnNoDate Then
+                mzPicker.Format = DateTimePickerFormat.Custom
+                mzPicker.CustomFormat = " "
+            ElseIf mstrFormatString <> "" Then
                 mzPicker.Format = DateTimePickerFormat.Custom
                 mzPicker.CustomFormat = mstrFormatString
             ElseIf mstrMaskInput.Contains("{time}") OrElse mstrMaskInput.Contains("{longtime}") Then
                 mzPicker.Format = DateTimePickerFormat.Custom
                 mzPicker.CustomFormat = lzFormat.ShortDatePattern & " " & If(mstrMaskInput.Contains("{longtime}"), lzFormat.LongTimePattern, lzFormat.ShortTimePattern)
             Else
-                mzPicker.Format = DateTimePickerFormat.Short
+                ' Custom as in the other cases: a change of Format recreates the picker's window (Mono), which loses the keyboard.
+                mzPicker.Format = DateTimePickerFormat.Custom
+                mzPicker.CustomFormat = lzFormat.ShortDatePattern
             End If
+            mzPicker.Invalidate()
         End Sub
 
         Public Property DropDownButtonDisplayStyle As ButtonDisplayStyle
@@ -104,7 +113,8 @@ Namespace Win.UltraWinEditors
             End Get
             Set(ByVal value As ButtonDisplayStyle)
                 meDropDownButtonDisplayStyle = value
-                mzPicker.ShowUpDown = (value = ButtonDisplayStyle.Never)
+                ' Read-only, the picker (disabled) keeps its drop-down arrow: narrower than its spin buttons, it leaves the date room.
+                mzPicker.ShowUpDown = (value = ButtonDisplayStyle.Never AndAlso Not mblnReadOnly)
             End Set
         End Property
 
@@ -126,6 +136,15 @@ Namespace Win.UltraWinEditors
 
         Private Sub mzPicker_DropDown(ByVal sender As Object, ByVal e As EventArgs) Handles mzPicker.DropDown
             RaiseEvent AfterDropDown(Me, e)
+        End Sub
+
+        ' A click into an empty box (or on its drop-down button) starts from today's date; Delete empties the box.
+        Private Sub mzPicker_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles mzPicker.MouseDown
+            If mblnNoDate Then Value = mzPicker.Value
+        End Sub
+
+        Private Sub mzPicker_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles mzPicker.KeyDown
+            If e.KeyCode = Keys.Delete Then Value = Nothing
         End Sub
 
         Private Sub mzPicker_CloseUp(ByVal sender As Object, ByVal e As EventArgs) Handles mzPicker.CloseUp
