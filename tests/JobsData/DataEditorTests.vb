@@ -22,4 +22,21 @@ Public Class DataEditorTests
         Assert.True(lzForm.IsDisposed)
         Assert.Empty(ErrorsShown)
     End Sub
+
+    <Fact>
+    Public Sub OwnerChosenFromListIsSavedToItsItem()
+        LogOn()
+        Dim lzObjects As New CimeraObjects
+        For Each lzCI As CIObject In LoadServers()
+            lzObjects.Add(lzCI)
+        Next
+        Form_DataEditor.Display(lzObjects)
+        Dim lzForm As Form_DataEditor = Application.OpenForms.OfType(Of Form_DataEditor).Single
+        Dim lzRow As UltraGridRow = Part(Of UltraGrid)(lzForm, "UltraGrid1").Rows.Cast(Of UltraGridRow).Single(Function(r) r.Cells("FLD:A$CIOBJID").Text = "CI:2")
+        ' The cell shows the owner as "John Doe (jdoe)"; the Owner list offers full names.
+        lzRow.Cells("FLD:O$CIOWNER").Value = gzSession.User.FullName
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
+        Assert.Equal(gzSession.User.ObjectID, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
+        Assert.Empty(ErrorsShown)
+    End Sub
 End Class

@@ -197,7 +197,7 @@ Public Class DataloadRowValueField
     Private Shared Function FindUser(ByVal rzCache As CacheBase, ByVal rstrText As String) As User
         For Each lzUser As User In rzCache.Users
             If String.Equals(lzUser.ObjectID, rstrText, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(lzUser.Userid, rstrText, StringComparison.OrdinalIgnoreCase) OrElse
-               String.Equals(lzUser.FullName, rstrText, StringComparison.OrdinalIgnoreCase) Then Return lzUser
+               String.Equals(lzUser.FullName, rstrText, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(lzUser.DisplayName, rstrText, StringComparison.OrdinalIgnoreCase) Then Return lzUser
         Next
         Throw New DataloadInvalidDataException("Unknown user '" & rstrText & "'")
     End Function
