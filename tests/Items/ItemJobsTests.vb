@@ -643,4 +643,20 @@ Public Class ItemJobsTests
         Assert.Equal("2019-03-15", Find("omega").GetCIObject(1).Fields.GetValue("FLD:DCOMMISSIONED"))
     End Sub
 
+    <Fact>
+    Public Sub UserFieldPlacedByTheModellerIsARowHighOnTheUpdateForm()
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzServer.CIFields.Add(New FieldDef("FLD:UCUSTODIAN", FieldDef.FieldType.User, "Custodian"))
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:UCUSTODIAN")
+        lzFdi.SectionID = "SEC:SERVER"
+        lzServer.CIDisplayItems.Add(lzFdi)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        CimeraCommonFunctions.DisplayCI(CreateServer("sigma"), Nothing)
+        Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        Dim lzUser As FieldControl_GroupUser = AllControls(lzForm).OfType(Of FieldControl_GroupUser).Single
+        Assert.True(lzUser.Height >= lzUser.Font.Height, "user field " & lzUser.Height & " px high")
+    End Sub
+
 End Class

@@ -34,6 +34,11 @@ Namespace Win.UltraWinEditors
             End Get
         End Property
 
+        ' Sized to its content as the real editor (AutoSize): a docked or shrunk editor keeps the combo's height.
+        Protected Overrides Sub SetBoundsCore(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal specified As BoundsSpecified)
+            MyBase.SetBoundsCore(x, y, width, mzCombo.PreferredSize.Height, specified)
+        End Sub
+
         Public ReadOnly Property Editor As EmbeddableEditorBase
             Get
                 Return New ComboEditor(mzCombo)
