@@ -171,7 +171,7 @@ Public Class DataloadRowValueField
                     Case Else : Throw New DataloadInvalidDataException("'" & lstrText & "' is not True or False for '" & rzFieldDef.Name & "'")
                 End Select
             Case FieldDef.FieldType.User, FieldDef.FieldType.LinkTypeUser
-                lstrValue = FindUser(rzCache, lstrText).ObjectID
+                lstrValue = If(lstrText.Contains("/"), FindGroupAndUser(rzCache, rzGroupsAndUsers, lstrText), FindUser(rzCache, lstrText).ObjectID)
             Case FieldDef.FieldType.Group, FieldDef.FieldType.LinkTypeGroup
                 lstrValue = FindGroupAndUser(rzCache, rzGroupsAndUsers, lstrText)
         End Select

@@ -259,8 +259,8 @@ Public Class CacheBase
 
 #Region " Names "
     ''' <summary>
-    ''' The name for an object ID ("TYP:x/FLD:y" gives "type name / field name"); text that names
-    ''' no held object is returned as it is.
+    ''' The name for an object ID ("TYP:x/FLD:y" gives "type name / field name", "GRP:x/USR:y"
+    ''' "group name / user name"); text that names no held object is returned as it is.
     ''' </summary>
     Public Overloads Function ToString(ByVal rstrValue As String) As String
         If String.IsNullOrEmpty(rstrValue) Then Return ""
@@ -274,6 +274,7 @@ Public Class CacheBase
                 Return lzType.Name & " / " & If(lzField Is Nothing, lstrFieldID, lzField.Name)
             End If
         End If
+        If lintSlash > 0 AndAlso mzCachedGroups(rstrValue.Substring(0, lintSlash)) IsNot Nothing Then Return mzCachedGroups(rstrValue.Substring(0, lintSlash)).Name & " / " & ToString(rstrValue.Substring(lintSlash + 1))
         If rstrValue.StartsWith("VLK:", StringComparison.Ordinal) Then
             Dim lzValidLink As ValidLink = mzCachedValidLinks(ValidLink.ExtractIDfromValidLinkKey(rstrValue))
             If lzValidLink IsNot Nothing Then Return lzValidLink.Name

@@ -517,7 +517,10 @@ Public Class FieldDef
         Return ""
     End Function
 
-    ''' <summary>Checks a value against the type, length and range of the field.</summary>
+    ''' <summary>
+    ''' Checks a value against the type, length and range of the field. A user field may hold a
+    ''' group/user pair ("GRP:x/USR:y", "GRP:x/"), as the owner does.
+    ''' </summary>
     Public Function ValidateFieldValue(ByVal rstrValue As String, ByVal rzCache As CacheBase) As String
         If rstrValue Is Nothing OrElse rstrValue = "" Then Return ""
         Select Case GetFieldFormatCharFromFieldType(meType)
@@ -537,7 +540,7 @@ Public Class FieldDef
             Case "L"
                 If meType = FieldType.StandardSelectionList AndAlso Not GetRangeSelectionList.Contains(rstrValue) Then Return "'" & rstrValue & "' is not one of the values of '" & mstrName & "'."
             Case "O"
-                If rzCache IsNot Nothing AndAlso (meType = FieldType.User OrElse meType = FieldType.LinkTypeUser) AndAlso Not rzCache.Users.Exists(rstrValue) Then Return "'" & rstrValue & "' is not a user."
+                If rzCache IsNot Nothing AndAlso (meType = FieldType.User OrElse meType = FieldType.LinkTypeUser) AndAlso Not rstrValue.Contains("/") AndAlso Not rzCache.Users.Exists(rstrValue) Then Return "'" & rstrValue & "' is not a user."
                 If rzCache IsNot Nothing AndAlso (meType = FieldType.Group OrElse meType = FieldType.LinkTypeGroup) AndAlso Not rzCache.Groups.Exists(rstrValue) Then Return "'" & rstrValue & "' is not a group."
         End Select
         Return ""
