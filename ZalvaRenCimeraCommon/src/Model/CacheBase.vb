@@ -274,7 +274,8 @@ Public Class CacheBase
                 Return lzType.Name & " / " & If(lzField Is Nothing, lstrFieldID, lzField.Name)
             End If
         End If
-        If lintSlash > 0 AndAlso mzCachedGroups(rstrValue.Substring(0, lintSlash)) IsNot Nothing Then Return mzCachedGroups(rstrValue.Substring(0, lintSlash)).Name & " / " & ToString(rstrValue.Substring(lintSlash + 1))
+        Dim lzGroup As Group = If(lintSlash > 0, mzCachedGroups(rstrValue.Substring(0, lintSlash)), Nothing)
+        If lzGroup IsNot Nothing Then Return lzGroup.Name & " / " & ToString(rstrValue.Substring(lintSlash + 1))
         If rstrValue.StartsWith("VLK:", StringComparison.Ordinal) Then
             Dim lzValidLink As ValidLink = mzCachedValidLinks(ValidLink.ExtractIDfromValidLinkKey(rstrValue))
             If lzValidLink IsNot Nothing Then Return lzValidLink.Name
