@@ -29,8 +29,11 @@ Public Class ControlTests
         GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(rzCombo, {EventArgs.Empty})
     End Sub
 
-    <Fact>
-    Public Sub QueryBuilderEditorRunsATypeWithAConditionBuiltInItsConditionDialog()
+    ''' <summary>
+    ''' Query Builder on Server with one condition made in its condition dialog (the field, the operator,
+    ''' and the value set on the value editor shown), run; gives the query form.
+    ''' </summary>
+    Private Function RunServerQueryWithACondition(rstrField As String, rstrOperator As String, rzSetValue As Action(Of Control)) As Form_Query
         OpenMainWithServers()
         Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.querybuilder)
         Dim lzEditor As QueryControl_CIQueryEditor = Part(Of QueryControl_CIQueryEditor)(lzForm, "QueryEditor")
@@ -38,15 +41,21 @@ Public Class ControlTests
         WhenShown(Of Form_QueryCondition)(
             Sub(f)
                 Dim lzBuilder As QueryControl_ConditionBuilder = Part(Of QueryControl_ConditionBuilder)(f, "ConditionBuilder")
-                Pick(Part(Of ComboBox)(Part(Of Control)(lzBuilder, "cboField"), "mzCombo"), "Name")
-                Part(Of ComboBox)(lzBuilder, "cboOperator").SelectedIndex = Part(Of ComboBox)(lzBuilder, "cboOperator").FindStringExact("is like")
-                Part(Of Control)(Part(Of Control)(lzBuilder, "pnlValue").Controls(0), "UltraTextEditor1").Text = "web%"
+                Pick(Part(Of ComboBox)(Part(Of Control)(lzBuilder, "cboField"), "mzCombo"), rstrField)
+                Part(Of ComboBox)(lzBuilder, "cboOperator").SelectedIndex = Part(Of ComboBox)(lzBuilder, "cboOperator").FindStringExact(rstrOperator)
+                rzSetValue(Part(Of Control)(lzBuilder, "pnlValue").Controls(0))
                 Part(Of UltraButton)(f, "cmdOK").PerformClick()
             End Sub)
         Part(Of Button)(lzEditor, "cmdAdd").PerformClick()
-        Assert.Equal("Name is like web%", Part(Of ListView)(lzEditor, "lvwConditions").Items(0).Text)
         Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
         Application.DoEvents()
+        Return lzForm
+    End Function
+
+    <Fact>
+    Public Sub QueryBuilderEditorRunsATypeWithAConditionBuiltInItsConditionDialog()
+        Dim lzForm As Form_Query = RunServerQueryWithACondition("Name", "is like", Sub(v) Part(Of Control)(v, "UltraTextEditor1").Text = "web%")
+        Assert.Equal("Name is like web%", Part(Of ListView)(Part(Of QueryControl_CIQueryEditor)(lzForm, "QueryEditor"), "lvwConditions").Items(0).Text)
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
         Assert.Equal("2 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
     End Sub
@@ -192,21 +201,7 @@ Public Class ControlTests
 
     <Fact>
     Public Sub QueryConditionOnADateTimeFieldOpensWithoutErrorsAndRuns()
-        OpenMainWithServers()
-        Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.querybuilder)
-        Dim lzEditor As QueryControl_CIQueryEditor = Part(Of QueryControl_CIQueryEditor)(lzForm, "QueryEditor")
-        Pick(Part(Of ComboBox)(lzEditor, "cboType"), "Server")
-        WhenShown(Of Form_QueryCondition)(
-            Sub(f)
-                Dim lzBuilder As QueryControl_ConditionBuilder = Part(Of QueryControl_ConditionBuilder)(f, "ConditionBuilder")
-                Pick(Part(Of ComboBox)(Part(Of Control)(lzBuilder, "cboField"), "mzCombo"), "Created")
-                Part(Of ComboBox)(lzBuilder, "cboOperator").SelectedIndex = Part(Of ComboBox)(lzBuilder, "cboOperator").FindStringExact("is greater than or equal to")
-                CType(Part(Of Control)(lzBuilder, "pnlValue").Controls(0), QueryControl_DateTime).DateBox.Value = Today.AddDays(-1)
-                Part(Of UltraButton)(f, "cmdOK").PerformClick()
-            End Sub)
-        Part(Of Button)(lzEditor, "cmdAdd").PerformClick()
-        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
-        Application.DoEvents()
+        Dim lzForm As Form_Query = RunServerQueryWithACondition("Created", "is greater than or equal to", Sub(v) CType(v, QueryControl_DateTime).DateBox.Value = Today.AddDays(-1))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
         Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
     End Sub

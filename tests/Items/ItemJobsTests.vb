@@ -622,19 +622,26 @@ Public Class ItemJobsTests
         Assert.True(lzBox.IsDisposed)
     End Sub
 
-    <Fact>
-    Public Sub DateFieldPlacedByTheModellerIsARowHighOnTheUpdateFormAndSavesItsDate()
-        ' The modeller places a new field with a skeleton display item, whose control height is 0.
+    ''' <summary>
+    ''' Adds the field to Server, placed as the modeller places a new field (a skeleton display item,
+    ''' whose control height is 0), and opens a new Server of that name for update.
+    ''' </summary>
+    Private Function UpdateFormWithPlacedField(ByVal rzField As FieldDef, ByVal rstrServer As String) As Form_DisplayItem
         Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
-        lzServer.CIFields.Add(New FieldDef("FLD:DCOMMISSIONED", FieldDef.FieldType.Date, "Commissioned"))
-        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:DCOMMISSIONED")
+        lzServer.CIFields.Add(rzField)
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton(rzField.ID)
         lzFdi.SectionID = "SEC:SERVER"
         lzServer.CIDisplayItems.Add(lzFdi)
         Dim lzErr As New ErrorInfo
         Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
-        CimeraCommonFunctions.DisplayCI(CreateServer("omega"), Nothing)
+        CimeraCommonFunctions.DisplayCI(CreateServer(rstrServer), Nothing)
         Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
-        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        Return Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+    End Function
+
+    <Fact>
+    Public Sub DateFieldPlacedByTheModellerIsARowHighOnTheUpdateFormAndSavesItsDate()
+        Dim lzForm As Form_DisplayItem = UpdateFormWithPlacedField(New FieldDef("FLD:DCOMMISSIONED", FieldDef.FieldType.Date, "Commissioned"), "omega")
         Dim lzDate As FieldControl_DateTime = AllControls(lzForm).OfType(Of FieldControl_DateTime).Single
         Assert.True(lzDate.DateBox.Height >= lzDate.Font.Height, "date editor " & lzDate.DateBox.Height & " px high")
         lzDate.DateBoxValue = New CimeraDate("2019-03-15")
@@ -645,16 +652,7 @@ Public Class ItemJobsTests
 
     <Fact>
     Public Sub UserFieldPlacedByTheModellerIsARowHighOnTheUpdateForm()
-        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
-        lzServer.CIFields.Add(New FieldDef("FLD:UCUSTODIAN", FieldDef.FieldType.User, "Custodian"))
-        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:UCUSTODIAN")
-        lzFdi.SectionID = "SEC:SERVER"
-        lzServer.CIDisplayItems.Add(lzFdi)
-        Dim lzErr As New ErrorInfo
-        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
-        CimeraCommonFunctions.DisplayCI(CreateServer("sigma"), Nothing)
-        Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
-        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        Dim lzForm As Form_DisplayItem = UpdateFormWithPlacedField(New FieldDef("FLD:UCUSTODIAN", FieldDef.FieldType.User, "Custodian"), "sigma")
         Dim lzUser As FieldControl_GroupUser = AllControls(lzForm).OfType(Of FieldControl_GroupUser).Single
         Assert.True(lzUser.Height >= lzUser.Font.Height, "user field " & lzUser.Height & " px high")
     End Sub

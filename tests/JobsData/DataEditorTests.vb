@@ -6,16 +6,22 @@ Imports Infragistics.Win.UltraWinGrid
 Public Class DataEditorTests
     Inherits DataJobsTest
 
-    <Fact>
-    Public Sub EditedCellIsSavedToItsItem()
-        LogOn()
+    ''' <summary>Opens the data editor on the items, as Data ▸ Data Editor does, and gives the row of CI:2.</summary>
+    Private Function OpenEditor(ByVal rzCIs As IEnumerable, ByRef rzForm As Form_DataEditor) As UltraGridRow
         Dim lzObjects As New CimeraObjects
-        For Each lzCI As CIObject In LoadServers()
+        For Each lzCI As CIObject In rzCIs
             lzObjects.Add(lzCI)
         Next
         Form_DataEditor.Display(lzObjects)
-        Dim lzForm As Form_DataEditor = Application.OpenForms.OfType(Of Form_DataEditor).Single
-        Dim lzRow As UltraGridRow = Part(Of UltraGrid)(lzForm, "UltraGrid1").Rows.Cast(Of UltraGridRow).Single(Function(r) r.Cells("FLD:A$CIOBJID").Text = "CI:2")
+        rzForm = Application.OpenForms.OfType(Of Form_DataEditor).Single
+        Return Part(Of UltraGrid)(rzForm, "UltraGrid1").Rows.Cast(Of UltraGridRow).Single(Function(r) r.Cells("FLD:A$CIOBJID").Text = "CI:2")
+    End Function
+
+    <Fact>
+    Public Sub EditedCellIsSavedToItsItem()
+        LogOn()
+        Dim lzForm As Form_DataEditor = Nothing
+        Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
         lzRow.Cells("FLD:A$CINAME").Value = "srv-renamed"
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
         Assert.Equal("srv-renamed", ReadCI("CI:2").Fields("FLD:A$CINAME").Value)
@@ -26,13 +32,8 @@ Public Class DataEditorTests
     <Fact>
     Public Sub OwnerChosenFromListIsSavedToItsItem()
         LogOn()
-        Dim lzObjects As New CimeraObjects
-        For Each lzCI As CIObject In LoadServers()
-            lzObjects.Add(lzCI)
-        Next
-        Form_DataEditor.Display(lzObjects)
-        Dim lzForm As Form_DataEditor = Application.OpenForms.OfType(Of Form_DataEditor).Single
-        Dim lzRow As UltraGridRow = Part(Of UltraGrid)(lzForm, "UltraGrid1").Rows.Cast(Of UltraGridRow).Single(Function(r) r.Cells("FLD:A$CIOBJID").Text = "CI:2")
+        Dim lzForm As Form_DataEditor = Nothing
+        Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
         ' The cell shows the owner as "John Doe (jdoe)"; the Owner list offers full names.
         lzRow.Cells("FLD:O$CIOWNER").Value = gzSession.User.FullName
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
@@ -49,13 +50,8 @@ Public Class DataEditorTests
         ' The owner as the server defaults it for a user in a workflow group, and as Bulk Update writes it.
         lzCI.Fields.SetValue("FLD:O$CIOWNER", gzSession.Cache.Groups.Cast(Of Group).Single(Function(g) g.Name = "Support").ObjectID & "/" & gzSession.Cache.Users.FindByUserid("jdoe").ObjectID)
         Assert.Equal(RC_OK, gzSession.UpdateCI(lzCI, Nothing, lzErr))
-        Dim lzObjects As New CimeraObjects
-        For Each lstrId As String In {"CI:1", "CI:2"}
-            lzObjects.Add(ReadCI(lstrId))
-        Next
-        Form_DataEditor.Display(lzObjects)
-        Dim lzForm As Form_DataEditor = Application.OpenForms.OfType(Of Form_DataEditor).Single
-        Dim lzRow As UltraGridRow = Part(Of UltraGrid)(lzForm, "UltraGrid1").Rows.Cast(Of UltraGridRow).Single(Function(r) r.Cells("FLD:A$CIOBJID").Text = "CI:2")
+        Dim lzForm As Form_DataEditor = Nothing
+        Dim lzRow As UltraGridRow = OpenEditor({ReadCI("CI:1"), ReadCI("CI:2")}, lzForm)
         Assert.Equal("Support / John Doe (jdoe)", lzRow.Cells("FLD:O$CIOWNER").Text)
         lzRow.Cells("FLD:O$CIOWNER").Value = gzSession.User.FullName
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()

@@ -25,9 +25,11 @@ Partial Public Class ModellerTests
         Assert.Equal("Go", AllControls(lzForm).OfType(Of FieldControl_CustomAction).Single.ButtonText)
     End Sub
 
-    <Fact>
-    Public Sub HideExpressionOfAValidLinkFieldIsSaved()
-        OpenMain()
+    ''' <summary>
+    ''' Makes a valid link Server feeds server, opens Server's editor on its Item Fields layout and
+    ''' gives the valid link's display item there.
+    ''' </summary>
+    Private Function ServerLayoutWithAValidLinkField(ByRef rzEditor As Form_ItemTypeEditor, ByRef rzLayout As uc_FormLayout) As uc_FDI
         Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
         lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
         Dim lzLink As CacheObject = New Link("", "Feeds", "", "feeds", "fed by", Link.LinkType.PeerPeer, 0)
@@ -35,17 +37,29 @@ Partial Public Class ModellerTests
         Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
         Dim lzValidLink As CacheObject = New ValidLink("", "Server feeds server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
         Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
-        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        rzEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
         ErrorsShown.Clear()
-        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(rzEditor, "PropsAndFields")
         lzTabs.SelectedTab = lzTabs.Tabs(1)
-        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")
-        Dim lzFdi As uc_FDI = AllControls(lzLayout).OfType(Of uc_FDI).First(Function(f) f.Fdi.ObjectID.StartsWith(lzValidLink.ObjectID))
+        rzLayout = Part(Of uc_FormLayout)(rzEditor, "ItemFieldsLayout")
+        Return AllControls(rzLayout).OfType(Of uc_FDI).First(Function(f) f.Fdi.ObjectID.StartsWith(lzValidLink.ObjectID))
+    End Function
+
+    ''' <summary>Types the text into the hide expression of the display item shown, and leaves it unconfirmed.</summary>
+    Private Sub TypeHideExpression(ByVal rzLayout As uc_FormLayout, ByVal rstrText As String)
+        Dim lzValue As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(rzLayout, "PropertyGrid")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Hide from Display Item expression")
+        Part(Of TextBox)(lzValue, "txtValue").Focus()
+        Part(Of TextBox)(lzValue, "txtValue").Text = rstrText
+    End Sub
+
+    <Fact>
+    Public Sub HideExpressionOfAValidLinkFieldIsSaved()
+        OpenMain()
+        Dim lzEditor As Form_ItemTypeEditor = Nothing, lzLayout As uc_FormLayout = Nothing
+        Dim lzFdi As uc_FDI = ServerLayoutWithAValidLinkField(lzEditor, lzLayout)
         lzLayout.ShowProperties(lzFdi)
         ' Typed and left unconfirmed, as a user who goes straight to Save.
-        Dim lzValue As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Hide from Display Item expression")
-        Part(Of TextBox)(lzValue, "txtValue").Focus()
-        Part(Of TextBox)(lzValue, "txtValue").Text = "'FALSE'"
+        TypeHideExpression(lzLayout, "'FALSE'")
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.Empty(ErrorsShown)
         gzSession.Disconnect() ' what the database holds
@@ -103,25 +117,13 @@ Partial Public Class ModellerTests
     <Fact>
     Public Sub HideExpressionTypedIsKeptWhenAnotherDisplayItemIsChosen()
         OpenMain()
-        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
-        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
-        Dim lzLink As CacheObject = New Link("", "Links to", "", "links to", "linked from", Link.LinkType.PeerPeer, 0)
-        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, New ErrorInfo))
-        Dim lzValidLink As CacheObject = New ValidLink("", "Server links to server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
-        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, New ErrorInfo))
-        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
-        ErrorsShown.Clear()
-        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
-        lzTabs.SelectedTab = lzTabs.Tabs(1)
-        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")
-        Dim lzFdis As uc_FDI() = AllControls(lzLayout).OfType(Of uc_FDI).ToArray
-        Dim lzFdi As uc_FDI = lzFdis.First(Function(f) f.Fdi.ObjectID.StartsWith(lzValidLink.ObjectID))
+        Dim lzEditor As Form_ItemTypeEditor = Nothing, lzLayout As uc_FormLayout = Nothing
+        Dim lzFdi As uc_FDI = ServerLayoutWithAValidLinkField(lzEditor, lzLayout)
+        Dim lzOther As uc_FDI = AllControls(lzLayout).OfType(Of uc_FDI).First(Function(f) f IsNot lzFdi)
         lzLayout.Control_MouseDown(lzFdi, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         ' Typed, then another display item is clicked in the layout.
-        Dim lzValue As uc_PropValue = AllControls(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid")).OfType(Of uc_PropValue).First(Function(v) v.Prop.Title = "Hide from Display Item expression")
-        Part(Of TextBox)(lzValue, "txtValue").Focus()
-        Part(Of TextBox)(lzValue, "txtValue").Text = "'FALSE'"
-        lzLayout.Control_MouseDown(lzFdis.First(Function(f) f IsNot lzFdi), New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        TypeHideExpression(lzLayout, "'FALSE'")
+        lzLayout.Control_MouseDown(lzOther, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.Empty(ErrorsShown)
         Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)

@@ -24,6 +24,29 @@ Public Class SecurityJobTests
         Return lzSession
     End Function
 
+    ''' <summary>A Server of that name in General.</summary>
+    Private Shared Sub CreateServer(rstrName As String)
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
+        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+    End Sub
+
+    ''' <summary>JANE (pw1) lists the one Server, and her update of it is refused with CIS050E.</summary>
+    Private Shared Sub AssertJaneListsTheServerButMayNotUpdateIt()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzSeen As LiveObjects = Nothing
+            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
+            Dim lzRefused As New ErrorInfo
+            Assert.True(lzJane.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
+            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
+        Finally
+            lzJane.Disconnect()
+        End Try
+    End Sub
+
     ''' <summary>Selects the row whose Tag fits as a click does (the list reports the change on mouse-up).</summary>
     Private Shared Sub Pick(rzList As ListView, rzWhich As Func(Of Object, Boolean))
         rzList.Items.Cast(Of ListViewItem).Single(Function(i) rzWhich(i.Tag)).Selected = True
@@ -205,10 +228,7 @@ Public Class SecurityJobTests
     <Fact>
     Public Sub ItemsProfileMadeOnItsScreenGovernsTheItemTypeOnTheServer()
         OpenMain()
-        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
-        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
-        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web1")
-        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        CreateServer("web1")
         NewUser("JANE", "pw1")
         Dim lzForm As Form_SecurityProfile = Form_SecurityProfile.Display("", Form_SecurityProfile.Mode.eAdd)
         Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboClass").Value = ResourceAccessProfile.ITEMS
@@ -218,16 +238,7 @@ Public Class SecurityJobTests
         Pump()
         Assert.Empty(ErrorsShown)
 
-        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
-        Try
-            Dim lzSeen As LiveObjects = Nothing
-            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
-            Dim lzRefused As New ErrorInfo
-            Assert.True(lzJane.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
-            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
-        Finally
-            lzJane.Disconnect()
-        End Try
+        AssertJaneListsTheServerButMayNotUpdateIt()
     End Sub
 
     <Fact>
@@ -371,10 +382,8 @@ Public Class SecurityJobTests
     <Fact>
     Public Sub ItemsProfileGetsAGroupAndRoleEntryAndAFieldEntryFromItsTypesFieldList()
         OpenMain()
-        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
-        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
-        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web1")
-        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Dim lzErr As New ErrorInfo
+        CreateServer("web1")
         Assert.Equal(RC_OK, gzSession.CreateRole(New Role("ROL:READER", "Reader", "", 0), Nothing, lzErr))
         Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", False, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
         Dim lzPrivileges As New MemberPrivileges
@@ -413,16 +422,7 @@ Public Class SecurityJobTests
         Assert.Equal(RC_OK, gzSession.GetSecurityProfiles(lzProfiles, lzErr))
         Assert.Equal({"GRP:OPS|ROL:READER|4", "|FLD:O$CIOWNER|16"}, Assert.Single(lzProfiles.Cast(Of ResourceAccessProfile)).AccessList.Cast(Of ResourceACLEntry).Select(Function(a) a.ToString))
 
-        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
-        Try
-            Dim lzSeen As LiveObjects = Nothing
-            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
-            Dim lzRefused As New ErrorInfo
-            Assert.True(lzJane.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
-            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
-        Finally
-            lzJane.Disconnect()
-        End Try
+        AssertJaneListsTheServerButMayNotUpdateIt()
     End Sub
 
     <Fact>
@@ -457,23 +457,12 @@ Public Class SecurityJobTests
     <Fact>
     Public Sub ItemsProfileNamingAStatusGovernsTheItemsInThatStatus()
         OpenMain()
-        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
-        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
-        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web1")
-        Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Dim lzErr As New ErrorInfo
+        CreateServer("web1")
         NewUser("JANE", "pw1")
         Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(New ResourceAccessProfile("", ResourceAccessProfile.ITEMS, "TYP:SERVER.CI.*.STA:$EXISTS", ge_AccessLevel.eRead, New ResourceACL, 0), Nothing, lzErr))
 
-        Dim lzSession As Session = Logon("JANE", "pw1", lzErr)
-        Try
-            Dim lzSeen As LiveObjects = Nothing
-            Assert.Equal(RC_OK, lzSession.Query(CQLParser.Parse("FIND Server", lzSession.Cache).Query, lzSeen, lzErr))
-            Dim lzRefused As New ErrorInfo
-            Assert.True(lzSession.GetCIForUpdate(Assert.Single(lzSeen.Cast(Of CIObject)).ObjectID, lzCI, lzRefused) > RC_WARNING)
-            Assert.Equal("CIS050E", lzRefused.Errors(0).MessageID)
-        Finally
-            lzSession.Disconnect()
-        End Try
+        AssertJaneListsTheServerButMayNotUpdateIt()
     End Sub
 
 End Class

@@ -241,15 +241,18 @@ Public Class ServerTests
         Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
         Assert.Equal(RC_OK, Update(lzToken, lzStem, lzErr))
 
-        For lintTry As Integer = 1 To 2
+        ' Each version name is taken once under the stem, the empty one too.
+        Dim lzTaken As New List(Of String)
+        For Each lstrName As String In {"1.0", "1.0", "", ""}
             Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
             Assert.Equal(RC_OK, Update(lzToken, lzNewVersion, lzErr))
-            lzNewVersion.NewCIVersion.CIVersionName = "1.0"
+            lzNewVersion.NewCIVersion.CIVersionName = lstrName
             Dim lzVersionErr As New ErrorInfo
             Dim lzVersion As New ServerRequest_CreateCI(lzNewVersion.NewCIVersion)
             Update(lzToken, lzVersion, lzVersionErr)
-            If lintTry = 1 Then
+            If Not lzTaken.Contains(lstrName) Then
                 Assert.Equal(lzStem.CICreated.ObjectID, CType(lzVersion.CICreated, CIVersion).CIStem)
+                lzTaken.Add(lstrName)
             Else
                 Assert.Equal("CIS045E", lzVersionErr.Errors(0).MessageID)
             End If
@@ -380,25 +383,6 @@ Public Class ServerTests
             Return 0
         End Function
     End Class
-
-    <Fact>
-    Public Sub SecondVersionOfAStemWithAnEmptyVersionNameIsRefused()
-        Dim lzErr As New ErrorInfo
-        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
-        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Application", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0))
-        Update(lzToken, lzType, lzErr)
-        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
-        Update(lzToken, lzNew, lzErr)
-        Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
-        Update(lzToken, lzStem, lzErr)
-        Dim lzVersionErr As New ErrorInfo
-        For lintTry As Integer = 1 To 2
-            Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
-            Update(lzToken, lzNewVersion, lzErr)
-            Update(lzToken, New ServerRequest_CreateCI(lzNewVersion.NewCIVersion), lzVersionErr)
-        Next
-        Assert.Equal({"CIS045E"}, lzVersionErr.Errors.Cast(Of CimeraError).Select(Function(e) e.MessageID))
-    End Sub
 
 End Class
 
