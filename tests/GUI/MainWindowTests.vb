@@ -181,15 +181,19 @@ Public Class MainWindowTests
         Try
             Click(lzMain, "mnuFile_OpenMessageArchive")
             Click(lzMain, "mnuHelp_UserGuide")
-            Threading.Thread.Sleep(1000)
+            ' The two openers run side by side: wait for both, in either order.
+            Dim ldteUntil As Date = Now.AddSeconds(20)
+            Do Until (IO.File.Exists(IO.Path.Combine(mstrDir, "opened")) AndAlso IO.File.ReadAllLines(IO.Path.Combine(mstrDir, "opened")).Length >= 2) OrElse Now > ldteUntil
+                Threading.Thread.Sleep(100)
+            Loop
         Finally
             Environment.SetEnvironmentVariable("PATH", lstrPath)
         End Try
         Dim lstrArchive As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Cimera Message Archive")
         Assert.True(IO.Directory.Exists(lstrArchive))
         Dim lzOpened As String() = IO.File.ReadAllLines(IO.Path.Combine(mstrDir, "opened"))
-        Assert.Equal(lstrArchive, lzOpened(0))
-        Assert.StartsWith("http", lzOpened(1))
+        Assert.Contains(lstrArchive, lzOpened)
+        Assert.Contains(lzOpened, Function(lstrOpened) lstrOpened.StartsWith("http"))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 
