@@ -1316,7 +1316,7 @@ Public Class Form_Admin_Reports
         Private Sub ProcessValidLinkPart2(ByVal rzValidLink As ValidLink, ByVal rblnCreatableTypesOnly As Boolean, ByVal rzVLKLine As ValidLinkReportLine)
 
 
-            Dim zValidLinksPart2 As ValidLinkTypes = rzValidLink.Part2.ValidLinkTypes
+            Dim zValidLinksPart2 As ValidLinkTypes = rzValidLink.TargetPart(ValidLink.Direction.Forward).ValidLinkTypes
             For lintPart2 As Integer = 0 To zValidLinksPart2.Count - 1
 
                 Dim zVLTC As ValidTypeCriteria = zValidLinksPart2.Item(lintPart2)

@@ -399,6 +399,21 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub ValidLinksReportListsAPeerRuleWithItsTypeAtBothEnds()
+        OpenMain()
+        ' A peer rule as New Valid Link to Peer builds it: Server in Part1, no Part2.
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 0, False, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzErr As New ErrorInfo, lzLink As CacheObject = New Link("", "Depends", "", "depends on", "is needed by", Link.LinkType.PeerPeer, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New ValidLink("", "Srv depends Srv", "", lzLink.ObjectID, ValidLink.LinkType.MutuallyExclusive, False, CIObject.CIObjectType.None, "", lzPart, Nothing, 0), Nothing, lzErr))
+        Part(Of Infragistics.Win.Misc.UltraButton)(Form_Admin_Reports.Display(), "cmdValidLinks").PerformClick()
+        Dim lzTable As Data.DataTable = Part(Of UserControl_Grid)(Application.OpenForms.OfType(Of Form_Grid).Single, "uc_Grid").UltraGrid.DataSource
+        Assert.Equal({"Server|Server|F", "Server|Server|B"}, lzTable.Select("[VLK Name] = 'Srv depends Srv'").Select(Function(r) r("Part1Type") & "|" & r("Part2Type") & "|" & r("Dir")))
+        Assert.Equal(2, lzTable.Select("[VLK Name] = 'History'").Length)
+    End Sub
+
+    <Fact>
     Public Sub SystemInfoShowsItsControlsFilledForLocalMode()
         OpenMain()
         Dim lzForm As Form_SystemInfo = Form_SystemInfo.Display()
