@@ -50,6 +50,7 @@ Namespace Win.UltraWinGrid
         Private mintSlice As Integer
         Private mintBlockStart As Integer
         Private mblnPrinter As Boolean
+        Private mzSettings As PageSettings
         Private ReadOnly mzMeasure As Graphics = Graphics.FromImage(New Bitmap(1, 1))
 
         Public Sub New(ByVal rzGrid As UltraGrid, ByVal rzArgs As CancelablePrintEventArgs)
@@ -58,21 +59,35 @@ Namespace Win.UltraWinGrid
             mzDocument = rzArgs.PrintDocument
             AddHandler mzDocument.BeginPrint, AddressOf Document_BeginPrint
             AddHandler mzDocument.PrintPage, AddressOf Document_PrintPage
+            AddHandler mzDocument.EndPrint, AddressOf Document_EndPrint
         End Sub
 
         Public Sub Detach()
             RemoveHandler mzDocument.BeginPrint, AddressOf Document_BeginPrint
             RemoveHandler mzDocument.PrintPage, AddressOf Document_PrintPage
+            RemoveHandler mzDocument.EndPrint, AddressOf Document_EndPrint
             mzMeasure.Dispose()
         End Sub
 
         Private Sub Document_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
             mblnPrinter = Not mzDocument.PrintController.IsPreview
-            If e.PrintAction <> PrintAction.PrintToPreview AndAlso Not mzGrid.RaiseBeforePrint(New CancelablePrintEventArgs(mzArgs.PrintLayout, mzDocument)) Then
+            If mblnPrinter AndAlso Not mzGrid.RaiseBeforePrint(New CancelablePrintEventArgs(mzArgs.PrintLayout, mzDocument)) Then
                 e.Cancel = True
                 Return
             End If
+            ' Mono sizes a preview's pages from the paper unturned, and its print options have CUPS turn landscape pages after
+            ' the first: while printing, the document holds the paper turned and upright, and gets its own settings back at the end.
+            mzSettings = mzDocument.DefaultPageSettings
+            If mzSettings.Landscape Then
+                mzDocument.DefaultPageSettings = CType(mzSettings.Clone, PageSettings)
+                mzDocument.DefaultPageSettings.PaperSize = New PaperSize("Custom", mzSettings.PaperSize.Height, mzSettings.PaperSize.Width)
+                mzDocument.DefaultPageSettings.Landscape = False
+            End If
             Prepare()
+        End Sub
+
+        Private Sub Document_EndPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+            mzDocument.DefaultPageSettings = mzSettings
         End Sub
 
         Private Sub Prepare()
