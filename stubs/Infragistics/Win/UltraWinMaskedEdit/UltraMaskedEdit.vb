@@ -1,5 +1,5 @@
 ' Stands in for Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit: a masked text box; the mask
-' "{LOC}hh:mm" becomes a two-digit hour and minute entry.
+' "{LOC}hh:mm" becomes a two-digit hour and minute entry. Its Value is DBNull until the entry is whole.
 Imports System.ComponentModel
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinEditors
@@ -71,7 +71,7 @@ Namespace Win.UltraWinMaskedEdit
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public Property Value As Object
             Get
-                If Not HasInput() Then Return DBNull.Value
+                If Not HasInput() OrElse Not mzBox.MaskCompleted Then Return DBNull.Value
                 Return mzBox.Text
             End Get
             Set(ByVal value As Object)
