@@ -657,4 +657,27 @@ Public Class ItemJobsTests
         Assert.True(lzUser.Height >= lzUser.Font.Height, "user field " & lzUser.Height & " px high")
     End Sub
 
+    <Fact>
+    Public Sub OwnerHeldAsGroupAndUserIsShownAndKeptByTheUpdateForm()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", True, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        ' The owner placed on Server's form (as a type's XML may place it), held as the server gives it
+        ' to an item made by a member of a workflow group.
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:O$CIOWNER")
+        lzFdi.SectionID = "SEC:SERVER"
+        lzServer.CIDisplayItems.Add(lzFdi)
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(CreateServer("tau"), lzCI, lzErr))
+        lzCI.Fields.SetValue("FLD:O$CIOWNER", "GRP:OPS/USR:ADMIN")
+        Assert.Equal(RC_OK, gzSession.UpdateCI(lzCI, Nothing, lzErr))
+        CimeraCommonFunctions.DisplayCI(lzCI.ObjectID, Nothing)
+        Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        Assert.Equal("Operations / ADMIN (ADMIN)", AllControls(lzForm).OfType(Of FieldControl_GroupUser).Single.GroupUserCombo.Text)
+        Click(lzForm, "Save_Click")
+        Assert.Equal("GRP:OPS/USR:ADMIN", Find("tau").GetCIObject(1).Fields.GetValue("FLD:O$CIOWNER"))
+        Assert.Empty(mzSeen)
+    End Sub
+
 End Class
