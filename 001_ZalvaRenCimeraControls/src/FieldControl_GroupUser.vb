@@ -57,7 +57,7 @@ Public Class FieldControl_GroupUser
                                 cboGroupUserList.Items.Add(zUser.ObjectID, zUser.DisplayName)
                             End If
                         Next
-                        If mzFieldData.Value.Contains("/") Then cboGroupUserList.Items.Add(mzFieldData.Value, .ToString(mzFieldData.Value))
+                        If InStr(mzFieldData.Value, "/") > 0 Then cboGroupUserList.Items.Add(mzFieldData.Value, .ToString(mzFieldData.Value))
                     End With
                 Else
                     With CimeraGlobal.gzSession.Cache
