@@ -314,7 +314,7 @@ Partial Public Class Form_Admin_FieldDef
 
         ' set value
         cboFieldType.Value = rzFieldType
-        txtFieldType.Text = rzFieldType.ToString.TrimStart("e")
+        txtFieldType.Text = FieldDef.GetDescription(rzFieldType)
 
         ' clear flag
         mblnInternalChange_NoEvent = False
@@ -901,7 +901,7 @@ Partial Public Class Form_Admin_FieldDef
                 mzHelp.AddText("Binary and Hex min/max values as specified as integers")
 
             Case Else
-                mzHelp.AddText("Not applicable for fields of Type " & GetFieldType().ToString)
+                mzHelp.AddText("Not applicable for fields of Type " & FieldDef.GetDescription(GetFieldType()))
 
         End Select
 

@@ -487,9 +487,7 @@ Public Class Form_Admin_Reports
 
                         Dim lzFieldDef As FieldDef = rzFieldDefs.Item(lzDisplayItem.ObjectID)
                         rzRowData.FieldDefName = lzFieldDef.Name
-                        ' TrimStart removes every leading lowercase 'e', so "eDate" becomes
-                        ' "Date".
-                        lstrFieldType = lzFieldDef.Type.ToString.TrimStart("e"c)
+                        lstrFieldType = lzFieldDef.GetFieldTypeDescription
                         If lzFieldDef.RangeLow <> "" Then
                             ' RangeLow passes through Strings and is joined with " | ". RangeHigh
                             ' follows after " - ".
@@ -661,7 +659,7 @@ Public Class Form_Admin_Reports
 
                         ElseIf zFieldDefs.Exists(lzDisplayItem.ObjectID) Then
                             Dim lzFieldDef As FieldDef = zFieldDefs.Item(lzDisplayItem.ObjectID)
-                            lstrFieldType = lzFieldDef.Type.ToString.TrimStart("e"c)
+                            lstrFieldType = lzFieldDef.GetFieldTypeDescription
                             If lzFieldDef.RangeLow <> "" Then
                                 ' RangeLow and RangeHigh are separated by a tab whatever delimiter
                                 ' was chosen.
@@ -697,10 +695,9 @@ Public Class Form_Admin_Reports
 
                         ElseIf zFieldDefs.Exists(lzDisplayItem.ObjectID) Then
                             Dim lzFieldDef As FieldDef = zFieldDefs.Item(lzDisplayItem.ObjectID)
-                            ' Unlike the CI rows above, the type keeps its full enum name,
-                            ' RangeLow keeps its commas, and a non-empty range is prefixed with
-                            ' "Range: ".
-                            lstrFieldType = lzFieldDef.Type.ToString
+                            ' Unlike the CI rows above, RangeLow keeps its commas, and a
+                            ' non-empty range is prefixed with "Range: ".
+                            lstrFieldType = lzFieldDef.GetFieldTypeDescription
                             If lzFieldDef.RangeLow <> "" Then
                                 lstrRangeValidLinks &= lzFieldDef.RangeLow & vbTab
                             End If

@@ -49,7 +49,7 @@ Public Class PropertyManager_Field
 
         ' The type is always read-only because the range, list and length properties above were
         ' chosen from it once, at construction.
-        Me.PropertyGroup.Properties.Add(New PropString("Field Type", mField.Type.ToString, "", True,
+        Me.PropertyGroup.Properties.Add(New PropString("Field Type", mField.GetFieldTypeDescription, "", True,
                 HelpTextElement.FLD_FieldType, Nothing, 0, Nothing))
 
         ' The third argument is False for english_text and free_text fields and True for every

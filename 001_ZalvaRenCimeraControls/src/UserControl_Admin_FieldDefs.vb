@@ -168,8 +168,7 @@ Public Class UserControl_Admin_FieldDefs
 
         lzLVI = New CimeraListViewItem(rzFieldDef.Name)
         lzLVI.Tag = rzFieldDef
-        ' TrimStart removes every leading lowercase "e", not just one.
-        lzLVI.SubItems.Add(rzFieldDef.Type.ToString.TrimStart("e"c))
+        lzLVI.SubItems.Add(rzFieldDef.GetFieldTypeDescription)
         ' Description, Range Low and Comments are cut to 40 characters. Range High is shown in
         ' full.
         lzLVI.SubItemsAddTruncated(rzFieldDef.Description, 40)

@@ -184,9 +184,7 @@ Public Class UserControl_Admin_FieldRules
             lblnFieldError = True
         Else
             lstrField = lzfieldDef.Name
-            ' Leading 'e' characters are stripped from the enum name, so a name such as eDate
-            ' shows as Date.
-            lstrFieldType = lzfieldDef.Type.ToString().TrimStart("e"c)
+            lstrFieldType = lzfieldDef.GetFieldTypeDescription()
         End If
 
         lzListView_FieldRule = New CimeraListViewItem(lstrField)

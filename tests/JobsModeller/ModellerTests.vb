@@ -414,6 +414,22 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub DisplayItemsReportNamesAFieldsTypeAsTheModellerOffersIt()
+        OpenMain()
+        ' Several names of the field type enum stand for Time; the report shows the one people read.
+        Dim lzServer As ItemType = gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER")
+        lzServer.CIFields.Add(New FieldDef("FLD:DBACKUP", FieldDef.FieldType.Time, "Backup"))
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:DBACKUP")
+        lzFdi.SectionID = "SEC:SERVER"
+        lzServer.CIDisplayItems.Add(lzFdi)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Part(Of Infragistics.Win.Misc.UltraButton)(Form_Admin_Reports.Display(), "cmdItemTypeDisplayItemsGrid").PerformClick()
+        Dim lzTable As Data.DataTable = Part(Of UserControl_Grid)(Application.OpenForms.OfType(Of Form_Grid).Single, "uc_Grid").UltraGrid.DataSource
+        Assert.Equal("Time", lzTable.Select("FieldID = 'FLD:DBACKUP'").Single()("FieldType"))
+    End Sub
+
+    <Fact>
     Public Sub SystemInfoShowsItsControlsFilledForLocalMode()
         OpenMain()
         Dim lzForm As Form_SystemInfo = Form_SystemInfo.Display()
