@@ -55,7 +55,8 @@ Public Class uc_FormLayout
 #Region "Populate"
 
     ''' <summary>
-    ''' Shows the sections and display items of rFieldsAndFormItems, which the editor then changes.
+    ''' Shows the sections and display items of rFieldsAndFormItems, which the editor then changes,
+    ''' merged with what they inherit as the item form merges them, and in the item form's order.
     ''' </summary>
     Public Sub Populate(ByVal rFieldsAndFormItems As FieldsAndFormItems, ByVal rMode As DisplayMode)
         mFieldsAndFormItems = rFieldsAndFormItems
@@ -71,14 +72,14 @@ Public Class uc_FormLayout
             BottomArea.Initialise(Me)
 
             Dim lzSectionControls As New Dictionary(Of String, uc_Section)(StringComparer.OrdinalIgnoreCase)
-            For Each lzSection As FormSection In mFieldsAndFormItems.Sections
+            For Each lzSection As FormSection In ItemTypes.MergeSections(mFieldsAndFormItems.InheritedSections, mFieldsAndFormItems.Sections)
                 Dim lzParent As FormSection = If(mFieldsAndFormItems.InheritedSections.Exists(lzSection.ID), mFieldsAndFormItems.InheritedSections(lzSection.ID), Nothing)
                 Dim leArea As PreferredPositionEnum = ResolvePosition(lzSection.PreferredPosition, If(lzParent Is Nothing, PreferredPositionEnum.NotSet, lzParent.PreferredPosition))
                 Dim lzArea As uc_FormArea = If(leArea = PreferredPositionEnum.Top, TopArea, If(leArea = PreferredPositionEnum.Bottom, BottomArea, MiddleArea))
-                lzSectionControls(lzSection.ID) = lzArea.AddSection(lzParent, lzSection)
+                lzSectionControls(lzSection.ID) = lzArea.AddSection(lzParent, mFieldsAndFormItems.Sections(lzSection.ID))
             Next
 
-            For Each lzFdi As FormDisplayItem In mFieldsAndFormItems.Fdis
+            For Each lzFdi As FormDisplayItem In ItemTypes.MergeDisplayItems(mFieldsAndFormItems.InheritedFdis, mFieldsAndFormItems.Fdis)
                 ' An item whose section is not shown goes to the first section.
                 Dim lzSectionControl As uc_Section = Nothing
                 If Not lzSectionControls.TryGetValue(If(lzFdi.SectionID, ""), lzSectionControl) Then

@@ -160,7 +160,7 @@ Public Class ControlTests
         lzLayout.Control_MouseMove(lzName, New MouseEventArgs(MouseButtons.Left, 0, lzOver.X, lzOver.Y, 0))
         lzLayout.Control_MouseUp(lzName, New MouseEventArgs(MouseButtons.Left, 1, lzOver.X, lzOver.Y, 0))
         Assert.Contains(lzName, AllControls(lzNotes))
-        ' The Notes section, dragged by its header (it shrinks to it once the drag starts) onto the separator above Server.
+        ' The Notes section, dragged by its header (it shrinks to it once the drag starts) onto the separator of the form's top area.
         Dim lzTop As uc_SeparatorSection = AllControls(lzLayout).OfType(Of uc_SeparatorSection).Where(Function(c) c.Visible).OrderBy(Function(c) c.PointToScreen(Point.Empty).Y).First
         lzLayout.Control_MouseDown(lzNotes, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
         lzLayout.Control_MouseMove(lzNotes, New MouseEventArgs(MouseButtons.Left, 0, 30, 30, 0))
@@ -171,8 +171,8 @@ Public Class ControlTests
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
         Assert.Equal("SEC:NOTES", gzSession.Cache.CITypes("TYP:SERVER").CIDisplayItems("FLD:A$CINAME").SectionID)
-        ' The root type's General section stays first; Notes now stands above Server.
-        Assert.Equal("TAB:$GENERAL,SEC:NOTES,SEC:SERVER", String.Join(",", gzSession.Cache.CITypes("TYP:SERVER").CISections.Cast(Of FormSection).Select(Function(s) s.ID)))
+        ' Notes, dropped in the form's top area, now stands above the root type's General section and Server.
+        Assert.Equal("SEC:NOTES,TAB:$GENERAL,SEC:SERVER", String.Join(",", gzSession.Cache.CITypes("TYP:SERVER").CISections.Cast(Of FormSection).Select(Function(s) s.ID)))
     End Sub
 
     <Fact>

@@ -129,4 +129,25 @@ Partial Public Class ModellerTests
         Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)
     End Sub
 
+    <Fact>
+    Public Sub FieldAddedAtTheTopOfTheServerSectionIsAboveNameOnTheForm()
+        OpenMain()
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Dim lzSection As uc_Section = AllControls(Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")).OfType(Of uc_Section).Single(Function(s) s.Section.ID = "SEC:SERVER")
+        WhenShown(Of Form_NewField)(Sub(f)
+                                        Part(Of Control)(f, "txtFieldName").Text = "Rack"
+                                        Part(Of Button)(f, "cmdCreate").PerformClick()
+                                    End Sub)
+        Part(Of uc_SectionArea)(lzSection, "SectionTop").AddNewField()
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, New ErrorInfo))
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzShown As UserControl_ItemDisplaySection = AllControls(lzForm).OfType(Of UserControl_ItemDisplaySection).Single(Function(s) s.Section.ID = "SEC:SERVER")
+        Assert.Equal({"Rack", "Name"}, lzShown.FieldControls.Select(Function(c) c.Controls.OfType(Of Label).First.Text))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
 End Class

@@ -372,7 +372,7 @@ Public Class ItemTypes
         For Each lzSection As FormSection In rzChild
             If Not lzResult.Exists(lzSection.ID) Then lzResult.Add(lzSection.Clone)
         Next
-        Return lzResult
+        Return InPositionOrder(lzResult, New FormSectionCollection, Function(lzSection) lzSection.PreferredPosition)
     End Function
 
     Public Shared Function MergeDisplayItems(ByVal rzParent As FormDisplayItemCollection, ByVal rzChild As FormDisplayItemCollection) As FormDisplayItemCollection
@@ -383,7 +383,18 @@ Public Class ItemTypes
         For Each lzItem As FormDisplayItem In rzChild
             If Not lzResult.Exists(lzItem.ObjectID) Then lzResult.Add(lzItem.Clone)
         Next
-        Return lzResult
+        Return InPositionOrder(lzResult, New FormDisplayItemCollection, Function(lzItem) lzItem.PreferredPosition)
+    End Function
+
+    ''' <summary>
+    ''' The merged members in the order the form layout places them: the top area, then the middle
+    ''' (or no position), then the bottom; parent before child within an area.
+    ''' </summary>
+    Private Shared Function InPositionOrder(Of T)(ByVal rzMerged As ModelCollection(Of T), ByVal rzResult As ModelCollection(Of T), ByVal rzPosition As Func(Of T, PreferredPositionEnum)) As ModelCollection(Of T)
+        For Each lzMember As T In rzMerged.ToList.OrderBy(Function(lzItem) If(rzPosition(lzItem) = PreferredPositionEnum.Top, 0, If(rzPosition(lzItem) = PreferredPositionEnum.Bottom, 2, 1)))
+            rzResult.Add(lzMember)
+        Next
+        Return rzResult
     End Function
 #End Region
 
