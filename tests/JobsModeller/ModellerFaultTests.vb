@@ -106,6 +106,7 @@ Partial Public Class ModellerTests
         Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(lzType.ObjectID, DisplayMode.Update)
         Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
         lzTabs.SelectedTab = lzTabs.Tabs(1)
+        AnswerMessageBox("OK") ' "No changes made!": only the tab was opened
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Dim lzCI As CIObject = Nothing
         Assert.Equal(RC_OK, gzSession.GetNewCI(lzType.ObjectID, "BKT:GENERAL", lzCI, New ErrorInfo))
@@ -127,6 +128,18 @@ Partial Public Class ModellerTests
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Assert.Empty(ErrorsShown)
         Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeEditorClosesWithoutAskingWhenOnlyTheItemFieldsWereViewed()
+        OpenMain()
+        Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        ' Should it ask to save, Cancel keeps the window open.
+        AnswerMessageBox("Cancel")
+        lzEditor.Close()
+        Assert.True(lzEditor.IsDisposed)
     End Sub
 
 End Class

@@ -718,6 +718,16 @@ Public Class ItemType
         Return String.Compare(mstrName, CType(rzOther, ItemType).Name, StringComparison.CurrentCultureIgnoreCase)
     End Function
 
+    ''' <summary>Equal in every serialized setting (the item type editor compares its copy with the type so).</summary>
+    Public Overrides Function Equals(ByVal obj As Object) As Boolean
+        Dim lzOther As ItemType = TryCast(obj, ItemType)
+        Return lzOther IsNot Nothing AndAlso Not IsChanged(lzOther)
+    End Function
+
+    Public Overrides Function GetHashCode() As Integer
+        Return mstrObjectID.GetHashCode
+    End Function
+
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, meCategory, mstrContainerTypeObjId, mzSupplementalTypesObjIds,
                                     mblnIsVersionable, mblnIsListAllowed, mblnIsChangeAgent, mblnIsFile, mstrLifeCycleObjectId,
