@@ -106,6 +106,7 @@ Partial Public Class ModellerTests
         Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display(lzType.ObjectID, DisplayMode.Update)
         Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
         lzTabs.SelectedTab = lzTabs.Tabs(1)
+        AnswerMessageBox("OK") ' "No changes made!": only the tab was opened
         Part(Of ToolStripMenuItem)(lzEditor, "mnuSave").PerformClick()
         Dim lzCI As CIObject = Nothing
         Assert.Equal(RC_OK, gzSession.GetNewCI(lzType.ObjectID, "BKT:GENERAL", lzCI, New ErrorInfo))
@@ -129,12 +130,18 @@ Partial Public Class ModellerTests
         Assert.Equal("FALSE", gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER").CIDisplayItems(lzFdi.Fdi.ObjectID).HideFromDisplayItemExpressionString.Trim("'"c).ToUpper)
     End Sub
 
-    <Fact>
-    Public Sub FieldAddedAtTheTopOfTheServerSectionIsAboveNameOnTheForm()
+    ''' <summary>The Server type's editor in Update mode, on its Item Fields tab.</summary>
+    Private Function ServerItemFieldsInUpdate() As Form_ItemTypeEditor
         OpenMain()
         Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
         Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
         lzTabs.SelectedTab = lzTabs.Tabs(1)
+        Return lzEditor
+    End Function
+
+    <Fact>
+    Public Sub FieldAddedAtTheTopOfTheServerSectionIsAboveNameOnTheForm()
+        Dim lzEditor As Form_ItemTypeEditor = ServerItemFieldsInUpdate()
         Dim lzSection As uc_Section = AllControls(Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")).OfType(Of uc_Section).Single(Function(s) s.Section.ID = "SEC:SERVER")
         WhenShown(Of Form_NewField)(Sub(f)
                                         Part(Of Control)(f, "txtFieldName").Text = "Rack"
@@ -148,6 +155,15 @@ Partial Public Class ModellerTests
         Dim lzShown As UserControl_ItemDisplaySection = AllControls(lzForm).OfType(Of UserControl_ItemDisplaySection).Single(Function(s) s.Section.ID = "SEC:SERVER")
         Assert.Equal({"Rack", "Name"}, lzShown.FieldControls.Select(Function(c) c.Controls.OfType(Of Label).First.Text))
         Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub ItemTypeEditorClosesWithoutAskingWhenOnlyTheItemFieldsWereViewed()
+        Dim lzEditor As Form_ItemTypeEditor = ServerItemFieldsInUpdate()
+        ' Should it ask to save, Cancel keeps the window open.
+        AnswerMessageBox("Cancel")
+        lzEditor.Close()
+        Assert.True(lzEditor.IsDisposed)
     End Sub
 
 End Class
