@@ -166,4 +166,12 @@ Partial Public Class ModellerTests
         Assert.True(lzEditor.IsDisposed)
     End Sub
 
+    <Fact>
+    Public Sub LayoutSpacesLeftAtDefaultPassTheirCheck()
+        Dim lzLayout As uc_FormLayout = Part(Of uc_FormLayout)(ServerItemFieldsInUpdate(), "ItemFieldsLayout")
+        lzLayout.ShowProperties(AllControls(lzLayout).OfType(Of uc_FDI).First(Function(f) f.Fdi.ObjectID = "FLD:A$CINAME"))
+        ' Every value confirmed as it stands, as Tab through the grid confirms it.
+        Assert.True(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid").ValidateAllProperties())
+    End Sub
+
 End Class

@@ -862,9 +862,10 @@ Public Class FormDisplayItem
         Return ValidateNumber(rzValue, 0, 1000, "space before the control")
     End Function
 
+    ''' <summary>A whole number in the range, or -2, which the layout's properties offer as Default.</summary>
     Private Shared Function ValidateNumber(ByVal rzValue As Object, ByVal rintMin As Int32, ByVal rintMax As Int32, ByVal rstrWhat As String) As String
         Dim lintValue As Int32
-        If Not Int32.TryParse(CStr(rzValue), lintValue) OrElse lintValue < rintMin OrElse lintValue > rintMax Then
+        If Not Int32.TryParse(CStr(rzValue), lintValue) OrElse (lintValue < rintMin AndAlso lintValue <> -2) OrElse lintValue > rintMax Then
             Return "The " & rstrWhat & " must be a whole number from " & rintMin & " to " & rintMax & "."
         End If
         Return ""
