@@ -166,4 +166,16 @@ Partial Public Class ModellerTests
         Assert.True(lzEditor.IsDisposed)
     End Sub
 
+    <Fact>
+    Public Sub LinkEditorClosesWithoutAskingWhenNothingWasChanged()
+        OpenMain()
+        CreateLink("Depends")
+        Dim lzEditor As Form_LinkEditor = Form_LinkEditor.Display(gzSession.Cache.Links.FindByName("Depends"), DisplayMode.Update)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        AnswerMessageBox("Cancel") ' should it ask to save, Cancel keeps the window open
+        lzEditor.Close()
+        Assert.True(lzEditor.IsDisposed)
+    End Sub
+
 End Class

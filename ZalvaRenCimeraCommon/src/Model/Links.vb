@@ -219,6 +219,16 @@ Public Class Link
         Return CacheObject.ValidateName(rstrText)
     End Function
 
+    ''' <summary>Equal in every serialized setting (the link editor compares its copy with the link so).</summary>
+    Public Overrides Function Equals(ByVal obj As Object) As Boolean
+        Dim lzOther As Link = TryCast(obj, Link)
+        Return lzOther IsNot Nothing AndAlso Not IsChanged(lzOther)
+    End Function
+
+    Public Overrides Function GetHashCode() As Integer
+        Return mstrObjectID.GetHashCode
+    End Function
+
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, mstrForwardText, mstrBackwardText, meType,
                                     mzFields, mzFieldRules, mzSections, mzDisplayItems)
@@ -887,6 +897,16 @@ Public Class ValidLink
         Return lintRC
     End Function
 #End Region
+
+    ''' <summary>Equal in every serialized setting (the valid link editor compares its copy with the valid link so).</summary>
+    Public Overrides Function Equals(ByVal obj As Object) As Boolean
+        Dim lzOther As ValidLink = TryCast(obj, ValidLink)
+        Return lzOther IsNot Nothing AndAlso Not IsChanged(lzOther)
+    End Function
+
+    Public Overrides Function GetHashCode() As Integer
+        Return mstrObjectID.GetHashCode
+    End Function
 
     Public Overrides Function SerializeObject() As SerializedObject
         Return New SerializedObject(Me.GetType.Name, MyBase.SerializeObject, mstrLinkObjectID, meType, mblnMultipleLinks,
