@@ -158,12 +158,19 @@ Partial Public Class ModellerTests
     End Sub
 
     <Fact>
-    Public Sub ItemTypeEditorClosesWithoutAskingWhenOnlyTheItemFieldsWereViewed()
+    Public Sub EditorsCloseWithoutAskingWhenOnlyTheirFieldsWereViewed()
         Dim lzEditor As Form_ItemTypeEditor = ServerItemFieldsInUpdate()
         ' Should it ask to save, Cancel keeps the window open.
         AnswerMessageBox("Cancel")
         lzEditor.Close()
         Assert.True(lzEditor.IsDisposed)
+        CreateLink("Depends")
+        Dim lzLinkEditor As Form_LinkEditor = Form_LinkEditor.Display(gzSession.Cache.Links.FindByName("Depends"), DisplayMode.Update)
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzLinkEditor, "PropsAndFields")
+        lzTabs.SelectedTab = lzTabs.Tabs(1)
+        AnswerMessageBox("Cancel")
+        lzLinkEditor.Close()
+        Assert.True(lzLinkEditor.IsDisposed)
     End Sub
 
     <Fact>
