@@ -46,6 +46,10 @@ Public MustInherit Class GuiTest
             lzForm.Dispose()
         Next
         mzTimer.Dispose()
+        ' What the test left for the finalizer (fonts, graphics) is freed now, while this thread waits, not on the finalizer's
+        ' own thread while the next test draws: runs ended so, now and then, in a native double free in libgdiplus's GdipDeleteFont.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         ' Takes the quit message Application.Exit leaves (ExitCimera), which would end the next test's dialogs.
         Application.DoEvents()
         If gzSession.IsConnected Then gzSession.Disconnect()
