@@ -158,17 +158,22 @@ Namespace Win.UltraWinGrid
             Dim lintTotal As Integer = Math.Max(1, mzColumns.Sum(Function(c) c.Width))
             Dim lintPages As Integer = mzArgs.DefaultLogicalPageLayoutInfo.FitWidthToPages
             mdblScale = If(lintPages > 0, Math.Min(1.0, lintPages * rintPageWidth / lintTotal), 1.0)
-            mzSlices = New List(Of List(Of UltraGridColumn)) From {New List(Of UltraGridColumn)}
-            Dim lintUsed As Integer = 0
-            For Each lzColumn As UltraGridColumn In mzColumns
-                Dim lintWidth As Integer = CInt(lzColumn.Width * mdblScale)
-                If lintUsed + lintWidth > rintPageWidth + 1 AndAlso mzSlices.Last.Count > 0 Then
-                    mzSlices.Add(New List(Of UltraGridColumn))
-                    lintUsed = 0
-                End If
-                mzSlices.Last.Add(lzColumn)
-                lintUsed += lintWidth
-            Next
+            ' Whole columns packed page by page can need more pages than their total width, and one column can be wider than a page: they shrink until they fit.
+            Do
+                mzSlices = New List(Of List(Of UltraGridColumn)) From {New List(Of UltraGridColumn)}
+                Dim lintUsed As Integer = 0
+                For Each lzColumn As UltraGridColumn In mzColumns
+                    Dim lintWidth As Integer = CInt(lzColumn.Width * mdblScale)
+                    If lintUsed + lintWidth > rintPageWidth + 1 AndAlso mzSlices.Last.Count > 0 Then
+                        mzSlices.Add(New List(Of UltraGridColumn))
+                        lintUsed = 0
+                    End If
+                    mzSlices.Last.Add(lzColumn)
+                    lintUsed += lintWidth
+                Next
+                If lintPages = 0 OrElse (mzSlices.Count <= lintPages AndAlso mzColumns.All(Function(c) CInt(c.Width * mdblScale) <= rintPageWidth + 1)) Then Exit Do
+                mdblScale *= 0.98
+            Loop
         End Sub
 
         Private Sub Document_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
