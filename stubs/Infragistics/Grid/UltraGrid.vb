@@ -767,6 +767,9 @@ Namespace Win.UltraWinGrid
                                                           End Sub
                         Next
                         lzDialog.ShowDialog(FindForm)
+                        ' Mono's preview control sets its own controller only on a document without one of its kind: the
+                        ' closed dialog's is taken off, or the next preview would draw into it and show no pages.
+                        rzDocument.PrintController = New StandardPrintController
                     End Using
                 Else
                     lzPrinter.ShowImagePreview(FindForm, lzArgs.PrintPreviewSettings)
