@@ -217,4 +217,15 @@ Public Class ControlTests
         Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
     End Sub
 
+    <Fact>
+    Public Sub QueryConditionTakesNoImpossibleTime()
+        Dim lzForm As Form_Query = RunServerQueryWithACondition("Created", "is greater than or equal to",
+            Sub(v)
+                CType(v, QueryControl_DateTime).DateBox.Value = Today.AddDays(-1)
+                CType(v, QueryControl_DateTime).TimeBox.Text = "25:70"
+            End Sub)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
+    End Sub
+
 End Class

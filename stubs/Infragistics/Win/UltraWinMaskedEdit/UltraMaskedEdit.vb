@@ -1,5 +1,6 @@
 ' Stands in for Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit: a masked text box; the mask
-' "{LOC}hh:mm" becomes a two-digit hour and minute entry. Its Value is DBNull until the entry is whole.
+' "{LOC}hh:mm" becomes a two-digit hour and minute entry. Its Value is DBNull until the entry is whole, and
+' it takes no impossible time (an hour past 23, a minute or second past 59).
 Imports System.ComponentModel
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinEditors
@@ -19,7 +20,7 @@ Namespace Win.UltraWinMaskedEdit
     Public Class UltraMaskedEdit
         Inherits TextEditorControlBase
 
-        Private WithEvents mzBox As New MaskedTextBox
+        Private WithEvents mzBox As New TimeBox(Me)
         Private mstrInputMask As String = ""
         Private mblnMasking As Boolean
 
@@ -64,7 +65,7 @@ Namespace Win.UltraWinMaskedEdit
                 Return mzBox.Text
             End Get
             Set(ByVal value As String)
-                mzBox.Text = value
+                If IsTime(value) Then mzBox.Text = value
             End Set
         End Property
 
@@ -75,7 +76,7 @@ Namespace Win.UltraWinMaskedEdit
                 Return mzBox.Text
             End Get
             Set(ByVal value As Object)
-                mzBox.Text = If(value Is Nothing OrElse IsDBNull(value), "", value.ToString)
+                Text = If(value Is Nothing OrElse IsDBNull(value), "", value.ToString)
             End Set
         End Property
 
@@ -95,9 +96,38 @@ Namespace Win.UltraWinMaskedEdit
             End Set
         End Property
 
+        ''' <summary>False when an hour past 23, or a minute or second past 59, stands at its place in the mask.</summary>
+        Private Function IsTime(ByVal pstrText As String) As Boolean
+            Dim lstrMask As String = mstrInputMask.Replace("{LOC}", "")
+            For Each lstrPart As String In {"hh", "mm", "ss"}
+                If lstrMask.Contains(lstrPart) AndAlso Val(Mid(pstrText, lstrMask.IndexOf(lstrPart) + 1, 2)) > If(lstrPart = "hh", 23, 59) Then Return False
+            Next
+            Return True
+        End Function
+
         Private Sub mzBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mzBox.TextChanged
-            If Not mblnMasking Then OnValueChanged(e)
+            ' An impossible time that a key left for a moment is undone by the inner box, and never reported.
+            If Not mblnMasking AndAlso IsTime(mzBox.Text) Then OnValueChanged(e)
         End Sub
+
+        ''' <summary>The inner box: a key that would leave an impossible time is not taken; entry and caret stay.</summary>
+        Private Class TimeBox
+            Inherits MaskedTextBox
+            Private ReadOnly mzOwner As UltraMaskedEdit
+
+            Public Sub New(ByVal rzOwner As UltraMaskedEdit)
+                mzOwner = rzOwner
+            End Sub
+
+            Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
+                Dim lstrWas As String = Text, lintAt As Integer = SelectionStart
+                ProcessKeyEventArgs = MyBase.ProcessKeyEventArgs(m)
+                If Not mzOwner.IsTime(Text) Then
+                    Text = lstrWas
+                    SelectionStart = lintAt
+                End If
+            End Function
+        End Class
     End Class
 
 End Namespace
