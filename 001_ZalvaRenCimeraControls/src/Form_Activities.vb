@@ -216,7 +216,7 @@ Public Class Form_Activities
         lstrFileText &= lzUserLines.ToStringCRLF
         lstrFileText &= vbCrLf & lzUserLines.Count & " Users" & vbCrLf & vbCrLf
 
-        FileOperations.String_To_Tempfile(lstrFileText, "Cimera", "Cimera Connections Report", "txt", True)
+        CimeraCommonFunctions.CimeraOpenFile(FileOperations.String_To_Tempfile(lstrFileText, "Cimera", "Cimera Connections Report", "txt"))
     End Sub
     Private Class UsersAndTheirGroups
 

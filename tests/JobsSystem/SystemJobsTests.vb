@@ -147,6 +147,20 @@ Public Class SystemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ConnectionAuditWithNoFileOpenerSaysSoAndStillShowsTheGrid()
+        LogOn()
+        Dim lstrPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Path.GetDirectoryName(mstrOpener))
+        Try
+            Form_Activities.DisplayConnections()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", lstrPath)
+        End Try
+        Assert.Contains(ErrorsShown, Function(e) e.Contains("Cimera Connections Report"))
+        Assert.Contains("ADMIN", GridText())
+    End Sub
+
+    <Fact>
     Public Sub SystemInformationStartsAndStopsTheScheduler()
         LogOn()
         gzSession.IsElevatedAdminMode = True
