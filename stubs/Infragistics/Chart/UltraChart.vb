@@ -355,6 +355,7 @@ Namespace Win.UltraWinChart
             Dim lintCategories As Integer = rzData.Categories.Count
             Dim lintSeries As Integer = rzData.Series.Count
             Dim lblnBySeries As Boolean = lintSeries > 1 OrElse lblnStack OrElse lblnLine
+            Dim lblnEachBar As Boolean = lintSeries > 1 AndAlso Not lblnStack AndAlso Not lblnLine
             Dim lzArea As Rectangle = DrawLegend(rzGraphics, rzArea, If(lblnBySeries, rzData.Series, rzData.Categories))
             ' Value range
             Dim ldblMin As Double = Double.MaxValue, ldblMax As Double = Double.MinValue
@@ -440,12 +441,16 @@ Namespace Win.UltraWinChart
                         lzHit.Path.AddRectangle(lzRect)
                         FillShape(rzGraphics, lzColor, lzHit.Path)
                         If lblnBar Then DrawChartText(rzGraphics, lzHit, lzRect)
+                        ' Bars side by side are named one by one: a bar's item is its series, its series the category.
+                        If lblnEachBar Then DrawText(rzGraphics, FormatLabel(lzItemLabels.ItemFormatString, rzData.Series(lintS), rzData.Categories(lintCategory), ldblValue, 0, lzHit.Row, lzHit.Column), lzItemLabels.Font, lzItemLabels.FontColor,
+                            If(lblnBar, New RectangleF(lzArea.Left, lsngOffset, lintLeft - 4, lsngWidth), New RectangleF(lsngOffset, lzPlot.Bottom + 2, lsngWidth, lintBottom - 4)),
+                            If(lblnBar OrElse lzItemLabels.Orientation = TextOrientation.VerticalLeftFacing, StringAlignment.Far, StringAlignment.Center), If(lblnBar, StringAlignment.Center, StringAlignment.Near), lzItemLabels.Orientation = TextOrientation.VerticalLeftFacing)
                     End If
                     If lblnLine Then FillShape(rzGraphics, lzColor, lzHit.Path)
                     rzHits.Add(lzHit)
                 Next
-                ' Item label of the category
-                Dim lstrItem As String = FormatLabel(lzItemLabels.ItemFormatString, rzData.Categories(lintCategory), If(lintSeries = 1, rzData.Series(0), ""), ldblCategoryTotal, 0, lintCategory, -1)
+                ' Item label of the category (none where each bar has its own)
+                Dim lstrItem As String = If(lblnEachBar, "", FormatLabel(lzItemLabels.ItemFormatString, rzData.Categories(lintCategory), If(lintSeries = 1, rzData.Series(0), ""), ldblCategoryTotal, 0, lintCategory, -1))
                 Dim lblnVertical As Boolean = lzItemLabels.Orientation = TextOrientation.VerticalLeftFacing
                 If lblnBar Then
                     DrawText(rzGraphics, lstrItem, lzItemLabels.Font, lzItemLabels.FontColor, New RectangleF(lzArea.Left, lsngStart, lintLeft - 4, lsngBand), StringAlignment.Far, StringAlignment.Center, lblnVertical)
