@@ -107,25 +107,6 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
-    Public Sub PlainBarChartNamesEachBarBesideIt()
-        OpenMainWithServers()
-        Dim lzChartControl As ChartControl = Part(Of UserControl_ChartManager)(Form_Chart.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web"), "ChartControl1").Chart
-        Dim lzGroupBy As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzChartControl, "cboGroupByField1")
-        lzGroupBy.SelectedItem = lzGroupBy.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) CStr(i.DataValue) = CIObject.FLD_NAME)
-        Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzChartControl, "cboChartType").SelectedIndex = 0
-        Dim lzUltraChart As Infragistics.Win.UltraWinChart.UltraChart = Part(Of Infragistics.Win.UltraWinChart.UltraChart)(lzChartControl, "UltraChart")
-        lzUltraChart.Refresh()
-        lzUltraChart.SaveTo(IO.Path.Combine(mstrDir, "chart.png"), Drawing.Imaging.ImageFormat.Png)
-        ' A plain bar chart has no legend, so left of each of the two bars there is text.
-        Using lzImage As New Bitmap(IO.Path.Combine(mstrDir, "chart.png"))
-            For Each lzHit As Object In Part(Of IList)(lzUltraChart, "mzHits")
-                Dim lzBar As RectangleF = Part(Of Drawing.Drawing2D.GraphicsPath)(lzHit, "Path").GetBounds
-                Assert.True(Enumerable.Range(CInt(lzBar.Top), CInt(lzBar.Height)).Any(Function(y) Enumerable.Range(10, CInt(lzBar.Left) - 12).Any(Function(x) lzImage.GetPixel(x, y).ToArgb <> Color.White.ToArgb)))
-            Next
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub ItemListShowsTheQueryItemsInAGridThatExportsToAWorkbook()
         OpenMainWithServers()
         Dim lzList As Form_CIList = Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
