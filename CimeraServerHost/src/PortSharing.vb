@@ -22,6 +22,7 @@ Public Class PortSharing
 
     Private ReadOnly mzListener As TcpListener
     Private ReadOnly mzServices As New Dictionary(Of String, Uri)(StringComparer.OrdinalIgnoreCase)
+    Private Shared ReadOnly mzPortsGiven As New HashSet(Of Integer)
 #End Region
 
     Public Sub New(ByVal rzAddress As IPAddress, ByVal rintPort As Integer)
@@ -52,6 +53,10 @@ Public Class PortSharing
         lzProbe.Start()
         Dim lintPort As Integer = CType(lzProbe.LocalEndpoint, IPEndPoint).Port
         lzProbe.Stop()
+        ' The system may hand a closed probe's port out again before its service listens: a port is given once.
+        SyncLock mzPortsGiven
+            If Not mzPortsGiven.Add(lintPort) Then Return FreePort()
+        End SyncLock
         Return lintPort
     End Function
 
