@@ -695,7 +695,7 @@ Public Class Form_DataEditor
 	Private Function CanPaste() As Boolean
 		If Me.UltraGrid1.Selected.Cells.Count = 0 Then Return False
 		' Paste is offered only when the clipboard holds text.
-		If Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) = False Then Return False
+		If Clipboard.ContainsData(DataFormats.Text) = False Then Return False
 		Return CanEditSelectedCells()
 	End Function
 

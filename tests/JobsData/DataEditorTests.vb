@@ -58,4 +58,38 @@ Public Class DataEditorTests
         Assert.Equal(gzSession.User.ObjectID, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
         Assert.Empty(ErrorsShown)
     End Sub
+
+    <Fact>
+    Public Sub EditMenuOnACellWithAnEmptyClipboardOffersNoPaste()
+        LogOn()
+        Dim lzForm As Form_DataEditor = Nothing
+        Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
+        Clipboard.Clear()
+        Part(Of UltraGrid)(lzForm, "UltraGrid1").Selected.Cells.Add(lzRow.Cells("FLD:A$CINAME"))
+        Dim lzEdit As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzForm, "EditToolStripMenuItem")
+        lzEdit.ShowDropDown()
+        lzEdit.HideDropDown()
+        Assert.False(Part(Of ToolStripMenuItem)(lzForm, "PasteToolStripMenuItem1").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ListCellsOpenedAndLeftKeepTheirOwnValues()
+        LogOn()
+        Dim lzForm As Form_DataEditor = Nothing
+        Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
+        Dim lzGrid As UltraGrid = Part(Of UltraGrid)(lzForm, "UltraGrid1")
+        ' John Doe chosen as CI:1's assignee; then CI:2's empty assignee and its owner (jdoe) opened and left as they are.
+        For Each lzCell As UltraGridCell In {lzGrid.Rows(0).Cells("FLD:O$CIASSIGNEE"), lzRow.Cells("FLD:O$CIASSIGNEE"), lzRow.Cells("FLD:O$CIOWNER")}
+            lzCell.Activate()
+            lzGrid.PerformAction(UltraGridAction.EnterEditMode)
+            Dim lzCombo As ComboBox = CType(Part(Of DataGridView)(lzGrid, "View").EditingControl, ComboBox)
+            If lzCell.Row IsNot lzRow Then lzCombo.SelectedIndex = lzCombo.FindStringExact("John Doe")
+            lzGrid.PerformAction(UltraGridAction.ExitEditMode)
+        Next
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
+        Dim lstrJdoe As String = gzSession.Cache.Users.FindByUserid("jdoe").ObjectID
+        Assert.Equal(lstrJdoe, ReadCI("CI:1").Fields("FLD:O$CIASSIGNEE").Value)
+        Assert.Equal("", ReadCI("CI:2").Fields.GetValue("FLD:O$CIASSIGNEE"))
+        Assert.Equal(lstrJdoe, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
+    End Sub
 End Class

@@ -430,6 +430,14 @@ Namespace Win.UltraWinGrid
         Private Sub View_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles View.EditingControlShowing
             RemoveHandler e.Control.KeyDown, AddressOf EditingControl_KeyDown
             AddHandler e.Control.KeyDown, AddressOf EditingControl_KeyDown
+            ' Mono's combo editor starts at the list position of the cell edited before, not at the cell's own value. Its bound
+            ' list takes no choice (-1) as its first item, which is then chosen: -1 a second time stays.
+            Dim lzCombo As ComboBox = TryCast(e.Control, ComboBox)
+            If lzCombo Is Nothing Then Return
+            Dim loValue As Object = View.CurrentCell.Value
+            Dim lintIndex As Integer = lzCombo.Items.Cast(Of ValueListItem).ToList.FindIndex(Function(i) ValueListItem.ValuesEqual(i.DataValue, loValue))
+            lzCombo.SelectedIndex = lintIndex
+            lzCombo.SelectedIndex = lintIndex
         End Sub
 
         Private Sub EditingControl_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
