@@ -8,11 +8,12 @@ Imports ZalvaRen.Cimera.Controls
 Public Class DataLoaderTests
     Inherits GuiTest
 
-    Private Function RunLoader(rstrCsv As String, rblnValidate As Boolean) As String
+    Private Function RunLoader(rstrCsv As String, rblnValidate As Boolean, Optional rblnIgnoreExisting As Boolean = False) As String
         Dim lstrFile As String = Path.Combine(mstrDir, "load.csv")
         File.WriteAllText(lstrFile, rstrCsv)
         Form_DataLoader.Display()
         Dim lzForm As Form_DataLoader = Application.OpenForms.OfType(Of Form_DataLoader).Single
+        Part(Of CheckBox)(lzForm, "chkIgnoreExisting").Checked = rblnIgnoreExisting
         Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzForm, "cboLogLevel").SelectedIndex = 0
         Part(Of TextBox)(lzForm, "txtFilepath").Text = lstrFile
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, If(rblnValidate, "cmdValidate", "cmdLoad")).PerformClick()
@@ -103,6 +104,15 @@ Public Class DataLoaderTests
             "kdoe,Kate,Doe,kdoe@example.org,maybe,True,False,pw2"), True)
         Assert.Contains("000003 kdoe,Kate,Doe,kdoe@example.org,maybe,True,False,pw2" & vbCrLf & "> Invalid value 'maybe' in column 5", lstrLog)
         Assert.Contains("> VALIDATION FAILED", lstrLog)
+    End Sub
+
+    <Fact>
+    Public Sub IgnoreExistingSkipsARoleGroupAndUserThatExist()
+        LogOn()
+        Dim lzRows As String() = {"$$ROLE", "Tester", "$$GROUP", "Testers,False", "$$USER", "jdoe,John,Doe,jdoe@example.org,False,True,False,pw1"}
+        Dim lstrLog As String = RunLoader(String.Join(vbCrLf, lzRows.Concat(lzRows)), False, True)
+        Assert.Contains("> LOAD SUCCEEDED", lstrLog)
+        Assert.Contains("> User with this userid already exists. Ignoring", lstrLog)
     End Sub
 
     Private Const mcstrVersionHeader As String = "$$VERSION,App" & vbCrLf & "#STEM,FLD:A$CIVERSIONNAME" & vbCrLf

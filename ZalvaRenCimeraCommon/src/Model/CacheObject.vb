@@ -167,7 +167,7 @@ Public MustInherit Class CacheObject
         If rzCache IsNot Nothing Then
             For Each lzOther As CacheObject In rzCache.GetCacheObjectsOfType(Me.CimeraObjectType)
                 If lzOther.ObjectID <> mstrObjectID AndAlso String.Equals(lzOther.Name, mstrName, StringComparison.OrdinalIgnoreCase) Then
-                    lintRC = Math.Max(lintRC, rzErr.AddError(ValidationError(CacheType & " name '" & mstrName & "' is already used by " & lzOther.ObjectID & ".")))
+                    lintRC = Math.Max(lintRC, rzErr.AddError(New CimeraError("CIM212E", CacheType & " name '" & mstrName & "' is already used by " & lzOther.ObjectID & ".", "", RC_ERROR, 0)))
                 End If
             Next
         End If
