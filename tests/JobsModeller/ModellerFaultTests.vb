@@ -181,4 +181,12 @@ Partial Public Class ModellerTests
         Assert.True(Part(Of uc_PropertyGrid)(lzLayout, "PropertyGrid").ValidateAllProperties())
     End Sub
 
+    <Fact>
+    Public Sub NewLifecycleWithItsIdLeftBlankPassesItsCheck()
+        OpenMain()
+        Dim lzEditor As Form_LifecycleEditor = Form_LifecycleEditor.Display(CType(Nothing, LifeCycle), DisplayMode.Create)
+        ' Left blank, the server gives the ID; Tab through the grid confirms it as it stands.
+        Assert.True(Part(Of uc_PropertyGrid)(lzEditor, "LifecycleProperties").ValidateAllProperties())
+    End Sub
+
 End Class

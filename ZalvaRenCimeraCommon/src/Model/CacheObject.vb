@@ -133,8 +133,9 @@ Public MustInherit Class CacheObject
         Return ""
     End Function
 
-    ''' <summary>Empty when the ID is a valid object ID with the given prefix (e.g. "TYP:").</summary>
+    ''' <summary>Empty when the ID is blank (the server then gives one) or a valid object ID with the given prefix (e.g. "TYP:").</summary>
     Public Shared Function ValidateObjectId(ByVal rstrObjectID As String, ByVal rstrPrefix As String) As String
+        If rstrObjectID = "" Then Return ""
         If rstrObjectID Is Nothing OrElse Not rstrObjectID.StartsWith(rstrPrefix, StringComparison.Ordinal) Then Return "The ID must start with '" & rstrPrefix & "'."
         If Not CimeraObject.IsValidCimeraObjectId(rstrObjectID) Then Return "'" & rstrObjectID & "' is not a valid ID: at most " & CimeraObject.MaxObjectIdLength & " characters, with no spaces or commas."
         Return ""
