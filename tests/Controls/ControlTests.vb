@@ -141,6 +141,26 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub BooleanFieldSetOnANewItemIsSaved()
+        OpenMain()
+        Dim lzType As ItemType = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType), lzErr As New ErrorInfo
+        lzType.CIFields.Add(New FieldDef("FLD:BCRITICAL", "Critical", "", FieldDef.FieldType.Boolean, 0, "", "", False, False, False, False, ""))
+        lzType.CIDisplayItems.Add(Item("SEC:SERVER", "FLD:BCRITICAL", ""))
+        Assert.True(gzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzCI As CIObject = Nothing, lzSaved As LiveObjects = Nothing
+        Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "app1")
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lzCritical As FieldControl_Boolean = AllControls(lzForm).OfType(Of FieldControl_Boolean).Single
+        lzCritical.ComboBox.SelectedIndex = 1
+        Raise(lzCritical, "SelectionList_Leave")
+        Raise(lzForm, "Save_Click")
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Server WHERE Critical = '1'", gzSession.Cache).Query, lzSaved, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal("app1", lzSaved.GetCIObject(1).Fields.GetValue(CIObject.FLD_NAME))
+    End Sub
+
+    <Fact>
     Public Sub FormLayoutMovesADisplayItemAndASectionDraggedOntoSeparators()
         OpenMain()
         Dim lzType As ItemType = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType), lzErr As New ErrorInfo

@@ -536,7 +536,8 @@ Public Class FieldDef
                 If Not Date.TryParse(rstrValue, ldte) Then Return "'" & mstrName & "' must be a date or time."
             Case "B"
                 Dim lbln As Boolean
-                If Not Boolean.TryParse(rstrValue, lbln) Then Return "'" & mstrName & "' must be True or False."
+                ' The item form's Yes/No box stores "1" or "0".
+                If Not Boolean.TryParse(rstrValue, lbln) AndAlso rstrValue <> "1" AndAlso rstrValue <> "0" Then Return "'" & mstrName & "' must be True or False."
             Case "L"
                 If meType = FieldType.StandardSelectionList AndAlso Not GetRangeSelectionList.Contains(rstrValue) Then Return "'" & rstrValue & "' is not one of the values of '" & mstrName & "'."
             Case "O"
