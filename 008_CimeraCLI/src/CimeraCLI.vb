@@ -287,8 +287,8 @@ Module CimeraCLI
             If blnUseInteractiveMode Then
                 Console.Write("> ")
                 Dim strCommand As String = Console.ReadLine()
-                ' "QUIT" or "Q" in any letter case ends interactive mode.
-                Do While strCommand.ToUpper <> "QUIT" AndAlso strCommand.ToUpper <> "Q"
+                ' "QUIT" or "Q" in any letter case, or the end of the input, ends interactive mode.
+                Do While strCommand IsNot Nothing AndAlso strCommand.ToUpper <> "QUIT" AndAlso strCommand.ToUpper <> "Q"
                     intRtnCode = ProcessQuery(strCommand, rtnErr)
                     If intRtnCode > 8 Then Exit Do
                     Console.Write("> ")
@@ -355,6 +355,8 @@ Module CimeraCLI
                 Console.Error.WriteLine(ex.Message)
                 Return 8
             End Try
+            ' The CSV's link columns are read from the items' links.
+            If zWriter IsNot Nothing Then zCQLParser.Query.RequiredCIDetail = ge_CIDetail.WithLinks : zCQLParser.Query.RequiredCIVDetail = ge_CIDetail.WithLinks
             Dim intRtnCode As Integer = gzSession.Query(zCQLParser.Query, zLOs, rzErr)
             If intRtnCode > 0 Then
                 Console.Error.WriteLine(rzErr.ToString)

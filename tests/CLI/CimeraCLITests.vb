@@ -74,6 +74,38 @@ Public Class CimeraCLITests
     End Sub
 
     <Fact>
+    Public Sub CSVShowsTheItemsLinkedThroughAListLinkOnTheForm()
+        ' Servers host servers, a list link shown on Server's form as "Hosts"; host1 hosts guest1.
+        Dim lzSession As New Session, lzErr As New ErrorInfo, lzCI As CIObject = Nothing, lzLink As CILink = Nothing
+        Assert.True(lzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(lzSession.Logon("CIMERA", "ADMIN", "admin", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
+        Dim lzPart1 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False), lzPart2 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart1.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        lzPart2.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzObject As CacheObject = New Link("", "Hosting", "", "hosts", "hosted on", Link.LinkType.PeerPeer, 0)
+        Assert.True(lzSession.CreateCacheObject(lzObject, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        lzObject = New ValidLink("", "Server hosts server", "", lzObject.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart1, lzPart2, 0)
+        Assert.True(lzSession.CreateCacheObject(lzObject, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzKey As New ValidLinkKey(lzObject.ObjectID, ValidLink.Direction.Forward)
+        Dim lzType As ItemType = DirectCast(lzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzType.CIDisplayItems.Add(New FormDisplayItem("SEC:SERVER", lzKey.ToString, 0, 0, "Hosts", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                      FormDisplayItem.InheritableHorizontalAlignment.Left, 0, 0, 0, 0, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Assert.True(lzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        For Each lstrName As String In {"guest1", "host1"}
+            Assert.True(lzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr) <= RC_WARNING, lzErr.ToString)
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lstrName)
+            If lzLink IsNot Nothing Then lzCI.LinkSets(lzKey).CILinks.Add(lzLink)
+            Assert.True(lzSession.CreateCI(lzCI, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+            Assert.True(lzSession.GetNewCILink(lzKey, "", lzCI.ObjectID, lzLink, lzErr) <= RC_WARNING, lzErr.ToString)
+        Next
+        lzSession.Disconnect()
+
+        Dim lstrOut As String = "", lstrErr As String = "", lstrCSV As String = Path.Combine(mstrDir, "out.csv")
+        Assert.Equal(0, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "-userid:ADMIN", "-password:admin", "find server where name = 'host1' >> " & lstrCSV))
+        Assert.Equal({"CI,Bucket,Name,Hosts", """[Server] host1 (Exists)"",""General"",""host1"",""[Server] guest1 (Exists)"""}, File.ReadAllLines(lstrCSV))
+    End Sub
+
+    <Fact>
     Public Sub SyntaxErrorAndMissingUseridEndWithCode8()
         Dim lstrOut As String = "", lstrErr As String = ""
         Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "-userid:ADMIN", "-password:admin", "find server where"))
@@ -98,6 +130,14 @@ Public Class CimeraCLITests
         Assert.Contains("CIU041E", lstrErr)
         Assert.Contains("Logged in", lstrOut)
         Assert.Contains("(position 18)", lstrErr)
+    End Sub
+
+    <Fact>
+    Public Sub InteractiveModeEndsAtTheEndOfItsInputAsAtQuit()
+        Dim lstrOut As String = "", lstrErr As String = ""
+        mstrInput = "find server" & vbLf
+        Assert.Equal(0, RunCLI(lstrOut, lstrErr, "-i", "-mode:LOCAL", "-userid:ADMIN", "-password:admin"))
+        Assert.Equal("", lstrErr)
     End Sub
 
     ''' <summary>
