@@ -186,10 +186,10 @@ Public Class FieldControl_FileAttachments
         Else
             ' Compare members
             For Each lzAttachment As FileAttachmentsEntry In mzAttachments
-                ' An ID starting with "FIL:" is an entry already held in the item library. Any
-                ' other ID is the local path of a file added since the value was loaded, so its
-                ' mere presence counts as a change.
-                If lzAttachment.ItemLibraryID.StartsWith("FIL:") Then
+                ' An ID starting with "FIL:" that the loaded value holds is an entry already held
+                ' in the item library. Any other entry (the local path of a file added since the
+                ' value was loaded, or an entry pasted from another item) counts as a change.
+                If lzAttachment.ItemLibraryID.StartsWith("FIL:") AndAlso mzSavedAttachments.Exists(lzAttachment.ItemLibraryID) Then
                     ' File, see if its name has changed
                     If mzSavedAttachments(lzAttachment.ItemLibraryID).Name <> lzAttachment.Name Then
                         lblnChanged = True
@@ -678,7 +678,8 @@ Public Class FieldControl_FileAttachments
     Private Function ProcessData(ByVal rzData As IDataObject) As Boolean
 
         ' Returns True for any recognised format, even when every file in it is rejected. False
-        ' only means no usable format was found.
+        ' only means no usable format was found (Mono gives no data object for an empty clipboard).
+        If rzData Is Nothing Then Return False
         ProcessData = True
         ' Order matters. This control's own drag and copy also put a file drop list on the data,
         ' so the custom format must be checked before FileDrop, or attachments from another
@@ -694,13 +695,13 @@ Public Class FieldControl_FileAttachments
             Using lzImage As System.Drawing.Bitmap = rzData.GetData(DataFormats.Bitmap)
                 ' The name is unique only to the second, so two pastes within one second share a
                 ' path.
-                lstrPath = Environment.GetEnvironmentVariable("TEMP") & "\" & Now.ToString("yyyyMMdd HHmmss") & " Pasted Image.jpg"
+                lstrPath = IO.Path.GetTempPath & Now.ToString("yyyyMMdd HHmmss") & " Pasted Image.jpg"
                 lzImage.Save(lstrPath, Drawing.Imaging.ImageFormat.Jpeg)
             End Using
             lvwAttachments.SelectedItems.Clear()
             AddFile(lstrPath)
         ElseIf rzData.GetDataPresent(DataFormats.StringFormat) Then
-            Dim lstrPath As String = Environment.GetEnvironmentVariable("TEMP") & "\" & Now.ToString("yyyyMMdd HHmmss") & " Pasted Text.txt"
+            Dim lstrPath As String = IO.Path.GetTempPath & Now.ToString("yyyyMMdd HHmmss") & " Pasted Text.txt"
             FileOperations.String_To_File(rzData.GetData(DataFormats.StringFormat).ToString, lstrPath, False)
             lvwAttachments.SelectedItems.Clear()
             AddFile(lstrPath)

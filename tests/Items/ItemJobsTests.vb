@@ -489,6 +489,29 @@ Public Class ItemJobsTests
         Dim lzEntry As FileAttachmentsEntry = New FileAttachmentCollection(New SerializedData(lzSaved.GetCIObject(1).Fields.GetValue("FLD:TFILES"))).Single
         Assert.Equal("report.txt", lzEntry.Name)
         Assert.StartsWith("FIL:", lzEntry.ItemLibraryID)
+        ' Pasted into a new item's form (nothing copied yet: the control's own message; text: a file in the temp folder), renamed there and saved.
+        Assert.Equal(RC_OK, gzSession.GetNewCI(lzCI.CIType, "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "doc3")
+        lzForm = Form_DisplayItem.Display(lzCI, Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        lzField = AllControls(lzForm).OfType(Of FieldControl_FileAttachments).Single
+        Clipboard.Clear()
+        Click(lzField, "PasteButton_Click")
+        Assert.Contains(mzSeen, Function(s) s.StartsWith("MessageBoxForm: Nothing to paste"))
+        Clipboard.SetText("note")
+        Click(lzField, "PasteButton_Click")
+        Dim lstrPasted As String = DirectCast(AllControls(lzField).OfType(Of ListView).Single.Items(0).Tag, FileAttachmentsEntry).ItemLibraryID
+        Click(lzField, "mnuRemove_Click")
+        File.Delete(lstrPasted)
+        Assert.StartsWith(Path.GetTempPath, lstrPasted)
+        Dim lzSource As Form_DisplayItem = Form_DisplayItem.Display(lzSaved.GetLiveObject(1).ObjectID, Form_DisplayItem.DisplayMode.Display, Nothing)
+        AllControls(lzSource).OfType(Of ListView).Single.Items(0).Selected = True
+        Click(AllControls(lzSource).OfType(Of FieldControl_FileAttachments).Single, "mnuCopy_Click")
+        Click(lzField, "PasteButton_Click")
+        lzField.GetType.GetMethod("lvwAttachments_AfterLabelEdit", lzFlags).Invoke(lzField, {AllControls(lzField).OfType(Of ListView).Single, New LabelEditEventArgs(0, "copy")})
+        Click(lzField, "Attachments_Leave")
+        Click(lzForm, "Save_Click")
+        Assert.True(gzSession.Query(CQLParser.Parse("FIND Document WHERE name = 'doc3'", gzSession.Cache).Query, lzSaved, lzErr) <= RC_WARNING, String.Join(vbLf, mzSeen))
+        Assert.Equal("copy.txt", New FileAttachmentCollection(New SerializedData(lzSaved.GetCIObject(1).Fields.GetValue("FLD:TFILES"))).Single.Name)
     End Sub
 
     <Fact>
