@@ -189,8 +189,9 @@ Public Class UserControl_HistoryEditableEntry
         End Try
     End Sub
 
-    ' Return True if operation was successful; false otherwise
+    ' Return True if operation was successful; false otherwise (Mono gives no data for an empty clipboard)
     Private Function ProcessData(rzData As IDataObject) As Boolean
+        If rzData Is Nothing Then Return False
         ' The order of checks sets priority: own attachment list, then bitmap, then text, then
         ' dropped files. Clipboard data holding both an image and text is saved as an image.
         If rzData.GetDataPresent("CimeraFileAttachments") Then
@@ -205,12 +206,12 @@ Public Class UserControl_HistoryEditableEntry
             Using PastedImage As Bitmap = DirectCast(rzData.GetData(System.Windows.Forms.DataFormats.Bitmap), Bitmap)
                 ' The temp name has one-second resolution, so two pastes in the same second share
                 ' a path.
-                tmpfilepath = System.Environment.GetEnvironmentVariable("TEMP") & "\" & Now.ToString("yyyyMMdd HHmmss") & " Pasted Image.jpg"
+                tmpfilepath = IO.Path.GetTempPath & Now.ToString("yyyyMMdd HHmmss") & " Pasted Image.jpg"
                 PastedImage.Save(tmpfilepath, System.Drawing.Imaging.ImageFormat.Jpeg)
             End Using
             AddFile(tmpfilepath)
         ElseIf rzData.GetDataPresent(System.Windows.Forms.DataFormats.StringFormat) Then
-            Dim tmpFilepath As String = System.Environment.GetEnvironmentVariable("TEMP") & "\" & Now.ToString("yyyyMMdd HHmmss") & " Pasted Text.txt"
+            Dim tmpFilepath As String = IO.Path.GetTempPath & Now.ToString("yyyyMMdd HHmmss") & " Pasted Text.txt"
             Call ZalvaRen.Utilities.FileOperations.String_To_File(rzData.GetData(System.Windows.Forms.DataFormats.StringFormat).ToString, tmpFilepath, False)
             AddFile(tmpFilepath)
         ElseIf rzData.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
