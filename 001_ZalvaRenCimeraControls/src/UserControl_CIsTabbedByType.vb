@@ -495,6 +495,7 @@ Public Class UserControl_CIsTabbedByType
                             ' Only summary and this one left, so remove summary
                             Me.TypesTab.Tabs.RemoveAt(0)
                         End If
+                        Exit For
                     End If
                 End If
             Next

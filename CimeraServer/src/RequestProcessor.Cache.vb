@@ -240,11 +240,17 @@ Partial Public Class RequestProcessor
     End Sub
 
     ''' <summary>
-    ''' The name and ID of the first other cache object that passes the model's checks with this
+    ''' A member whose group memberships name this object (as the group or a role held on it), or
+    ''' the name and ID of the first other cache object that passes the model's checks with this
     ''' object and fails them without it (a lifecycle using a status, a valid link using a link),
     ''' or "" when none does.
     ''' </summary>
     Private Function CacheObjectUsing(ByVal rstrObjectID As String) As String
+        For Each lzMember As KeyValuePair(Of String, MemberPrivileges) In ServerStore.GetAllMemberPrivileges(mzManager)
+            For Each lzMembership As GroupMembership In lzMember.Value.GroupMemberships
+                If lzMembership.GroupObjectID = rstrObjectID OrElse lzMembership.Roles.Contains(rstrObjectID) Then Return "a group membership of " & lzMember.Key
+            Next
+        Next
         Dim lzWith As New CacheBase(Nothing), lzWithout As New CacheBase(Nothing)
         Dim lzObjects As New List(Of CacheObject)
         For Each lzObject As CacheObject In ServerStore.GetCacheObjects(mzManager, -1)

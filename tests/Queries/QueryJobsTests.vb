@@ -351,7 +351,7 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
-    Public Sub MyQueueAndGroupQueueListTheWorkflowItemsAssignedToMeAndToMyGroup()
+    Public Sub MyQueueAndGroupQueueListTheWorkflowItemsAssignedToMeAndToMyGroupAndDropOneReassigned()
         LogOn()
         Dim lzErr As New ErrorInfo
         Assert.Equal(RC_OK, gzSession.UpdateCacheObject(New Status("STA:$EXISTS", "Exists", "", True, True, False, False, 0), Nothing, lzErr))
@@ -376,6 +376,12 @@ Public Class QueryJobsTests
         Assert.Equal({"web01", "web02"}, {lzMine, lzGroupQueue}.Select(Function(q) AllItems(FindAll(Of CimeraListControl)(q).Select(Function(c) Part(Of ListView)(c, "lvwDisplay")).First(Function(l) l.Items.Count > 0))))
         Part(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(lzGroupQueue, "chkAllMembers").Checked = True
         Assert.Equal(2, FindAll(Of CimeraListControl)(lzGroupQueue).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
+        ' web01 given to no one leaves My Queue (its type's tab goes as it empties) and then the Group Queue.
+        Dim lzWeb01 As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate("CI:1", lzWeb01, lzErr))
+        lzWeb01.Fields.SetValue("FLD:O$CIASSIGNEE", "")
+        Assert.True(gzSession.UpdateCI(lzWeb01, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Assert.Equal(1, FindAll(Of CimeraListControl)(lzGroupQueue).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
     End Sub
 

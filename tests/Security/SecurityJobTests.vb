@@ -128,7 +128,7 @@ Public Class SecurityJobTests
     End Sub
 
     <Fact>
-    Public Sub AdministratorCreatesAndUpdatesARoleAndSeesWhoUsesIt()
+    Public Sub AdministratorCreatesAndUpdatesARoleAndSeesWhoUsesItSoItIsNotDeleted()
         OpenMain()
         Dim lzForm As Form_Admin_Role = Form_Admin_Role.DisplayAdd()
         Part(Of Control)(lzForm, "txtObjID").Text = "reader"
@@ -154,6 +154,9 @@ Public Class SecurityJobTests
         Assert.Equal(0, lzSummary.Initialise("ROL:READER"))
         Dim lzRow As ListViewItem = Assert.Single(Part(Of ListView)(lzSummary, "lvwMemberGroupPairs").Items.Cast(Of ListViewItem))
         Assert.Equal({lzJane.CacheObjectName, "Reader", "Operations"}, lzRow.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))
+        ' A role a member holds is not deleted from under the membership (the member's groups could no longer be listed).
+        Assert.True(gzSession.DeleteSecurityCacheObject("ROL:READER", Nothing, lzErr) > RC_WARNING)
+        Assert.Contains("a group membership of " & lzJane.ObjectID, lzErr.ToString)
     End Sub
 
 
@@ -226,7 +229,7 @@ Public Class SecurityJobTests
     End Sub
 
     <Fact>
-    Public Sub ItemsProfileMadeOnItsScreenGovernsTheItemTypeOnTheServer()
+    Public Sub ItemsProfileMadeOnItsScreenGovernsTheItemTypeOnTheServerAndIsListedWithTheTypesName()
         OpenMain()
         CreateServer("web1")
         NewUser("JANE", "pw1")
@@ -237,6 +240,7 @@ Public Class SecurityJobTests
         Part(Of UltraButton)(lzForm, "cmdOK").PerformClick()
         Pump()
         Assert.Empty(ErrorsShown)
+        Assert.Equal("Server.CI", Part(Of ListView)(Form_SecurityProfiles.Display(), "lvwProfiles").Items(0).SubItems(4).Text)
 
         AssertJaneListsTheServerButMayNotUpdateIt()
     End Sub

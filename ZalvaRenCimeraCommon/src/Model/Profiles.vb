@@ -213,9 +213,9 @@ Public Class ResourceAccessProfile
         End Get
     End Property
 
-    ''' <summary>The mask with the IDs in it replaced by names.</summary>
+    ''' <summary>The mask with the IDs in it replaced by names, part by part (an ID's text runs on over the dots).</summary>
     Public Function ProfileNameResolved(ByVal rzCache As CacheBase) As String
-        Return rzCache.ResolveObjectReferences(mstrProfileName)
+        Return String.Join(".", mstrProfileName.Split("."c).Select(Function(lstrPart) rzCache.ResolveObjectReferences(lstrPart)))
     End Function
 
     Public ReadOnly Property UACC() As ge_AccessLevel
