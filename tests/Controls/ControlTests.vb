@@ -226,23 +226,12 @@ Public Class ControlTests
         Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
     End Sub
 
-    <Fact>
-    Public Sub QueryConditionWithAHalfTypedTimeTakesItsDateAlone()
+    <Theory, InlineData("9"), InlineData("25:70")>
+    Public Sub QueryConditionWithAHalfTypedOrImpossibleTimeTakesItsDateAlone(ByVal rstrTime As String)
         Dim lzForm As Form_Query = RunServerQueryWithACondition("Created", "is greater than or equal to",
             Sub(v)
                 CType(v, QueryControl_DateTime).DateBox.Value = Today.AddDays(-1)
-                CType(v, QueryControl_DateTime).TimeBox.Text = "9"
-            End Sub)
-        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
-        Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
-    End Sub
-
-    <Fact>
-    Public Sub QueryConditionTakesNoImpossibleTime()
-        Dim lzForm As Form_Query = RunServerQueryWithACondition("Created", "is greater than or equal to",
-            Sub(v)
-                CType(v, QueryControl_DateTime).DateBox.Value = Today.AddDays(-1)
-                CType(v, QueryControl_DateTime).TimeBox.Text = "25:70"
+                CType(v, QueryControl_DateTime).TimeBox.Text = rstrTime
             End Sub)
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
         Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
