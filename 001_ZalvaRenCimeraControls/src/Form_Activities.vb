@@ -200,7 +200,7 @@ Public Class Form_Activities
                     Dim lzUser As User = CimeraGlobal.gzSession.Cache.Users(lzAct.UserObjectID)
                     Dim lstrUserLine As String = lzAct.DateTime.ToString("yyyy MM") & vbTab & CimeraGlobal.gzSession.Cache.ToString(lzUser.ObjectID)
                     If Not lzUser.IsEnabled Then lstrUserLine &= vbTab & " (Disabled) "
-                    If lzUser.AccessLevel <> User.eAccessLevel.NORMAL Then
+                    If lzUser.AccessLevel <> User.eAccessLevel.FullAccess Then
                         lstrUserLine &= vbTab & lzUser.AccessLevel.ToString & "  user "
                     End If
                     lstrUserLine = lstrUserLine & vbTab & vbTab & rzUsers_Groups.GetGroupsForUser(lzUser.ObjectID)

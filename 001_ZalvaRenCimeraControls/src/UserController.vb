@@ -68,7 +68,7 @@ Public Class UserController
 
         Dim strPassword As String = rzValues(7)
 
-        Dim zAccessLevel As eAccessLevel = eAccessLevel.Normal
+        Dim zAccessLevel As eAccessLevel = eAccessLevel.FullAccess
         If blnReadOnlyUser Then zAccessLevel = eAccessLevel.ReadOnly
         ' Order matters here: NoAccess overrides ReadOnly, so a read-only user who cannot log on
         ' gets NoAccess.

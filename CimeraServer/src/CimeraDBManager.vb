@@ -141,7 +141,7 @@ Public Class CimeraDBManager
             For Each lzRow As Object() In ReadRows("SELECT UserObjectID, Userid, IsAdministrator, IsEnabled FROM UserSecurity WHERE UserObjectID NOT IN (SELECT ObjectID FROM CacheObjects)")
                 Dim lblnAdministrator As Boolean = CLng(lzRow(2)) <> 0
                 ServerStore.SaveCacheObject(Me, New User(CStr(lzRow(0)), CStr(lzRow(1)), CStr(lzRow(1)), "", "", "", "", "", "", "", "", "", "",
-                                                         lblnAdministrator, CLng(lzRow(3)) <> 0, If(lblnAdministrator, User.eAccessLevel.FullAccess, User.eAccessLevel.Normal), 0))
+                                                         lblnAdministrator, CLng(lzRow(3)) <> 0, User.eAccessLevel.FullAccess, 0))
             Next
             CommitTransaction()
         Catch

@@ -58,6 +58,13 @@ Public Class DataLoaderTests
     End Sub
 
     <Fact>
+    Public Sub LoadedAdministratorIsAnAdminUser()
+        LogOn()
+        Assert.Contains("> LOAD SUCCEEDED", RunLoader(String.Join(vbCrLf, "$$USER", "boss,Big,Boss,,True,True,False,pw1"), False))
+        Assert.True(gzSession.Cache.Users.FindByUserid("boss").IsAdminUser)
+    End Sub
+
+    <Fact>
     Public Sub TemplateHasAColumnPerFieldOfTheTypesForm()
         LogOn()
         Dim lzType As CacheObject = gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER")

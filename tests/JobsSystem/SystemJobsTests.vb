@@ -277,7 +277,7 @@ Public Class SystemJobsTests
         LogOn()
         Assert.Null(Form_Admin_Mickey.Display)
         Dim lzErr As New ErrorInfo
-        Dim lzUser As New User("", "ALEX", "Alex", "Dev", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Dim lzUser As New User("", "ALEX", "Alex", "Dev", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
         Assert.Equal(RC_OK, gzSession.CreateUser(lzUser, New MemberPrivileges, "pw", Nothing, lzErr))
         gzSession.Disconnect()
         Assert.True(gzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)

@@ -76,7 +76,7 @@ Public Class ServerTests
     ''' Creates the user JOE (password pw, no administration) and logs him on.
     ''' </summary>
     Private Function NewUser(ByVal rzAdmin As SecurityToken, ByVal rzErr As ErrorInfo) As SecurityToken
-        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Dim lzUser As New User("", "JOE", "Joe", "Bloggs", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
         Update(rzAdmin, New ServerRequest_CreateUser(lzUser, New MemberPrivileges, "pw", rzAdmin.SessionKey), rzErr)
         Return Logon("joe", "pw", rzErr)
     End Function
@@ -97,7 +97,7 @@ Public Class ServerTests
 
         ' The Windows account logs on as the Cimera user of the same userid, with the key SSPI.
         Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
-        Dim lzWindowsUser As New User("", Environment.UserName.ToUpper, "", "", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0)
+        Dim lzWindowsUser As New User("", Environment.UserName.ToUpper, "", "", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
         Update(lzAdmin, New ServerRequest_CreateUser(lzWindowsUser, New MemberPrivileges, "unused", lzAdmin.SessionKey), lzErr)
         Dim lstrSessionID As String = "", lzDb As CimeraDb = Nothing, lzUser As User = Nothing, lzPrivs As MemberPrivileges = Nothing
         Dim lzRead As ReadPermittedBucketsAndItemTypes = Nothing, lzStatus As CimeraStatus = Nothing
