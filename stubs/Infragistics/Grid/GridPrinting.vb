@@ -202,7 +202,7 @@ Namespace Win.UltraWinGrid
                     mintRow = mintBlockStart
                     Do While mintRow < mzRows.Count
                         Dim lzRow As UltraGridRow = mzRows(mintRow)
-                        Dim lintHeight As Integer = RowHeight(If(mblnPrinter, mzMeasure, e.Graphics), lzRow, lzColumns, lzFont)
+                        Dim lintHeight As Integer = RowHeight(If(mblnPrinter, mzMeasure, e.Graphics), lzRow, mzColumns, lzFont)
                         If lintTop + lintHeight > lintBottom AndAlso mintRow > mintBlockStart Then Exit Do
                         DrawRow(e.Graphics, lzColumns, Function(c) lzRow.Cells(c.Key).Text, lzFont, lzBounds.Left, lintTop, lintHeight, False)
                         lintTop += lintHeight
