@@ -110,7 +110,8 @@ Namespace Win.UltraWinMaskedEdit
             If Not mblnMasking AndAlso IsTime(mzBox.Text) Then OnValueChanged(e)
         End Sub
 
-        ''' <summary>The inner box: a key that would leave an impossible time is not taken; entry and caret stay.</summary>
+        ''' <summary>The inner box: a typed character (WM_CHAR) that would leave an impossible time is not taken; entry and
+        ''' caret stay. Delete and Backspace are taken: what they leave is incomplete, so the Value is empty.</summary>
         Private Class TimeBox
             Inherits MaskedTextBox
             Private ReadOnly mzOwner As UltraMaskedEdit
@@ -122,7 +123,7 @@ Namespace Win.UltraWinMaskedEdit
             Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
                 Dim lstrWas As String = Text, lintAt As Integer = SelectionStart
                 ProcessKeyEventArgs = MyBase.ProcessKeyEventArgs(m)
-                If Not mzOwner.IsTime(Text) Then
+                If m.Msg = &H102 AndAlso m.WParam.ToInt32 <> Keys.Back AndAlso Not mzOwner.IsTime(Text) Then
                     Text = lstrWas
                     SelectionStart = lintAt
                 End If
