@@ -186,6 +186,7 @@ Partial Public Class RequestProcessor
         Dim lzActivity As New Activity(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, Activity.ActivityType.Create, lzNew.ObjectID, lzNew.ToString)
         Dim lzAction As New Action(lzActivity.ID, lzActivity.DateTime, Action.ActionType.Create, lzNew.ObjectID, lzNew.ToString, "", "", "", "")
         For Each lzField As FieldData In lzNew.Fields
+            lzField.Value = ValueToStore(lzField.FieldObjectID, "", lzField.Value)
             If Not String.IsNullOrEmpty(lzField.Value) Then lzAction.FieldActions.Add(New FieldAction(lzField.FieldObjectID, FieldNameOf(lzNew, lzField.FieldObjectID), "", lzField.Value))
         Next
         lzActivity.Actions.Add(lzAction)
@@ -237,7 +238,7 @@ Partial Public Class RequestProcessor
             Select Case lzField.FieldObjectID.ToUpperInvariant
                 Case CIObject.FLD_OBJID, CIObject.FLD_TYPE, FLD_CREATED, FLD_UPDATED
                 Case Else
-                    If lzField.IsChanged Then lzStored.Fields.SetValue(lzField.FieldObjectID, lzField.Value)
+                    If lzField.IsChanged Then lzStored.Fields.SetValue(lzField.FieldObjectID, ValueToStore(lzField.FieldObjectID, lzStored.Fields.GetValue(lzField.FieldObjectID), lzField.Value))
             End Select
         Next
         If lzStored.CIStatus <> lstrFromStatus AndAlso Not IsTransitionAllowed(lzStored, lstrFromStatus, lzStored.CIStatus, rzErr) Then Return
@@ -256,6 +257,16 @@ Partial Public Class RequestProcessor
         rzRequest.UpdatedCI = lzStored
         mzObjectBucket.AddIfNotPresent(lzStored)
     End Sub
+
+    ''' <summary>
+    ''' The value a field is stored with: for a history field, the stored entries and after them the
+    ''' new ones sent (the entries typed in this edit), stamped with the session's user and the time.
+    ''' </summary>
+    Private Function ValueToStore(ByVal rstrFieldID As String, ByVal rstrStored As String, ByVal rstrSent As String) As String
+        If FieldDef.GetFieldFormat(rstrFieldID) <> FieldDef.FieldFormat.hHistory Then Return rstrSent
+        Dim lzUser As User = TryCast(ServerStore.GetCacheObject(mzManager, mzSession.UserObjectID), User)
+        Return HistoryEntryList.MergeChanges(rstrStored, rstrSent, If(lzUser Is Nothing, mzSession.Userid, lzUser.DisplayName), Date.UtcNow)
+    End Function
 
     ''' <summary>
     ''' Deletes an item, with its links and, for a stem, its versions.

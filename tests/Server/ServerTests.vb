@@ -208,6 +208,41 @@ Public Class ServerTests
     End Sub
 
     ''' <summary>
+    ''' A history field's value sent is the entries typed in this edit: the server adds them after
+    ''' the stored ones, stamped with the user; an update without an entry leaves them.
+    ''' </summary>
+    <Fact>
+    Public Sub HistoryEntriesAreAddedToTheStoredOnesOnCreateAndUpdate()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
+        Update(lzToken, lzNew, lzErr)
+        Dim lstrID As String = ""
+        For Each lstrText As String In {"First", "Second", ""}
+            Dim lzTyped As New HistoryEntryListChanges
+            lzTyped.Add(New HistoryEntry("UTC") With {.Text = lstrText})
+            If lstrID = "" Then
+                lzNew.NewCI.Fields.SetValue("FLD:H_NOTES", lzTyped.SerializeData.ToString)
+                Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+                Assert.Equal(RC_OK, Update(lzToken, lzCreate, lzErr))
+                lstrID = lzCreate.CICreated.ObjectID
+            Else
+                Dim lzForUpdate As New ServerRequest_GetCIForUpdate(lstrID, ge_CIDetail.FullForUpdate)
+                Update(lzToken, lzForUpdate, lzErr)
+                lzForUpdate.CI.Fields.SetValue("FLD:H_NOTES", lzTyped.SerializeData.ToString)
+                Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr))
+            End If
+        Next
+        Dim lzRead As New ServerRequest_GetReadOnlyCI(lstrID, ge_CIDetail.Full)
+        Assert.Equal(RC_OK, Query(lzToken, lzRead, lzErr))
+        Dim lzHistory As New HistoryEntryList(lzRead.CI.Fields.GetValue("FLD:H_NOTES"))
+        Assert.Equal(2, lzHistory.Count)
+        Assert.Equal({"First", "Second"}, {lzHistory(0).Text, lzHistory(1).Text})
+        Assert.Contains("ADMIN", lzHistory(1).OriginalUserName)
+        Assert.True(lzHistory(1).OriginalTimestamp.IsNotNull)
+    End Sub
+
+    ''' <summary>
     ''' A post-processing exit that finds, through ExitClasses, an item named "veto" refuses the
     ''' batch, so nothing of it is stored.
     ''' </summary>
