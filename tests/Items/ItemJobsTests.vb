@@ -407,6 +407,32 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ReportPrintsAHistoryFieldsEntriesAndTheBucketByName()
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzServer.CIFields.Add(New FieldDef("FLD:HNOTES", FieldDef.FieldType.History, "Notes"))
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:HNOTES")
+        lzFdi.SectionID = "SEC:SERVER"
+        lzServer.CIDisplayItems.Add(lzFdi)
+        Dim lzErr As New ErrorInfo, lzTyped As New HistoryEntryListChanges
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzCI As CIObject = NewServer("kappa")
+        lzTyped.Add(New HistoryEntry("UTC") With {.Text = "First entry"})
+        lzCI.Fields.SetValue("FLD:HNOTES", lzTyped.SerializeData.ToString)
+        Assert.Equal(RC_OK, gzSession.CreateCI(lzCI, Nothing, lzErr))
+        ' The report's page goes to the desktop's opener: here a stand-in that keeps a copy.
+        Dim lstrOpener As String = Path.Combine(mstrDir, "xdg-open"), lstrPath As String = Environment.GetEnvironmentVariable("PATH")
+        File.WriteAllText(lstrOpener, "#!/bin/sh" & vbLf & "cp ""$1"" ""$0.tmp"" && mv ""$0.tmp"" ""$0.htm""" & vbLf)
+        Process.Start("chmod", "+x " & lstrOpener).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", mstrDir & ":" & lstrPath)
+        Form_DisplayItem.ReportItems(New KeyList(Find("kappa").GetLiveObject(1).ObjectID))
+        Environment.SetEnvironmentVariable("PATH", lstrPath)
+        Assert.True(Threading.SpinWait.SpinUntil(Function() File.Exists(lstrOpener & ".htm"), 5000), String.Join(vbLf, mzSeen))
+        Dim lstrHTML As String = File.ReadAllText(lstrOpener & ".htm")
+        Assert.Matches("FieldData>ADMIN \(ADMIN\) [^<]+<br>First entry</td>", lstrHTML)
+        Assert.Contains("FieldData>General</td>", lstrHTML)
+    End Sub
+
+    <Fact>
     Public Sub CustomActionButtonCallsItsPlugIn()
         Dim lzType As New ItemType("", "Job", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
         lzType.CISections.Add(New FormSection("SEC:JOB", "Job"))

@@ -887,8 +887,9 @@ Public Class FormDisplayItem
 
     ''' <summary>
     ''' A field value as HTML for the printable item view: booleans in the display item's own words
-    ''' ("TrueText,FalseText" control format) or Yes/No, user and group IDs as names, dates in the
-    ''' local short form, text encoded with its line breaks kept.
+    ''' ("TrueText,FalseText" control format) or Yes/No, user, group and other object IDs as names,
+    ''' dates in the local short form, history entries as writer, time and text, attachments by
+    ''' file name, text encoded with its line breaks kept.
     ''' </summary>
     Public Function GetFormattedHTML(ByVal reType As FieldDef.FieldType, ByVal rstrValue As String, ByVal rzCache As CacheBase) As String
         Dim lstrText As String = If(rstrValue, "")
@@ -897,6 +898,7 @@ Public Class FormDisplayItem
             Case FieldDef.FieldType.Boolean
                 Dim lastrWords() As String = If(mstrControlFormat = "" OrElse mstrControlFormat = FieldRule.INHERIT, "Yes,No", mstrControlFormat & ",No").Split(","c)
                 Dim lbln As Boolean
+                If lstrText = "1" OrElse lstrText = "0" Then lstrText = CStr(lstrText = "1")
                 If Boolean.TryParse(lstrText, lbln) Then lstrText = If(lbln, lastrWords(0), lastrWords(1))
             Case FieldDef.FieldType.User, FieldDef.FieldType.Group, FieldDef.FieldType.LinkTypeUser, FieldDef.FieldType.LinkTypeGroup
                 If rzCache IsNot Nothing Then lstrText = rzCache.ToString(lstrText)
@@ -906,6 +908,14 @@ Public Class FormDisplayItem
                 If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortTimeString
             Case FieldDef.FieldType.DateTime
                 If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString & " " & ldtm.ToShortTimeString
+            Case FieldDef.FieldType.History
+                Dim lzHistory As New HistoryEntryList(lstrText)
+                lstrText = String.Join(vbLf, Enumerable.Range(0, lzHistory.Count).Select(Function(lintIndex) lzHistory(lintIndex).OriginalUserName & " " &
+                    lzHistory(lintIndex).GetOriginalTimestamp(TimeZoneInfo.Local).ToString("g") & vbLf & lzHistory(lintIndex).Text))
+            Case FieldDef.FieldType.FileAttachments
+                lstrText = String.Join(vbLf, New FileAttachmentCollection(New SerializedData(lstrText)).Select(Function(lzFile) lzFile.Name))
+            Case Else
+                If rzCache IsNot Nothing AndAlso FieldDef.GetFieldFormat(mstrObjectID) = FieldDef.FieldFormat.rReference Then lstrText = rzCache.ToString(lstrText)
         End Select
         Return Net.WebUtility.HtmlEncode(lstrText).Replace(vbCrLf, "<br>").Replace(vbLf, "<br>")
     End Function
