@@ -125,6 +125,11 @@ Partial Public Class RequestProcessor
             Case TypeOf lzFrom Is CIStem : lzCopy = New CIStem("", lzFrom.CIType, CopyFields(lzFrom))
             Case Else : lzCopy = New NonVersionableCI("", lzFrom.CIType, CopyFields(lzFrom))
         End Select
+        ' A field whose definition says not to copy it on clone (history and attachment fields say so) starts empty; system fields have no such setting.
+        Dim lzType As ItemType = ItemTypeOf(lzFrom.CIType)
+        For Each lzDef As FieldDef In If(lzType Is Nothing, New FieldDefCollection, If(TypeOf lzCopy Is CIVersion, lzType.CIVFields, lzType.CIFields))
+            If Not lzDef.CopyOnClone AndAlso Not FieldDef.IsSystemField(lzDef.ID) Then lzCopy.Fields.SetValue(lzDef.ID, "")
+        Next
         GrantFields(lzCopy, ge_AccessLevel.eCreate)
         rzRequest.CopiedCI = lzCopy
     End Sub

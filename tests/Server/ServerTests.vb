@@ -243,6 +243,36 @@ Public Class ServerTests
     End Sub
 
     ''' <summary>
+    ''' A copy leaves out a history field and a field whose definition says not to copy it on
+    ''' clone; the other fields are copied.
+    ''' </summary>
+    <Fact>
+    Public Sub CopyLeavesOutTheFieldsNotCopiedOnClone()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ItemType("", "Rack", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
+        lzType.CIFields.Add(New FieldDef("FLD:H_LOG", FieldDef.FieldType.History, "Log"))
+        lzType.CIFields.Add(New FieldDef("FLD:ASERIAL", FieldDef.FieldType.AlphaNumeric, "Serial") With {.CopyOnClone = False})
+        lzType.CIFields.Add(New FieldDef("FLD:AMODEL", FieldDef.FieldType.AlphaNumeric, "Model"))
+        Dim lzCreateType As New ServerRequest_CreateCacheObject(lzType)
+        Update(lzToken, lzCreateType, lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzCreateType.NewCacheObject.ObjectID)
+        Update(lzToken, lzNew, lzErr)
+        Dim lzTyped As New HistoryEntryListChanges
+        lzTyped.Add(New HistoryEntry("UTC") With {.Text = "Racked"})
+        lzNew.NewCI.Fields.SetValue("FLD:H_LOG", lzTyped.SerializeData.ToString)
+        lzNew.NewCI.Fields.SetValue("FLD:ASERIAL", "S-1")
+        lzNew.NewCI.Fields.SetValue("FLD:AMODEL", "R-42")
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "rack")
+        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+        Assert.Equal(RC_OK, Update(lzToken, lzCreate, lzErr))
+        Dim lzCopy As New ServerRequest_GetNewCopiedCI(lzCreate.CICreated)
+        Assert.Equal(RC_OK, Update(lzToken, lzCopy, lzErr))
+        Dim lzFields As FieldDataCollection = lzCopy.CopiedCI.Fields
+        Assert.Equal({"", "", "R-42", "rack"}, {lzFields.GetValue("FLD:H_LOG"), lzFields.GetValue("FLD:ASERIAL"), lzFields.GetValue("FLD:AMODEL"), lzFields.GetValue(CIObject.FLD_NAME)})
+    End Sub
+
+    ''' <summary>
     ''' A post-processing exit that finds, through ExitClasses, an item named "veto" refuses the
     ''' batch, so nothing of it is stored.
     ''' </summary>
