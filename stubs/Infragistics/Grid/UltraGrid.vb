@@ -403,8 +403,12 @@ Namespace Win.UltraWinGrid
             Return rzCell.Column.CellActivation = Activation.AllowEdit AndAlso rzCell.Row.Activation = Activation.AllowEdit
         End Function
 
+        ''' <summary>Mono's view starts an edit on any click of the current cell: a click edits only with the left button where CellClickAction asks for it.</summary>
         Private Sub View_CellBeginEdit(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs) Handles View.CellBeginEdit
-            e.Cancel = Not CanEdit(CellFor(e.RowIndex, e.ColumnIndex))
+            Dim lzOverride As UltraGridOverride = mzLayout.Bands(0).Override
+            Dim leClick As CellClickAction = lzOverride.Resolve(lzOverride.CellClickAction, mzLayout.Override.CellClickAction)
+            Dim lblnClickEdits As Boolean = Control.MouseButtons = Windows.Forms.MouseButtons.Left AndAlso (leClick = CellClickAction.Edit OrElse leClick = CellClickAction.EditAndSelectText)
+            e.Cancel = Not CanEdit(CellFor(e.RowIndex, e.ColumnIndex)) OrElse (Control.MouseButtons <> Windows.Forms.MouseButtons.None AndAlso Not lblnClickEdits)
         End Sub
 
         Private Sub View_CellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs) Handles View.CellValidating
