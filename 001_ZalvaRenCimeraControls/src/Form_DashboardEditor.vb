@@ -262,7 +262,10 @@ Public Class Form_DashboardEditor
             Return (pnlEditor.Controls.Count > 0)
         End If
 
-        Return (Me.GetDashboardFromForm.IsChanged(mzOriginalDashboard))
+        ' The form's dashboard has no ID; it is given the original's, as Save gives it, so only content counts.
+        Dim lzDashboard As Dashboard : lzDashboard = Me.GetDashboardFromForm
+        lzDashboard.SetObjectID(mzOriginalDashboard.ObjectID)
+        Return (lzDashboard.IsChanged(mzOriginalDashboard))
     End Function
 
     Private Function SaveAs() As Integer

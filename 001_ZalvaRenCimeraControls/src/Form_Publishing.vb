@@ -267,6 +267,8 @@ Public Class Form_Publishing
     Next
 
     'Owner is not currently listed, because user is not an administrator.
+    ' Save As makes a new item, which stays with the user: he may not publish for another owner.
+    If Me.meMode = Mode.SaveAs Then Exit Sub
     Dim lzOwnerListItem As Infragistics.Win.ValueListItem = Me.cboOwnerUser.Items.Add(rstrUserObjId, gzSession.Cache.Users(rstrUserObjId).FullName)
 
     Me.cboOwnerUser.SelectedItem = lzOwnerListItem

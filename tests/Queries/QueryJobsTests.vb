@@ -458,6 +458,41 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub SavedDashboardClosesWithoutAskingToSaveItAgain()
+        OpenMain()
+        Assert.Equal(RC_OK, gzSession.CreatePublishableItem(New UserQuery(New PublishingOptions("Web servers", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, mcstrWeb, Nothing, "", UserQuery.ViewType.Grid, Nothing), Nothing, New ErrorInfo))
+        Dim lzEditor As Form_DashboardEditor = Form_DashboardEditor.Display()
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Web board"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuFile_SaveAs").PerformClick()
+        lzEditor.Close()
+        Assert.True(lzEditor.IsDisposed, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub StandardQuerySavedAsByAUserWhoIsNoAdministratorIsHis()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Ops", "", True, New KeyList, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzPrivs As New MemberPrivileges
+        lzPrivs.GroupMemberships.Add("GRP:OPS", "ROL:$PUBLISHER")
+        Assert.Equal(RC_OK, gzSession.CreateUser(New User("", "ALEX", "Alex", "Dev", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.Normal, 0), lzPrivs, "pw", Nothing, lzErr))
+        gzSession.Disconnect()
+        Assert.True(gzSession.Connect(lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(RC_OK, gzSession.Logon("CIMERA", "ALEX", "pw", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr))
+        Dim lzForm As Form_Query = Form_Query.Display(Form_Query.StandardQuery.EverythingAssignedToMe)
+        WhenShown(Of Form_Publishing)(Sub(f)
+                                          Part(Of Control)(f, "txtName").Text = "Mine"
+                                          Part(Of Button)(f, "cmdSave").PerformClick()
+                                      End Sub)
+        Part(Of ToolStripMenuItem)(lzForm, "mnuFile_SaveAs").PerformClick()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+        Assert.Equal("Mine", lzForm.Text)
+    End Sub
+
+    <Fact>
     Public Sub ItemListGridAndExcelExportHeadersAreTheListsColumnNames()
         OpenMainWithServers()
         Dim lzActions As CimeraListControl = FindAll(Of CimeraListControl)(Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")).Last
