@@ -760,7 +760,7 @@ Public Class Form_DisplayItem
 
         If rzCIObjIDs.GetSubset_StartsWith("CI").Count > 0 Then
             Dim lzQC As New QueryCondition("FLD:A$CIOBJID", QueryCondition.QueryOperator.IsAnyOf, rzCIObjIDs)
-            Dim lzCIQuery As New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.AllFields, ge_CIDetail.AllFields, ge_CIDetail.None, lzQC, False, False, Nothing, False)
+            Dim lzCIQuery As New CIQuery(CIObject.CIObjectType.All, ge_CIDetail.WithLinks, ge_CIDetail.WithLinks, ge_CIDetail.None, lzQC, False, False, Nothing, False)
             lnRC = gzSession.Query(lzCIQuery, lzLiveObjects, lzError)
             If lnRC > 0 Then
                 Form_ErrorDisplay.Display(lzError)

@@ -180,6 +180,22 @@ Public Class ItemJobsTests
         Assert.DoesNotContain(mzSeen, Function(s) s.Contains("CIG003"))
     End Sub
 
+    <Fact>
+    Public Sub ReportShowsTheItemsLinkedInItsLinkField()
+        ' The Server form shows its hosting links as a link field; the report lists the far end there.
+        Dim lzKey As ValidLinkKey = CreateHostsLink()
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzServer.CIDisplayItems.Add(New FormDisplayItem("SEC:SERVER", lzKey.ToString, 0, 0, "Hosts", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                        FormDisplayItem.InheritableHorizontalAlignment.Left, -2, -2, -2, 1, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lzErr As New ErrorInfo, lblnContains As Boolean
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lstrHost As String = CreateServer("sigma")
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrHost, CreateServer("upsilon"), lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Form_DisplayItem.ReportItems(New KeyList(lstrHost))
+        Dim lstrReport As String = Path.Combine(CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir("Printing"), "Report_Print Item Template.htm")
+        Assert.Contains("upsilon", File.ReadAllText(lstrReport))
+    End Sub
+
     Private Function CreateObject(ByVal rzObject As CacheObject) As String
         Dim lzErr As New ErrorInfo
         Assert.True(gzSession.CreateCacheObject(rzObject, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
