@@ -267,6 +267,7 @@ Public Class UserControl_CIsAndVersions
         If reAction = ObjectAction.Delete Then
             lvwCIs.RemoveCI(rstrObjID)
             lvwVersions.RemoveCI(rstrObjID)
+            If rstrObjID = mstrShownStemID Then ShowVersionsOfSelectedStem()
             Return
         End If
         If rzAffectedCI Is Nothing Then Return

@@ -219,6 +219,32 @@ Public Class ItemJobsTests
     End Function
 
     <Fact>
+    Public Sub DeletingTheStemShownInTheExplorerTakesItsVersionsOffTheList()
+        Dim lstrStem As String = CreateApplication("ledger")
+        CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        TypeName(lzForm, "1.0")
+        Click(lzForm, "Save_Click")
+        Dim lzStem As CIObject = Nothing, lzErr As New ErrorInfo
+        gzSession.GetCI(lstrStem, lzStem, lzErr, ge_CIDetail.Summary)
+        Using lzHost As New Form
+            Dim lzList As New UserControl_CIsAndVersions
+            lzHost.Controls.Add(lzList)
+            lzHost.Show()
+            lzList.Initialise(UserControl_CIsAndVersions.DisplayMode.CIsAndVersions, UserControl_CIsAndVersions.ActionMode.Display, lzStem.CIType, "BKT:GENERAL", False)
+            gzUpdateHandlers.Add(lzList)
+            Dim lzPart = Function(n As String) CType(GetType(UserControl_CIsAndVersions).GetProperty(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzList), ListView)
+            Dim lzStems As ListView = lzPart("lvwCIs")
+            lzStems.Items(0).Selected = True
+            GetType(CimeraListView).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzStems, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            Dim lzVersions As ListView = lzPart("lvwVersions")
+            Assert.Equal(1, lzVersions.Items.Count)
+            Assert.True(gzSession.DeleteCI(lstrStem, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+            Assert.Equal(0, lzVersions.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewVersionPedigreeAndVersionLists()
         Dim lstrStem As String = CreateApplication("payroll")
         CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
