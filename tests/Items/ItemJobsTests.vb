@@ -180,6 +180,22 @@ Public Class ItemJobsTests
         Assert.DoesNotContain(mzSeen, Function(s) s.Contains("CIG003"))
     End Sub
 
+    <Fact>
+    Public Sub ReportShowsTheItemsLinkedInItsLinkField()
+        ' The Server form shows its hosting links as a link field; the report lists the far end there.
+        Dim lzKey As ValidLinkKey = CreateHostsLink()
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzServer.CIDisplayItems.Add(New FormDisplayItem("SEC:SERVER", lzKey.ToString, 0, 0, "Hosts", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                        FormDisplayItem.InheritableHorizontalAlignment.Left, -2, -2, -2, 1, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lzErr As New ErrorInfo, lblnContains As Boolean
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lstrHost As String = CreateServer("sigma")
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrHost, CreateServer("upsilon"), lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Form_DisplayItem.ReportItems(New KeyList(lstrHost))
+        Dim lstrReport As String = Path.Combine(CimeraCommonFunctions.CreateCimeraTempDirectoryAndSubDir("Printing"), "Report_Print Item Template.htm")
+        Assert.Contains("upsilon", File.ReadAllText(lstrReport))
+    End Sub
+
     Private Function CreateObject(ByVal rzObject As CacheObject) As String
         Dim lzErr As New ErrorInfo
         Assert.True(gzSession.CreateCacheObject(rzObject, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
@@ -201,6 +217,32 @@ Public Class ItemJobsTests
         Assert.True(CimeraCommonFunctions.CreateItem(lzCI, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
         Return lzCI.ObjectID
     End Function
+
+    <Fact>
+    Public Sub DeletingTheStemShownInTheExplorerTakesItsVersionsOffTheList()
+        Dim lstrStem As String = CreateApplication("ledger")
+        CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        TypeName(lzForm, "1.0")
+        Click(lzForm, "Save_Click")
+        Dim lzStem As CIObject = Nothing, lzErr As New ErrorInfo
+        gzSession.GetCI(lstrStem, lzStem, lzErr, ge_CIDetail.Summary)
+        Using lzHost As New Form
+            Dim lzList As New UserControl_CIsAndVersions
+            lzHost.Controls.Add(lzList)
+            lzHost.Show()
+            lzList.Initialise(UserControl_CIsAndVersions.DisplayMode.CIsAndVersions, UserControl_CIsAndVersions.ActionMode.Display, lzStem.CIType, "BKT:GENERAL", False)
+            gzUpdateHandlers.Add(lzList)
+            Dim lzPart = Function(n As String) CType(GetType(UserControl_CIsAndVersions).GetProperty(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzList), ListView)
+            Dim lzStems As ListView = lzPart("lvwCIs")
+            lzStems.Items(0).Selected = True
+            GetType(CimeraListView).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzStems, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            Dim lzVersions As ListView = lzPart("lvwVersions")
+            Assert.Equal(1, lzVersions.Items.Count)
+            Assert.True(gzSession.DeleteCI(lstrStem, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+            Assert.Equal(0, lzVersions.Items.Count)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub NewVersionPedigreeAndVersionLists()
