@@ -188,11 +188,11 @@ Public Class FieldControl_LinkBase
                 'Have we got any items in final states
                 Dim blnFoundItemInFinalState As Boolean = False
                 ' Only checked while final-state items are shown. While they are hidden the button
-                ' stays, so the user can show them again. Targets with an empty status are
-                ' skipped.
+                ' stays, so the user can show them again. Targets with an empty status, or none
+                ' in the cache (an item the user may not read), are skipped.
                 For Each strObjId As String In mzLinkset.GetTargetIds
                     Dim rzObjectSpec As ObjectSpec = CimeraGlobal.gzSession.Cache.GetObjectSpec(strObjId)
-                    If rzObjectSpec.Status <> "" Then
+                    If rzObjectSpec IsNot Nothing AndAlso rzObjectSpec.Status <> "" Then
                         If gzSession.Cache.Statuses(rzObjectSpec.Status).IsFinal Then
                             blnFoundItemInFinalState = True
                             Exit For

@@ -469,4 +469,45 @@ Public Class SecurityJobTests
         AssertJaneListsTheServerButMayNotUpdateIt()
     End Sub
 
+    ''' <summary>A link to an item she may not read comes without its far end's object spec; her item's form still opens.</summary>
+    <Fact>
+    Public Sub UserOpensAnItemLinkedToOneSheMayNotRead()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        ' Server feeds server, a link field on the Server form; no one but the administrator reads the Secret bucket.
+        Dim lzPart As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzPart.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzLink As CacheObject = New Link("", "Feeds", "", "feeds", "is fed by", Link.LinkType.PeerPeer, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Dim lzValidLink As CacheObject = New ValidLink("", "Server feeds server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzPart, lzPart, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzValidLink, Nothing, lzErr))
+        Dim lzServer As ItemType = gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER")
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton(lzValidLink.ObjectID & ":F")
+        lzFdi.SectionID = "SEC:SERVER"
+        lzServer.CIDisplayItems.Add(lzFdi)
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New Bucket("BKT:SECRET", "Secret", "", New KeyList("TYP:SERVER"), 0), Nothing, lzErr))
+        Dim lzIds As New List(Of String)
+        For Each lstrBucket As String In {"BKT:GENERAL", "BKT:SECRET"}
+            Assert.Equal(RC_OK, gzSession.GetNewCI("TYP:SERVER", lstrBucket, lzCI, lzErr))
+            lzCI.Fields.SetValue(CIObject.FLD_NAME, lstrBucket)
+            Assert.True(gzSession.CreateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+            lzIds.Add(lzCI.ObjectID)
+        Next
+        Dim lzKey As New ValidLinkKey(lzValidLink.ObjectID, ValidLink.Direction.Forward)
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzIds(0), lzCI, lzErr))
+        lzCI.LinkSets(lzKey).CILinks.Add(New CILink("", ge_CILinkDetail.Standard, lzKey, lzIds(0), lzIds(1), "", ""))
+        Assert.True(gzSession.UpdateCI(lzCI, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(New ResourceAccessProfile("", "BUCKETS", "BKT:SECRET", ge_AccessLevel.eNone, New ResourceACL, 0), Nothing, lzErr))
+        NewUser("JANE", "pw1")
+
+        gzSession.Disconnect()
+        gzSession = Logon("JANE", "pw1", lzErr)
+        ' Her server's form opens with its link field, the far end shown by its ID alone.
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(lzIds(0), Form_DisplayItem.DisplayMode.Display, Nothing)
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Assert.NotNull(lzForm)
+    End Sub
+
 End Class
