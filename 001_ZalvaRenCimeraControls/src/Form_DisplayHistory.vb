@@ -92,7 +92,7 @@ Public Class Form_DisplayHistory
             If rstrObjectTypeID = "CI" OrElse rstrObjectTypeID = "CIV" OrElse rstrObjectTypeID = "CIS" Then
                 rzForm_DisplayHistory.Text = "History of " & CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzActivities(1).PrimaryObjectSpec)
             ElseIf rstrObjectTypeID = "OLK" Then
-                Dim rzAction As ZalvaRen.Cimera.Common.Action = rzActivities(1).Actions(0)
+                Dim rzAction As ZalvaRen.Cimera.Common.Action = rzActivities(1).Actions.Find(Function(a) a.PrimaryObjectID.ToUpper = rstrObjID.ToUpper)
                 Dim rstrSecondaryObjectSpec1 As String = CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzAction.SecondaryObjectSpec1)
                 Dim rstrSecondaryObjectSpec2 As String = CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzAction.SecondaryObjectSpec2)
 

@@ -413,7 +413,8 @@ Public Class ItemJobsTests
         CimeraCommonFunctions.DisplayLink(lstrLinkID, Nothing)
         Assert.True(Application.OpenForms.OfType(Of Form_DisplayItem).Any(Function(f) Not f.IsDisposed AndAlso TypeOf f.Object Is CILink), String.Join(vbLf, mzSeen))
         CimeraCommonFunctions.DisplayActionHistory(lstrLinkID, Nothing)
-        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayHistory))
+        ' The title names both ends of the link, not the item action the link was saved with.
+        Assert.Contains("iota", Application.OpenForms.OfType(Of Form_DisplayHistory).Single.Text)
     End Sub
 
     <Fact>
