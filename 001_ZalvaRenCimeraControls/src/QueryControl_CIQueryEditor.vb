@@ -76,6 +76,10 @@ Public Class QueryControl_CIQueryEditor
             TypeChosen()
             SelectEntry(cboBucket, lstrBucketID)
             chkVersions.Checked = (reObjType = CIObject.CIObjectType.Version)
+            ' The rows were described before the type was chosen, so by field ID.
+            For Each lzItem As ListViewItem In lvwConditions.Items
+                lzItem.Text = DescribeCondition(CType(lzItem.Tag, QueryCondition))
+            Next
         Finally
             mblnLoading = False
         End Try

@@ -507,6 +507,46 @@ Public Class QueryJobsTests
         Assert.DoesNotContain("FLD:", lstrXls)
     End Sub
 
+    <Fact>
+    Public Sub CqlWithADateSymbolicAndSqlWithQualifiedColumnsAreSaved()
+        OpenMain()
+        For Each lzQuery In {Tuple.Create(UserQuery.QueryType.cql, "FIND Server WHERE created > [TODAY-1]"), Tuple.Create(UserQuery.QueryType.reportingdbsql, "SELECT V_SERVER.[Name] FROM V_SERVER")}
+            WhenShown(Of Form_Publishing)(Sub(f)
+                                              Part(Of Control)(f, "txtName").Text = lzQuery.Item2
+                                              Part(Of Button)(f, "cmdSave").PerformClick()
+                                          End Sub)
+            Dim lzForm As Form_Query = Form_Query.Display(lzQuery.Item1)
+            Part(Of Control)(lzForm, "txtQuery").Text = lzQuery.Item2
+            Part(Of ToolStripMenuItem)(lzForm, "mnuFile_SaveAs").PerformClick()
+        Next
+        Dim lzSaved As PublishableItemCollection = Nothing
+        Assert.Equal(RC_OK, gzSession.GetPublishableItemsByOwner(PublishableItemTypeFlags.Query, New KeyList(gzSession.User.ObjectID), lzSaved, New ErrorInfo))
+        Assert.Equal(2, lzSaved.Count)
+    End Sub
+
+    <Fact>
+    Public Sub QueryBuilderConditionOfAGivenQueryIsShownByFieldName()
+        OpenMain()
+        Dim lzForm As Form_Query = Form_Query.Display("TYP:SERVER", "BKT:GENERAL", CIObject.CIObjectType.NonVersionable,
+                                                      New QueryCondition(CIObject.FLD_NAME, QueryCondition.QueryOperator.Like, "web%"))
+        Assert.Equal("Name is like web%", Part(Of ListView)(Part(Of Object)(lzForm, "QueryEditor"), "lvwConditions").Items(0).Text)
+    End Sub
+
+    <Fact>
+    Public Sub FullTextHelperQueryIsShownAfterAnEarlierSearch()
+        OpenMainWithServers()
+        Dim lzForm As Form_FullTextQuery = Form_FullTextQuery.Display()
+        Dim lzQuery As Control = Part(Of Control)(lzForm, "cboQueryString")
+        lzQuery.Text = "web02"
+        Part(Of Object)(lzForm, "cmdSearch").PerformClick()
+        WhenShown(Of Form_FullTextQueryHelper)(Sub(f)
+                                                   Part(Of Control)(Part(Of Object)(f, "AdvancedQueryControl"), "txtAnyWords").Text = "web01 web02"
+                                                   Part(Of Button)(f, "cmdSearch").PerformClick()
+                                               End Sub)
+        lzQuery.Controls.OfType(Of Button).Single(Function(b) b.Text = "Helper").PerformClick()
+        Assert.Equal("(web01 OR web02)", lzQuery.Text)
+    End Sub
+
     Private Shared Function FindAll(Of T As Control)(rzIn As Control) As IEnumerable(Of T)
         Return rzIn.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, FindAll(Of T)(c)))
     End Function

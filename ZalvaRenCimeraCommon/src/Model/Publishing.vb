@@ -394,12 +394,12 @@ Public Class UserQuery
         End Get
     End Property
 
-    ''' <summary>The names of the "[name]" placeholders in the query text that no symbolic defines.</summary>
+    ''' <summary>The names of the "[name]" placeholders in the query text that no symbolic defines (not a column after "." nor a date symbolic).</summary>
     Public Function FindMissingSymbolics() As KeyList
         Dim lzMissing As New KeyList
-        For Each lzMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mstrQueryString, "\[([^\[\]]+)\]")
+        For Each lzMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mstrQueryString, "(?<!\.)\[([^\[\]]+)\]")
             Dim lstrName As String = lzMatch.Groups(1).Value
-            If Not mzSymbolics.Exists(lstrName) Then lzMissing.AddIfNotPresent(lstrName)
+            If Not mzSymbolics.Exists(lstrName) AndAlso Not CQLDates.IsSymbolic(lstrName) Then lzMissing.AddIfNotPresent(lstrName)
         Next
         Return lzMissing
     End Function

@@ -195,6 +195,17 @@ Namespace Win.UltraWinEditors
             End Set
         End Property
 
+        ''' <summary>Text that is no item's leaves no item selected, as Value does.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                If mzCombo.FindStringExact(If(value, "")) < 0 Then mzCombo.SelectedIndex = -1
+                MyBase.Text = value
+            End Set
+        End Property
+
         ''' <summary>Index of the item whose display text equals the string (case-insensitive), or -1.</summary>
         Public Function FindStringExact(ByVal rstrText As String) As Integer
             Return mzCombo.FindStringExact(rstrText)
