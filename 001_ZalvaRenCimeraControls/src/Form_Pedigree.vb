@@ -260,9 +260,8 @@ Public Partial Class Form_Pedigree
           End If
         Next
       Else
-        ' Any action other than Create assumes the affected object is a CIVersion and redraws only
-        ' for versions of this stem.
-        If CType(rzAffectedObject, CIVersion).CIStem = mstrCIStemID Then
+        ' An update carries the CIVersion, a delete no object: a deleted version is known by its ID.
+        If If(rzAffectedObject Is Nothing, mzCIVs.Exists(rstrObjID), CType(rzAffectedObject, CIVersion).CIStem = mstrCIStemID) Then
           'An update, delete or undelete to this version.
           Draw(False)
         End If

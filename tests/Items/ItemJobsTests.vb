@@ -277,6 +277,27 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeletingAVersionRedrawsTheOpenPedigree()
+        Dim lstrStem As String = CreateApplication("payroll")
+        Dim lzErr As New ErrorInfo, lzVersions As LiveObjects = Nothing
+        For Each lstrName As String In {"1.0", "2.0"}
+            Dim lzVersion As CIVersion = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr))
+            lzVersion.CIVersionName = lstrName
+            Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
+        Next
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Dim lstrV2 As String = lzVersions.GetLiveObject(2).ObjectID
+        CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, "")
+        Dim lzPedigree As Form_Pedigree = Application.OpenForms.OfType(Of Form_Pedigree).Single
+        ' The delete's update event carries no object (it failed there with CIU301).
+        Assert.Equal(RC_OK, gzSession.DeleteCI(lstrV2, Nothing, lzErr))
+        Dim lzDiagram As Object = GetType(Form_Pedigree).GetProperty("NetworkDiagram1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzPedigree)
+        Dim lzNodes As ZalvaRen.NetworkDiagram.NetworkNodeCollection = GetType(ZalvaRen.NetworkDiagram.NetworkDiagram).GetField("mzNodes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzDiagram)
+        Assert.Equal(1, lzNodes.Count)
+    End Sub
+
+    <Fact>
     Public Sub PromoteThroughTheLifecycle()
         Dim lstrID As String = CreateApplication("ledger")
         mzDialog = Sub(f)
