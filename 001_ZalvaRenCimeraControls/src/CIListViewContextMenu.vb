@@ -414,7 +414,7 @@ Partial Public Class CIListViewContextMenu
                         .DropDownItems.ClearAndDispose()
                         'Add sub-menus for Bulk Update, if appropriate.
 
-                        If Not strFirstCIType = "" AndAlso Not ((enuFirstCIType And (CIObjectType.NonVersionable Or CIObjectType.Stem)) = 0) Then
+                        If Not strFirstCIType = "" AndAlso Not ((enuFirstCIType And CIObjectType.Both) = 0) Then
                             ' With only one bucket for the type there is nowhere to move the
                             ' items, so no Bucket entry is offered.
                             If (CimeraGlobal.gzSession.Cache.Buckets.GetAllBucketsForType(strFirstCIType).Count > 1) Then

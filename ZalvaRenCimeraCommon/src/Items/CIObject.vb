@@ -160,6 +160,8 @@ Public MustInherit Class CIObject
         Stem = 2
         Version = 4
         StemAndVersion = Stem Or Version
+        ''' <summary>Both kinds of item that sit in a bucket: non-versionable items and stems (a version has no bucket).</summary>
+        Both = NonVersionable Or Stem
         All = NonVersionable Or Stem Or Version
         ''' <summary>A link between items; links are CILinks, so no CIObject carries it.</summary>
         RelationshipInstance = 8
