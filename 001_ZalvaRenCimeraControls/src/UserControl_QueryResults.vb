@@ -295,7 +295,7 @@ Public Class UserControl_QueryResults
         SetCursorBusy()
         Try
             Dim lzResults As DataSet = Nothing
-            Dim lintRC As Integer = gzSession.TestExternalDataSource(leSourceType, lzDb.ReportingDb.ConnectionString, ApplySymbolics(rstrSQL), Nothing, 0, lzResults, lzErr)
+            Dim lintRC As Integer = gzSession.TestExternalDataSource(leSourceType, lzDb.ReportingDb.ConnectionString, ApplySymbolics(rstrSQL), New CimeraDateTime(Nothing, CimeraDateTime.TimeZoneMode.Utc), 0, lzResults, lzErr)
             If lintRC > 0 Then Form_ErrorDisplay.Display(lzErr)
             If lintRC > 4 Then Return lintRC
             mzItemType = Nothing

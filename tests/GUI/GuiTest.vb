@@ -36,7 +36,7 @@ Public MustInherit Class GuiTest
     End Sub
 
     ''' <summary>Starts the answering timer on the thread that runs the test (Mono ties a timer to the thread that starts it).</summary>
-    Private Sub Watch()
+    Protected Sub Watch()
         If Not mzTimer.Enabled Then mzTimer.Start()
     End Sub
 

@@ -1,6 +1,7 @@
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Controls
 Imports ZalvaRen.Cimera.UI
+Imports ZalvaRen.Cimera.ServerHost
 
 ''' <summary>
 ''' Finding items, queries, charts, dashboards and grids (JOBS.md groups C and F) on three servers
@@ -252,6 +253,27 @@ Public Class QueryJobsTests
         Part(Of Object)(lzHelper, "cmdGenerateSql").PerformClick()
         Assert.Contains("V_SERVER", Part(Of Control)(lzHelper, "txtSql").Text)
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
+    Public Sub ReportingSqlQueryRunsThroughTheServerHost()
+        Dim lintUpdatePort As Integer = PortSharing.FreePort(), lintQueryPort As Integer = PortSharing.FreePort()
+        Dim lzHost As New ServerHost("127.0.0.1", lintUpdatePort, lintQueryPort, PortSharing.FreePort(), PortSharing.FreePort(), False, Nothing)
+        Dim lzErr As New ErrorInfo
+        Assert.True(lzHost.Start(lzErr) <= RC_WARNING, lzErr.ToString)
+        Try
+            Assert.Equal(RC_OK, gzSession.Connect("127.0.0.1", lintUpdatePort, "127.0.0.1", lintQueryPort, "", 0, "", 0, lzErr))
+            Assert.True(gzSession.Logon("CIMERA", "admin", "admin", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) <= RC_WARNING, lzErr.ToString)
+            Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.Reporting)
+            Part(Of Control)(lzForm, "txtQuery").Text = "SELECT 1 AS N"
+            Watch()
+            Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+            Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+            Assert.Equal("1 row", ResultCount(lzForm))
+        Finally
+            gzSession.Disconnect()
+            lzHost.Stop()
+        End Try
     End Sub
 
     <Fact>
