@@ -263,7 +263,7 @@ Public Class Form_DashboardEditor
         End If
 
         ' The form's dashboard has no ID; it is given the original's, as Save gives it, so only content counts.
-        Dim lzDashboard As Dashboard : lzDashboard = Me.GetDashboardFromForm
+        Dim lzDashboard As Dashboard = Me.GetDashboardFromForm
         lzDashboard.SetObjectID(mzOriginalDashboard.ObjectID)
         Return (lzDashboard.IsChanged(mzOriginalDashboard))
     End Function

@@ -218,13 +218,19 @@ Public Class ItemJobsTests
         Return lzCI.ObjectID
     End Function
 
-    <Fact>
-    Public Sub DeletingTheStemShownInTheExplorerTakesItsVersionsOffTheList()
-        Dim lstrStem As String = CreateApplication("ledger")
+    ''' <summary>An Application stem (CreateApplication) with version 1.0 made on the item form; returns the stem's ID.</summary>
+    Private Function CreateApplicationWithVersion(ByVal rstrName As String) As String
+        Dim lstrStem As String = CreateApplication(rstrName)
         CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
         Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
         TypeName(lzForm, "1.0")
         Click(lzForm, "Save_Click")
+        Return lstrStem
+    End Function
+
+    <Fact>
+    Public Sub DeletingTheStemShownInTheExplorerTakesItsVersionsOffTheList()
+        Dim lstrStem As String = CreateApplicationWithVersion("ledger")
         Dim lzStem As CIObject = Nothing, lzErr As New ErrorInfo
         gzSession.GetCI(lstrStem, lzStem, lzErr, ge_CIDetail.Summary)
         Using lzHost As New Form
@@ -246,11 +252,7 @@ Public Class ItemJobsTests
 
     <Fact>
     Public Sub NewVersionPedigreeAndVersionLists()
-        Dim lstrStem As String = CreateApplication("payroll")
-        CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
-        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
-        TypeName(lzForm, "1.0")
-        Click(lzForm, "Save_Click")
+        Dim lstrStem As String = CreateApplicationWithVersion("payroll")
         Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo
         Assert.True(CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr) <= RC_WARNING, String.Join(vbLf, mzSeen))
         Assert.Equal(1, lzVersions.Count)
@@ -263,7 +265,7 @@ Public Class ItemJobsTests
         ' 2.0 made from 1.0: the pedigree draws 1.0 as its predecessor (the history link).
         Dim lstrV1 As String = lzVersions.GetLiveObject(1).ObjectID
         CimeraCommonFunctions.CreateCIVersion(lstrV1, Nothing)
-        lzForm = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
         TypeName(lzForm, "2.0")
         Click(lzForm, "Save_Click")
         CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
@@ -366,11 +368,7 @@ Public Class ItemJobsTests
 
     <Fact>
     Public Sub WordTemplateOfAVersionOfferedOnTheVersion()
-        Dim lstrStem As String = CreateApplication("payroll")
-        CimeraCommonFunctions.CreateCIVersion(lstrStem, Nothing)
-        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
-        TypeName(lzForm, "1.0")
-        Click(lzForm, "Save_Click")
+        Dim lstrStem As String = CreateApplicationWithVersion("payroll")
         Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
         CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
         Assert.Equal(RC_OK, gzSession.GetCI(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr, ge_CIDetail.Summary))
