@@ -27,7 +27,7 @@ Public Class RoleController
     Public Overrides Function ProcessRow(rzValues As CsvRow) As Integer
         Dim strRoleName As String = rzValues(0)
         Dim strRoleDescription As String = ""
-        If rzValues.Count > 1 Then strRoleDescription = rzValues(2)
+        If rzValues.Count > 2 Then strRoleDescription = rzValues(2)
 
         Dim zRole As New Role("", strRoleName, strRoleDescription, 0)
         If MessageLog.Logging = TextBoxMessageLog.LogLevel.Debug Then

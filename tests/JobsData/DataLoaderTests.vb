@@ -122,6 +122,13 @@ Public Class DataLoaderTests
         Assert.Contains("> User with this userid already exists. Ignoring", lstrLog)
     End Sub
 
+    <Fact>
+    Public Sub RoleRowOfNameAndOneMoreCellLoads()
+        LogOn()
+        Assert.Contains("> LOAD SUCCEEDED", RunLoader(String.Join(vbCrLf, "$$ROLE", "Reviewer,x"), False))
+        Assert.NotNull(gzSession.Cache.Roles.FindByName("Reviewer"))
+    End Sub
+
     Private Const mcstrVersionHeader As String = "$$VERSION,App" & vbCrLf & "#STEM,FLD:A$CIVERSIONNAME" & vbCrLf
 
     ''' <summary>A versionable type App and its stem APP01, which is returned.</summary>
