@@ -123,8 +123,9 @@ Partial Public Class RequestProcessor
 
     ''' <summary>
     ''' Stores a new cache object (an administrator's job). An object sent without an ID gets a
-    ''' new one, which it keeps only when stored (the caller's own object in LOCAL mode); an ID or
-    ''' userid already in use is refused (CIS047). A user's password key and a member's privileges
+    ''' new one that no stored object has (imported objects keep their own IDs), which it keeps
+    ''' only when stored (the caller's own object in LOCAL mode); an ID or userid already in use
+    ''' is refused (CIS047). A user's password key and a member's privileges
     ''' are stored with it.
     ''' </summary>
     Private Sub CreateCacheObject(ByVal rzObject As CacheObject, ByVal rzPrivileges As MemberPrivileges, ByVal rstrPasswordKey As String, ByVal rzErr As ErrorInfo)
@@ -134,7 +135,11 @@ Partial Public Class RequestProcessor
         End If
         If Not CheckAdministrator("create " & rzObject.Name, rzObject.ObjectID, rzErr) Then Return
         Dim lstrOwnID As String = rzObject.ObjectID
-        If String.IsNullOrEmpty(rzObject.ObjectID) Then rzObject.SetObjectID(ServerStore.NewObjectID(mzManager, PrefixOf(rzObject)))
+        If String.IsNullOrEmpty(rzObject.ObjectID) Then
+            Do
+                rzObject.SetObjectID(ServerStore.NewObjectID(mzManager, PrefixOf(rzObject)))
+            Loop While ServerStore.CacheObjectExists(mzManager, rzObject.ObjectID)
+        End If
         If ServerStore.CacheObjectExists(mzManager, rzObject.ObjectID) Then
             rzErr.AddError(CimeraServerError.CIS047(rzObject.ObjectID))
             rzObject.SetObjectID(lstrOwnID)

@@ -502,6 +502,17 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub NewLinkAfterAnImportedLinkGetsAnUnusedId()
+        OpenMain()
+        ' Import Metadata adds a link from another database with that database's ID.
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New Link("LNK:1", "Connects", "", "connects to", "is connected from", Link.LinkType.PeerPeer, 0), Nothing, lzErr))
+        Dim lzLink As CacheObject = New Link("", "Uses", "", "uses", "is used by", Link.LinkType.PeerPeer, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Assert.Equal({"Connects", "Uses"}, {gzSession.Cache.GetCachedObject("LNK:1").Name, gzSession.Cache.GetCachedObject(lzLink.ObjectID).Name})
+    End Sub
+
+    <Fact>
     Public Sub CacheAdministrationListsBucketsAndReusesItsWindow()
         OpenMain()
         Dim lzForm As Form_CacheAdministration = Form_CacheAdministration.Display(GetType(Bucket))
