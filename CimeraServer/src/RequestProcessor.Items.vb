@@ -195,9 +195,9 @@ Partial Public Class RequestProcessor
             If Not String.IsNullOrEmpty(lzField.Value) Then lzAction.FieldActions.Add(New FieldAction(lzField.FieldObjectID, FieldNameOf(lzNew, lzField.FieldObjectID), "", lzField.Value))
         Next
         lzActivity.Actions.Add(lzAction)
+        Settle(lzNew)
         If Not SaveLinkChanges(lzNew, lzActivity, rzErr) Then Return
 
-        Settle(lzNew)
         ServerStore.SaveItem(mzManager, lzNew)
         If mzReason IsNot Nothing Then lzActivity.ReasonInfo = mzReason
         ServerStore.WriteActivity(mzManager, lzActivity)
@@ -571,11 +571,12 @@ Partial Public Class RequestProcessor
         rzRequest.Results = rzRequest.Query.Run(ServerStore.GetActivities(mzManager))
     End Sub
 
-    Private Function ObjectNameOf(ByVal rstrObjectID As String) As String
+    Private Function ObjectNameOf(ByVal rstrObjectID As String, Optional ByVal rzUnstored As CIObject = Nothing) As String
         Dim lzObject As CacheObject = ServerStore.GetCacheObject(mzManager, rstrObjectID)
         If lzObject IsNot Nothing Then Return lzObject.Name
         Dim lzCI As CIObject = ServerStore.GetItem(mzManager, rstrObjectID)
         If lzCI IsNot Nothing Then Return lzCI.ToString
+        If rzUnstored IsNot Nothing AndAlso rzUnstored.ObjectID = rstrObjectID Then Return rzUnstored.ToString
         Return rstrObjectID
     End Function
 

@@ -7,9 +7,10 @@ Imports ZalvaRen.Cimera.Common
 Partial Public Class RequestProcessor
 
     ''' <summary>
-    ''' Stores the link changes of the item's link sets (the item already stored under its ID)
-    ''' and records each as an action of the item's activity. False, with the error, when a link
-    ''' leads to an item that does not exist or a changed link is not stored.
+    ''' Stores the link changes of the item's link sets (a new item is settled under its ID, not yet
+    ''' stored: the actions name it by its own object spec) and records each as an action of the
+    ''' item's activity. False, with the error, when a link leads to an item that does not exist or a
+    ''' changed link is not stored.
     ''' </summary>
     Private Function SaveLinkChanges(ByVal rzCI As CIObject, ByVal rzActivity As Activity, ByVal rzErr As ErrorInfo) As Boolean
         If rzCI.LinkSets Is Nothing Then Return True
@@ -52,7 +53,7 @@ Partial Public Class RequestProcessor
                         Continue For
                 End Select
                 Dim lzAction As New Action(rzActivity.ID, rzActivity.DateTime, leAction, lzLink.ObjectID, lzLink.ValidLinkKey,
-                                           lzLink.SourceObjectID, ObjectNameOf(lzLink.SourceObjectID), lzLink.TargetObjectID, ObjectNameOf(lzLink.TargetObjectID))
+                                           lzLink.SourceObjectID, ObjectNameOf(lzLink.SourceObjectID, rzCI), lzLink.TargetObjectID, ObjectNameOf(lzLink.TargetObjectID, rzCI))
                 For Each lzField As FieldData In lzLink.Fields
                     If lzField.IsChanged Then lzAction.FieldActions.Add(New FieldAction(lzField.FieldObjectID, lzField.FieldObjectID, lzField.OriginalValue, lzField.Value))
                 Next

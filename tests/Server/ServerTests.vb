@@ -207,6 +207,26 @@ Public Class ServerTests
         Assert.Equal(lzHost.ObjectID, lzHistory.Results(1).PrimaryObjectID)
     End Sub
 
+    <Fact>
+    Public Sub LinkSavedWithANewItemNamesBothEndsInItsHistory()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzHost As CIObject = NewItem(lzToken, "host", lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
+        Update(lzToken, lzNew, lzErr)
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "disk")
+        Dim lzKey As New ValidLinkKey("VLK:1", ValidLink.Direction.Forward)
+        lzNew.NewCI.LinkSets.Add(New LinkSet(lzKey, ge_AccessLevel.eDelete, False))
+        lzNew.NewCI.LinkSets(lzKey).CILinks.Add(New CILink("", ge_CILinkDetail.Standard, lzKey, "", lzHost.ObjectID, "", ""))
+        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+        Assert.Equal(RC_OK, Update(lzToken, lzCreate, lzErr))
+
+        Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_PRIMARYOBJID, QueryCondition.QueryOperator.Equals, lzCreate.CICreated.ObjectID)))
+        Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
+        Dim lzLinkAction As Action = lzHistory.Results(1).Actions(1)
+        Assert.Equal({lzCreate.CICreated.ToString, lzHost.ToString}, {lzLinkAction.SecondaryObjectSpec1, lzLinkAction.SecondaryObjectSpec2})
+    End Sub
+
     ''' <summary>
     ''' A history field's value sent is the entries typed in this edit: the server adds them after
     ''' the stored ones, stamped with the user; an update without an entry leaves them.
