@@ -184,9 +184,6 @@ Partial Public Class Form_Main
                 ShortcutBar.Add(lzPlugIn)
             Next
         Next
-        ' The saved group is restored only after all plug-ins are added, so its name can be
-        ' matched.
-        ShortcutBar.SelectedShortCutGroup = CimeraCommonFunctions.Settings_GetString("Form_Main_SelectedShortcutGroup", "")
         If lzCategories.Count > 0 Then
             lzStandardContextMenu.Items.Add(New ToolStripSeparator)
         End If
@@ -201,6 +198,9 @@ Partial Public Class Form_Main
         lzStandardContextMenu.Items.Add(mnuStatusBar_Exit)
 
         GetAndLoadPublishableItems()
+        ' The saved group is restored only after the plug-ins and the queries and dashboards are
+        ' added, as their categories make the groups, so its name can be matched.
+        ShortcutBar.SelectedShortCutGroup = CimeraCommonFunctions.Settings_GetString("Form_Main_SelectedShortcutGroup", "")
 
         'Load recent items list then show menu option only if recent items
         gzSession.RecentItemsList.SetRecentItems(CimeraCommonFunctions.Settings_GetString("RecentItemsList", ""))

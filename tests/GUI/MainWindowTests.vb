@@ -169,6 +169,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub TheSavedShortcutGroupOfAQueryCategoryIsShownAtStart()
+        LogOn()
+        Dim lzQuery As New UserQuery(New PublishingOptions("Servers", "Team", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, "find server",
+                                     New ChartUserConfig("", "", ChartUserConfig.ChartType.None, ChartUserConfig.ChartDataFormat.Absolute, ChartUserConfig.DateGroupingPeriod.None, 0, 0, 0, 0),
+                                     "", UserQuery.ViewType.Grid, Nothing)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.CreatePublishableItem(lzQuery, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        CimeraCommonFunctions.Settings_SetString("Form_Main_SelectedShortcutGroup", "TEAM")
+        Dim lzMain As Form_Main = OpenMain()
+        Assert.Equal("TEAM", Part(Of UserControl_ShortcutBar)(lzMain, "ShortcutBar").SelectedShortCutGroup)
+    End Sub
+
+    <Fact>
     Public Sub MessageArchiveAndOnlineGuideOpenThroughTheDesktop()
         Dim lzMain As Form_Main = OpenMain()
         ' A stand-in desktop opener that writes down what it is asked to open.
