@@ -338,9 +338,12 @@ Partial Public Class Form_Main
 
             ' Layout is saved only once every other form has closed, and before ExitCimera runs.
             CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowShortcutBar", mnuView_ShortcutBar.Checked)
-            CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowMyQueue", mnuView_MyQueue.Checked)
-            CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowGroupQueue", mnuView_GroupQueue.Checked)
-            CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowCIExplorer", mnuView_CIExplorer.Checked)
+            ' Without workflow groups Initialize set these panes whatever was saved, so the saved choice stays.
+            If mnuView_MyQueue.Enabled Then
+                CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowMyQueue", mnuView_MyQueue.Checked)
+                CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowGroupQueue", mnuView_GroupQueue.Checked)
+                CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowCIExplorer", mnuView_CIExplorer.Checked)
+            End If
             CimeraCommonFunctions.Settings_SetInteger("Form_Main_ShortcutBarWidth", ShortcutBar.Width)
             CimeraCommonFunctions.Settings_SetInteger("Form_Main_MyQueueHeight", pnlMyQueue.Height)
             CimeraCommonFunctions.Settings_SetInteger("Form_Main_GroupQueueHeight", pnlGroupQueue.Height)

@@ -182,6 +182,16 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub ExitWithoutWorkflowGroupsKeepsTheSavedQueueLayout()
+        Dim lzMain As Form_Main = OpenMain()
+        Assert.False(Part(Of ToolStripMenuItem)(lzMain, "mnuView_MyQueue").Checked)
+        AnswerMessageBox("Yes")
+        lzMain.Close()
+        Assert.False(gzSession.IsConnected)
+        Assert.True(gzSettings.GetBoolean("CIMERA/FORM_MAIN_SHOWMYQUEUE", True))
+    End Sub
+
+    <Fact>
     Public Sub MessageArchiveAndOnlineGuideOpenThroughTheDesktop()
         Dim lzMain As Form_Main = OpenMain()
         ' A stand-in desktop opener that writes down what it is asked to open.
