@@ -288,7 +288,8 @@ Partial Public Class Form_Main
                     End If
                     ' Settings are saved after every query, so the ones already handled stay
                     ' removed if a later error exits the loop.
-                    CimeraGlobal.gzSettings.Delete(lzPrefix & lzNamedQuery.ObjectID)
+                    ' Settings keys are kept in capitals; the old screens' IDs end in a lower-case GUID.
+                    CimeraGlobal.gzSettings.Delete((lzPrefix & lzNamedQuery.ObjectID).ToUpper)
                     CimeraGlobal.gzSettings.SaveSettings(New ErrorInfo)
                 Next
                 If lzAns = MsgBoxResult.Yes Then

@@ -147,6 +147,18 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AnOldQueryOfTheOldQueryScreensIsUpgradedOnce()
+        LogOn()
+        ' As Form_QueryCQL and Form_QueryBuilder kept it: ID "QRY:" and a GUID, under "QUERY_" and the ID.
+        Dim lzOld As New NamedQuery("QRY:" & Guid.NewGuid.ToString, "Old servers", "find server")
+        CimeraCommonFunctions.Settings_SetString("QUERY_" & lzOld.ObjectID, lzOld.GetXMLFormattedString)
+        AnswerMessageBox("Yes")
+        AnswerMessageBox("OK")
+        OpenMain()
+        Assert.DoesNotContain(gzSettings.Keys.Cast(Of String), Function(k) k.StartsWith("CIMERA/QUERY_"))
+    End Sub
+
+    <Fact>
     Public Sub HomeGroupSelectorOffersMyWorkflowGroupsAndKeepsThePick()
         LogOn()
         Dim lzErr As New ErrorInfo
