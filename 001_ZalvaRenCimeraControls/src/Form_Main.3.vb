@@ -184,9 +184,6 @@ Partial Public Class Form_Main
                 ShortcutBar.Add(lzPlugIn)
             Next
         Next
-        ' The saved group is restored only after all plug-ins are added, so its name can be
-        ' matched.
-        ShortcutBar.SelectedShortCutGroup = CimeraCommonFunctions.Settings_GetString("Form_Main_SelectedShortcutGroup", "")
         If lzCategories.Count > 0 Then
             lzStandardContextMenu.Items.Add(New ToolStripSeparator)
         End If
@@ -201,6 +198,9 @@ Partial Public Class Form_Main
         lzStandardContextMenu.Items.Add(mnuStatusBar_Exit)
 
         GetAndLoadPublishableItems()
+        ' The saved group is restored only after the plug-ins and the queries and dashboards are
+        ' added, as their categories make the groups, so its name can be matched.
+        ShortcutBar.SelectedShortCutGroup = CimeraCommonFunctions.Settings_GetString("Form_Main_SelectedShortcutGroup", "")
 
         'Load recent items list then show menu option only if recent items
         gzSession.RecentItemsList.SetRecentItems(CimeraCommonFunctions.Settings_GetString("RecentItemsList", ""))
@@ -288,7 +288,8 @@ Partial Public Class Form_Main
                     End If
                     ' Settings are saved after every query, so the ones already handled stay
                     ' removed if a later error exits the loop.
-                    CimeraGlobal.gzSettings.Delete(lzPrefix & lzNamedQuery.ObjectID)
+                    ' Settings keys are kept in capitals; the old screens' IDs end in a lower-case GUID.
+                    CimeraGlobal.gzSettings.Delete((lzPrefix & lzNamedQuery.ObjectID).ToUpper)
                     CimeraGlobal.gzSettings.SaveSettings(New ErrorInfo)
                 Next
                 If lzAns = MsgBoxResult.Yes Then
@@ -338,9 +339,12 @@ Partial Public Class Form_Main
 
             ' Layout is saved only once every other form has closed, and before ExitCimera runs.
             CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowShortcutBar", mnuView_ShortcutBar.Checked)
-            CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowMyQueue", mnuView_MyQueue.Checked)
-            CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowGroupQueue", mnuView_GroupQueue.Checked)
-            CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowCIExplorer", mnuView_CIExplorer.Checked)
+            ' Without workflow groups Initialize set these panes whatever was saved, so the saved choice stays.
+            If mnuView_MyQueue.Enabled Then
+                CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowMyQueue", mnuView_MyQueue.Checked)
+                CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowGroupQueue", mnuView_GroupQueue.Checked)
+                CimeraCommonFunctions.Settings_SetBoolean("Form_Main_ShowCIExplorer", mnuView_CIExplorer.Checked)
+            End If
             CimeraCommonFunctions.Settings_SetInteger("Form_Main_ShortcutBarWidth", ShortcutBar.Width)
             CimeraCommonFunctions.Settings_SetInteger("Form_Main_MyQueueHeight", pnlMyQueue.Height)
             CimeraCommonFunctions.Settings_SetInteger("Form_Main_GroupQueueHeight", pnlGroupQueue.Height)

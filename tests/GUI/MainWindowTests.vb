@@ -147,6 +147,18 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AnOldQueryOfTheOldQueryScreensIsUpgradedOnce()
+        LogOn()
+        ' As Form_QueryCQL and Form_QueryBuilder kept it: ID "QRY:" and a GUID, under "QUERY_" and the ID.
+        Dim lzOld As New NamedQuery("QRY:" & Guid.NewGuid.ToString, "Old servers", "find server")
+        CimeraCommonFunctions.Settings_SetString("QUERY_" & lzOld.ObjectID, lzOld.GetXMLFormattedString)
+        AnswerMessageBox("Yes")
+        AnswerMessageBox("OK")
+        OpenMain()
+        Assert.DoesNotContain(gzSettings.Keys.Cast(Of String), Function(k) k.StartsWith("CIMERA/QUERY_"))
+    End Sub
+
+    <Fact>
     Public Sub HomeGroupSelectorOffersMyWorkflowGroupsAndKeepsThePick()
         LogOn()
         Dim lzErr As New ErrorInfo
@@ -166,6 +178,29 @@ Public Class MainWindowTests
         lzOther.PerformClick()
         Assert.Equal({CStr(lzOther.Tag), lzOther.Text}, {HomeGroupId, lzSelector.Text})
         Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
+    Public Sub TheSavedShortcutGroupOfAQueryCategoryIsShownAtStart()
+        LogOn()
+        Dim lzQuery As New UserQuery(New PublishingOptions("Servers", "Team", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, "find server",
+                                     New ChartUserConfig("", "", ChartUserConfig.ChartType.None, ChartUserConfig.ChartDataFormat.Absolute, ChartUserConfig.DateGroupingPeriod.None, 0, 0, 0, 0),
+                                     "", UserQuery.ViewType.Grid, Nothing)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.CreatePublishableItem(lzQuery, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        CimeraCommonFunctions.Settings_SetString("Form_Main_SelectedShortcutGroup", "TEAM")
+        Dim lzMain As Form_Main = OpenMain()
+        Assert.Equal("TEAM", Part(Of UserControl_ShortcutBar)(lzMain, "ShortcutBar").SelectedShortCutGroup)
+    End Sub
+
+    <Fact>
+    Public Sub ExitWithoutWorkflowGroupsKeepsTheSavedQueueLayout()
+        Dim lzMain As Form_Main = OpenMain()
+        Assert.False(Part(Of ToolStripMenuItem)(lzMain, "mnuView_MyQueue").Checked)
+        AnswerMessageBox("Yes")
+        lzMain.Close()
+        Assert.False(gzSession.IsConnected)
+        Assert.True(gzSettings.GetBoolean("CIMERA/FORM_MAIN_SHOWMYQUEUE", True))
     End Sub
 
     <Fact>
