@@ -91,6 +91,8 @@ Public Class UserControl_CIsAndVersions
         mzCICriteria = Nothing
         mzVersionCriteria = Nothing
         mzSuppliedObjects = If(rzCIObjects, New LiveObjects)
+        ' The objects given are shown as they are, so there is nothing to show or hide again.
+        CIListControl.AllowShowHide = False
         LoadMainList()
     End Sub
 

@@ -515,6 +515,14 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub ItemListOffersNoShowHideOfFinalStateItemsThatDoesNothing()
+        OpenMainWithServers()
+        Dim lzList As Form_CIList = Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
+        ' Its lists show the items they are given and never query again, so their own toggle could only change its text.
+        Assert.All(FindAll(Of CimeraListControl)(lzList), Sub(c) Assert.False(Part(Of ToolStripItem)(c, "cmdShowHideFinalState").Available))
+    End Sub
+
+    <Fact>
     Public Sub ItemListGridAndExcelExportHeadersAreTheListsColumnNames()
         OpenMainWithServers()
         Dim lzActions As CimeraListControl = FindAll(Of CimeraListControl)(Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")).Last
