@@ -220,6 +220,8 @@ Public Class UserControl_CIsAndVersions
 
     Private Sub CIListControl_RebuildList() Handles CIListControl.RebuildList
         Try
+            ' The version list has no show/hide button of its own: this one covers the versions too.
+            VersionListControl.HideItemsInFinalState = CIListControl.HideItemsInFinalState
             LoadMainList()
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))

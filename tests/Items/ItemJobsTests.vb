@@ -251,6 +251,30 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub HidingItemsInFinalStateInTheExplorerHidesTheStemsFinalVersionsToo()
+        Dim lstrStem As String = CreateApplicationWithVersion("intranet")
+        Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        ' Version 1.0 taken to its final status, Dead.
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr))
+        lzVersion.Fields.SetValue(CIObject.FLD_STATUS, gzSession.Cache.Statuses.Cast(Of Status).Single(Function(s) s.Name = "Dead").ObjectID)
+        Assert.True(gzSession.UpdateCI(lzVersion, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Using lzHost As New Form
+            Dim lzList As New UserControl_CIsAndVersions
+            lzHost.Controls.Add(lzList)
+            lzHost.Show()
+            lzList.Initialise(UserControl_CIsAndVersions.DisplayMode.CIsAndVersions, UserControl_CIsAndVersions.ActionMode.Display, lzVersion.CIType, "BKT:GENERAL", False)
+            Dim lzPart = Function(n As String) GetType(UserControl_CIsAndVersions).GetProperty(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzList)
+            ' The one show/hide button, over the stems, set to hide.
+            CType(GetType(CimeraListControl).GetProperty("cmdShowHideFinalState", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzPart("CIListControl")), ToolStripItem).PerformClick()
+            Dim lzStems As ListView = CType(lzPart("lvwCIs"), ListView)
+            lzStems.Items(0).Selected = True
+            GetType(CimeraListView).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzStems, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            Assert.Equal(0, CType(lzPart("lvwVersions"), ListView).Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewVersionPedigreeAndVersionLists()
         Dim lstrStem As String = CreateApplicationWithVersion("payroll")
         Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo
