@@ -97,8 +97,8 @@ Public Class Form_DisplayHistory
                 Dim rstrSecondaryObjectSpec2 As String = CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzAction.SecondaryObjectSpec2)
 
                 ' The link type is the trimmed text before the first "/" of the link's primary
-                ' spec.
-                Dim rstrLinkType As String = rzAction.PrimaryObjectSpec.Split("/"c)(0).Trim
+                ' spec, named through the cache as the history's rows are.
+                Dim rstrLinkType As String = CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzAction.PrimaryObjectSpec.Split("/"c)(0).Trim)
 
                 rzForm_DisplayHistory.Text = "History of Link: " & rstrSecondaryObjectSpec1 & " - " & rstrLinkType & " - " & rstrSecondaryObjectSpec2
             Else

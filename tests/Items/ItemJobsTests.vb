@@ -659,6 +659,18 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub HistoryOfALinkBetweenTwoItemsNamesTheLink()
+        Dim lzKey As ValidLinkKey = CreateHostsLink()
+        Dim lstrHost As String = CreateServer("sigma")
+        Dim lblnContains As Boolean, lzErr As New ErrorInfo, lzLinks As CILinkDataCollection = Nothing
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrHost, CreateServer("omega"), lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrHost, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
+        CimeraCommonFunctions.DisplayActionHistory(lzLinks(1).CILink.ObjectID, Nothing)
+        ' The title names the link as the history lists it, not by its valid link key.
+        Assert.Equal("History of Link: [Server] sigma (Exists) - Server hosts server - [Server] omega (Exists)", Application.OpenForms.OfType(Of Form_DisplayHistory).Single.Text)
+    End Sub
+
+    <Fact>
     Public Sub PrintWritesTheItemsReportAndHandsItToThePrintCommand()
         CreateServer("phi")
         ' A stand-in for the system's print command that notes the file it is given.
