@@ -466,6 +466,10 @@ Public Class ItemJobsTests
         Assert.True(CimeraCommonFunctions.DisplayAttachment("gone.txt", "FIL:gone.txt") > RC_WARNING)
         Assert.True(CimeraCommonFunctions.DisplayAttachment("gone.txt", Path.Combine(mstrDir, "gone.txt")) > RC_WARNING)
         Assert.True(mzSeen.Count = 2 AndAlso mzSeen(0).Contains("CIU320") AndAlso mzSeen(1).Contains("CIG024"), String.Join(vbLf, mzSeen))
+        ' The item's history lists the attached file by its name, not as the field's packed entries.
+        CimeraCommonFunctions.DisplayActionHistory(lzSaved.GetCIObject(1).ObjectID, Nothing)
+        Dim lzHistory As ListView = AllControls(Application.OpenForms.OfType(Of Form_DisplayHistory).Single).OfType(Of ListView).Single
+        Assert.Contains("    Files: '' -> 'note.txt'", lzHistory.Items.Cast(Of ListViewItem).Select(Function(lzRow) lzRow.SubItems(2).Text))
     End Sub
 
     <Fact>

@@ -254,10 +254,15 @@ Public Class FieldAction
     End Function
 
     ''' <summary>
-    ''' As the history lists it: Name: 'old' -> 'new'.
+    ''' As the history lists it: Name: 'old' -> 'new'; an attachments field's files by their names.
     ''' </summary>
     Public Overrides Function ToString() As String
-        Return FieldName & ": '" & OldValue & "' -> '" & NewValue & "'"
+        Return FieldName & ": '" & ShownValue(OldValue) & "' -> '" & ShownValue(NewValue) & "'"
+    End Function
+
+    Private Function ShownValue(ByVal rstrValue As String) As String
+        If rstrValue = "" OrElse FieldDef.GetFieldFormat(FieldObjectID) <> FieldDef.FieldFormat.aAttachments Then Return rstrValue
+        Return String.Join(", ", New FileAttachmentCollection(New SerializedData(rstrValue)).Select(Function(lzFile) lzFile.Name))
     End Function
 
 End Class
