@@ -470,6 +470,10 @@ Public Class ItemJobsTests
         CimeraCommonFunctions.DisplayActionHistory(lzSaved.GetCIObject(1).ObjectID, Nothing)
         Dim lzHistory As ListView = AllControls(Application.OpenForms.OfType(Of Form_DisplayHistory).Single).OfType(Of ListView).Single
         Assert.Contains("    Files: '' -> 'note.txt'", lzHistory.Items.Cast(Of ListViewItem).Select(Function(lzRow) lzRow.SubItems(2).Text))
+        ' A template (as lists and exports) fills the field with the file's name too.
+        Dim lzDoc As New CimeraObjects
+        lzDoc.Add(lzSaved.GetLiveObject(1))
+        Assert.Equal({"Files: note.txt"}, FillTemplate("TEMPLATE#" & lzSaved.GetCIObject(1).CIType.Replace(":"c, "#"c) & " Sheet.txt", "Files: [[ITEM.FLD:TFILES]]", lzDoc))
     End Sub
 
     <Fact>
