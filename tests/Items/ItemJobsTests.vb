@@ -490,6 +490,14 @@ Public Class ItemJobsTests
         Assert.True(CimeraCommonFunctions.DisplayAttachment("gone.txt", "FIL:gone.txt") > RC_WARNING)
         Assert.True(CimeraCommonFunctions.DisplayAttachment("gone.txt", Path.Combine(mstrDir, "gone.txt")) > RC_WARNING)
         Assert.True(mzSeen.Count = 2 AndAlso mzSeen(0).Contains("CIU320") AndAlso mzSeen(1).Contains("CIG024"), String.Join(vbLf, mzSeen))
+        ' The item's history lists the attached file by its name, not as the field's packed entries.
+        CimeraCommonFunctions.DisplayActionHistory(lzSaved.GetCIObject(1).ObjectID, Nothing)
+        Dim lzHistory As ListView = AllControls(Application.OpenForms.OfType(Of Form_DisplayHistory).Single).OfType(Of ListView).Single
+        Assert.Contains("    Files: '' -> 'note.txt'", lzHistory.Items.Cast(Of ListViewItem).Select(Function(lzRow) lzRow.SubItems(2).Text))
+        ' A template (as lists and exports) fills the field with the file's name too.
+        Dim lzDoc As New CimeraObjects
+        lzDoc.Add(lzSaved.GetLiveObject(1))
+        Assert.Equal({"Files: note.txt"}, FillTemplate("TEMPLATE#" & lzSaved.GetCIObject(1).CIType.Replace(":"c, "#"c) & " Sheet.txt", "Files: [[ITEM.FLD:TFILES]]", lzDoc))
     End Sub
 
     <Fact>
@@ -680,6 +688,18 @@ Public Class ItemJobsTests
         Click(lzForm, "Save_Click")
         Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrHost, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
         Assert.True(lzLinks.Count = 0, String.Join(vbLf, mzSeen))
+    End Sub
+
+    <Fact>
+    Public Sub HistoryOfALinkBetweenTwoItemsNamesTheLink()
+        Dim lzKey As ValidLinkKey = CreateHostsLink()
+        Dim lstrHost As String = CreateServer("sigma")
+        Dim lblnContains As Boolean, lzErr As New ErrorInfo, lzLinks As CILinkDataCollection = Nothing
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrHost, CreateServer("omega"), lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(CimeraCommonFunctions.Get_CILinksForObjectIDAndValidLink(lstrHost, lzKey, False, lzLinks, lzErr) <= RC_WARNING, lzErr.ToString)
+        CimeraCommonFunctions.DisplayActionHistory(lzLinks(1).CILink.ObjectID, Nothing)
+        ' The title names the link as the history lists it, not by its valid link key.
+        Assert.Equal("History of Link: [Server] sigma (Exists) - Server hosts server - [Server] omega (Exists)", Application.OpenForms.OfType(Of Form_DisplayHistory).Single.Text)
     End Sub
 
     <Fact>
