@@ -8,10 +8,12 @@ Public Class UserControl_ChartManager
 
     Private meChartType As ChartUserConfig.ChartType = ChartUserConfig.ChartType.StackedBar
     Private meDataFormat As ChartUserConfig.ChartDataFormat = ChartUserConfig.ChartDataFormat.NumCIs
-    Private meGroupingPeriod As ChartUserConfig.DateGroupingPeriod = ChartUserConfig.DateGroupingPeriod.Month
 
     Public Sub New()
         InitializeComponent()
+        ' The chart starts as a stacked bar chart by month.
+        ChartType = meChartType
+        GroupingPeriod = ChartUserConfig.DateGroupingPeriod.Month
     End Sub
 
 #Region "Loading"
@@ -44,7 +46,7 @@ Public Class UserControl_ChartManager
     End Sub
 
     ''' <summary>
-    ''' The settings as a ChartUserConfig, with the grouping fields the user last chose.
+    ''' The settings as a ChartUserConfig, with the grouping fields, kind and date period the user last chose.
     ''' </summary>
     Public Function GetConfig() As ChartUserConfig
         Return New ChartUserConfig(GroupBy_Field1, GroupBy_Field2, ChartType, DataFormat, GroupingPeriod, 0, 0, 0, 0)
@@ -62,7 +64,16 @@ Public Class UserControl_ChartManager
 
     Public Property ChartType As ChartUserConfig.ChartType
         Get
-            Return meChartType
+            ' The kind the chart shows, which its own Chart Type list may have changed; a pie stays a
+            ' pie or doughnut as it was set.
+            Select Case ChartControl1.ChartConfig.ChartType
+                Case ChartConfigure.eChartType.BarChart : Return ChartUserConfig.ChartType.Bar
+                Case ChartConfigure.eChartType.BarChartStack : Return ChartUserConfig.ChartType.StackedBar
+                Case ChartConfigure.eChartType.ColumnChart : Return ChartUserConfig.ChartType.Column
+                Case ChartConfigure.eChartType.ColumnChartStack : Return ChartUserConfig.ChartType.StackedColumn
+                Case ChartConfigure.eChartType.LineChart : Return ChartUserConfig.ChartType.Line
+            End Select
+            Return If(meChartType = ChartUserConfig.ChartType.Doughnut__Standard_, meChartType, ChartUserConfig.ChartType.Pie)
         End Get
         Set(ByVal value As ChartUserConfig.ChartType)
             meChartType = value
@@ -88,10 +99,10 @@ Public Class UserControl_ChartManager
 
     Public Property GroupingPeriod As ChartUserConfig.DateGroupingPeriod
         Get
-            Return meGroupingPeriod
+            ' The period the chart's own list may have changed; eDateGroupingPeriod counts from eDay = 0.
+            Return CType(ChartControl1.DateGroupingPeriod + 1, ChartUserConfig.DateGroupingPeriod)
         End Get
         Set(ByVal value As ChartUserConfig.DateGroupingPeriod)
-            meGroupingPeriod = value
             Select Case value
                 Case ChartUserConfig.DateGroupingPeriod.Day : ChartControl1.DateGroupingPeriod = CimeraCommonFunctions.eDateGroupingPeriod.eDay
                 Case ChartUserConfig.DateGroupingPeriod.Week : ChartControl1.DateGroupingPeriod = CimeraCommonFunctions.eDateGroupingPeriod.eWeek

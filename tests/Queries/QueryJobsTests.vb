@@ -108,6 +108,21 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub ChartKindChosenInQueryResultsIsKeptOnRunAndInTheSavedSettings()
+        OpenMainWithServers()
+        Dim lzForm As Form_Query = NewCqlQuery(mcstrWeb)
+        Dim lzResults As UserControl_QueryResults = Part(Of UserControl_QueryResults)(lzForm, "QueryResults")
+        lzResults.CurrentView = UserQuery.ViewType.Chart
+        Dim lzChart As ChartControl = Part(Of UserControl_ChartManager)(lzResults, "ResultsChart").Chart
+        Dim lzChartType As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzChart, "cboChartType")
+        lzChartType.SelectedItem = lzChartType.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) i.DisplayText = "Pie Chart")
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Application.DoEvents()
+        Assert.Equal(ChartConfigure.eChartType.PieChart, lzChart.ChartConfig.ChartType)
+        Assert.Equal(ChartUserConfig.ChartType.Pie, CType(New SerializedObject(lzResults.ChartConfig).GetInt(2), ChartUserConfig.ChartType))
+    End Sub
+
+    <Fact>
     Public Sub ItemListShowsTheQueryItemsInAGridThatExportsToAWorkbook()
         OpenMainWithServers()
         Dim lzList As Form_CIList = Form_CIList.Display(CQLParser.Parse(mcstrWeb, gzSession.Cache).Query, "Web")
