@@ -524,8 +524,9 @@ Public Class ChartControl
         DateGroupingPeriod = CType(cboDatePeriod.SelectedItem.DataValue, CimeraCommonFunctions.eDateGroupingPeriod)
 
         ' The date period is applied when live objects are turned into the base table, so a change
-        ' has to rebuild from LiveObjects rather than only re-summarise.
-        LoadData_LiveObjects(LiveObjects)
+        ' has to rebuild from LiveObjects rather than only re-summarise. A chart of a table (as of
+        ' reporting SQL results) has no live objects and keeps its table.
+        If LiveObjects IsNot Nothing Then LoadData_LiveObjects(LiveObjects)
     End Sub
     Private Sub DisableSwapIfNoGroup2()
         If cboGroupByField2.SelectedIndex = 0 Then

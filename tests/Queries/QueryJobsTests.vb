@@ -271,6 +271,25 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub ReportingSqlChartKeepsItsRowsWhenTheDatePeriodChanges()
+        OpenMainWithServers()
+        Assert.Equal(RC_OK, gzSession.ExtractDatabase_ApplyUpdates("", "", New ErrorInfo))
+        Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.Reporting)
+        Part(Of Control)(lzForm, "txtQuery").Text = "SELECT [Name], [Status] FROM V_SERVER"
+        Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+        Dim lzResults As UserControl_QueryResults = Part(Of UserControl_QueryResults)(lzForm, "QueryResults")
+        lzResults.CurrentView = UserQuery.ViewType.Chart
+        Dim lzChart As ChartControl = Part(Of UserControl_ChartManager)(lzResults, "ResultsChart").Chart
+        Dim lzGroupBy As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzChart, "cboGroupByField1")
+        lzGroupBy.SelectedItem = lzGroupBy.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) CStr(i.DataValue) = "Status")
+        Dim lzPeriod As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(lzChart, "cboDatePeriod")
+        lzPeriod.SelectedItem = lzPeriod.Items.Cast(Of Infragistics.Win.ValueListItem).Single(Function(i) i.DisplayText = "Group by day")
+        Assert.Equal(3, lzChart.DataTable_Base.Rows.Count)
+        Assert.Equal("Status", CStr(lzGroupBy.SelectedItem.DataValue))
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
     Public Sub ReportingSqlQueryRunsThroughTheServerHost()
         Dim lintUpdatePort As Integer = PortSharing.FreePort(), lintQueryPort As Integer = PortSharing.FreePort()
         Dim lzHost As New ServerHost("127.0.0.1", lintUpdatePort, lintQueryPort, PortSharing.FreePort(), PortSharing.FreePort(), False, Nothing)
