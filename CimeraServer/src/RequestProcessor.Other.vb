@@ -42,10 +42,12 @@ Partial Public Class RequestProcessor
     ''' Gives each item of the type (stems and non-versionable items, versions, or both) the
     ''' object spec of the type's current format, and returns them so that the client's cache
     ''' follows. Items are taken in ID order, so stems (CIS:) come before their versions (CIV:).
+    ''' The items of the types inheriting from it are refreshed too, as they may take its format.
     ''' </summary>
     Private Sub RefreshItemsOfType(ByVal rzRequest As ServerRequest_UpdateObjectSpecForItemsOfItemType, ByVal rzErr As ErrorInfo)
         If Not CheckAdministrator("refresh the items of a type", rzRequest.ItemTypeObjId, rzErr) Then Return
-        For Each lzCI As CIObject In ServerStore.GetItems(mzManager, New KeyList(rzRequest.ItemTypeObjId))
+        ItemTypeOf("") ' loads mzItemTypes
+        For Each lzCI As CIObject In ServerStore.GetItems(mzManager, mzItemTypes.GetDescendents(rzRequest.ItemTypeObjId))
             If If(TypeOf lzCI Is CIVersion, rzRequest.UpdateCIV, rzRequest.UpdateCIorStem) Then
                 SetObjectSpec(lzCI)
                 ServerStore.SaveItem(mzManager, lzCI)

@@ -361,6 +361,30 @@ Public Class ServerTests
         Assert.Equal("Server web01", lzSpec.ObjectSpec.ToString)
     End Sub
 
+    <Fact>
+    Public Sub RefreshOfAContainerTypeReformsTheItemsOfTheTypesInheritingItsFormat()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzContainer As New ItemType("", "Device", "", ItemType.CategoryType.Container, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
+        Dim lzCreateContainer As New ServerRequest_CreateCacheObject(lzContainer)
+        Update(lzToken, lzCreateContainer, lzErr)
+        Dim lzChild As New ServerRequest_CreateCacheObject(New ItemType("", "Switch", "", ItemType.CategoryType.Creatable, lzCreateContainer.NewCacheObject.ObjectID, Nothing, False, "LCY:$SINGLESTATE", 0))
+        Update(lzToken, lzChild, lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzChild.NewCacheObject.ObjectID)
+        Update(lzToken, lzNew, lzErr)
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "sw1")
+        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
+        Update(lzToken, lzCreate, lzErr)
+        lzContainer = CType(lzCreateContainer.NewCacheObject, ItemType)
+        lzContainer.CIObjectSpecFormat = "Device [FLD:A$CINAME]"
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCacheObject(lzContainer), lzErr))
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateObjectSpecForItemsOfItemType(lzContainer.ObjectID, True, False), lzErr))
+
+        Dim lzSpec As New ServerRequest_GetObjectSpec(lzCreate.CICreated.ObjectID)
+        Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
+        Assert.Equal("Device sw1", lzSpec.ObjectSpec.ToString)
+    End Sub
+
     ''' <summary>
     ''' A server that needs at least one "runs on" link finds one server without it, but not
     ''' through a valid link key of the other end.
