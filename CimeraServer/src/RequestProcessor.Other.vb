@@ -48,7 +48,8 @@ Partial Public Class RequestProcessor
         If Not CheckAdministrator("refresh the items of a type", rzRequest.ItemTypeObjId, rzErr) Then Return
         ItemTypeOf("") ' loads mzItemTypes
         For Each lzCI As CIObject In ServerStore.GetItems(mzManager, mzItemTypes.GetDescendents(rzRequest.ItemTypeObjId))
-            If If(TypeOf lzCI Is CIVersion, rzRequest.UpdateCIV, rzRequest.UpdateCIorStem) Then
+            ' A version's spec begins with its stem's, so versions are re-formed with the stems too.
+            If If(TypeOf lzCI Is CIVersion, rzRequest.UpdateCIV OrElse rzRequest.UpdateCIorStem, rzRequest.UpdateCIorStem) Then
                 SetObjectSpec(lzCI)
                 ServerStore.SaveItem(mzManager, lzCI)
                 mzObjectBucket.AddIfNotPresent(lzCI)

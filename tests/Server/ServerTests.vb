@@ -385,6 +385,33 @@ Public Class ServerTests
         Assert.Equal("Device sw1", lzSpec.ObjectSpec.ToString)
     End Sub
 
+    <Fact>
+    Public Sub RefreshOfTheItemFormatReformsTheVersionsThatBeginWithTheStemsSpec()
+        Dim lzErr As New ErrorInfo
+        Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Firmware", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0))
+        Update(lzToken, lzType, lzErr)
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
+        Update(lzToken, lzNew, lzErr)
+        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "fw1")
+        Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
+        Update(lzToken, lzStem, lzErr)
+        Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
+        Update(lzToken, lzNewVersion, lzErr)
+        lzNewVersion.NewCIVersion.CIVersionName = "1.0"
+        Dim lzVersion As New ServerRequest_CreateCI(lzNewVersion.NewCIVersion)
+        Update(lzToken, lzVersion, lzErr)
+        Dim lzItemType As ItemType = CType(lzType.NewCacheObject, ItemType)
+        lzItemType.CIObjectSpecFormat = "FW [FLD:A$CINAME]"
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCacheObject(lzItemType), lzErr))
+        ' As Session.UpdateCacheObject asks when only the item format has changed.
+        Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateObjectSpecForItemsOfItemType(lzItemType.ObjectID, True, False), lzErr))
+
+        Dim lzSpec As New ServerRequest_GetObjectSpec(lzVersion.CICreated.ObjectID)
+        Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
+        Assert.StartsWith("FW fw1-", lzSpec.ObjectSpec.ToString)
+    End Sub
+
     ''' <summary>
     ''' A server that needs at least one "runs on" link finds one server without it, but not
     ''' through a valid link key of the other end.
