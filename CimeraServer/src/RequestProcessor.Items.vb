@@ -187,6 +187,7 @@ Partial Public Class RequestProcessor
         If lzNew.Fields.GetValue(FLD_OWNER) = "" Then lzNew.Fields.SetValue(FLD_OWNER, DefaultOwner())
         lzNew.Fields.SetValue(FLD_CREATED, lstrNow)
         lzNew.Fields.SetValue(FLD_UPDATED, lstrNow)
+        SetObjectSpec(lzNew)
 
         Dim lzActivity As New Activity(ServerStore.NewActivityID(mzManager), Date.Now, mzSession.SessionID, mzSession.UserObjectID, Activity.ActivityType.Create, lzNew.ObjectID, lzNew.ToString)
         Dim lzAction As New Action(lzActivity.ID, lzActivity.DateTime, Action.ActionType.Create, lzNew.ObjectID, lzNew.ToString, "", "", "", "")

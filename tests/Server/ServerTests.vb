@@ -223,6 +223,7 @@ Public Class ServerTests
 
         Dim lzHistory As New ServerRequest_TransactionQuery(New TransactionLogQuery(True, New QueryCondition(Activity.FLD_PRIMARYOBJID, QueryCondition.QueryOperator.Equals, lzCreate.CICreated.ObjectID)))
         Assert.Equal(RC_OK, Query(lzToken, lzHistory, lzErr))
+        Assert.Equal(lzCreate.CICreated.ToString, lzHistory.Results(1).PrimaryObjectSpec)
         Dim lzLinkAction As Action = lzHistory.Results(1).Actions(1)
         Assert.Equal({lzCreate.CICreated.ToString, lzHost.ToString}, {lzLinkAction.SecondaryObjectSpec1, lzLinkAction.SecondaryObjectSpec2})
     End Sub
