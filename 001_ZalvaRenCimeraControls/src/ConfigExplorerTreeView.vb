@@ -103,18 +103,16 @@ Public Class ConfigExplorerTreeView
     End Sub
 
     ''' <summary>
-    ''' Item nodes are compared by ObjectID and removed on a match, without looking below them.
-    ''' Other nodes are searched recursively.
+    ''' Item nodes are compared by ObjectID and removed on a match. Every other node, item nodes
+    ''' included, is searched recursively, so the item goes at any depth of the tree.
     ''' </summary>
     Private Sub TraverseTreeLookingForItemsToDelete(ByRef rNode As ConfigExplorerNode, ByVal rstrObjID As String)
         Dim rzNodeEnumerator As NodeEnumerator = rNode.Nodes.GetEnumerator()
         Do While rzNodeEnumerator.MoveNext
             Dim rNodeChild As ConfigExplorerNode = CType(rzNodeEnumerator.Current, ConfigExplorerNode)
-            If TypeOf (rNodeChild) Is ConfigExplorerNode_Item Then
-                'See if we've found what we are looking for
-                If CType(rNodeChild, ConfigExplorerNode_Item).ItemObjSpec.ObjectID = rstrObjID Then
-                    rNodeChild.Remove()
-                End If
+            'See if we've found what we are looking for
+            If TypeOf (rNodeChild) Is ConfigExplorerNode_Item AndAlso CType(rNodeChild, ConfigExplorerNode_Item).ItemObjSpec.ObjectID = rstrObjID Then
+                rNodeChild.Remove()
             Else
                 TraverseTreeLookingForItemsToDelete(rNodeChild, rstrObjID)
             End If

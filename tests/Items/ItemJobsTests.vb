@@ -251,6 +251,28 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeletingAnItemTwoLevelsDownTakesItOutOfTheOpenExplorer()
+        Dim lzKey As ValidLinkKey = CreateHostsLink()
+        Dim lstrTop As String = CreateServer("rho"), lstrMid As String = CreateServer("tau"), lstrLow As String = CreateServer("phi")
+        Dim lzErr As New ErrorInfo, lblnContains As Boolean
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrTop, lstrMid, lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrMid, lstrLow, lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzTree As ConfigExplorerTreeView = AllControls(Form_ConfigExplorer.Display(lstrTop)).OfType(Of ConfigExplorerTreeView).Single
+        Dim lzAll As Func(Of IEnumerable, IEnumerable(Of ConfigExplorerNode)) = Nothing
+        lzAll = Function(c) c.Cast(Of ConfigExplorerNode).SelectMany(Function(n) {n}.Concat(lzAll(n.Nodes)))
+        ' rho > hosts > tau > hosts > phi
+        For i As Integer = 1 To 3
+            For Each lzNode As ConfigExplorerNode In lzAll(lzTree.Nodes).ToList
+                lzNode.Expanded = True
+            Next
+        Next
+        Dim lzLow = Function() lzAll(lzTree.Nodes).OfType(Of ConfigExplorerNode_Item).Where(Function(n) n.ItemObjSpec.ObjectID = lstrLow)
+        Assert.NotEmpty(lzLow())
+        Assert.True(gzSession.DeleteCI(lstrLow, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Empty(lzLow())
+    End Sub
+
+    <Fact>
     Public Sub HidingItemsInFinalStateInTheExplorerHidesTheStemsFinalVersionsToo()
         Dim lstrStem As String = CreateApplicationWithVersion("intranet")
         Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
