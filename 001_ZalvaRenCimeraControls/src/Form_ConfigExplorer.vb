@@ -84,9 +84,11 @@ Public Class Form_ConfigExplorer
 
       Try
 
-         ' Flips the filter first, then retitles the button to offer the opposite action.
+         ' Flips the filter first, then retitles the button to offer the opposite action, and
+         ' explores the same item again so the nodes already filled follow the filter too.
          utvwConfigExplorer.HideItemsInFinalState = Not utvwConfigExplorer.HideItemsInFinalState
          SetFinalStateButtonText()
+         utvwConfigExplorer.Explore(mzCurrentObjectSpec)
 
       Catch ex As Exception
          Form_ErrorDisplay.Display(Common.CimeraError.CIM001(ex))

@@ -273,6 +273,27 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ShowingItemsInFinalStateInTheConfigurationExplorerRedrawsItsTree()
+        Dim lstrStem As String = CreateApplicationWithVersion("wiki")
+        Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr))
+        lzVersion.Fields.SetValue(CIObject.FLD_STATUS, gzSession.Cache.Statuses.Cast(Of Status).Single(Function(s) s.Name = "Dead").ObjectID)
+        Assert.True(gzSession.UpdateCI(lzVersion, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzForm As Form_ConfigExplorer = Form_ConfigExplorer.Display(lstrStem)
+        Dim lzTree As ConfigExplorerTreeView = AllControls(lzForm).OfType(Of ConfigExplorerTreeView).Single
+        ' The stem's "Has Versions" node opened, as a user does, before and after the button.
+        Dim lzShown = Function()
+                          Dim lzHas As ConfigExplorerNode_Versions = lzTree.Nodes(0).Nodes.OfType(Of ConfigExplorerNode_Versions).Single
+                          lzHas.Expanded = True
+                          Return lzHas.Nodes.OfType(Of ConfigExplorerNode_Item).Any(Function(n) n.ItemObjSpec.ObjectID = lzVersion.ObjectID)
+                      End Function
+        Assert.Equal(Not lzForm.HideItemsInFinalState, lzShown())
+        Click(lzForm, "ShowHideFinalStateButton_Click")
+        Assert.Equal(Not lzForm.HideItemsInFinalState, lzShown())
+    End Sub
+
+    <Fact>
     Public Sub HidingItemsInFinalStateInTheExplorerHidesTheStemsFinalVersionsToo()
         Dim lstrStem As String = CreateApplicationWithVersion("intranet")
         Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
