@@ -435,7 +435,16 @@ Public Module CimeraCommonFunctions
                 Return rzErr.AddError(CimeraPlugInError.CIP001("A plug-in stopped '" & rstrObjID & "' from being deleted", "", lintPlugInRC, 0))
             End If
         End If
+        ' A stem goes with its versions, but only the stem's delete is notified, so the open
+        ' windows are told of each of its versions too.
+        Dim lzVersions As LiveObjects = Nothing
+        If rstrObjID.StartsWith("CIS:") Then Get_VersionsObjectSpecs_ForStem(rstrObjID, False, lzVersions, New ErrorInfo)
         Dim lintRC As Integer = gzSession.DeleteCI(rstrObjID, rzReason, rzErr)
+        If lintRC <= RC_WARNING AndAlso lzVersions IsNot Nothing Then
+            For Each lzVersion As LiveObject In lzVersions
+                CascadeObjectUpdate(ObjectAction.Delete, lzVersion.ObjectID, Nothing)
+            Next
+        End If
         If lintRC <= RC_WARNING AndAlso gzPlugInManager IsNot Nothing Then gzPlugInManager.CallPluginPostDelete(rstrObjID)
         Return lintRC
     End Function

@@ -294,6 +294,19 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeletingAStemClosesTheExplorerOfItsVersion()
+        Dim lstrStem As String = CreateApplicationWithVersion("portal")
+        Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Dim lzForm As Form_ConfigExplorer = Form_ConfigExplorer.Display(lzVersions.GetLiveObject(1).ObjectID)
+        mzDialog = Sub(f)
+                       If TypeOf f Is Form_Delete Then Click(f, "cmdDelete_Click")
+                   End Sub
+        CimeraCommonFunctions.DeleteCI_Prompt(lstrStem, Nothing, Nothing)
+        Assert.True(lzForm.IsDisposed, String.Join(vbLf, mzSeen))
+    End Sub
+
+    <Fact>
     Public Sub HidingItemsInFinalStateInTheExplorerHidesTheStemsFinalVersionsToo()
         Dim lstrStem As String = CreateApplicationWithVersion("intranet")
         Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
