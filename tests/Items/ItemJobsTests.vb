@@ -251,6 +251,62 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeletingAnItemTwoLevelsDownTakesItOutOfTheOpenExplorer()
+        Dim lzKey As ValidLinkKey = CreateHostsLink()
+        Dim lstrTop As String = CreateServer("rho"), lstrMid As String = CreateServer("tau"), lstrLow As String = CreateServer("phi")
+        Dim lzErr As New ErrorInfo, lblnContains As Boolean
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrTop, lstrMid, lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.True(CimeraCommonFunctions.CreateLink(lstrMid, lstrLow, lzKey, True, lblnContains, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzTree As ConfigExplorerTreeView = AllControls(Form_ConfigExplorer.Display(lstrTop)).OfType(Of ConfigExplorerTreeView).Single
+        Dim lzAll As Func(Of IEnumerable, IEnumerable(Of ConfigExplorerNode)) = Nothing
+        lzAll = Function(c) c.Cast(Of ConfigExplorerNode).SelectMany(Function(n) {n}.Concat(lzAll(n.Nodes)))
+        ' rho > hosts > tau > hosts > phi
+        For i As Integer = 1 To 3
+            For Each lzNode As ConfigExplorerNode In lzAll(lzTree.Nodes).ToList
+                lzNode.Expanded = True
+            Next
+        Next
+        Dim lzLow = Function() lzAll(lzTree.Nodes).OfType(Of ConfigExplorerNode_Item).Where(Function(n) n.ItemObjSpec.ObjectID = lstrLow)
+        Assert.NotEmpty(lzLow())
+        Assert.True(gzSession.DeleteCI(lstrLow, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Assert.Empty(lzLow())
+    End Sub
+
+    <Fact>
+    Public Sub ShowingItemsInFinalStateInTheConfigurationExplorerRedrawsItsTree()
+        Dim lstrStem As String = CreateApplicationWithVersion("wiki")
+        Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr))
+        lzVersion.Fields.SetValue(CIObject.FLD_STATUS, gzSession.Cache.Statuses.Cast(Of Status).Single(Function(s) s.Name = "Dead").ObjectID)
+        Assert.True(gzSession.UpdateCI(lzVersion, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzForm As Form_ConfigExplorer = Form_ConfigExplorer.Display(lstrStem)
+        Dim lzTree As ConfigExplorerTreeView = AllControls(lzForm).OfType(Of ConfigExplorerTreeView).Single
+        ' The stem's "Has Versions" node opened, as a user does, before and after the button.
+        Dim lzShown = Function()
+                          Dim lzHas As ConfigExplorerNode_Versions = lzTree.Nodes(0).Nodes.OfType(Of ConfigExplorerNode_Versions).Single
+                          lzHas.Expanded = True
+                          Return lzHas.Nodes.OfType(Of ConfigExplorerNode_Item).Any(Function(n) n.ItemObjSpec.ObjectID = lzVersion.ObjectID)
+                      End Function
+        Assert.Equal(Not lzForm.HideItemsInFinalState, lzShown())
+        Click(lzForm, "ShowHideFinalStateButton_Click")
+        Assert.Equal(Not lzForm.HideItemsInFinalState, lzShown())
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAStemClosesTheExplorerOfItsVersion()
+        Dim lstrStem As String = CreateApplicationWithVersion("portal")
+        Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Dim lzForm As Form_ConfigExplorer = Form_ConfigExplorer.Display(lzVersions.GetLiveObject(1).ObjectID)
+        mzDialog = Sub(f)
+                       If TypeOf f Is Form_Delete Then Click(f, "cmdDelete_Click")
+                   End Sub
+        CimeraCommonFunctions.DeleteCI_Prompt(lstrStem, Nothing, Nothing)
+        Assert.True(lzForm.IsDisposed, String.Join(vbLf, mzSeen))
+    End Sub
+
+    <Fact>
     Public Sub HidingItemsInFinalStateInTheExplorerHidesTheStemsFinalVersionsToo()
         Dim lstrStem As String = CreateApplicationWithVersion("intranet")
         Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
