@@ -24,7 +24,12 @@ Partial Public Class RequestProcessor
                 CreateCacheObject(CType(rzRequest, ServerRequest_CreateSecurityCacheObject).NewCacheObject, Nothing, Nothing, rzErr)
             Case TypeOf rzRequest Is ServerRequest_UpdateUser
                 Dim lzRequest As ServerRequest_UpdateUser = CType(rzRequest, ServerRequest_UpdateUser)
-                UpdateCacheObject(lzRequest.UpdatedCacheObject, lzRequest.UpdatedUserPrivs, rzErr)
+                ' A user may change his own contact details (File > User Details > Edit).
+                If Not mzSession.IsAdministrator AndAlso TypeOf lzRequest.UpdatedCacheObject Is User AndAlso lzRequest.UpdatedCacheObject.ObjectID = mzSession.UserObjectID Then
+                    UpdateOwnUserDetails(CType(lzRequest.UpdatedCacheObject, User))
+                Else
+                    UpdateCacheObject(lzRequest.UpdatedCacheObject, lzRequest.UpdatedUserPrivs, rzErr)
+                End If
             Case TypeOf rzRequest Is ServerRequest_UpdateGroup
                 Dim lzRequest As ServerRequest_UpdateGroup = CType(rzRequest, ServerRequest_UpdateGroup)
                 UpdateCacheObject(lzRequest.UpdatedCacheObject, lzRequest.UpdatedGroupPrivs, rzErr)
@@ -186,6 +191,19 @@ Partial Public Class RequestProcessor
         mzItemTypes = Nothing
         ServerStore.SaveMemberPrivileges(mzManager, rzObject.ObjectID, rzPrivileges)
         ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Update, rzObject.ObjectID, rzObject.Name, mzReason)
+    End Sub
+
+    ''' <summary>
+    ''' Stores a user's own contact details; his userid, names, company, flags and memberships stay
+    ''' as stored, since only an administrator changes those.
+    ''' </summary>
+    Private Sub UpdateOwnUserDetails(ByVal rzUser As User)
+        Dim lzStored As User = ServerStore.GetUser(mzManager, rzUser.ObjectID)
+        Dim lzUser As New User(lzStored.ObjectID, lzStored.Userid, lzStored.FirstName, lzStored.Surname, rzUser.EmailAddress, lzStored.Company,
+                               rzUser.Phone1, rzUser.Phone2, rzUser.Phone3, rzUser.Address, rzUser.Department, rzUser.JobTitle, rzUser.Notes,
+                               lzStored.IsAdministrator, lzStored.IsEnabled, lzStored.AccessLevel, lzStored.CacheUpdateLevel)
+        ServerStore.SaveCacheObject(mzManager, lzUser)
+        ServerStore.LogActivity(mzManager, mzSession, Activity.ActivityType.Update, lzUser.ObjectID, lzUser.Name, mzReason)
     End Sub
 
     ''' <summary>

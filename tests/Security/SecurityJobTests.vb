@@ -361,6 +361,27 @@ Public Class SecurityJobTests
     End Sub
 
     <Fact>
+    Public Sub UserChangesHisOwnContactDetailsButNotHisAdministratorFlag()
+        OpenMain()
+        Dim lzJane As User = NewUser("JANE", "pw1")
+        Dim lzErr As New ErrorInfo
+        Dim lzSession As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzChanged As New User(lzJane.ObjectID, "JANE", "Jane", "Doe", "", "", "555-1234", "", "", "", "", "", "", True, True, User.eAccessLevel.FullAccess, 0)
+            Assert.True(lzSession.UpdateUser(lzChanged, New MemberPrivileges, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Finally
+            lzSession.Disconnect()
+        End Try
+        lzSession = Logon("JANE", "pw1", lzErr)
+        Try
+            Assert.Equal("555-1234", lzSession.User.Phone1)
+            Assert.False(lzSession.User.IsAdministrator)
+        Finally
+            lzSession.Disconnect()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AdministratorSetsAUsersPasswordWhichTheUserMayNotDoForAnother()
         OpenMain()
         Dim lzJane As User = NewUser("JANE", "pw1")
