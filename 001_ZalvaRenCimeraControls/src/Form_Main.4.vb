@@ -15,8 +15,9 @@ Partial Public Class Form_Main
     Private Sub Menu_File_UserDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFile_UserDetails.Click
         Try
 
-            '* Display details for current user only (From File Menu)
-            Form_Admin_User.Display(CimeraGlobal.gzSession.User, Form_Admin_User.Mode.Display)
+            '* Display details for current user only (From File Menu), as last saved: the cache holds
+            '* them, while the session's User stays as it was at logon.
+            Form_Admin_User.Display(If(TryCast(CimeraGlobal.gzSession.Cache.GetCachedObject(CimeraGlobal.gzSession.User.ObjectID), User), CimeraGlobal.gzSession.User), Form_Admin_User.Mode.Display)
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))

@@ -27,6 +27,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub UserDetailsShowWhatWasLastSavedForMe()
+        Dim lzMain As Form_Main = OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzPrivs As MemberPrivileges = Nothing
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        Dim lzMe As User = gzSession.User
+        Dim lzChanged As New User(lzMe.ObjectID, lzMe.Userid, lzMe.FirstName, lzMe.Surname, "", "", "555-1234", "", "", "", "", "", "", True, True, lzMe.AccessLevel, 0)
+        Assert.True(gzSession.UpdateUser(lzChanged, lzPrivs, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Click(lzMain, "mnuFile_UserDetails")
+        Assert.Equal("555-1234", Part(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(Application.OpenForms.OfType(Of Form_Admin_User).Single, "txtPhone1").Text)
+    End Sub
+
+    <Fact>
     Public Sub UserDetailsShowAndThePasswordChanges()
         Dim lzMain As Form_Main = OpenMain()
         Click(lzMain, "mnuFile_UserDetails")
