@@ -498,6 +498,9 @@ Public Class Form_Admin_User
             CascadeObjectUpdate(ObjectAction.Update, zUser.ObjectID, zUser)
         End If
 
+        ' Apply reopens the saved user, which for a new or cloned user is the one just created.
+        mzUser = zUser
+
         ' Tells Form_Closing that closing needs no unsaved-changes prompt.
         mblnUpdateOrCreateSuccessful = True
 

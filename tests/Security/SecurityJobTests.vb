@@ -96,6 +96,20 @@ Public Class SecurityJobTests
     End Sub
 
     <Fact>
+    Public Sub ApplyOnANewUserCreatesItAndReopensItForUpdate()
+        OpenMain()
+        AnswerPassword("pw1")
+        Dim lzForm As Form_Admin_User = Form_Admin_User.Display(CType(Nothing, User), Form_Admin_User.Mode.Add)
+        Part(Of Control)(lzForm, "txtUserid").Text = "JANE"
+        Part(Of Control)(lzForm, "txtFirstName").Text = "Jane"
+        Part(Of Control)(lzForm, "txtSurname").Text = "Doe"
+        Part(Of ToolStripMenuItem)(lzForm, "mnuApply").PerformClick()
+        Pump()
+        Assert.Empty(ErrorsShown)
+        Assert.Equal("JANE", Part(Of Control)(Application.OpenForms.OfType(Of Form_Admin_User).Single, "txtUserid").Text)
+    End Sub
+
+    <Fact>
     Public Sub AdministratorCreatesAGroupAndGivesAUserARoleOnIt()
         OpenMain()
         Dim lzGroupForm As Form_Admin_Group = Form_Admin_Group.DisplayAdd()
