@@ -137,15 +137,15 @@ Public Class QueryControl_CIQueryEditor
     End Property
 
     ''' <summary>
-    ''' The buckets offered are those allowing the chosen type; versions are offered only for a
-    ''' versionable type.
+    ''' The buckets offered are those the user may view that allow the chosen type, as in the
+    ''' bucket/type tree; versions are offered only for a versionable type.
     ''' </summary>
     Private Sub TypeChosen()
         Dim lstrTypeID As String = SelectedID(cboType)
         cboBucket.Items.Clear()
         cboBucket.Items.Add(New ListEntry("", "(any bucket)"))
         For Each lzBucket As Bucket In gzSession.Cache.Buckets
-            If lstrTypeID = "" OrElse lzBucket.ValidItemTypes.Contains(lstrTypeID) Then cboBucket.Items.Add(New ListEntry(lzBucket.ObjectID, lzBucket.Name))
+            If (lstrTypeID = "" OrElse lzBucket.ValidItemTypes.Contains(lstrTypeID)) AndAlso gzSession.ReadPermittedBucketsAndItemTypes.IsUserAllowedToViewBucket(lzBucket.ObjectID) Then cboBucket.Items.Add(New ListEntry(lzBucket.ObjectID, lzBucket.Name))
         Next
         cboBucket.SelectedIndex = 0
         chkVersions.Enabled = lstrTypeID <> "" AndAlso gzSession.Cache.CITypes(lstrTypeID).IsVersionable

@@ -504,6 +504,21 @@ Public Class SecurityJobTests
         AssertJaneListsTheServerButMayNotUpdateIt()
     End Sub
 
+    ''' <summary>The Query Builder offers her the buckets she may read, as the bucket/type tree does.</summary>
+    <Fact>
+    Public Sub QueryBuilderOffersOnlyTheBucketsTheUserMayRead()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New Bucket("BKT:SECRET", "Secret", "", New KeyList("TYP:SERVER"), 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(New ResourceAccessProfile("", "BUCKETS", "BKT:SECRET", ge_AccessLevel.eNone, New ResourceACL, 0), Nothing, lzErr))
+        NewUser("JANE", "pw1")
+        gzSession.Disconnect()
+        gzSession = Logon("JANE", "pw1", lzErr)
+        Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.querybuilder)
+        Dim lzBuckets As ComboBox = Part(Of ComboBox)(Part(Of QueryControl_CIQueryEditor)(lzForm, "QueryEditor"), "cboBucket")
+        Assert.Equal("(any bucket),General", String.Join(",", lzBuckets.Items.Cast(Of Object).Select(Function(i) lzBuckets.GetItemText(i))))
+    End Sub
+
     ''' <summary>A link to an item she may not read comes without its far end's object spec; her item's form still opens.</summary>
     <Fact>
     Public Sub UserOpensAnItemLinkedToOneSheMayNotRead()
