@@ -133,6 +133,19 @@ Public Class ServerServicesTests
     End Sub
 
     <Fact>
+    Public Sub ReconcileLeavesOutARowWithoutABucket()
+        Dim lstrSource As String = Path.Combine(mstrDir, "nobucket.db")
+        Sqlite(lstrSource, "CREATE TABLE Hosts (Name TEXT); INSERT INTO Hosts VALUES ('nobkt-one')")
+        Dim lzErr As New ErrorInfo
+        Dim lzSource As New ExternalDataSource("", "Hosts", "", ExternalDataSource.DataSourceType.ODBC, "Driver=SQLite3;Database=" & lstrSource,
+                                               "SELECT Name FROM Hosts", "TYP:SERVER", ExternalDataSource.ReconcileOptions.eCreateNew, Nothing, 0, 0)
+        Assert.Equal(RC_OK, mzSession.CreateExternalDataSource(lzSource, Nothing, lzErr))
+        Assert.Equal(RC_WARNING, mzSession.ReconcileExternalDataSource(lzSource.ObjectID, Nothing, lzErr))
+        Assert.Equal("CIS112W", lzErr.Errors(0).MessageID)
+        Assert.Equal(0, FullText("nobkt").TotalHits)
+    End Sub
+
+    <Fact>
     Public Sub ReconcileThroughOdbcCreatesThenUpdatesItems()
         Dim lstrSource As String = Path.Combine(mstrDir, "source.db")
         Sqlite(lstrSource, "CREATE TABLE Hosts (Name TEXT, Bucket TEXT, Owner TEXT); INSERT INTO Hosts VALUES ('odbc-one', 'BKT:GENERAL', NULL), ('odbc-two', 'BKT:GENERAL', NULL)")

@@ -262,6 +262,11 @@ Partial Public Class RequestProcessor
                 Dim lstrBucket As String = ""
                 Dim lzBucketColumn As DataColumn = lzColumns.FirstOrDefault(Function(lzPair) lzPair.Value = CIObject.FLD_BUCKET).Key
                 If lzBucketColumn IsNot Nothing Then lstrBucket = FieldText(lzRow(lzBucketColumn))
+                ' An item outside every bucket is shown nowhere, so a row without a known bucket is left out.
+                If Not lstrBucket.StartsWith("BKT:") OrElse Not ServerStore.CacheObjectExists(mzManager, lstrBucket) Then
+                    rzErr.AddError(CimeraServicesError.CIS112(CStr(lintRow + 1), "its bucket '" & lstrBucket & "' is not known"))
+                    Continue For
+                End If
                 Dim lzNew As New ServerRequest_GetNewCI(lstrBucket, lzType.ObjectID)
                 GetNewCI(lzNew, rzErr)
                 If lzNew.NewCI Is Nothing Then Continue For
