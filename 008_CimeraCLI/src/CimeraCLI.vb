@@ -88,7 +88,8 @@ Module CimeraCLI
                         ' "-password:a:b" gives name "password" and value "a:b".
                         Dim args2() As String = arg.Split(New Char() {":"c}, 2)
                         Dim strParmName As String = args2(0).Substring(1)
-                        If parms.Exists(strParmName) Then
+                        ' An argument without a colon ("-userid") has no value and is reported as invalid.
+                        If args2.Length = 2 AndAlso parms.Exists(strParmName) Then
                             Dim zParam As Parameter = parms.Item(strParmName)
                             If Not zParam.SetValue(args2(1)) Then
                                 Console.Error.WriteLine("Invalid value '" + args2(1) + "' for '" & strParmName & "'")

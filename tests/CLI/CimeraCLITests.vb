@@ -121,6 +121,13 @@ Public Class CimeraCLITests
     End Sub
 
     <Fact>
+    Public Sub AnArgumentWithoutAValueIsReportedAsInvalid()
+        Dim lstrOut As String = "", lstrErr As String = ""
+        Assert.Equal(8, RunCLI(lstrOut, lstrErr, "-mode:LOCAL", "-userid", "find server"))
+        Assert.Contains("Invalid argument '-userid'", lstrErr)
+    End Sub
+
+    <Fact>
     Public Sub InteractiveModePromptsRetriesThePasswordAndRunsQueriesUntilQuit()
         Dim lstrOut As String = "", lstrErr As String = ""
         mstrInput = "ADMIN" & vbLf & "wrong" & vbLf & "admin" & vbLf & "find server" & vbLf & "find server where" & vbLf & "q" & vbLf & "find server" & vbLf
