@@ -262,7 +262,7 @@ Public Class FieldAction
 
     Private Function ShownValue(ByVal rstrValue As String) As String
         If rstrValue = "" OrElse FieldDef.GetFieldFormat(FieldObjectID) <> FieldDef.FieldFormat.aAttachments Then Return rstrValue
-        Return String.Join(", ", New FileAttachmentCollection(New SerializedData(rstrValue)).Select(Function(lzFile) lzFile.Name))
+        Return FileAttachmentCollection.NamesOf(rstrValue, ", ")
     End Function
 
 End Class

@@ -87,7 +87,7 @@ Public MustInherit Class LiveObject
             lstrValue = If(GetQueryValues(rstrFieldID).FirstOrDefault, "")
         End If
         If reFormat = Format.Raw Then Return lstrValue
-        If lstrValue <> "" AndAlso FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.aAttachments Then lstrValue = String.Join(", ", New FileAttachmentCollection(New SerializedData(lstrValue)).Select(Function(lzFile) lzFile.Name))
+        If lstrValue <> "" AndAlso FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.aAttachments Then lstrValue = FileAttachmentCollection.NamesOf(lstrValue, ", ")
         Return FormatValue(lstrValue, rzCache, rzObjectSpecs, rstrFormat, rintMaxLength, rblnMultiLine)
     End Function
 

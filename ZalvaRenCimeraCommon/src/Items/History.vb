@@ -63,6 +63,11 @@ Public Class FileAttachmentCollection
         Return mzList.Any(Function(lzEntry) lzEntry.ItemLibraryID = rstrItemLibraryID)
     End Function
 
+    ''' <summary>The names of the files packed in an attachments field's value, joined by the separator.</summary>
+    Public Shared Function NamesOf(ByVal rstrValue As String, ByVal rstrSeparator As String) As String
+        Return String.Join(rstrSeparator, New FileAttachmentCollection(New SerializedData(rstrValue)).Select(Function(lzFile) lzFile.Name))
+    End Function
+
     Public Sub Add(ByVal rzEntry As FileAttachmentsEntry)
         If Exists(rzEntry.ItemLibraryID) Then Throw New ArgumentException("Attachment " & rzEntry.ItemLibraryID & " already present")
         mzList.Add(rzEntry)

@@ -913,7 +913,7 @@ Public Class FormDisplayItem
                 lstrText = String.Join(vbLf, Enumerable.Range(0, lzHistory.Count).Select(Function(lintIndex) lzHistory(lintIndex).OriginalUserName & " " &
                     lzHistory(lintIndex).GetOriginalTimestamp(TimeZoneInfo.Local).ToString("g") & vbLf & lzHistory(lintIndex).Text))
             Case FieldDef.FieldType.FileAttachments
-                lstrText = String.Join(vbLf, New FileAttachmentCollection(New SerializedData(lstrText)).Select(Function(lzFile) lzFile.Name))
+                lstrText = FileAttachmentCollection.NamesOf(lstrText, vbLf)
             Case Else
                 If rzCache IsNot Nothing AndAlso FieldDef.GetFieldFormat(mstrObjectID) = FieldDef.FieldFormat.rReference Then lstrText = rzCache.ToString(lstrText)
         End Select
