@@ -228,6 +228,16 @@ Public Class ItemJobsTests
         Return lstrStem
     End Function
 
+    ''' <summary>The stem's first version (1.0) taken to its final status, Dead; returns that version.</summary>
+    Private Function TakeFirstVersionToDead(ByVal rstrStem As String) As CIObject
+        Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(rstrStem, False, lzVersions, lzErr)
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr))
+        lzVersion.Fields.SetValue(CIObject.FLD_STATUS, gzSession.Cache.Statuses.Cast(Of Status).Single(Function(s) s.Name = "Dead").ObjectID)
+        Assert.True(gzSession.UpdateCI(lzVersion, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Return lzVersion
+    End Function
+
     <Fact>
     Public Sub DeletingTheStemShownInTheExplorerTakesItsVersionsOffTheList()
         Dim lstrStem As String = CreateApplicationWithVersion("ledger")
@@ -275,11 +285,7 @@ Public Class ItemJobsTests
     <Fact>
     Public Sub ShowingItemsInFinalStateInTheConfigurationExplorerRedrawsItsTree()
         Dim lstrStem As String = CreateApplicationWithVersion("wiki")
-        Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
-        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
-        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr))
-        lzVersion.Fields.SetValue(CIObject.FLD_STATUS, gzSession.Cache.Statuses.Cast(Of Status).Single(Function(s) s.Name = "Dead").ObjectID)
-        Assert.True(gzSession.UpdateCI(lzVersion, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzVersion As CIObject = TakeFirstVersionToDead(lstrStem)
         Dim lzForm As Form_ConfigExplorer = Form_ConfigExplorer.Display(lstrStem)
         Dim lzTree As ConfigExplorerTreeView = AllControls(lzForm).OfType(Of ConfigExplorerTreeView).Single
         ' The stem's "Has Versions" node opened, as a user does, before and after the button.
@@ -308,13 +314,7 @@ Public Class ItemJobsTests
 
     <Fact>
     Public Sub HidingItemsInFinalStateInTheExplorerHidesTheStemsFinalVersionsToo()
-        Dim lstrStem As String = CreateApplicationWithVersion("intranet")
-        Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
-        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
-        ' Version 1.0 taken to its final status, Dead.
-        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(lzVersions.GetLiveObject(1).ObjectID, lzVersion, lzErr))
-        lzVersion.Fields.SetValue(CIObject.FLD_STATUS, gzSession.Cache.Statuses.Cast(Of Status).Single(Function(s) s.Name = "Dead").ObjectID)
-        Assert.True(gzSession.UpdateCI(lzVersion, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzVersion As CIObject = TakeFirstVersionToDead(CreateApplicationWithVersion("intranet"))
         Using lzHost As New Form
             Dim lzList As New UserControl_CIsAndVersions
             lzHost.Controls.Add(lzList)

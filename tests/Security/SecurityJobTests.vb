@@ -70,14 +70,20 @@ Public Class SecurityJobTests
             End Sub)
     End Sub
 
-    <Fact>
-    Public Sub AdministratorCreatesAUserWithItsPasswordAndADisabledUserCannotLogOn()
+    ''' <summary>The user form opened by an administrator to add JANE (Jane Doe), her password to be pw1.</summary>
+    Private Function NewUserFormForJane() As Form_Admin_User
         OpenMain()
         AnswerPassword("pw1")
         Dim lzForm As Form_Admin_User = Form_Admin_User.Display(CType(Nothing, User), Form_Admin_User.Mode.Add)
         Part(Of Control)(lzForm, "txtUserid").Text = "JANE"
         Part(Of Control)(lzForm, "txtFirstName").Text = "Jane"
         Part(Of Control)(lzForm, "txtSurname").Text = "Doe"
+        Return lzForm
+    End Function
+
+    <Fact>
+    Public Sub AdministratorCreatesAUserWithItsPasswordAndADisabledUserCannotLogOn()
+        Dim lzForm As Form_Admin_User = NewUserFormForJane()
         Part(Of ToolStripMenuItem)(lzForm, "mnuSave").PerformClick()
         Pump()
         Assert.Empty(ErrorsShown)
@@ -97,12 +103,7 @@ Public Class SecurityJobTests
 
     <Fact>
     Public Sub ApplyOnANewUserCreatesItAndReopensItForUpdate()
-        OpenMain()
-        AnswerPassword("pw1")
-        Dim lzForm As Form_Admin_User = Form_Admin_User.Display(CType(Nothing, User), Form_Admin_User.Mode.Add)
-        Part(Of Control)(lzForm, "txtUserid").Text = "JANE"
-        Part(Of Control)(lzForm, "txtFirstName").Text = "Jane"
-        Part(Of Control)(lzForm, "txtSurname").Text = "Doe"
+        Dim lzForm As Form_Admin_User = NewUserFormForJane()
         Part(Of ToolStripMenuItem)(lzForm, "mnuApply").PerformClick()
         Pump()
         Assert.Empty(ErrorsShown)

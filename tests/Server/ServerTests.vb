@@ -63,8 +63,8 @@ Public Class ServerTests
     ''' <summary>
     ''' Creates an item of the starter type Server in the starter bucket under the given name.
     ''' </summary>
-    Private Function NewItem(ByVal rzToken As SecurityToken, ByVal rstrName As String, ByVal rzErr As ErrorInfo) As CIObject
-        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", "TYP:SERVER")
+    Private Function NewItem(ByVal rzToken As SecurityToken, ByVal rstrName As String, ByVal rzErr As ErrorInfo, Optional ByVal rstrTypeID As String = "TYP:SERVER") As CIObject
+        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", rstrTypeID)
         Update(rzToken, lzNew, rzErr)
         lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, rstrName)
         Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
@@ -371,17 +371,13 @@ Public Class ServerTests
         Update(lzToken, lzCreateContainer, lzErr)
         Dim lzChild As New ServerRequest_CreateCacheObject(New ItemType("", "Switch", "", ItemType.CategoryType.Creatable, lzCreateContainer.NewCacheObject.ObjectID, Nothing, False, "LCY:$SINGLESTATE", 0))
         Update(lzToken, lzChild, lzErr)
-        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzChild.NewCacheObject.ObjectID)
-        Update(lzToken, lzNew, lzErr)
-        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "sw1")
-        Dim lzCreate As New ServerRequest_CreateCI(lzNew.NewCI)
-        Update(lzToken, lzCreate, lzErr)
+        Dim lzSwitch As CIObject = NewItem(lzToken, "sw1", lzErr, lzChild.NewCacheObject.ObjectID)
         lzContainer = CType(lzCreateContainer.NewCacheObject, ItemType)
         lzContainer.CIObjectSpecFormat = "Device [FLD:A$CINAME]"
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateCacheObject(lzContainer), lzErr))
         Assert.Equal(RC_OK, Update(lzToken, New ServerRequest_UpdateObjectSpecForItemsOfItemType(lzContainer.ObjectID, True, False), lzErr))
 
-        Dim lzSpec As New ServerRequest_GetObjectSpec(lzCreate.CICreated.ObjectID)
+        Dim lzSpec As New ServerRequest_GetObjectSpec(lzSwitch.ObjectID)
         Assert.Equal(RC_OK, Query(lzToken, lzSpec, lzErr))
         Assert.Equal("Device sw1", lzSpec.ObjectSpec.ToString)
     End Sub
@@ -392,12 +388,8 @@ Public Class ServerTests
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
         Dim lzType As New ServerRequest_CreateCacheObject(New ItemType("", "Firmware", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0))
         Update(lzToken, lzType, lzErr)
-        Dim lzNew As New ServerRequest_GetNewCI("BKT:GENERAL", lzType.NewCacheObject.ObjectID)
-        Update(lzToken, lzNew, lzErr)
-        lzNew.NewCI.Fields.SetValue(CIObject.FLD_NAME, "fw1")
-        Dim lzStem As New ServerRequest_CreateCI(lzNew.NewCI)
-        Update(lzToken, lzStem, lzErr)
-        Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.CICreated.ObjectID, False)
+        Dim lzStem As CIObject = NewItem(lzToken, "fw1", lzErr, lzType.NewCacheObject.ObjectID)
+        Dim lzNewVersion As New ServerRequest_GetNewCIVersion(lzStem.ObjectID, False)
         Update(lzToken, lzNewVersion, lzErr)
         lzNewVersion.NewCIVersion.CIVersionName = "1.0"
         Dim lzVersion As New ServerRequest_CreateCI(lzNewVersion.NewCIVersion)
