@@ -133,7 +133,8 @@ Public Class QueryJobsTests
         Dim lstrCsvDir As String = IO.Path.GetDirectoryName(CimeraCommonFunctions.GetCimeraTempFileName("Export", "", "csv"))
         Dim lzBefore As String() = IO.Directory.GetFiles(lstrCsvDir)
         Dim lstrOpener As String = IO.Path.Combine(mstrDir, "xdg-open")
-        IO.File.WriteAllText(lstrOpener, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.txt""" & vbLf)
+        ' The note is written aside and then renamed, so that it is whole once it is there to be read.
+        IO.File.WriteAllText(lstrOpener, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.tmp"" && mv ""$0.tmp"" ""$0.txt""" & vbLf)
         Process.Start("chmod", "+x " & lstrOpener).WaitForExit()
         Dim lstrPath As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", mstrDir & ":" & lstrPath)
