@@ -58,4 +58,16 @@ Public Class HistoryTests
         Assert.False(lzHistory(1).EditedTimestamp.IsNotNull)
     End Sub
 
+    ''' <summary>
+    ''' The history lists a history field's change as its entries' writer, local time and text.
+    ''' </summary>
+    <Fact>
+    Public Sub HistoryFieldChangeShowsItsEntries()
+        Dim lzTyped As New HistoryEntryListChanges
+        lzTyped.Add(New HistoryEntry("UTC") With {.Text = "Installed"})
+        Dim lstrStored As String = HistoryEntryList.MergeChanges("", lzTyped.SerializeData.ToString, "Ann Smith", New DateTime(2026, 12, 15, 9, 30, 0))
+        Dim lstrTime As String = New HistoryEntryList(lstrStored).Item(0).GetOriginalTimestamp(TimeZoneInfo.Local).ToString("g")
+        Assert.Equal("Notes: '' -> 'Ann Smith " & lstrTime & ", Installed'", New FieldAction("FLD:HNOTES", "Notes", "", lstrStored).ToString)
+    End Sub
+
 End Class

@@ -254,13 +254,15 @@ Public Class FieldAction
     End Function
 
     ''' <summary>
-    ''' As the history lists it: Name: 'old' -> 'new'; an attachments field's files by their names.
+    ''' As the history lists it: Name: 'old' -> 'new'; an attachments field's files by their names,
+    ''' a history field's entries by their writer, time and text.
     ''' </summary>
     Public Overrides Function ToString() As String
         Return FieldName & ": '" & ShownValue(OldValue) & "' -> '" & ShownValue(NewValue) & "'"
     End Function
 
     Private Function ShownValue(ByVal rstrValue As String) As String
+        If rstrValue <> "" AndAlso FieldDef.GetFieldFormat(FieldObjectID) = FieldDef.FieldFormat.hHistory Then Return HistoryEntryList.TextOf(rstrValue, ", ")
         If rstrValue = "" OrElse FieldDef.GetFieldFormat(FieldObjectID) <> FieldDef.FieldFormat.aAttachments Then Return rstrValue
         Return FileAttachmentCollection.NamesOf(rstrValue, ", ")
     End Function

@@ -182,6 +182,11 @@ Public Class HistoryEntryList
         Next
     End Sub
 
+    ''' <summary>The entries packed in a history field's value, each as its writer, local time and text, joined by the separator.</summary>
+    Public Shared Function TextOf(ByVal rstrValue As String, ByVal rstrSeparator As String) As String
+        Return String.Join(rstrSeparator, New HistoryEntryList(rstrValue).mzList.Select(Function(lzEntry) lzEntry.OriginalUserName & " " & lzEntry.GetOriginalTimestamp(TimeZoneInfo.Local).ToString("g") & rstrSeparator & lzEntry.Text))
+    End Function
+
     ''' <summary>
     ''' The value a history field is saved with, given the value it was loaded with and the changes
     ''' the client sent as its new value.

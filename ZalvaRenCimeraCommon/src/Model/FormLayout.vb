@@ -909,9 +909,7 @@ Public Class FormDisplayItem
             Case FieldDef.FieldType.DateTime
                 If Date.TryParse(lstrText, ldtm) Then lstrText = ldtm.ToShortDateString & " " & ldtm.ToShortTimeString
             Case FieldDef.FieldType.History
-                Dim lzHistory As New HistoryEntryList(lstrText)
-                lstrText = String.Join(vbLf, Enumerable.Range(0, lzHistory.Count).Select(Function(lintIndex) lzHistory(lintIndex).OriginalUserName & " " &
-                    lzHistory(lintIndex).GetOriginalTimestamp(TimeZoneInfo.Local).ToString("g") & vbLf & lzHistory(lintIndex).Text))
+                lstrText = HistoryEntryList.TextOf(lstrText, vbLf)
             Case FieldDef.FieldType.FileAttachments
                 lstrText = FileAttachmentCollection.NamesOf(lstrText, vbLf)
             Case Else
