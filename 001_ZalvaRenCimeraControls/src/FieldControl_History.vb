@@ -48,9 +48,9 @@ Public Class FieldControl_History
 			Me.NewEntry.TextEditor.SpellChecker = mzSpellChecker
 
 			' The displayed history is built from the saved original value, not the current
-			' value. New text is kept only in mHistoryChanges.
+			' value. New text is kept in mHistoryChanges, after the entries a copied item brings.
 			Me.ExistingHistory.Initialise(New HistoryEntryList(mzFieldData.OriginalValue))
-			mHistoryChanges = New HistoryEntryListChanges
+			mHistoryChanges = New HistoryEntryListChanges(If(mzFieldData.IsChanged, mzFieldData.Value, ""))
 			' The new entry is stamped with the local standard time zone name. It is added to
 			' the change list before the editor is bound to it, so typed text is what gets
 			' serialised on leave.

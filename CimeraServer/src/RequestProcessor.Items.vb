@@ -266,7 +266,8 @@ Partial Public Class RequestProcessor
 
     ''' <summary>
     ''' The value a field is stored with: for a history field, the stored entries and after them the
-    ''' new ones sent (the entries typed in this edit), stamped with the session's user and the time.
+    ''' ones sent (the entries typed in this edit, or a copied item's), those not yet written stamped
+    ''' with the session's user and the time.
     ''' </summary>
     Private Function ValueToStore(ByVal rstrFieldID As String, ByVal rstrStored As String, ByVal rstrSent As String) As String
         If FieldDef.GetFieldFormat(rstrFieldID) <> FieldDef.FieldFormat.hHistory Then Return rstrSent

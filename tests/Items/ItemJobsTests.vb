@@ -583,6 +583,33 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub CopyKeepsTheCopiedHistoryEntriesAndStampsTheTypedOne()
+        Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzServer.CIFields.Add(New FieldDef("FLD:HNOTES", FieldDef.FieldType.History, "Notes") With {.CopyOnClone = True})
+        Dim lzFdi As FormDisplayItem = FormDisplayItem.NewSkeleton("FLD:HNOTES")
+        lzFdi.SectionID = "SEC:SERVER"
+        lzServer.CIDisplayItems.Add(lzFdi)
+        Dim lzErr As New ErrorInfo, lzTyped As New HistoryEntryListChanges
+        Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        ' The item to copy holds an entry written earlier by another user.
+        Dim lzWritten As New CimeraDateTime(New DateTime(2026, 12, 15, 9, 30, 0), CimeraDateTime.TimeZoneMode.Utc)
+        lzTyped.Add(New HistoryEntry("UTC") With {.Text = "First", .OriginalUserName = "Ann Smith", .OriginalTimestamp = lzWritten})
+        Dim lzCI As CIObject = NewServer("nu")
+        lzCI.Fields.SetValue("FLD:HNOTES", lzTyped.SerializeData.ToString)
+        Assert.Equal(RC_OK, gzSession.CreateCI(lzCI, Nothing, lzErr))
+        CimeraCommonFunctions.CreateCopiedCI(Find("nu").GetLiveObject(1).ObjectID, Nothing)
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single
+        Dim lzNotes As FieldControl_History = AllControls(lzForm).OfType(Of FieldControl_History).Single
+        lzNotes.NewEntryBox.HistoryEntry.Text = "Second"
+        Click(lzNotes, "History_Leave")
+        TypeName(lzForm, "nu 2")
+        Click(lzForm, "Save_Click")
+        Dim lzHistory As New HistoryEntryList(Find("nu 2").GetCIObject(1).Fields.GetValue("FLD:HNOTES"))
+        Assert.Equal({"Ann Smith", lzWritten.ToString, "First", "Second"}, {lzHistory(0).OriginalUserName, lzHistory(0).OriginalTimestamp.ToString, lzHistory(0).Text, lzHistory(lzHistory.Count - 1).Text})
+        Assert.True(lzHistory.Count = 2 AndAlso lzHistory(1).OriginalUserName.Contains("ADMIN") AndAlso lzHistory(1).OriginalTimestamp.IsNotNull, String.Join(vbLf, mzSeen))
+    End Sub
+
+    <Fact>
     Public Sub CustomActionButtonCallsItsPlugIn()
         Dim lzType As New ItemType("", "Job", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
         lzType.CISections.Add(New FormSection("SEC:JOB", "Job"))

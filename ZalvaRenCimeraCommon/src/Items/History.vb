@@ -170,14 +170,16 @@ Public Class HistoryEntryList
     End Property
 
     ''' <summary>
-    ''' Appends the non-empty new entries of rzChanges, stamped with the user and the time (UTC)
-    ''' of the update that saves them.
+    ''' Appends the non-empty entries of rzChanges; those not yet written are stamped with the user
+    ''' and the time (UTC) of the update that saves them, written ones (a copied item's) keep theirs.
     ''' </summary>
     Public Sub ApplyChanges(ByVal rzChanges As HistoryEntryListChanges, ByVal rstrUserName As String, ByVal rdtmUtcNow As DateTime)
         For Each lzEntry As HistoryEntry In rzChanges.Entries
             If lzEntry.IsEmpty Then Continue For
-            lzEntry.OriginalUserName = rstrUserName
-            lzEntry.OriginalTimestamp = New CimeraDateTime(rdtmUtcNow, CimeraDateTime.TimeZoneMode.Utc)
+            If lzEntry.OriginalTimestamp.IsNull Then
+                lzEntry.OriginalUserName = rstrUserName
+                lzEntry.OriginalTimestamp = New CimeraDateTime(rdtmUtcNow, CimeraDateTime.TimeZoneMode.Utc)
+            End If
             mzList.Add(lzEntry)
         Next
     End Sub
