@@ -140,6 +140,10 @@ Public Partial Class Form_Pedigree
     Dim lzCIStem As CIStem = lzCIVersions.GetCIStem(mstrCIStemID)
     lzCIVersions.Remove(mstrCIStemID)   'CI stem dealt with above.  Remove from list of CI versions, i.e. now contains only version children. This avoids a change to the NetworkDiagram structure. e.g. entries that can in theory have no predecessor.
 
+    ' This is replaced on every draw, so UpdateHandler always checks against the versions last
+    ' drawn.
+    mzCIVs = New LiveObjects
+
     ' An empty pedigree returns 4, which callers treat as a warning rather than a failure.
     If lzCIVersions.Count = 0 Then
       Form_ErrorDisplay.Display(CIG027(lzCIStem.CIName))
@@ -156,10 +160,6 @@ Public Partial Class Form_Pedigree
     Next
 
     lzSortedCIVs.SortByKey(KeyedCollectionBase.ge_CollectionKeyType.Key, False)
-
-    ' This is replaced on every draw, so UpdateHandler always checks against the versions last
-    ' drawn.
-    mzCIVs = New LiveObjects
 
     For lintCount = 1 To lzSortedCIVs.Count
       mzCIVs.Add(CType(lzSortedCIVs(lintCount), CIVersion))

@@ -380,6 +380,17 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub NewVersionOfAStemWhoseEmptyPedigreeIsOpenIsNoError()
+        Dim lstrStem As String = CreateApplication("payroll")
+        CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, "")
+        Dim lzVersion As CIVersion = Nothing, lzErr As New ErrorInfo
+        gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr)
+        lzVersion.CIVersionName = "1.0"
+        ' The open pedigree's update handler failed on it with CIU301.
+        Assert.True(gzSession.CreateCI(lzVersion, Nothing, lzErr) = RC_OK, lzErr.ToString)
+    End Sub
+
+    <Fact>
     Public Sub PromoteThroughTheLifecycle()
         Dim lstrID As String = CreateApplication("ledger")
         mzDialog = Sub(f)
