@@ -663,8 +663,13 @@ Public Module CimeraCommonFunctions
         ListItemsWithFieldAnyOf(CIObject.FLD_BUCKET, rzBuckets, "Items in bucket ")
     End Sub
 
+    ''' <summary>The items of the types and of the types inheriting them (a container type has none of its own).</summary>
     Public Sub QueryItems_ItemType(ByVal rzItemTypes As ItemTypeCollection, ByVal rzContextList As ContextList)
-        ListItemsWithFieldAnyOf(CIObject.FLD_TYPE, rzItemTypes, "Items of type ")
+        Dim lzNames As New Strings
+        For Each lzItemType As ItemType In rzItemTypes
+            lzNames.Add(lzItemType.Name)
+        Next
+        ListQueryResults(New QueryCondition(CIObject.FLD_TYPE, QueryCondition.QueryOperator.IsAnyOf, gzSession.Cache.CITypes.GetDescendents(rzItemTypes.KeyList)), "Items of type " & lzNames.ToString(", "))
     End Sub
 
     Public Sub QueryItems_StatusesItems(ByVal rzStatuses As StatusCollection, ByVal rzContextList As ContextList)

@@ -394,6 +394,17 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub FindUseOfAContainerTypeListsTheItemsOfTheTypesInheritingIt()
+        Dim lzMain As Form_Main = OpenMainWithServers()
+        Dim lzMenu As New ContextMenu_Listview_ItemTypes
+        lzMenu.Show(lzMain, Point.Empty)
+        lzMenu.SelectedItems = New ArrayList From {gzSession.Cache.CITypes("TYP:$NONVER")}
+        lzMenu.Items.OfType(Of MenuItem_FindUse_ItemType).Single.PerformClick()
+        ' The container has no items of its own: the list showed none of the three servers.
+        Assert.Equal(3, FindAll(Of CimeraListControl)(Application.OpenForms.OfType(Of Form_CIList).Single).Sum(Function(c) Part(Of ListView)(c, "lvwDisplay").Items.Count))
+    End Sub
+
+    <Fact>
     Public Sub FullTextSearchFromTheQueryMenuFindsTheItemByAWordOfItsName()
         Dim lzMain As Form_Main = OpenMainWithServers()
         Dim lzMenu As ToolStripMenuItem = Part(Of ToolStripMenuItem)(lzMain, "mnuQuery")
