@@ -66,6 +66,14 @@ Public Class CQLTests
     End Sub
 
     <Fact>
+    Public Sub NamesInBracketsAreNoSymbolicsOfASavedQuery()
+        ' A field, a link and an item type named in brackets, as in the example above; only the value [Status] is a symbolic.
+        Dim lzQuery As New UserQuery(New PublishingOptions("q", "", "", "USR:ADMIN", Nothing), UserQuery.QueryType.cql,
+                                     "FIND server WHERE [status] = '[Status]' AND hosts(FIND application VERSION WHERE [built for](FIND [change request]))", Nothing, "", UserQuery.ViewType.Grid)
+        Assert.Equal("Status", lzQuery.FindMissingSymbolics.ToString)
+    End Sub
+
+    <Fact>
     Public Sub LinkByTextOrByKey()
         Assert.Equal("CI:2", Run("FIND server WHERE hosts(FIND application VERSION WHERE CISTATUS='released')"))
         Assert.Equal("CI:2", Run("FIND server WHERE VLK:3:F(FIND application VERSION where CISTATUS='released')"))

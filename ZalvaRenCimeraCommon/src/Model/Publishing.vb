@@ -394,10 +394,10 @@ Public Class UserQuery
         End Get
     End Property
 
-    ''' <summary>The names of the "[name]" placeholders in the query text that no symbolic defines (not a column after "." nor a date symbolic).</summary>
+    ''' <summary>The names of the "[name]" placeholders in the query text that no symbolic defines (not a column after "." nor a date symbolic, nor a CQL name: an item type after FIND, a field before its operator or a link before its "(").</summary>
     Public Function FindMissingSymbolics() As KeyList
         Dim lzMissing As New KeyList
-        For Each lzMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mstrQueryString, "(?<!\.)\[([^\[\]]+)\]")
+        For Each lzMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mstrQueryString, "(?<!\.|\bFIND\s+)\[([^\[\]]+)\](?!\s*([=<>!(]|(LIKE|ISNULL|ISNOTNULL|IN|NOTIN|INLIKE)\b))", Text.RegularExpressions.RegexOptions.IgnoreCase)
             Dim lstrName As String = lzMatch.Groups(1).Value
             If Not mzSymbolics.Exists(lstrName) AndAlso Not CQLDates.IsSymbolic(lstrName) Then lzMissing.AddIfNotPresent(lstrName)
         Next
