@@ -21,6 +21,8 @@ Public Class UserControl_Dashboard
         pnlDashboard.Width = Me.ClientRectangle.Width
         pnlDashboard.Height = 3000
         pnlDashboard.Controls.ClearAndDispose()
+        ' A symbolic that several elements share is asked once a run.
+        mzSymbolicBag = New QuerySymbolicBag
 
 
         CimeraGlobal.SetCursorBusy()

@@ -515,6 +515,27 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub DashboardAsksOnceForASymbolicItsElementsShare()
+        OpenMainWithServers()
+        Dim lzSymbolics As New QuerySymbolicCollection From {New QuerySymbolic("Prefix", QuerySymbolic.SymbolicType.Text, "Name starts with", "", False)}
+        Dim lzQuery As PublishableItem = New UserQuery(New PublishingOptions("By prefix", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql,
+                                                       "FIND Server WHERE name LIKE '[Prefix]%'", Nothing, "", UserQuery.ViewType.Grid, lzSymbolics)
+        Assert.Equal(RC_OK, gzSession.CreatePublishableItem(lzQuery, Nothing, New ErrorInfo))
+        Dim lintAsked As Integer = 0
+        For lintPrompt As Integer = 1 To 2
+            WhenShown(Of Form)(Function(f) f.Text = "Query value", Sub(f)
+                                                                    lintAsked += 1
+                                                                    FindAll(Of TextBox)(f).Single.Text = "web"
+                                                                    FindAll(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                                                                End Sub)
+        Next
+        Dim lzBoard As Form_Dashboard = Form_Dashboard.Display(New Dashboard(New PublishingOptions("Web board", "", "", gzSession.User.ObjectID, Nothing),
+            New DashboardElementList From {New DashboardElement(lzQuery.ObjectID, "", UserQuery.ViewType.Grid, 300, 500, False), New DashboardElement(lzQuery.ObjectID, "", UserQuery.ViewType.Grid, 300, 500, False)}))
+        Assert.Equal(1, lintAsked)
+        Assert.Equal({"2 rows", "2 rows"}, FindAll(Of UserControl_DashboardElement)(lzBoard).Select(Function(e) Part(Of Object)(Part(Of Object)(e, "QueryResults"), "lblCount").Text))
+    End Sub
+
+    <Fact>
     Public Sub SavedDashboardClosesWithoutAskingToSaveItAgain()
         OpenMain()
         Assert.Equal(RC_OK, gzSession.CreatePublishableItem(New UserQuery(New PublishingOptions("Web servers", "", "", gzSession.User.ObjectID, Nothing), UserQuery.QueryType.cql, mcstrWeb, Nothing, "", UserQuery.ViewType.Grid, Nothing), Nothing, New ErrorInfo))
