@@ -240,6 +240,7 @@ Partial Public Class RequestProcessor
         If Not CheckItemAccess(lzStored, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
 
         Dim lstrFromStatus As String = lzStored.CIStatus
+        Dim lstrFromBucket As String = lzStored.CIBucket
         For Each lzField As FieldData In lzChanged.Fields
             Select Case lzField.FieldObjectID.ToUpperInvariant
                 Case CIObject.FLD_OBJID, CIObject.FLD_TYPE, FLD_CREATED, FLD_UPDATED
@@ -248,6 +249,7 @@ Partial Public Class RequestProcessor
             End Select
         Next
         If lzStored.CIStatus <> lstrFromStatus AndAlso Not IsTransitionAllowed(lzStored, lstrFromStatus, lzStored.CIStatus, rzErr) Then Return
+        If lzStored.CIBucket <> lstrFromBucket AndAlso Not CheckItemAccess(lzStored, ge_AccessLevel.eUpdate, "update this item", rzErr) Then Return
         If IsDuplicateName(lzStored, rzErr) Then Return
         If Not rblnSilent Then lzStored.Fields.SetValue(FLD_UPDATED, Date.Now.ToString(mcstrDateFormat))
         SetObjectSpec(lzStored)

@@ -505,6 +505,28 @@ Public Class SecurityJobTests
         AssertJaneListsTheServerButMayNotUpdateIt()
     End Sub
 
+    ''' <summary>Her move of an item into a bucket she may only read is refused with CIS050E, as her update of it there would be.</summary>
+    <Fact>
+    Public Sub UserMayNotMoveAnItemIntoABucketSheMayOnlyRead()
+        OpenMain()
+        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New Bucket("BKT:PROD", "Prod", "", New KeyList("TYP:SERVER"), 0), Nothing, lzErr))
+        CreateServer("web1")
+        Assert.Equal(RC_OK, gzSession.CreateSecurityProfile(New ResourceAccessProfile("", "BUCKETS", "BKT:PROD", ge_AccessLevel.eRead, New ResourceACL, 0), Nothing, lzErr))
+        NewUser("JANE", "pw1")
+        Dim lzJane As Session = Logon("JANE", "pw1", lzErr)
+        Try
+            Dim lzSeen As LiveObjects = Nothing, lzMove As New ErrorInfo
+            Assert.Equal(RC_OK, lzJane.Query(CQLParser.Parse("FIND Server", lzJane.Cache).Query, lzSeen, lzErr))
+            Assert.Equal(RC_OK, lzJane.GetCIForUpdate(lzSeen.Cast(Of CIObject).Single.ObjectID, lzCI, lzErr))
+            lzCI.Fields("FLD:O$CIBUCKET").Value = "BKT:PROD"
+            Assert.True(lzJane.UpdateCI(lzCI, Nothing, lzMove) > RC_WARNING)
+            Assert.Equal("CIS050E", lzMove.Errors(0).MessageID)
+        Finally
+            lzJane.Disconnect()
+        End Try
+    End Sub
+
     ''' <summary>The Query Builder offers her the buckets she may read, as the bucket/type tree does.</summary>
     <Fact>
     Public Sub QueryBuilderOffersOnlyTheBucketsTheUserMayRead()
