@@ -505,14 +505,18 @@ Public Module CimeraCommonFunctions
         Return gzSession.Query(VersionsOfStemsQuery(New KeyList(rstrStemObjID), rblnIgnoreItemsInFinalState), rzVersions, rzErr)
     End Function
 
-    ''' <summary>Opens the stem of each version.</summary>
+    ''' <summary>Opens the stem of each version, each stem once.</summary>
     Public Sub DisplayStemsOfVersions(ByVal rzVersionObjIDs As KeyList, ByVal rzContextList As ContextList)
+        Dim lzShownStems As New KeyList
         For Each lstrVersionID As String In rzVersionObjIDs
             Dim lzErr As New ErrorInfo
             Dim lzStem As ObjectSpec = Nothing
             Dim lintRC As Integer = Get_StemObjectSpec_ForVersion(lstrVersionID, lzStem, lzErr)
             If lintRC > RC_OK Then Form_ErrorDisplay.Display(lzErr)
-            If lintRC <= RC_WARNING Then DisplayCI(lzStem.ObjectID, rzContextList)
+            If lintRC <= RC_WARNING AndAlso Not lzShownStems.Contains(lzStem.ObjectID) Then
+                lzShownStems.Add(lzStem.ObjectID)
+                DisplayCI(lzStem.ObjectID, rzContextList)
+            End If
         Next
     End Sub
 

@@ -380,6 +380,21 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DisplayStemOfTwoVersionsOfOneStemOpensTheStemOnce()
+        Dim lstrStem As String = CreateApplication("payroll")
+        Dim lzErr As New ErrorInfo, lzVersions As LiveObjects = Nothing
+        For Each lstrName As String In {"1.0", "2.0"}
+            Dim lzVersion As CIVersion = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr))
+            lzVersion.CIVersionName = lstrName
+            Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
+        Next
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        CimeraCommonFunctions.DisplayStemsOfVersions(New KeyList(lzVersions.Cast(Of LiveObject).Select(Function(v) v.ObjectID)), Nothing)
+        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayItem))
+    End Sub
+
+    <Fact>
     Public Sub NewVersionOfAStemWhoseEmptyPedigreeIsOpenIsNoError()
         Dim lstrStem As String = CreateApplication("payroll")
         CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, "")
