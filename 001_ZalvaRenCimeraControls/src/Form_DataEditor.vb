@@ -52,7 +52,8 @@ Public Class Form_DataEditor
 		Dim zDisplayItems As FormDisplayItemCollection = Nothing
 
 		If mzObjType = CIObject.CIObjectType.Version Then
-			zFieldDefs = mzItemType.CIVFields
+			' A version's fields have no object ID of their own: the item's ID field comes first, as a saved row is found by it.
+			zFieldDefs = New FieldDefCollection(New FieldDefCollection From {mzItemType.CIFields(CIObject.FLD_OBJID)}, mzItemType.CIVFields)
 			zDisplayItems = mzItemType.CIVDisplayItems
 		Else
 			zFieldDefs = mzItemType.CIFields

@@ -30,6 +30,27 @@ Public Class DataEditorTests
     End Sub
 
     <Fact>
+    Public Sub EditedVersionNameIsSavedToItsVersion()
+        LogOn()
+        Dim lzType As New ItemType("", "App", "", ItemType.CategoryType.Creatable, "TYP:$VER", Nothing, True, "LCY:$SINGLESTATE", 0)
+        Dim lzStem As CIObject = Nothing, lzVersion As CIVersion = Nothing, lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzType, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.GetNewCI(lzType.ObjectID, "BKT:GENERAL", lzStem, lzErr))
+        lzStem.Fields.SetValue(CIObject.FLD_NAME, "APP01")
+        Assert.Equal(RC_OK, gzSession.CreateCI(lzStem, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lzStem.ObjectID, lzVersion, False, Nothing, lzErr))
+        lzVersion.CIVersionName = "1.0"
+        Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
+        Form_DataEditor.Display(New CimeraObjects From {ReadCI(lzVersion.ObjectID)})
+        Dim lzForm As Form_DataEditor = Application.OpenForms.OfType(Of Form_DataEditor).Single
+        Part(Of UltraGrid)(lzForm, "UltraGrid1").Rows(0).Cells(CIObject.FLD_VERSIONNAME).Value = "1.1"
+        ' Saving a version's row failed on its missing object ID column (an unhandled error that ends the program).
+        Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
+        Assert.Equal("1.1", CType(ReadCI(lzVersion.ObjectID), CIVersion).CIVersionName)
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
     Public Sub OwnerChosenFromListIsSavedToItsItem()
         LogOn()
         Dim lzForm As Form_DataEditor = Nothing
