@@ -331,6 +331,21 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ItemListOfAStemAndItsVersionShowsTheVersionUnderTheStem()
+        Dim lstrStem As String = CreateApplicationWithVersion("ledger")
+        Dim lzItems As LiveObjects = Nothing, lzStem As CIObject = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzItems, lzErr)
+        gzSession.GetCI(lstrStem, lzStem, lzErr, ge_CIDetail.Summary)
+        lzItems.Add(lzStem)
+        ' Its Summary tab listed the stem alone, with no version list below it.
+        Dim lzList As UserControl_CIsAndVersions = AllControls(Form_CIList.Display(lzItems, "ledger")).OfType(Of UserControl_CIsAndVersions).Single
+        Dim lzPart = Function(n As String) CType(GetType(UserControl_CIsAndVersions).GetProperty(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzList), ListView)
+        lzPart("lvwCIs").Items(0).Selected = True
+        GetType(CimeraListView).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzPart("lvwCIs"), {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Assert.Equal(1, lzPart("lvwVersions").Items.Count)
+    End Sub
+
+    <Fact>
     Public Sub NewVersionPedigreeAndVersionLists()
         Dim lstrStem As String = CreateApplicationWithVersion("payroll")
         Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo

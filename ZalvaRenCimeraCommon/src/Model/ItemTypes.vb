@@ -207,10 +207,10 @@ Public Class ItemTypes
         Return lzResult
     End Function
 
-    ''' <summary>True for the roots and the types whose only container chain leads to a root directly.</summary>
+    ''' <summary>True for the root and the types whose container chain leads to it (not the supplemental types).</summary>
     Public Function IsRootInheritor(ByVal rstrObjectID As String) As Boolean
         Dim lzType As ItemType = mzRaw.Item(rstrObjectID)
-        Return lzType IsNot Nothing AndAlso (lzType.IsRoot OrElse lzType.ContainerTypeObjId = "")
+        Return lzType IsNot Nothing AndAlso (lzType.IsRoot OrElse lzType.ContainerTypeObjId <> "")
     End Function
 #End Region
 
