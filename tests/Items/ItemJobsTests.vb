@@ -331,6 +331,21 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ItemListOfAStemAndItsVersionShowsTheVersionUnderTheStem()
+        Dim lstrStem As String = CreateApplicationWithVersion("ledger")
+        Dim lzItems As LiveObjects = Nothing, lzStem As CIObject = Nothing, lzErr As New ErrorInfo
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzItems, lzErr)
+        gzSession.GetCI(lstrStem, lzStem, lzErr, ge_CIDetail.Summary)
+        lzItems.Add(lzStem)
+        ' Its Summary tab listed the stem alone, with no version list below it.
+        Dim lzList As UserControl_CIsAndVersions = AllControls(Form_CIList.Display(lzItems, "ledger")).OfType(Of UserControl_CIsAndVersions).Single
+        Dim lzPart = Function(n As String) CType(GetType(UserControl_CIsAndVersions).GetProperty(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lzList), ListView)
+        lzPart("lvwCIs").Items(0).Selected = True
+        GetType(CimeraListView).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzPart("lvwCIs"), {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Assert.Equal(1, lzPart("lvwVersions").Items.Count)
+    End Sub
+
+    <Fact>
     Public Sub NewVersionPedigreeAndVersionLists()
         Dim lstrStem As String = CreateApplicationWithVersion("payroll")
         Dim lzVersions As LiveObjects = Nothing, lzErr As New ErrorInfo
@@ -377,6 +392,21 @@ Public Class ItemJobsTests
         Dim lzDiagram As Object = GetType(Form_Pedigree).GetProperty("NetworkDiagram1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzPedigree)
         Dim lzNodes As ZalvaRen.NetworkDiagram.NetworkNodeCollection = GetType(ZalvaRen.NetworkDiagram.NetworkDiagram).GetField("mzNodes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lzDiagram)
         Assert.Equal(1, lzNodes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub DisplayStemOfTwoVersionsOfOneStemOpensTheStemOnce()
+        Dim lstrStem As String = CreateApplication("payroll")
+        Dim lzErr As New ErrorInfo, lzVersions As LiveObjects = Nothing
+        For Each lstrName As String In {"1.0", "2.0"}
+            Dim lzVersion As CIVersion = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr))
+            lzVersion.CIVersionName = lstrName
+            Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
+        Next
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        CimeraCommonFunctions.DisplayStemsOfVersions(New KeyList(lzVersions.Cast(Of LiveObject).Select(Function(v) v.ObjectID)), Nothing)
+        Assert.Single(Application.OpenForms.OfType(Of Form_DisplayItem))
     End Sub
 
     <Fact>
