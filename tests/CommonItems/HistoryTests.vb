@@ -59,7 +59,8 @@ Public Class HistoryTests
     End Sub
 
     ''' <summary>
-    ''' The history lists a history field's change as its entries' writer, local time and text.
+    ''' The history lists a history field's change as its entries' writer, local time and text, and
+    ''' so do the item lists and query results.
     ''' </summary>
     <Fact>
     Public Sub HistoryFieldChangeShowsItsEntries()
@@ -68,6 +69,9 @@ Public Class HistoryTests
         Dim lstrStored As String = HistoryEntryList.MergeChanges("", lzTyped.SerializeData.ToString, "Ann Smith", New DateTime(2026, 12, 15, 9, 30, 0))
         Dim lstrTime As String = New HistoryEntryList(lstrStored).Item(0).GetOriginalTimestamp(TimeZoneInfo.Local).ToString("g")
         Assert.Equal("Notes: '' -> 'Ann Smith " & lstrTime & ", Installed'", New FieldAction("FLD:HNOTES", "Notes", "", lstrStored).ToString)
+        Dim lzCI As CIObject = CType(New NonVersionableCI(CommonItemsFixture.Items.GetLiveObject("CI:1").SerializeObject), CIObject)
+        lzCI.Fields.SetValue("FLD:HNOTES", lstrStored)
+        Assert.Equal("Ann Smith " & lstrTime & ", Installed", lzCI.GetValue(LiveObject.Format.Display, CommonItemsFixture.BuildCache(), Nothing, "FLD:HNOTES"))
     End Sub
 
 End Class

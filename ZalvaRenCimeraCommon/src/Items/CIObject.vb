@@ -67,8 +67,9 @@ Public MustInherit Class LiveObject
     ''' or a valid link key (the specs of the items linked through it, joined by ", "). For display,
     ''' a stored date is shown in local time with rstrFormat (default yyyy-MM-dd HH:mm, or
     ''' yyyy-MM-dd for a date alone), object IDs by their names, an item by its spec, an attachments
-    ''' field by its files' names; line breaks become spaces unless rblnMultiLine, and text longer
-    ''' than rintMaxLength (when above 0) is cut with "...".
+    ''' field by its files' names, a history field by its entries' writers, times and texts; line
+    ''' breaks become spaces unless rblnMultiLine, and text longer than rintMaxLength (when above 0)
+    ''' is cut with "...".
     ''' </summary>
     Public Function GetValue(ByVal reFormat As Format, ByVal rzCache As CacheBase, ByVal rzObjectSpecs As ObjectSpecs, ByVal rstrFieldID As String,
                              Optional ByVal rstrFormat As String = "", Optional ByVal rintMaxLength As Integer = 0, Optional ByVal rblnMultiLine As Boolean = False) As String
@@ -88,6 +89,7 @@ Public MustInherit Class LiveObject
         End If
         If reFormat = Format.Raw Then Return lstrValue
         If lstrValue <> "" AndAlso FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.aAttachments Then lstrValue = FileAttachmentCollection.NamesOf(lstrValue, ", ")
+        If lstrValue <> "" AndAlso FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.hHistory Then lstrValue = HistoryEntryList.TextOf(lstrValue, ", ")
         Return FormatValue(lstrValue, rzCache, rzObjectSpecs, rstrFormat, rintMaxLength, rblnMultiLine)
     End Function
 
