@@ -556,7 +556,7 @@ Public Class Form_DisplayItem
                 Exit Sub
             End If
             ' Give form a chance to lose focus so any pending value can be removed (i.e. killing focus for minimum date textbox). Otherwise will be changed when user not expecting
-            Me.mnuMain.Select()
+            Me.mnuMain.Focus()
             If Me.mzDisplayControl.IsChanged() Then
                 Me.Activate()
                 Select Case MsgBox("Do you want to save the changes before closing?", MsgBoxStyle.YesNoCancel, "Unsaved changes")

@@ -871,6 +871,19 @@ Public Class ItemJobsTests
         Assert.True(lzBox.IsDisposed)
     End Sub
 
+    <Fact>
+    Public Sub ClosingTheUpdateFormWithTheCursorInTheEditedFieldAsksToSave()
+        CimeraCommonFunctions.DisplayCI(CreateServer("psi"), Nothing)
+        Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
+        Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
+        Dim lzField As FieldControl_AlphaNum = AllControls(lzForm).OfType(Of FieldControl_AlphaNum).First
+        lzField.TextBox.Focus()
+        lzField.TextBox.Text = "psi2"
+        ' Escape (the hidden Cancel button) or File > Exit closes the form with the cursor still in the field.
+        lzForm.Close()
+        Assert.Contains(mzSeen, Function(s) s.StartsWith("MessageBoxForm: Unsaved changes"))
+    End Sub
+
     ''' <summary>
     ''' Adds the field to Server, placed as the modeller places a new field (a skeleton display item,
     ''' whose control height is 0), and opens a new Server of that name for update.
