@@ -474,6 +474,23 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub QueryBuilderOwnerOfAGroupAnyUserOrAUserAnyGroupFindsTheItemsOwnedSo()
+        OpenMainWithServers()
+        Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:TEAM", "Team", "", True, New KeyList, 0), New MemberPrivileges, Nothing, New ErrorInfo))
+        Dim lzErr As New ErrorInfo, lzWeb01 As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetCIForUpdate("CI:1", lzWeb01, lzErr))
+        lzWeb01.Fields.SetValue("FLD:O$CIOWNER", gzSession.Cache.Groups.Cast(Of Group).Single(Function(g) g.Name = "Team").ObjectID & "/USR:ADMIN")
+        Assert.Equal(RC_OK, gzSession.UpdateCI(lzWeb01, Nothing, lzErr))
+        ' The values the builder's Owner picks "Group any user" and "User any group" give.
+        For Each lstrValue As String In {lzWeb01.Fields.GetValue("FLD:O$CIOWNER").Split("/"c)(0) & "/USR:%", "GRP:%/USR:ADMIN"}
+            Dim lzForm As Form_Query = Form_Query.Display("TYP:SERVER", "", CIObject.CIObjectType.NonVersionable,
+                                                          New QueryCondition("FLD:O$CIOWNER", QueryCondition.QueryOperator.IsAnyOf, {lstrValue}))
+            Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
+            Assert.Equal("1 row", ResultCount(lzForm))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub QueryPublishedToAGroupICanPublishToIsOwnedByTheGroup()
         OpenMainWithServers()
         Dim lzTeam As New Group("GRP:TEAM", "Team", "", True, New KeyList, 0)

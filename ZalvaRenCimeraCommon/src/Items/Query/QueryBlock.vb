@@ -113,7 +113,8 @@ End Class
 ''' <summary>
 ''' A test of one field against values. The values are text (IDs, names, numbers or dates in
 ''' yyyy-MM-dd HH:mm:ss). A field that holds an object ID also matches on that object's name, and a
-''' group/user value (GRP:1/USR:2) on group-name/user-name.
+''' group/user value (GRP:1/USR:2) on group-name/user-name; a group/user value with % (GRP:1/USR:%,
+''' any user of the group, or GRP:%/USR:2, the user in any group) matches as LIKE.
 ''' Slots: 0 FieldID, 1 operator, 2 NOT, 3.. values.
 ''' </summary>
 <Serializable()>
@@ -218,7 +219,7 @@ Public Class QueryCondition
 
     Private Shared Function Matches(ByVal rstrHeld As String, ByVal reOperator As QueryOperator, ByVal rstrValue As String) As Boolean
         Select Case reOperator
-            Case QueryOperator.Equals, QueryOperator.IsAnyOf : Return QueryValueComparer.Compare(rstrHeld, rstrValue) = 0
+            Case QueryOperator.Equals, QueryOperator.IsAnyOf : Return QueryValueComparer.Compare(rstrHeld, rstrValue) = 0 OrElse (rstrValue.Contains("/") AndAlso rstrValue.Contains("%") AndAlso QueryValueComparer.IsLike(rstrHeld, rstrValue))
             Case QueryOperator.GreaterThan : Return QueryValueComparer.Compare(rstrHeld, rstrValue) > 0
             Case QueryOperator.GreaterThanOrEquals : Return QueryValueComparer.Compare(rstrHeld, rstrValue) >= 0
             Case QueryOperator.LessThan : Return QueryValueComparer.Compare(rstrHeld, rstrValue) < 0
