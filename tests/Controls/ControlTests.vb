@@ -237,4 +237,16 @@ Public Class ControlTests
         Assert.Equal("3 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
     End Sub
 
+    <Fact>
+    Public Sub SavedQueryConditionOnANumberFieldOpensForEditWithoutErrorsAndKeepsItsValue()
+        LogOn()
+        Dim lzItems As New ConditionItemCollection
+        lzItems.Add(New ConditionItem("FLD:FCPU", FieldDef.FieldType.Numeric, "Cpus"))
+        Dim lzBuilder As New QueryControl_ConditionBuilder
+        lzBuilder.Initialise("TYP:SERVER", lzItems, New QueryCondition("FLD:FCPU", QueryCondition.QueryOperator.GreaterThan, "8"))
+        Application.DoEvents()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.Equal("8", lzBuilder.GetCondition.Values.Single)
+    End Sub
+
 End Class
