@@ -32,7 +32,7 @@ Partial Class QueryControl_Numeric
         Me.txtValue.Name = "txtValue"
         Me.txtValue.Size = New System.Drawing.Size(250, 21)
         Me.txtValue.TabIndex = 0
-        Me.txtValue.Text = ""
+        Me.txtValue.Text = "txtValue"
         Me.txtValue.TextRenderingMode = Infragistics.Win.TextRenderingMode.GdiPlus
         '
         'QueryControl_Numeric

@@ -28,8 +28,12 @@ Namespace Win.UltraWinEditors
             AddHandler InnerControl.TextChanged, Sub(s, e) OnTextChanged(e)
         End Sub
 
+        ' A value set while the designer initialises the control (between BeginInit and EndInit)
+        ' raises no ValueChanged.
+        Private mblnInitialising As Boolean
+
         Protected Overridable Sub OnValueChanged(ByVal e As EventArgs)
-            RaiseEvent ValueChanged(Me, e)
+            If Not mblnInitialising Then RaiseEvent ValueChanged(Me, e)
         End Sub
 
         Public Property Appearance As Appearance
@@ -125,10 +129,12 @@ Namespace Win.UltraWinEditors
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            mblnInitialising = True
             SuspendLayout()
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            mblnInitialising = False
             ResumeLayout()
         End Sub
 
