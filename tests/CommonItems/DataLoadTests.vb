@@ -51,4 +51,12 @@ Public Class DataLoadTests
         Assert.Throws(Of DataloadInvalidDataException)(Function() DataloadCol.GetDataCol("Colour", lzType.CIFields, lzKeys, lzType.CIDisplayItems))
     End Sub
 
+    <Fact>
+    Public Sub BooleanCellIsStoredAsTheFormStoresIt()
+        Dim lzCache As CacheBase = CommonItemsFixture.BuildCache()
+        Dim lzField As New FieldDef("FLD:BDONE", FieldDef.FieldType.Boolean, "Done")
+        Assert.Equal({"1", "0"}, {DataloadRowValueField.GetFieldValue(lzField, "Yes", lzCache, Nothing, lzCache.CITypes("TYP:SERVER")),
+                                  DataloadRowValueField.GetFieldValue(lzField, "False", lzCache, Nothing, lzCache.CITypes("TYP:SERVER"))})
+    End Sub
+
 End Class

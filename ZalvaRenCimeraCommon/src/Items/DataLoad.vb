@@ -166,8 +166,8 @@ Public Class DataloadRowValueField
                 lstrValue = New CimeraDateTime(ParseDate(lstrText, rzFieldDef), CimeraDateTime.TimeZoneMode.Local).ToString
             Case FieldDef.FieldType.Boolean
                 Select Case lstrText.ToUpperInvariant
-                    Case "TRUE", "YES", "Y", "1" : lstrValue = "True"
-                    Case "FALSE", "NO", "N", "0" : lstrValue = "False"
+                    Case "TRUE", "YES", "Y", "1" : lstrValue = "1"
+                    Case "FALSE", "NO", "N", "0" : lstrValue = "0"
                     Case Else : Throw New DataloadInvalidDataException("'" & lstrText & "' is not True or False for '" & rzFieldDef.Name & "'")
                 End Select
             Case FieldDef.FieldType.User, FieldDef.FieldType.LinkTypeUser
