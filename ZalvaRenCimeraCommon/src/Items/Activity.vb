@@ -258,13 +258,20 @@ Public Class FieldAction
     ''' a history field's entries by their writer, time and text.
     ''' </summary>
     Public Overrides Function ToString() As String
-        Return FieldName & ": '" & ShownValue(OldValue) & "' -> '" & ShownValue(NewValue) & "'"
+        Return FieldName & ": '" & ShownValue(FieldObjectID, OldValue) & "' -> '" & ShownValue(FieldObjectID, NewValue) & "'"
     End Function
 
-    Private Function ShownValue(ByVal rstrValue As String) As String
-        If rstrValue <> "" AndAlso FieldDef.GetFieldFormat(FieldObjectID) = FieldDef.FieldFormat.hHistory Then Return HistoryEntryList.TextOf(rstrValue, ", ")
-        If rstrValue = "" OrElse FieldDef.GetFieldFormat(FieldObjectID) <> FieldDef.FieldFormat.aAttachments Then Return rstrValue
-        Return FileAttachmentCollection.NamesOf(rstrValue, ", ")
+    ''' <summary>
+    ''' A field's stored value as the history and the lists show it: an attachments field's files by
+    ''' their names, a history field's entries by their writer, time and text; any other as stored.
+    ''' </summary>
+    Public Shared Function ShownValue(ByVal rstrFieldID As String, ByVal rstrValue As String) As String
+        If rstrValue = "" Then Return rstrValue
+        Select Case FieldDef.GetFieldFormat(rstrFieldID)
+            Case FieldDef.FieldFormat.aAttachments : Return FileAttachmentCollection.NamesOf(rstrValue, ", ")
+            Case FieldDef.FieldFormat.hHistory : Return HistoryEntryList.TextOf(rstrValue, ", ")
+            Case Else : Return rstrValue
+        End Select
     End Function
 
 End Class

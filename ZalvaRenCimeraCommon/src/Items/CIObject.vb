@@ -88,9 +88,7 @@ Public MustInherit Class LiveObject
             lstrValue = If(GetQueryValues(rstrFieldID).FirstOrDefault, "")
         End If
         If reFormat = Format.Raw Then Return lstrValue
-        If lstrValue <> "" AndAlso FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.aAttachments Then lstrValue = FileAttachmentCollection.NamesOf(lstrValue, ", ")
-        If lstrValue <> "" AndAlso FieldDef.GetFieldFormat(rstrFieldID) = FieldDef.FieldFormat.hHistory Then lstrValue = HistoryEntryList.TextOf(lstrValue, ", ")
-        Return FormatValue(lstrValue, rzCache, rzObjectSpecs, rstrFormat, rintMaxLength, rblnMultiLine)
+        Return FormatValue(FieldAction.ShownValue(rstrFieldID, lstrValue), rzCache, rzObjectSpecs, rstrFormat, rintMaxLength, rblnMultiLine)
     End Function
 
     ''' <summary>
