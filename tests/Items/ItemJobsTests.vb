@@ -228,6 +228,19 @@ Public Class ItemJobsTests
         Return lstrStem
     End Function
 
+    ''' <summary>Versions of the stem with the names given, made through the session; returns the stem's versions.</summary>
+    Private Function CreateVersions(ByVal rstrStem As String, ByVal ParamArray rastrNames() As String) As LiveObjects
+        Dim lzErr As New ErrorInfo, lzVersions As LiveObjects = Nothing
+        For Each lstrName As String In rastrNames
+            Dim lzVersion As CIVersion = Nothing
+            Assert.Equal(RC_OK, gzSession.GetNewCIVersion(rstrStem, lzVersion, False, Nothing, lzErr))
+            lzVersion.CIVersionName = lstrName
+            Assert.True(gzSession.CreateCI(lzVersion, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Next
+        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(rstrStem, False, lzVersions, lzErr)
+        Return lzVersions
+    End Function
+
     ''' <summary>The stem's first version (1.0) taken to its final status, Dead; returns that version.</summary>
     Private Function TakeFirstVersionToDead(ByVal rstrStem As String) As CIObject
         Dim lzVersions As LiveObjects = Nothing, lzVersion As CIObject = Nothing, lzErr As New ErrorInfo
@@ -376,14 +389,7 @@ Public Class ItemJobsTests
     <Fact>
     Public Sub DeletingAVersionRedrawsTheOpenPedigree()
         Dim lstrStem As String = CreateApplication("payroll")
-        Dim lzErr As New ErrorInfo, lzVersions As LiveObjects = Nothing
-        For Each lstrName As String In {"1.0", "2.0"}
-            Dim lzVersion As CIVersion = Nothing
-            Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr))
-            lzVersion.CIVersionName = lstrName
-            Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
-        Next
-        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Dim lzErr As New ErrorInfo, lzVersions As LiveObjects = CreateVersions(lstrStem, "1.0", "2.0")
         Dim lstrV2 As String = lzVersions.GetLiveObject(2).ObjectID
         CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, "")
         Dim lzPedigree As Form_Pedigree = Application.OpenForms.OfType(Of Form_Pedigree).Single
@@ -397,14 +403,7 @@ Public Class ItemJobsTests
     <Fact>
     Public Sub DisplayStemOfTwoVersionsOfOneStemOpensTheStemOnce()
         Dim lstrStem As String = CreateApplication("payroll")
-        Dim lzErr As New ErrorInfo, lzVersions As LiveObjects = Nothing
-        For Each lstrName As String In {"1.0", "2.0"}
-            Dim lzVersion As CIVersion = Nothing
-            Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr))
-            lzVersion.CIVersionName = lstrName
-            Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
-        Next
-        CimeraCommonFunctions.Get_VersionsObjectSpecs_ForStem(lstrStem, False, lzVersions, lzErr)
+        Dim lzVersions As LiveObjects = CreateVersions(lstrStem, "1.0", "2.0")
         CimeraCommonFunctions.DisplayStemsOfVersions(New KeyList(lzVersions.Cast(Of LiveObject).Select(Function(v) v.ObjectID)), Nothing)
         Assert.Single(Application.OpenForms.OfType(Of Form_DisplayItem))
     End Sub
@@ -413,11 +412,8 @@ Public Class ItemJobsTests
     Public Sub NewVersionOfAStemWhoseEmptyPedigreeIsOpenIsNoError()
         Dim lstrStem As String = CreateApplication("payroll")
         CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, "")
-        Dim lzVersion As CIVersion = Nothing, lzErr As New ErrorInfo
-        gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr)
-        lzVersion.CIVersionName = "1.0"
         ' The open pedigree's update handler failed on it with CIU301.
-        Assert.True(gzSession.CreateCI(lzVersion, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        CreateVersions(lstrStem, "1.0")
     End Sub
 
     <Fact>
@@ -864,11 +860,8 @@ Public Class ItemJobsTests
     <Fact>
     Public Sub VersionPedigreeOpensFromTheStemsRow()
         Dim lstrStem As String = CreateApplication("payroll")
-        Dim lzVersion As CIVersion = Nothing, lzErr As New ErrorInfo
-        Assert.Equal(RC_OK, gzSession.GetNewCIVersion(lstrStem, lzVersion, False, Nothing, lzErr))
-        lzVersion.CIVersionName = "1.0"
-        Assert.Equal(RC_OK, gzSession.CreateCI(lzVersion, Nothing, lzErr))
-        Dim lzStem As CIObject = Nothing
+        CreateVersions(lstrStem, "1.0")
+        Dim lzStem As CIObject = Nothing, lzErr As New ErrorInfo
         Assert.Equal(RC_OK, gzSession.GetCI(lstrStem, lzStem, lzErr, ge_CIDetail.Standard))
         Dim lzMenu As New CIListViewContextMenu
         lzMenu.BuildMenu_FromCIObject(lzStem, CIListViewContextMenu.ParentComponent.ListView)
