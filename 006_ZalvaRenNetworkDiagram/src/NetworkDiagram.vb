@@ -8,7 +8,7 @@ Public Class NetworkDiagram
     Private mzCellSize As Size
     Private mintMarginX As Integer = 20     ' p/dis
     Private mintMarginY As Integer = 20
-    Private mzNodes As NetworkNodeCollection
+    Private mzNodes As New NetworkNodeCollection   ' Empty until Draw, so SelectedNodes is empty
     Private mzGrid As NetworkGrid
     Private mzPreviousCursor As Cursor
     Private mblnDrawAllNodes As Boolean = False
@@ -313,8 +313,8 @@ Public Class NetworkDiagram
         Dim rzNode As NetworkNode
 
         ' Only the first press of a double-click changes the selection. The second press arrives
-        ' with Clicks = 2 and is ignored.
-        If e.Clicks = 1 Then
+        ' with Clicks = 2 and is ignored. Before Draw (an empty pedigree) there is no grid or cell size.
+        If e.Clicks = 1 AndAlso Not mzGrid Is Nothing Then
 
             intRelatedColCount = CInt(Int(e.X / mzCellSize.Width)) + 1
             intRelatedRowCount = CInt(Int(e.Y / mzCellSize.Height)) + 1

@@ -417,6 +417,16 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ClickInAnEmptyPedigreeIsNoError()
+        Dim lstrStem As String = CreateApplication("payroll")
+        CimeraCommonFunctions.DisplayVersionPedigree(lstrStem, "")
+        Dim lzDiagram As ZalvaRen.NetworkDiagram.NetworkDiagram = GetType(Form_Pedigree).GetProperty("NetworkDiagram1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Application.OpenForms.OfType(Of Form_Pedigree).Single)
+        ' The click ended Cimera with an OverflowException (no cell size), the menu's selection failed next.
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzDiagram, {New MouseEventArgs(MouseButtons.Right, 1, 300, 150, 0)})
+        Assert.Empty(lzDiagram.SelectedNodes)
+    End Sub
+
+    <Fact>
     Public Sub PromoteThroughTheLifecycle()
         Dim lstrID As String = CreateApplication("ledger")
         mzDialog = Sub(f)
