@@ -223,7 +223,7 @@ Partial Public Class RequestProcessor
     ''' <summary>
     ''' Applies the changed fields of the item sent to the stored item and logs each change with
     ''' its old and new value. A silent update leaves the item's updated date as it was. The
-    ''' session's hold on the item ends; an item another session holds is refused (CIS020).
+    ''' session's hold on the item ends; an item another user holds is refused (CIS020).
     ''' </summary>
     Private Sub UpdateCI(ByVal rzRequest As ServerRequest_UpdateCI, ByVal rblnSilent As Boolean, ByVal rzErr As ErrorInfo)
         Dim lzChanged As CIObject = rzRequest.CIToUpdate
@@ -417,7 +417,7 @@ Partial Public Class RequestProcessor
 
 #Region " Reading items "
     ''' <summary>
-    ''' The item, held for this session's update; refused when another session holds it.
+    ''' The item, held for this session's update; refused when another user holds it.
     ''' </summary>
     Private Sub GetCIForUpdate(ByVal rzRequest As ServerRequest_GetCIForUpdate, ByVal rzErr As ErrorInfo)
         Dim lzCI As CIObject = ReadableItem(rzRequest.CIObjectID, rzErr)
@@ -465,7 +465,7 @@ Partial Public Class RequestProcessor
     Private Function IsLockedByOther(ByVal rstrObjectID As String, ByVal rzErr As ErrorInfo) As Boolean
         Dim lstrUser As String = Nothing
         Dim lstrHolder As String = ServerStore.GetLockHolder(mzManager, rstrObjectID, lstrUser)
-        If lstrHolder Is Nothing OrElse lstrHolder = mzSession.SessionID OrElse Not UpdateServer.IsSessionOpen(lstrHolder) Then Return False
+        If lstrHolder Is Nothing OrElse lstrUser = mzSession.UserObjectID OrElse Not UpdateServer.IsSessionOpen(lstrHolder) Then Return False
         rzErr.AddError(CimeraServerError.CIS020(rstrObjectID, lstrUser))
         Return True
     End Function

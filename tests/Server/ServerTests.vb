@@ -184,6 +184,16 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub ItemLeftOpenForUpdateIsSavedByItsUserAfterANewLogon()
+        Dim lzErr As New ErrorInfo
+        Dim lzFirst As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(NewItem(lzFirst, "lk-a", lzErr).ObjectID, ge_CIDetail.FullForUpdate)
+        Assert.Equal(RC_OK, Update(lzFirst, lzForUpdate, lzErr))
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "lk-b")
+        Assert.True(Update(Logon("ADMIN", "admin", lzErr), New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr) = RC_OK, lzErr.ToString)
+    End Sub
+
+    <Fact>
     Public Sub LinkAddedByAnUpdateIsStoredAndInTheHistoryOfItsTarget()
         Dim lzErr As New ErrorInfo
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)
