@@ -256,10 +256,16 @@ Public NotInheritable Class ServerStore
 
 #Region " Locks "
     ''' <summary>
-    ''' The session that holds the item for update, or Nothing.
+    ''' A hold on an item for update lapses after this time, as no request ends it when its holder
+    ''' leaves without saving: as long as the bindings' ReceiveTimeout lets a connection be idle.
+    ''' </summary>
+    Public Shared ReadOnly LockLifetime As TimeSpan = TimeSpan.FromMinutes(10)
+
+    ''' <summary>
+    ''' The session that holds the item for update, or Nothing (as when the hold has lapsed).
     ''' </summary>
     Public Shared Function GetLockHolder(ByVal rzManager As CimeraDBManager, ByVal rstrObjectID As String, ByRef rstrUserObjectID As String) As String
-        Dim lzRows As List(Of Object()) = rzManager.ReadRows("SELECT SessionID, UserObjectID FROM ItemLocks WHERE ObjectID = @p0", rstrObjectID)
+        Dim lzRows As List(Of Object()) = rzManager.ReadRows("SELECT SessionID, UserObjectID FROM ItemLocks WHERE ObjectID = @p0 AND LockedAt > @p1", rstrObjectID, (Date.UtcNow - LockLifetime).ToString("o"))
         If lzRows.Count = 0 Then Return Nothing
         rstrUserObjectID = CStr(lzRows(0)(1))
         Return CStr(lzRows(0)(0))

@@ -77,7 +77,7 @@ Public Class UpdateServer
     End Function
 
     ''' <summary>
-    ''' True while a session is logged on (an item it holds stays held until then).
+    ''' True while a session is logged on (an item it holds stays held until then, or until the hold lapses).
     ''' </summary>
     Friend Shared Function IsSessionOpen(ByVal rstrSessionID As String) As Boolean
         Dim lzSession As ServerSession = Nothing

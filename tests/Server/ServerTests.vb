@@ -194,6 +194,17 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub ItemLeftOpenForUpdateIsFreeForAnotherUserOnceTheHoldLapses()
+        Dim lzErr As New ErrorInfo
+        Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(NewItem(lzAdmin, "lk-a", lzErr).ObjectID, ge_CIDetail.FullForUpdate)
+        Assert.Equal(RC_OK, Update(lzAdmin, lzForUpdate, lzErr))
+        ServerServicesTests.Sqlite(Path.Combine(mstrDir, "CIMERA", "CIMERA.db"), "UPDATE ItemLocks SET LockedAt = @p0", Date.UtcNow.AddMinutes(-10).ToString("o"))
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "lk-b")
+        Assert.True(Update(NewUser(lzAdmin, lzErr), New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr) = RC_OK, lzErr.ToString)
+    End Sub
+
+    <Fact>
     Public Sub LinkAddedByAnUpdateIsStoredAndInTheHistoryOfItsTarget()
         Dim lzErr As New ErrorInfo
         Dim lzToken As SecurityToken = Logon("ADMIN", "admin", lzErr)

@@ -115,7 +115,7 @@ Public Class ServerServicesTests
     End Sub
 
     ''' <summary>Runs SQL on a SQLite file through Mono.Data.Sqlite.</summary>
-    Private Shared Sub Sqlite(ByVal rstrFile As String, ByVal rstrSQL As String, ByVal ParamArray rzValues() As Object)
+    Friend Shared Sub Sqlite(ByVal rstrFile As String, ByVal rstrSQL As String, ByVal ParamArray rzValues() As Object)
         Using lzConnection As Common.DbConnection = Common.DbProviderFactories.GetFactory("Mono.Data.Sqlite").CreateConnection()
             lzConnection.ConnectionString = "Data Source=" & rstrFile
             lzConnection.Open()
