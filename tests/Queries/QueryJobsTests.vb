@@ -419,6 +419,20 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub FullTextSearchWithinABucketAndTypeFindsTheItemByAField()
+        OpenMainWithServers()
+        ' The explorer tree's Full text query on General / Server, then a field of the type.
+        Call New MenuItem_QueryTypeFullText("Full text query", "BKT:GENERAL", "TYP:SERVER").PerformClick()
+        Dim lzForm As Form_FullTextQuery = Application.OpenForms.OfType(Of Form_FullTextQuery).Single
+        Part(Of Control)(lzForm, "cboQueryString").Text = "Name(web02)"
+        Part(Of Object)(lzForm, "cmdSearch").PerformClick()
+        ' The page is not kept here (no browser engine): the query the screen sent is asked again.
+        Dim lzPage As IndexQueryPage = Nothing
+        Assert.Equal(RC_OK, gzSession.QueryFullTextIndex(Part(Of String)(lzForm, "mstrResolvedQueryString"), 0, 10, lzPage, New ErrorInfo))
+        Assert.Equal("[Server] web02 (Exists)", CType(lzPage.Results.Single, IndexQueryResult_Item).ObjectSpec)
+    End Sub
+
+    <Fact>
     Public Sub MyQueueAndGroupQueueListTheWorkflowItemsAssignedToMeAndToMyGroupAndDropOneReassigned()
         LogOn()
         Dim lzErr As New ErrorInfo

@@ -10,12 +10,13 @@ Imports ZalvaRen.Cimera.Common
 ''' every item field and of the text attachments, kept in a SQLite file in the database's index
 ''' folder. Refresh brings it up to date with the items; Search answers the query syntax of the
 ''' full-text query screen: words (all needed, "word*" for a prefix), "an exact phrase",
-''' (any OR of OR words), -excluded words and type(Item Type Name).
+''' (any OR of OR words), -excluded words, type(Item Type Name) and FIELD:(words) or FIELD:ID
+''' within one field, as the screen sends Type(x), Bucket(x), Status(x) or a field of the type.
 ''' </summary>
 Friend Class FullTextIndex
 
     Private Shared ReadOnly mzWord As New Regex("\w+", RegexOptions.Compiled)
-    Private Shared ReadOnly mzToken As New Regex("type\(([^)]*)\)|""([^""]*)""|\(([^)]*)\)|(-?)(\S+)", RegexOptions.Compiled Or RegexOptions.IgnoreCase)
+    Private Shared ReadOnly mzToken As New Regex("(?<field>[\w$]+):(?:\((?<value>[^)]*)\)|(?<value>\S+))|type\(([^)]*)\)|""([^""]*)""|\(([^)]*)\)|(-?)(\S+)", RegexOptions.Compiled Or RegexOptions.IgnoreCase)
     Private Const cintFragmentChars As Integer = 120
 
     Private ReadOnly mstrDBID As String
@@ -143,6 +144,12 @@ Friend Class FullTextIndex
         Dim lzExtensions As New Strings(ServerServicesSettings.TextExtensions.ToLowerInvariant)
         For Each lzField As FieldData In rzCI.Fields
             Dim lstrValue As String = lzField.Value
+            ' A reference (type, bucket, status, owner) is a term of its field by each ID it holds, for a query within it.
+            If Not String.IsNullOrEmpty(lstrValue) AndAlso FieldDef.GetFieldFormat(lzField.FieldObjectID) = FieldDef.FieldFormat.rReference Then
+                For Each lstrID As String In lstrValue.Split("/"c)
+                    Execute("INSERT INTO IndexTerms (Term, ObjectID, FieldID) VALUES (@p0, @p1, @p2)", lstrID.ToLowerInvariant, rzCI.ObjectID, lzField.FieldObjectID)
+                Next
+            End If
             If String.IsNullOrEmpty(lstrValue) OrElse Not IsIndexedField(lzField.FieldObjectID) Then Continue For
             If IsAttachmentsField(lzField.FieldObjectID) Then
                 For Each lzEntry As FileAttachmentsEntry In New FileAttachmentCollection(New SerializedData(lstrValue))
@@ -196,9 +203,17 @@ Friend Class FullTextIndex
     Public Function Search(ByVal rstrQuery As String, ByVal rzTypeIDs As Dictionary(Of String, String), ByRef rzBuckets As Dictionary(Of String, String)) As List(Of IndexQueryResult)
         Dim lzRequired As New List(Of String), lzExcluded As New List(Of String), lzPhrases As New List(Of String)
         Dim lzAnyGroups As New List(Of List(Of String)), lzHighlight As New List(Of String)
-        Dim lstrType As String = Nothing
+        Dim lstrType As String = Nothing, lzFieldTerms As New List(Of String())
         For Each lzToken As Match In mzToken.Matches(If(rstrQuery, ""))
-            If lzToken.Groups(1).Success Then
+            If lzToken.Groups("field").Success Then
+                ' The screen sends Type(Server), Bucket(x) or Description(words) as O$CITYPE:TYP\:SERVER,
+                ' O$CIBUCKET:BKT\:X or ADESC:(words): the ID, or each word, found in that field.
+                Dim lstrValue As String = lzToken.Groups("value").Value.Replace("\:", ":")
+                For Each lstrTerm As String In If(CimeraObject.IsValidCimeraObjectId(lstrValue), {lstrValue.ToLowerInvariant}.ToList, WordsOf(lstrValue))
+                    lzFieldTerms.Add({"FLD:" & lzToken.Groups("field").Value, lstrTerm})
+                    lzHighlight.Add(lstrTerm)
+                Next
+            ElseIf lzToken.Groups(1).Success Then
                 lstrType = lzToken.Groups(1).Value.Trim
             ElseIf lzToken.Groups(2).Success Then
                 lzPhrases.Add(lzToken.Groups(2).Value.ToLowerInvariant)
@@ -224,6 +239,9 @@ Friend Class FullTextIndex
             Dim lzCandidates As HashSet(Of String) = Nothing
             For Each lstrTerm As String In lzRequired
                 lzCandidates = Intersect(lzCandidates, ObjectsWith(lstrTerm))
+            Next
+            For Each lzTerm As String() In lzFieldTerms
+                lzCandidates = Intersect(lzCandidates, ObjectsWith(lzTerm(1), lzTerm(0)))
             Next
             For Each lzAny As List(Of String) In lzAnyGroups
                 Dim lzUnion As New HashSet(Of String)
@@ -270,13 +288,13 @@ Friend Class FullTextIndex
     End Function
 
     ''' <summary>The objects holding a term; "abc*" takes every term starting abc.</summary>
-    Private Function ObjectsWith(ByVal rstrTerm As String) As HashSet(Of String)
+    Private Function ObjectsWith(ByVal rstrTerm As String, Optional ByVal rstrFieldID As String = Nothing) As HashSet(Of String)
         Dim lzIDs As New HashSet(Of String)
         Dim lzRows As List(Of Object())
         If rstrTerm.EndsWith("*") Then
             lzRows = ReadRows("SELECT DISTINCT ObjectID FROM IndexTerms WHERE substr(Term, 1, @p1) = @p0", rstrTerm.TrimEnd("*"c), rstrTerm.TrimEnd("*"c).Length)
         Else
-            lzRows = ReadRows("SELECT DISTINCT ObjectID FROM IndexTerms WHERE Term = @p0", rstrTerm)
+            lzRows = ReadRows("SELECT DISTINCT ObjectID FROM IndexTerms WHERE Term = @p0 AND (@p1 IS NULL OR FieldID = @p1 COLLATE NOCASE)", rstrTerm, rstrFieldID)
         End If
         For Each lzRow As Object() In lzRows
             lzIDs.Add(CStr(lzRow(0)))
