@@ -51,6 +51,7 @@ Partial Public Class Form_Main
         mnuAudit_ActivitiesPrompted.Visible = (gzSession.User.IsAdministrator)
 
         mblnAllowFullColumnWidths = CimeraCommonFunctions.Settings_GetBoolean("CIExplorer_LeaveUnformattedForExporting", False)
+        mnuView_AllowFullColumnWidths.Checked = mblnAllowFullColumnWidths
 
         ' Initialise Top Bar with database infromation
         Dim lzCimeraDb As CimeraDb = gzSession.CimeraDb

@@ -93,6 +93,13 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub FullColumnWidthIsTickedAgainAtTheNextStart()
+        LogOn()
+        CimeraCommonFunctions.Settings_SetBoolean("CIExplorer_LeaveUnformattedForExporting", True)
+        Assert.True(Part(Of ToolStripMenuItem)(OpenMain(), "mnuView_AllowFullColumnWidths").Checked)
+    End Sub
+
+    <Fact>
     Public Sub WindowListOffersTheOpenFormsAndHelpShowsTheAboutBox()
         Dim lzMain As Form_Main = OpenMain()
         Click(lzMain, "mnuFile_UserDetails")
