@@ -310,7 +310,7 @@ Public Module CimeraCommonFunctions
 
     ''' <summary>
     ''' Creates the item unless a PreCreate plug-in refuses it (code 8 or more); PostCreate plug-ins
-    ''' see the created item. rzCI comes back as the server created it.
+    ''' see the created item. rzCI comes back as the server created it, and heads the recent items.
     ''' </summary>
     Public Function CreateItem(ByRef rzCI As CIObject, ByVal rzReason As ReasonInfo, ByRef rzErr As ErrorInfo) As Integer
         If gzPlugInManager IsNot Nothing Then
@@ -321,6 +321,7 @@ Public Module CimeraCommonFunctions
         End If
         Dim lintRC As Integer = gzSession.CreateCI(rzCI, rzReason, rzErr)
         If lintRC <= RC_WARNING AndAlso gzPlugInManager IsNot Nothing Then gzPlugInManager.CallPluginPostCreate(rzCI)
+        If lintRC <= RC_WARNING Then gzSession.RecentItemsList.Add(rzCI.ObjectID)
         Return lintRC
     End Function
 

@@ -120,6 +120,11 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub AnItemCreatedOnTheItemFormIsARecentItem()
+        Assert.Equal(CreateServer("alpha"), gzSession.RecentItemsList.GetRecentItems(1).Single)
+    End Sub
+
+    <Fact>
     Public Sub DisplayEditAndSaveAnItem()
         Dim lstrID As String = CreateServer("beta")
         CimeraCommonFunctions.DisplayCI(lstrID, Nothing)
