@@ -172,10 +172,10 @@ Public Class Form_ExternalDataSource
                 chkAddNew.Checked = True
                 ' Time Zone
                 For Each rzItem As Infragistics.Win.ValueListItem In cboTimeZone.Items
-                    ' The default zone is the entry whose WindowsName equals the local standard
-                    ' name. When none matches, no zone is preselected and the user has to pick one
-                    ' before saving or running.
-                    If CType(rzItem.DataValue, CimeraTimeZoneInfo).WindowsName = TimeZone.CurrentTimeZone.StandardName Then
+                    ' The default zone is the entry whose WindowsName is the local zone's ID (on
+                    ' Windows its standard name). When none matches, no zone is preselected and the
+                    ' user has to pick one before saving or running.
+                    If CType(rzItem.DataValue, CimeraTimeZoneInfo).WindowsName = TimeZoneInfo.Local.Id Then
                         cboTimeZone.SelectedItem = rzItem
                     End If
                 Next

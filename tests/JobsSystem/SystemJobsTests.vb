@@ -273,6 +273,22 @@ Public Class SystemJobsTests
     End Sub
 
     <Fact>
+    Public Sub NewExternalDataSourceStartsInTheLocalTimeZone()
+        LogOn()
+        Dim lstrTZ As String = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", "Europe/London")
+        TimeZoneInfo.ClearCachedData()
+        Try
+            Part(Of Infragistics.Win.Misc.UltraButton)(Form_ExternalDataSources.Display, "cmdAddEDS").PerformClick()
+            Dim lzZones As Infragistics.Win.UltraWinEditors.UltraComboEditor = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(Application.OpenForms.OfType(Of Form_ExternalDataSource).Single, "cboTimeZone")
+            Assert.Equal("Europe/London", CType(lzZones.SelectedItem?.DataValue, CimeraTimeZoneInfo)?.WindowsName)
+        Finally
+            Environment.SetEnvironmentVariable("TZ", lstrTZ)
+            TimeZoneInfo.ClearCachedData()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DeveloperFormOpensOnlyForItsUsersAndAuditsConnections()
         LogOn()
         Assert.Null(Form_Admin_Mickey.Display)
