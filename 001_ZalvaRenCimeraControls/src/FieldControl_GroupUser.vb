@@ -48,8 +48,7 @@ Public Class FieldControl_GroupUser
                 cmdMe.Width = 49
 
                 If mzFieldDef.Type = Common.FieldDef.FieldType.User Then
-                    ' When editing, display full list of users, and the group/user pair the field
-                    ' holds (as the owner may: GRP:x/USR:y), named as the cache names it
+                    ' When editing, display full list of users
                     cmdMe.Width = (cmdMe.Width - 16)
                     With CimeraGlobal.gzSession.Cache
                         For Each zUser As Common.User In .Users
@@ -57,7 +56,6 @@ Public Class FieldControl_GroupUser
                                 cboGroupUserList.Items.Add(zUser.ObjectID, zUser.DisplayName)
                             End If
                         Next
-                        If InStr(mzFieldData.Value, "/") > 0 Then cboGroupUserList.Items.Add(mzFieldData.Value, .ToString(mzFieldData.Value))
                     End With
                 Else
                     With CimeraGlobal.gzSession.Cache

@@ -210,14 +210,14 @@ Partial Public Class RequestProcessor
     ''' <summary>
     ''' The session's user as owner in the group/user form that the client's owner queries match
     ''' ("GRP:x/USR:y"), in the user's first workflow group (the client's home group when none is
-    ''' chosen); the user alone when in no workflow group.
+    ''' chosen); none when in no workflow group, as the client's [ME] of a group/user field.
     ''' </summary>
     Private Function DefaultOwner() As String
         For Each lzMembership As GroupMembership In ServerStore.GetMemberPrivileges(mzManager, mzSession.UserObjectID).GroupMemberships
             Dim lzGroup As Group = TryCast(ServerStore.GetCacheObject(mzManager, lzMembership.GroupObjectID), Group)
             If lzGroup IsNot Nothing AndAlso lzGroup.IsWorkflow Then Return lzGroup.ObjectID & "/" & mzSession.UserObjectID
         Next
-        Return mzSession.UserObjectID
+        Return ""
     End Function
 
     ''' <summary>

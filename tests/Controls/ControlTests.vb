@@ -31,9 +31,9 @@ Public Class ControlTests
 
     ''' <summary>
     ''' Query Builder on Server with one condition made in its condition dialog (the field, the operator,
-    ''' and the value set on the value editor shown), run; gives the query form.
+    ''' and the value set on the value editor shown; the dialog closed by rstrButton), run; gives the query form.
     ''' </summary>
-    Private Function RunServerQueryWithACondition(rstrField As String, rstrOperator As String, rzSetValue As Action(Of Control)) As Form_Query
+    Private Function RunServerQueryWithACondition(rstrField As String, rstrOperator As String, rzSetValue As Action(Of Control), Optional rstrButton As String = "cmdOK") As Form_Query
         OpenMainWithServers()
         Dim lzForm As Form_Query = Form_Query.Display(UserQuery.QueryType.querybuilder)
         Dim lzEditor As QueryControl_CIQueryEditor = Part(Of QueryControl_CIQueryEditor)(lzForm, "QueryEditor")
@@ -44,7 +44,7 @@ Public Class ControlTests
                 Pick(Part(Of ComboBox)(Part(Of Control)(lzBuilder, "cboField"), "mzCombo"), rstrField)
                 Part(Of ComboBox)(lzBuilder, "cboOperator").SelectedIndex = Part(Of ComboBox)(lzBuilder, "cboOperator").FindStringExact(rstrOperator)
                 rzSetValue(Part(Of Control)(lzBuilder, "pnlValue").Controls(0))
-                Part(Of UltraButton)(f, "cmdOK").PerformClick()
+                Part(Of UltraButton)(f, rstrButton).PerformClick()
             End Sub)
         Part(Of Button)(lzEditor, "cmdAdd").PerformClick()
         Part(Of ToolStripMenuItem)(lzForm, "mnuRun_Run").PerformClick()
@@ -58,6 +58,17 @@ Public Class ControlTests
         Assert.Equal("Name is like web%", Part(Of ListView)(Part(Of QueryControl_CIQueryEditor)(lzForm, "QueryEditor"), "lvwConditions").Items(0).Text)
         Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
         Assert.Equal("2 rows", Part(Of Object)(Part(Of Object)(lzForm, "QueryResults"), "lblCount").Text)
+    End Sub
+
+    <Fact>
+    Public Sub QueryBuilderConditionOnTheOwnerOffersItsGroupAndUserChoices()
+        Dim lblnOffered As Boolean
+        RunServerQueryWithACondition("Owner", "is any of", Sub(v)
+                                                               Part(Of UltraButton)(v, "cmdAdd").PerformClick()
+                                                               lblnOffered = Part(Of ContextMenuStrip)(v, "AddButtonContextMenu").Visible
+                                                           End Sub, "cmdCancel")
+        ' Add... opened a plain user list, whose bare user (USR:x) no owner holds (GRP:x/USR:y).
+        Assert.True(lblnOffered)
     End Sub
 
     Private Shared Function AllControls(rzControl As Control) As IEnumerable(Of Control)

@@ -944,8 +944,11 @@ Public Class ItemJobsTests
 
     <Fact>
     Public Sub OwnerHeldAsGroupAndUserIsShownAndKeptByTheUpdateForm()
-        Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
+        Dim lzErr As New ErrorInfo, lzPrivs As MemberPrivileges = Nothing
         Assert.Equal(RC_OK, gzSession.CreateGroup(New Group("GRP:OPS", "Operations", "", True, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.GetMemberPrivileges(gzSession.User.ObjectID, lzPrivs, lzErr))
+        lzPrivs.GroupMemberships.Add("GRP:OPS", "ROL:$PUBLISHER")
+        Assert.Equal(RC_OK, gzSession.UpdateUser(gzSession.User, lzPrivs, Nothing, lzErr))
         ' The owner placed on Server's form (as a type's XML may place it), held as the server gives it
         ' to an item made by a member of a workflow group.
         Dim lzServer = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
@@ -953,13 +956,10 @@ Public Class ItemJobsTests
         lzFdi.SectionID = "SEC:SERVER"
         lzServer.CIDisplayItems.Add(lzFdi)
         Assert.True(gzSession.UpdateCacheObject(lzServer, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
-        Assert.Equal(RC_OK, gzSession.GetCIForUpdate(CreateServer("tau"), lzCI, lzErr))
-        lzCI.Fields.SetValue("FLD:O$CIOWNER", "GRP:OPS/USR:ADMIN")
-        Assert.Equal(RC_OK, gzSession.UpdateCI(lzCI, Nothing, lzErr))
-        CimeraCommonFunctions.DisplayCI(lzCI.ObjectID, Nothing)
+        CimeraCommonFunctions.DisplayCI(CreateServer("tau"), Nothing)
         Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
         Dim lzForm As Form_DisplayItem = Application.OpenForms.OfType(Of Form_DisplayItem).Single(Function(f) Not f.IsDisposed)
-        Assert.Equal("Operations / ADMIN (ADMIN)", AllControls(lzForm).OfType(Of FieldControl_GroupUser).Single.GroupUserCombo.Text)
+        Assert.Equal("Operations / ADMIN", AllControls(lzForm).OfType(Of FieldControl_GroupUser).Single.GroupUserCombo.Text)
         Click(lzForm, "Save_Click")
         Assert.Equal("GRP:OPS/USR:ADMIN", Find("tau").GetCIObject(1).Fields.GetValue("FLD:O$CIOWNER"))
         Assert.Empty(mzSeen)

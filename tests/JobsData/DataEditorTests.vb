@@ -55,7 +55,7 @@ Public Class DataEditorTests
         LogOn()
         Dim lzForm As Form_DataEditor = Nothing
         Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
-        ' The cell shows the owner as "John Doe (jdoe)"; the Owner list offers full names.
+        ' The cell shows the owner as "John Doe (jdoe)"; a full name entered is read as that user.
         lzRow.Cells("FLD:O$CIOWNER").Value = gzSession.User.FullName
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
         Assert.Equal(gzSession.User.ObjectID, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
@@ -99,17 +99,17 @@ Public Class DataEditorTests
         Dim lzForm As Form_DataEditor = Nothing
         Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
         Dim lzGrid As UltraGrid = Part(Of UltraGrid)(lzForm, "UltraGrid1")
-        ' John Doe chosen as CI:1's assignee; then CI:2's empty assignee and its owner (jdoe) opened and left as they are.
+        ' Support / John Doe chosen as CI:1's assignee; then CI:2's empty assignee and its owner (jdoe) opened and left as they are.
         For Each lzCell As UltraGridCell In {lzGrid.Rows(0).Cells("FLD:O$CIASSIGNEE"), lzRow.Cells("FLD:O$CIASSIGNEE"), lzRow.Cells("FLD:O$CIOWNER")}
             lzCell.Activate()
             lzGrid.PerformAction(UltraGridAction.EnterEditMode)
             Dim lzCombo As ComboBox = CType(Part(Of DataGridView)(lzGrid, "View").EditingControl, ComboBox)
-            If lzCell.Row IsNot lzRow Then lzCombo.SelectedIndex = lzCombo.FindStringExact("John Doe")
+            If lzCell.Row IsNot lzRow Then lzCombo.SelectedIndex = lzCombo.FindStringExact("Support / John Doe (jdoe)")
             lzGrid.PerformAction(UltraGridAction.ExitEditMode)
         Next
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
         Dim lstrJdoe As String = gzSession.Cache.Users.FindByUserid("jdoe").ObjectID
-        Assert.Equal(lstrJdoe, ReadCI("CI:1").Fields("FLD:O$CIASSIGNEE").Value)
+        Assert.Equal(gzSession.Cache.Groups.Cast(Of Group).Single.ObjectID & "/" & lstrJdoe, ReadCI("CI:1").Fields("FLD:O$CIASSIGNEE").Value)
         Assert.Equal("", ReadCI("CI:2").Fields.GetValue("FLD:O$CIASSIGNEE"))
         Assert.Equal(lstrJdoe, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
     End Sub
