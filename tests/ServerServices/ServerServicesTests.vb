@@ -146,6 +146,20 @@ Public Class ServerServicesTests
     End Sub
 
     <Fact>
+    Public Sub ReportingSqlGivesAGroupAndUserOwnerByItsGroupAndUser()
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, mzSession.CreateGroup(New Group("GRP:OPS", "Ops", "", True, Nothing, 0), New MemberPrivileges, Nothing, lzErr))
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, mzSession.GetNewCI("TYP:SERVER", "BKT:GENERAL", lzCI, lzErr))
+        lzCI.Fields.SetValue(CIObject.FLD_NAME, "web01")
+        lzCI.Fields.SetValue("FLD:O$CIOWNER", "GRP:OPS/USR:ADMIN")
+        Assert.Equal(RC_OK, mzSession.CreateCI(lzCI, Nothing, lzErr))
+        Assert.Equal(RC_OK, mzSession.ExtractDatabase_ApplyUpdates("", "", lzErr))
+        ' The columns the Reporting DB assistant selects for a group/user field: no such column Owner_Group.
+        Assert.Equal(New Object() {"Ops", "ADMIN"}, ReportingRow("SELECT [Owner_Group], [Owner_Userid] FROM V_SERVER").ItemArray)
+    End Sub
+
+    <Fact>
     Public Sub ReconcileThroughOdbcCreatesThenUpdatesItems()
         Dim lstrSource As String = Path.Combine(mstrDir, "source.db")
         Sqlite(lstrSource, "CREATE TABLE Hosts (Name TEXT, Bucket TEXT, Owner TEXT); INSERT INTO Hosts VALUES ('odbc-one', 'BKT:GENERAL', NULL), ('odbc-two', 'BKT:GENERAL', NULL)")

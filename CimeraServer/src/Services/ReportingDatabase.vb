@@ -9,11 +9,12 @@ Imports ZalvaRen.Cimera.Common
 ''' The reporting (extract) database of one Cimera database: a SQLite file holding, for each
 ''' item type, a table of its items (T_type) and, for a versionable type, of its versions
 ''' (T_type_V), with a column for the object ID (and stem ID) and for each field marked Store in
-''' Reporting DB; a user field gives two columns, name_Userid and name_UserName. The views V_type
-''' and V_type_V add the rows of the type's descendants, and are what the Reporting DB SQL of
-''' the query screen and its assistant read. Each valid link has a table and view (T_VLK_n,
-''' V_VLK_n) of its links: LinkId, ParentId and SourceId (the source item), ChildId and TargetId
-''' (the target item), Created, Updated and its flagged fields. Every name may carry a prefix.
+''' Reporting DB; a user field gives two columns, name_Userid and name_UserName, and a group/user
+''' field three, name_Group before them. The views V_type and V_type_V add the rows of the type's
+''' descendants, and are what the Reporting DB SQL of the query screen and its assistant read.
+''' Each valid link has a table and view (T_VLK_n, V_VLK_n) of its links: LinkId, ParentId and
+''' SourceId (the source item), ChildId and TargetId (the target item), Created, Updated and its
+''' flagged fields. Every name may carry a prefix.
 ''' </summary>
 Friend Class ReportingDatabase
 
@@ -35,7 +36,8 @@ Friend Class ReportingDatabase
 
         Public Sub AddField(ByVal rzField As FieldDef)
             Dim lstrName As String = rzField.Name.ToValidSqlObjectName
-            If rzField.Type = FieldDef.FieldType.User Then
+            If rzField.Type = FieldDef.FieldType.LinkTypeUser OrElse rzField.Type = FieldDef.FieldType.LinkTypeGroup Then Add(lstrName & "_Group", rzField.ID, "Group", "TEXT")
+            If rzField.Type = FieldDef.FieldType.User OrElse rzField.Type = FieldDef.FieldType.LinkTypeUser OrElse rzField.Type = FieldDef.FieldType.LinkTypeGroup Then
                 Add(lstrName & "_Userid", rzField.ID, "Userid", "TEXT")
                 Add(lstrName & "_UserName", rzField.ID, "UserName", "TEXT")
                 Return
@@ -360,14 +362,18 @@ Friend Class ReportingDatabase
 
     ''' <summary>
     ''' A field value as the reporting database holds it: numbers and booleans as such, a user
-    ''' as its userid or name, other metadata objects by their names, dates and text as stored.
+    ''' as its userid or name (of a group/user value, its group by name and its user so), other
+    ''' metadata objects by their names, dates and text as stored.
     ''' </summary>
     Private Shared Function ColumnValue(ByVal rzCol As ColumnSpec, ByVal rstrValue As String, ByVal rzCache As CacheBase) As Object
         If String.IsNullOrEmpty(rstrValue) Then Return Nothing
         Select Case True
+            Case rzCol.Part = "Group"
+                Dim lzGroup As Group = rzCache.Groups(rstrValue.Split("/"c)(0))
+                Return If(lzGroup Is Nothing, Nothing, lzGroup.Name)
             Case rzCol.Part <> ""
-                Dim lzUser As User = rzCache.Users(rstrValue)
-                If lzUser Is Nothing Then Return rstrValue
+                Dim lzUser As User = rzCache.Users(rstrValue.Substring(rstrValue.IndexOf("/"c) + 1))
+                If lzUser Is Nothing Then Return Nothing
                 Return If(rzCol.Part = "Userid", lzUser.Userid, lzUser.Name)
             Case rzCol.SqlType = "REAL"
                 Dim ldblValue As Double
