@@ -55,15 +55,15 @@ Public Class DataEditorTests
         LogOn()
         Dim lzForm As Form_DataEditor = Nothing
         Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
-        ' The cell shows the owner as "John Doe (jdoe)"; a full name entered is read as that user.
-        lzRow.Cells("FLD:O$CIOWNER").Value = gzSession.User.FullName
+        ' The cell shows the owner as "Support / John Doe (jdoe)"; a group name entered is read as that group (any user).
+        lzRow.Cells("FLD:O$CIOWNER").Value = "Support"
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
-        Assert.Equal(gzSession.User.ObjectID, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
+        Assert.Equal(gzSession.Cache.Groups.Cast(Of Group).Single.ObjectID & "/", ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
         Assert.Empty(ErrorsShown)
     End Sub
 
     <Fact>
-    Public Sub OwnerHeldAsGroupAndUserIsShownByNameAndReplacedByAUser()
+    Public Sub OwnerHeldAsGroupAndUserIsShownByNameAndReplacedByAGroup()
         LogOn()
         LoadServers()
         Dim lzCI As CIObject = Nothing, lzErr As New ErrorInfo
@@ -74,9 +74,9 @@ Public Class DataEditorTests
         Dim lzForm As Form_DataEditor = Nothing
         Dim lzRow As UltraGridRow = OpenEditor({ReadCI("CI:1"), ReadCI("CI:2")}, lzForm)
         Assert.Equal("Support / John Doe (jdoe)", lzRow.Cells("FLD:O$CIOWNER").Text)
-        lzRow.Cells("FLD:O$CIOWNER").Value = gzSession.User.FullName
+        lzRow.Cells("FLD:O$CIOWNER").Value = "Support"
         Part(Of Infragistics.Win.Misc.UltraButton)(lzForm, "cmdUpdate").PerformClick()
-        Assert.Equal(gzSession.User.ObjectID, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
+        Assert.Equal(gzSession.Cache.Groups.Cast(Of Group).Single.ObjectID & "/", ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
         Assert.Empty(ErrorsShown)
     End Sub
 
@@ -99,7 +99,7 @@ Public Class DataEditorTests
         Dim lzForm As Form_DataEditor = Nothing
         Dim lzRow As UltraGridRow = OpenEditor(LoadServers(), lzForm)
         Dim lzGrid As UltraGrid = Part(Of UltraGrid)(lzForm, "UltraGrid1")
-        ' Support / John Doe chosen as CI:1's assignee; then CI:2's empty assignee and its owner (jdoe) opened and left as they are.
+        ' Support / John Doe chosen as CI:1's assignee; then CI:2's empty assignee and its owner (Support / John Doe) opened and left as they are.
         For Each lzCell As UltraGridCell In {lzGrid.Rows(0).Cells("FLD:O$CIASSIGNEE"), lzRow.Cells("FLD:O$CIASSIGNEE"), lzRow.Cells("FLD:O$CIOWNER")}
             lzCell.Activate()
             lzGrid.PerformAction(UltraGridAction.EnterEditMode)
@@ -111,6 +111,6 @@ Public Class DataEditorTests
         Dim lstrJdoe As String = gzSession.Cache.Users.FindByUserid("jdoe").ObjectID
         Assert.Equal(gzSession.Cache.Groups.Cast(Of Group).Single.ObjectID & "/" & lstrJdoe, ReadCI("CI:1").Fields("FLD:O$CIASSIGNEE").Value)
         Assert.Equal("", ReadCI("CI:2").Fields.GetValue("FLD:O$CIASSIGNEE"))
-        Assert.Equal(lstrJdoe, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
+        Assert.Equal(gzSession.Cache.Groups.Cast(Of Group).Single.ObjectID & "/" & lstrJdoe, ReadCI("CI:2").Fields("FLD:O$CIOWNER").Value)
     End Sub
 End Class

@@ -6,12 +6,12 @@ Imports ZalvaRen.Cimera.Controls
 Public MustInherit Class DataJobsTest
     Inherits GuiTest
 
-    ''' <summary>Loads workflow group Support, user jdoe (a Member of it) and Server items srv-a, srv-b owned by jdoe; returns the items.</summary>
+    ''' <summary>Loads workflow group Support, user jdoe (a Member of it) and Server items srv-a, srv-b owned by Support/jdoe; returns the items.</summary>
     Protected Function LoadServers() As LiveObjects
         Dim lstrBucket As String = gzSession.Cache.Buckets.Item(1).Name
         Dim lstrFile As String = Path.Combine(mstrDir, "servers.csv")
         File.WriteAllText(lstrFile, String.Join(vbCrLf, "$$ROLE", "Member", "$$GROUP", "Support,True", "$$USER", "jdoe,John,Doe,jdoe@example.org,False,True,False,pw1,Member|Support",
-            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER", "srv-a," & lstrBucket & ",jdoe", "srv-b," & lstrBucket & ",jdoe"))
+            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER", "srv-a," & lstrBucket & ",Support/jdoe", "srv-b," & lstrBucket & ",Support/jdoe"))
         Dim lzLog As New TextBoxMessageLog(New TextBox, 50)
         Call New DataLoader(New Csv(lstrFile)).LoadData(lzLog, False, False)
         Dim lzCIs As New LiveObjects

@@ -47,7 +47,7 @@ Public Class DataLoaderTests
             "$$ROLE", "Tester,,Role made for the run",
             "$$GROUP", "Testers,False,Group made for the run",
             "$$USER", "jdoe,John,Doe,jdoe@example.org,False,True,False,pw1,Tester|Testers",
-            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER," & lstrKey, "host-a," & Bucket() & ",jdoe,", "host-b," & Bucket() & ",jdoe,host-a"), False)
+            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER," & lstrKey, "host-a," & Bucket() & ",Testers/,", "host-b," & Bucket() & ",Testers/,host-a"), False)
         Assert.Contains("> LOAD SUCCEEDED", lstrLog)
         Assert.Empty(ErrorsShown)
         Assert.NotNull(gzSession.Cache.Users.FindByUserid("jdoe"))
@@ -55,6 +55,18 @@ Public Class DataLoaderTests
         Dim lzCI As CIObject = Nothing
         Assert.Equal(RC_OK, gzSession.GetCI("CI:2", lzCI, New ErrorInfo, ge_CIDetail.Full, True, False, lzLinked))
         Assert.Contains("CI:1", lzLinked.Cast(Of CimeraObject).Select(Function(o) o.ObjectID))
+    End Sub
+
+    <Fact>
+    Public Sub OwnerAndAssigneeCellsAreLoadedAsTheItemFormHoldsThem()
+        LogOn()
+        Dim lstrLog As String = RunLoader(String.Join(vbCrLf, "$$ROLE", "Tester", "$$GROUP", "Ops,True", "$$USER", "jdoe,John,Doe,,False,True,False,pw1,Tester|Ops",
+            "$$ITEM,Server", "FLD:A$CINAME,FLD:O$CIBUCKET,FLD:O$CIOWNER,FLD:O$CIASSIGNEE", "s1," & Bucket() & ",Ops/jdoe,Ops", "s2," & Bucket() & ",jdoe,"), False)
+        ' Group/user fields: a group alone is held as 'GRP:x/'; a user alone, which the item form cannot show, is refused.
+        Assert.Contains("Unknown group 'jdoe'", lstrLog)
+        Dim lzCI As CIObject = Nothing
+        Assert.Equal(RC_OK, gzSession.GetCI("CI:1", lzCI, New ErrorInfo))
+        Assert.Equal(gzSession.Cache.Groups.Cast(Of Group).Single.ObjectID & "/", lzCI.Fields.GetValue("FLD:O$CIASSIGNEE"))
     End Sub
 
     <Fact>

@@ -170,9 +170,9 @@ Public Class DataloadRowValueField
                     Case "FALSE", "NO", "N", "0" : lstrValue = "0"
                     Case Else : Throw New DataloadInvalidDataException("'" & lstrText & "' is not True or False for '" & rzFieldDef.Name & "'")
                 End Select
-            Case FieldDef.FieldType.User, FieldDef.FieldType.LinkTypeUser
+            Case FieldDef.FieldType.User
                 lstrValue = If(lstrText.Contains("/"), FindGroupAndUser(rzCache, rzGroupsAndUsers, lstrText), FindUser(rzCache, lstrText).ObjectID)
-            Case FieldDef.FieldType.Group, FieldDef.FieldType.LinkTypeGroup
+            Case FieldDef.FieldType.Group, FieldDef.FieldType.LinkTypeUser, FieldDef.FieldType.LinkTypeGroup
                 lstrValue = FindGroupAndUser(rzCache, rzGroupsAndUsers, lstrText)
         End Select
         Dim lstrReason As String = rzFieldDef.ValidateFieldValue(If(rzFieldDef.Type = FieldDef.FieldType.Date OrElse rzFieldDef.Type = FieldDef.FieldType.DateTime OrElse rzFieldDef.Type = FieldDef.FieldType.Time, lstrText, lstrValue), rzCache)
