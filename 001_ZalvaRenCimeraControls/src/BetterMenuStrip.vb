@@ -15,6 +15,17 @@ Public Class BetterMenuStrip
 
         MyBase.WndProc(m)
     End Sub
+
+    ''' <summary>
+    ''' Mono's strip, focused but not in menu mode, keeps a dialog key from its form, where Windows passes it on:
+    ''' Escape reaches the form's Cancel button (Form_DisplayItem focuses the strip to validate the last edit).
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If MyBase.ProcessDialogKey(keyData) Then Return True
+        If keyData <> Keys.Escape OrElse FindForm() Is Nothing OrElse FindForm().CancelButton Is Nothing Then Return False
+        FindForm().CancelButton.PerformClick()
+        Return True
+    End Function
 #End Region
 
 End Class

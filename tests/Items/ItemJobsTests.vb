@@ -910,6 +910,16 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub EscapeClosesTheItemFormAfterARefusedSave()
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(NewServer(""), Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Click(lzForm, "Save_Click")
+        ' Escape as the message loop hands it to the control that has the focus.
+        Dim lzFocused As Control = lzForm.ActiveControl
+        lzFocused.PreProcessMessage(Message.Create(lzFocused.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
+        Assert.True(lzForm.IsDisposed, lzFocused.GetType.Name)
+    End Sub
+
+    <Fact>
     Public Sub ClosingTheUpdateFormWithTheCursorInTheEditedFieldAsksToSave()
         CimeraCommonFunctions.DisplayCI(CreateServer("psi"), Nothing)
         Click(Application.OpenForms.OfType(Of Form_DisplayItem).Single, "Edit_Click")
