@@ -36,8 +36,8 @@ Public Class LifecycleEditor_ContextMenu : Inherits CimeraContextMenu
 
 #Region "Class 'MenuItem_RemoveStatus'"
     ''' <summary>
-    ''' Removes the selected status by first dropping every connector that touches it, so the node
-    ''' is left unconnected and RemoveUnconnectedNodes takes it out.
+    ''' Removes the selected status after dropping every connector that touches it; the other
+    ''' statuses stay, linked or not.
     ''' </summary>
     Private Class MenuItem_RemoveStatus : Inherits CimeraMenuItem
         Public Sub New()
@@ -57,7 +57,7 @@ Public Class LifecycleEditor_ContextMenu : Inherits CimeraContextMenu
             Next
 
             'Now delete the node
-            zNetworkDiagram.RemoveUnconnectedNodes()
+            zNetworkDiagram.RemoveNode(zNode)
 
             'Recalculate the layout of the nodes
             zNetworkDiagram.DoLayout()

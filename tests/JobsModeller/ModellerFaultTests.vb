@@ -182,6 +182,20 @@ Partial Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub RemovingAStatusFromTheLifecycleGraphLeavesTheOtherStatuses()
+        OpenMain()
+        CreateStatus("Ordered") : CreateStatus("Installed") : CreateStatus("Retired")
+        Dim lzEditor As Form_LifecycleEditor = Form_LifecycleEditor.Display(CType(Nothing, LifeCycle), DisplayMode.Create)
+        WhenShown(Of Form_Admin_SelectSTA)(Sub(f) PickInList(f, "mlvwStatuses", "Ordered", "Installed", "Retired"))
+        Part(Of ToolStripMenuItem)(lzEditor, "mnuAddStatus").PerformClick()
+        Dim lzGraph As ZalvaRen.NetworkDiagram.NetworkGraph = Part(Of ZalvaRen.NetworkDiagram.NetworkGraph)(lzEditor, "NetworkDiagram")
+        GetType(ZalvaRen.NetworkDiagram.NetworkGraph).GetMethod("SelectItem", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzGraph, {lzGraph.Nodes.Values.Single(Function(n) n.Text = "Retired")})
+        lzGraph.DrawingContextMenu.Show(lzGraph, New Drawing.Point(5, 5))
+        lzGraph.DrawingContextMenu.Items(LifecycleEditor_ContextMenu.MenuItemEntry.ITEM_REMOVE_STATUS).PerformClick()
+        Assert.Equal({"Installed", "Ordered"}, lzGraph.Nodes.Values.Select(Function(n) n.Text.Split(" "c)(0)).OrderBy(Function(t) t))
+    End Sub
+
+    <Fact>
     Public Sub NewLifecycleWithItsIdLeftBlankPassesItsCheck()
         OpenMain()
         Dim lzEditor As Form_LifecycleEditor = Form_LifecycleEditor.Display(CType(Nothing, LifeCycle), DisplayMode.Create)
