@@ -160,7 +160,7 @@ Partial Public Class RequestProcessor
             Return
         End If
         ServerStore.SaveStoredObject(mzManager, ServerStore.KIND_SCHEDULEDJOB, rzJob.ObjectID, mzSession.UserObjectID, rzJob)
-        ServerStore.LogActivity(mzManager, mzSession, If(rblnNew, Activity.ActivityType.Create, Activity.ActivityType.Update), rzJob.ObjectID, rzJob.ObjectID, mzReason)
+        ServerStore.LogActivity(mzManager, mzSession, If(rblnNew, Activity.ActivityType.Create, Activity.ActivityType.Update), rzJob.ObjectID, rzJob.Name, mzReason)
     End Sub
 
     Private Sub SaveProfile(ByVal rzProfile As ResourceAccessProfile, ByVal rblnNew As Boolean, ByVal rzErr As ErrorInfo)

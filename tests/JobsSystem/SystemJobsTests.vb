@@ -126,6 +126,13 @@ Public Class SystemJobsTests
     End Sub
 
     <Fact>
+    Public Sub MyActivitiesNameTheScheduledJobSaved()
+        LogOn()
+        Assert.Equal(RC_OK, gzSession.CreateScheduledJob(New ScheduledJob("", "Weekly purge", "", JobScheduler.JOB_REPORTING, "", ScheduledJob.JobStatus.Disabled, Nothing, 0), Nothing, New ErrorInfo))
+        Assert.Contains(Rows(Part(Of ListView)(Form_Activities.DisplayActivitiesInThisSession, "lvwActivities")), Function(r) r.Contains("ADMIN (ADMIN) | Create Weekly purge"))
+    End Sub
+
+    <Fact>
     Public Sub ScheduledJobKeepsATypedRepeat()
         LogOn()
         Dim lzJob As Form_ScheduledJob = Form_ScheduledJob.Display("", Form_ScheduledJob.Mode.eAdd)
