@@ -81,6 +81,17 @@ Public Class ServerTests
         Return Logon("joe", "pw", rzErr)
     End Function
 
+    ''' <summary>
+    ''' Creates the item lk-a and opens it for update under the given logon, which then holds it;
+    ''' gives the update that renames it lk-b.
+    ''' </summary>
+    Private Function HeldItemRenamed(ByVal rzToken As SecurityToken, ByVal rzErr As ErrorInfo) As ServerRequest_UpdateCI
+        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(NewItem(rzToken, "lk-a", rzErr).ObjectID, ge_CIDetail.FullForUpdate)
+        Assert.Equal(RC_OK, Update(rzToken, lzForUpdate, rzErr))
+        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "lk-b")
+        Return New ServerRequest_UpdateCI(lzForUpdate.CI)
+    End Function
+
     <Fact>
     Public Sub StarterAdministratorLogsOnAndWrongPasswordIsRefused()
         Dim lzErr As New ErrorInfo
@@ -186,22 +197,17 @@ Public Class ServerTests
     <Fact>
     Public Sub ItemLeftOpenForUpdateIsSavedByItsUserAfterANewLogon()
         Dim lzErr As New ErrorInfo
-        Dim lzFirst As SecurityToken = Logon("ADMIN", "admin", lzErr)
-        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(NewItem(lzFirst, "lk-a", lzErr).ObjectID, ge_CIDetail.FullForUpdate)
-        Assert.Equal(RC_OK, Update(lzFirst, lzForUpdate, lzErr))
-        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "lk-b")
-        Assert.True(Update(Logon("ADMIN", "admin", lzErr), New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr) = RC_OK, lzErr.ToString)
+        Dim lzRename As ServerRequest_UpdateCI = HeldItemRenamed(Logon("ADMIN", "admin", lzErr), lzErr)
+        Assert.True(Update(Logon("ADMIN", "admin", lzErr), lzRename, lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
     <Fact>
     Public Sub ItemLeftOpenForUpdateIsFreeForAnotherUserOnceTheHoldLapses()
         Dim lzErr As New ErrorInfo
         Dim lzAdmin As SecurityToken = Logon("ADMIN", "admin", lzErr)
-        Dim lzForUpdate As New ServerRequest_GetCIForUpdate(NewItem(lzAdmin, "lk-a", lzErr).ObjectID, ge_CIDetail.FullForUpdate)
-        Assert.Equal(RC_OK, Update(lzAdmin, lzForUpdate, lzErr))
+        Dim lzRename As ServerRequest_UpdateCI = HeldItemRenamed(lzAdmin, lzErr)
         ServerServicesTests.Sqlite(Path.Combine(mstrDir, "CIMERA", "CIMERA.db"), "UPDATE ItemLocks SET LockedAt = @p0", Date.UtcNow.AddMinutes(-10).ToString("o"))
-        lzForUpdate.CI.Fields.SetValue(CIObject.FLD_NAME, "lk-b")
-        Assert.True(Update(NewUser(lzAdmin, lzErr), New ServerRequest_UpdateCI(lzForUpdate.CI), lzErr) = RC_OK, lzErr.ToString)
+        Assert.True(Update(NewUser(lzAdmin, lzErr), lzRename, lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
     <Fact>
