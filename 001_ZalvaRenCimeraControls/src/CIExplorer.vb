@@ -77,6 +77,7 @@ Public Class CIExplorer
                 pnlCIArea.Controls.Add(zList)
 
             Finally
+                pnlCIArea.Controls.Remove(lblRetrieving)
                 Cursor.Current = Cursors.Default
             End Try
 
