@@ -160,6 +160,8 @@ Partial Public Class CIListViewContextMenu
             Me.CIBucketID = CType(rzLiveObject, CIObject).Fields("FLD:O$CIBUCKET").Value
             If rzLiveObject.ObjectID.StartsWith("CIS:") Then
                 Me.ContentTypeCIisStem = True
+            Else
+                Me.ContentTypeCIisStem = False
             End If
         Else
             Me.Content = CIListViewContextMenu.ContentType.Unknown
