@@ -168,6 +168,9 @@ Public Class Csv
         rintLineStart = rintI
       End If
     Loop
+    If rintState = ParseStatus.InQuotedValue Then
+      Throw New CsvParseException(rintLineNo, ExtractLine(rstrText, rintLineStart), "End of file found inside a quoted value. A quoted value must end with a closing quote")
+    End If
   End Sub
   ''' <summary>
   ''' Returns the text from rintLineStart up to the next CR, for use in error messages.
