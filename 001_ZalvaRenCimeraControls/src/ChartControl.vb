@@ -294,6 +294,7 @@ Public Class ChartControl
 
         Catch ex As Exception
             MsgBox("Error in ChartControl:SummarizeData" & vbCrLf & ex.ToString)
+            Return 4
         Finally
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         End Try
@@ -496,12 +497,6 @@ Public Class ChartControl
         Form_CIList.Display(rzLiveObjects, "List generated from Chart")
     End Sub
     Private Sub ShowDataTablesinDataGrid(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim frmShowDataTab As New Form_DataGrids
-        frmShowDataTab.mzDataTable1 = DataTable_Base
-        frmShowDataTab.mzDataTable2 = DataTable_Count
-        frmShowDataTab.mzDataTable3 = DataTable_Keys
-        frmShowDataTab.Show()
-
         Form_DataGrids.Display(DataTable_Base, DataTable_Count, DataTable_Keys)
 
     End Sub
@@ -510,6 +505,7 @@ Public Class ChartControl
         ' selection changes in code.
         DisableSwapIfNoGroup2()
         If mblnInternalChange_NoEvent Then Exit Sub
+        If cboGroupByField1.SelectedItem Is Nothing Then Exit Sub
         GroupBy_Field1 = CType(cboGroupByField1.SelectedItem.DataValue, String)
         SummarizeData_LoadChart()
     End Sub
@@ -584,6 +580,7 @@ Public Class ChartControl
         SummarizeData_LoadChart()
     End Sub
     Private Sub NewWindow()
+        If cboGroupByField1.SelectedItem Is Nothing Then Exit Sub
         Dim leType As ChartUserConfig.ChartType
         Select Case CType(cboChartType.SelectedItem.DataValue, ChartConfigure.eChartType)
             Case ChartConfigure.eChartType.BarChart : leType = ChartUserConfig.ChartType.Bar
