@@ -151,6 +151,7 @@ Public Class CimeraContextMenu
                                             If lblnValidForType Then
                                                 Dim rzMenuItemQuery As New MenuItem_Query(rzQuery, rzSym)
                                                 Items.Add(rzMenuItemQuery)
+                                                lblnCustomsAdded = True
                                             End If
                                         End If
                                     End If
