@@ -214,7 +214,10 @@ Public Class ConfigExplorerNode_Link
 								Select Case zFieldDef.Type
 
 									Case FieldDef.FieldType.CIObject
-										strValue = gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetCimeraObject(zCILinkField.Value).ToString)
+										' check if we need to display the field
+										If zLink.DisplayItems.Exists(zCILinkField.FieldObjectID) Then
+											strValue = gzSession.Cache.ResolveObjectReferences(gzSession.Cache.GetCimeraObject(zCILinkField.Value).ToString)
+										End If
 									Case Else
 										' check if we need to display the field
 										If zLink.DisplayItems.Exists(zCILinkField.FieldObjectID) Then
