@@ -111,10 +111,12 @@ Public Class CimeraForm
 
     Private Sub CimeraForm_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         Try
-            If Me.WindowState = FormWindowState.Normal Then
-                ' Only Normal is ever stored here, so Restore always returns a minimized form to
-                ' the Normal state.
+            If Me.WindowState <> FormWindowState.Minimized Then
+                ' The last non-minimized state is stored here, so Restore returns a minimized form
+                ' to that state.
                 meLastNonMinimizedWindowState = Me.WindowState
+            End If
+            If Me.WindowState = FormWindowState.Normal Then
                 ' ClientSize is stored rather than Size so it matches how LoadLocationAndSize and
                 ' LoadWidth restore it, and the border sizes don't creep into the saved value.
                 mzLastNonMinimizedWindowSize = Me.ClientSize
