@@ -144,7 +144,7 @@ Public Class CimeraListControl
 		wzSelectedColumn = cboFilterCol.SelectedItem
 		' Columns are matched by display text. On the first population the previous text is "", so
 		' any selection counts as changed and the filter is cleared.
-		If wzSelectedColumn.DisplayText <> wstrSelectedColumn Then ClearFilter()
+		If wzSelectedColumn Is Nothing OrElse wzSelectedColumn.DisplayText <> wstrSelectedColumn Then ClearFilter()
 
 		' Set the Status bar juts in case we don't rebuild the list
 		FilterComplete_PopulateStatusBar()
@@ -449,6 +449,7 @@ Public Class CimeraListControl
 			' Create the temp file
 			Dim wstrFile As String = GetCimeraTempFileName("Export", "", "csv")
 			Dim wStream As System.IO.StreamWriter = System.IO.File.CreateText(wstrFile)
+			Try
 			Dim wintColumns As Integer = lvwDisplay.Columns.Count
 			' The row buffer is reused for every line. Each line fills all columns, so no values
 			' are left over from the previous row.
@@ -483,9 +484,11 @@ Public Class CimeraListControl
 				wStream.WriteLine(String.Join(",", wstrRow))
 			Next
 
+			Finally
 			' The writer is closed before launching, so all lines are flushed to the file before
 			' another program opens it.
 			wStream.Close()
+			End Try
 
 			' And launch it
 			ZalvaRen.Utilities.FileOperations.OpenFile(wstrFile)
