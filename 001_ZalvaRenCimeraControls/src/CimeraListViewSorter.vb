@@ -55,6 +55,8 @@ Public Class CimeraListViewSorter
                         If blnOK Then
                             If intX > intY Then
                                 Return intCompareResult
+                            ElseIf intX = intY Then
+                                Return 0
                             Else
                                 Return -intCompareResult
                             End If
@@ -71,6 +73,8 @@ Public Class CimeraListViewSorter
                         If blnOK Then
                             If dblX > dblY Then
                                 Return intCompareResult
+                            ElseIf dblX = dblY Then
+                                Return 0
                             Else
                                 Return -intCompareResult
                             End If
@@ -90,6 +94,8 @@ Public Class CimeraListViewSorter
                         If blnOK Then
                             If datX > datY Then
                                 Return intCompareResult
+                            ElseIf datX = datY Then
+                                Return 0
                             Else
                                 Return -intCompareResult
                             End If
