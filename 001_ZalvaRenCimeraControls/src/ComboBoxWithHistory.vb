@@ -71,7 +71,7 @@ Public Class ComboBoxWithHistory
 
 
 		' Check to see if the value is already there
-		If SelectedItem Is Nothing Then
+		If rzItem Is Nothing Then
 
 			' add the item to the list and sort
 			strValue = Text.Trim
