@@ -66,15 +66,15 @@ Public Class CommandLineParameters
 		ParseVar(strProc & strSuccess, strProc, "/WINDOW ", Window, " ", strSuccess)
 		ParseVar(strProc & strSuccess, strProc, "/w ", Window, " ", strSuccess)
 
-		ParseVar(strProc & strSuccess, strProc, "/COMMCONFIGFILE ", ClientCommConfigFilename, " ", strSuccess)
-		ParseVar(strProc & strSuccess, strProc, "/cf ", ClientCommConfigFilename, " ", strSuccess)
 		ParseVar(strProc & strSuccess, strProc, "/COMMCONFIGFILE """, ClientCommConfigFilename, """ ", strSuccess)
 		ParseVar(strProc & strSuccess, strProc, "/cf """, ClientCommConfigFilename, """ ", strSuccess)
+		ParseVar(strProc & strSuccess, strProc, "/COMMCONFIGFILE ", ClientCommConfigFilename, " ", strSuccess)
+		ParseVar(strProc & strSuccess, strProc, "/cf ", ClientCommConfigFilename, " ", strSuccess)
 
-		ParseVar(strProc & strSuccess, strProc, "/COMMCONFIGDIR ", ClientCommConfigDir, " ", strSuccess)
-		ParseVar(strProc & strSuccess, strProc, "/cd ", ClientCommConfigDir, " ", strSuccess)
 		ParseVar(strProc & strSuccess, strProc, "/COMMCONFIGDIR """, ClientCommConfigDir, """ ", strSuccess)
 		ParseVar(strProc & strSuccess, strProc, "/cd """, ClientCommConfigDir, """ ", strSuccess)
+		ParseVar(strProc & strSuccess, strProc, "/COMMCONFIGDIR ", ClientCommConfigDir, " ", strSuccess)
+		ParseVar(strProc & strSuccess, strProc, "/cd ", ClientCommConfigDir, " ", strSuccess)
 
 		InvalidParameters = strProc.Trim + strSuccess.Trim
 
