@@ -73,10 +73,10 @@ Public Class ContextMenu_Listview_Users
             ' session cache rather than from the row's Tag.
             If gzSession.Cache.Users(CType(SelectedItems.Item(0), User).ObjectID).IsEnabled = True Then
                 MyBase.Items(MenuItemEntry.ITEM_DISABLEUSER).Visible = gzSession.User.IsAdministrator
-                MyBase.Items(MenuItemEntry.ITEM_FINDITEMS).Visible = True
             Else
                 MyBase.Items(MenuItemEntry.ITEM_ENABLEUSER).Visible = gzSession.User.IsAdministrator
             End If
+            MyBase.Items(MenuItemEntry.ITEM_FINDITEMS).Visible = True
 
             MyBase.Items(MenuItemEntry.ITEM_CLONEUSER).Visible = gzSession.User.IsAdministrator
             ' Under Windows authentication no password is set here, so the item stays hidden.
