@@ -51,6 +51,7 @@ Public Class DropDownButton
             RaiseEvent Click(Me, e)
             Exit Sub
         End If
+        dropdownClicked = False
     End Sub
     Private Sub Button_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TheButton.KeyUp
         If mDropDownContextMenu IsNot Nothing Then
