@@ -68,8 +68,8 @@ Public Class ExternalDataSourceListView
             rzLVItem.SubItems.Add(rzDataSource.ItemType)
         End If
         rzLVItem.SubItems.Add(New Common.CimeraDateTime(rzDataSource.LastSuccessfulRunUTC, Common.CimeraDateTime.TimeZoneMode.Utc).ToDateAndTime(Common.CimeraDateTime.TimeZoneMode.UTC).ToString())
-        ' Only these three types add a DS Type cell. Any other type adds none, so the later
-        ' cells shift one column left.
+        ' These three types get a display name in the DS Type cell. Any other type shows its
+        ' raw type value, so the later cells stay in their columns.
         Select Case rzDataSource.Type
             Case ZalvaRen.Cimera.Common.ExternalDataSource.DataSourceType.ODBC
                 rzLVItem.SubItems.Add("ODBC")
@@ -77,6 +77,8 @@ Public Class ExternalDataSourceListView
                 rzLVItem.SubItems.Add("OLE DB")
             Case ZalvaRen.Cimera.Common.ExternalDataSource.DataSourceType.SQLSERVER
                 rzLVItem.SubItems.Add("SQL Server")
+            Case Else
+                rzLVItem.SubItems.Add(rzDataSource.Type.ToString())
         End Select
         rzLVItem.SubItems.Add(rzDataSource.ConnectionString)
         rzLVItem.SubItems.Add(rzDataSource.ObjectID)
