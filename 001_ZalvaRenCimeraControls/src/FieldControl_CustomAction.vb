@@ -44,7 +44,7 @@ Public Class FieldControl_CustomAction
                 Dim zaParameters() As String = mstrControlFormat.Split(New Char() {"|"c}, 2)
                 ButtonText = zaParameters(0).Trim
 
-                mstrExpression = zaParameters(1).Trim
+                If zaParameters.Length > 1 Then mstrExpression = zaParameters(1).Trim Else mstrExpression = ""
 
                 mstrPlugInClassName = rzDisplayItem.ControlFormatSettings_GetValue(FormDisplayItem.eControlFormatSettings_GetValue.PlugInClassName)
 
@@ -104,7 +104,7 @@ Public Class FieldControl_CustomAction
                                                                          mzFieldDatas)
 
             'Create and launch child process to handle the custom action
-            Dim zProcess As New Diagnostics.Process()
+            Using zProcess As New Diagnostics.Process()
             Dim zCustomAction() As String = zstrExpression_Resolved.Split(New Char() {"|"c}, 2)
             zProcess.StartInfo.FileName = zCustomAction(0)
             If zCustomAction.Length > 1 Then zProcess.StartInfo.Arguments = zCustomAction(1)
@@ -112,6 +112,7 @@ Public Class FieldControl_CustomAction
             zProcess.StartInfo.UseShellExecute = True
             zProcess.StartInfo.RedirectStandardOutput = False
             zProcess.Start()
+            End Using
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraGUIError.CIG013(ex, mstrExpression, zstrExpression_Resolved))
