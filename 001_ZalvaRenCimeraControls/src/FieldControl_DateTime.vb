@@ -296,13 +296,14 @@ Public Class FieldControl_DateTime
 
             Select Case meMode
                 Case DisplayMode.Time
-                    mzFieldData.Value = New CimeraTime(Now).ToString
+                    TimeBoxValue = New CimeraTime(Now)
                 Case DisplayMode.DateTime
-                    mzFieldData.Value = New CimeraDateTime(Now, CimeraDateTime.TimeZoneMode.SnapTime).ToString
+                    Dim zNow As New CimeraDateTime(Now, CimeraDateTime.TimeZoneMode.SnapTime)
+                    DateBoxValue = zNow.GetDate(CimeraDateTime.TimeZoneMode.SnapTime)
+                    TimeBoxValue = zNow.GetTime(CimeraDateTime.TimeZoneMode.SnapTime)
             End Select
 
-            ' The field is written first, so the boxes refresh from the new value.
-            SetDisplayValue()
+            ' The boxes are set first, so the field is written back from them.
             CheckForChangeAndNotify()
 
         Catch ex As Exception
