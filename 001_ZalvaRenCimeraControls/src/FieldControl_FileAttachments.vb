@@ -212,7 +212,7 @@ Public Class FieldControl_FileAttachments
                 ValidateInIsolation()
                 If mstrValidationText <> "" Then
                     For Each lzItem As ListViewItem In lvwAttachments.Items
-                        Dim lstrName As String = lzItem.Tag
+                        Dim lstrName As String = CType(lzItem.Tag, FileAttachmentsEntry).ItemLibraryID
                         If Not lstrName.StartsWith("FIL:") Then
                             If Not IO.File.Exists(lstrName) Then
                                 mstrValidationText = "File '" & lstrName & "' not found"
