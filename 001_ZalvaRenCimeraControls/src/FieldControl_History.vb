@@ -38,7 +38,7 @@ Public Class FieldControl_History
 				iControlWidth = mzDisplayItem.ControlWidth
 				' A width of zero or less falls back to 500.
 				If iControlWidth <= 0 Then iControlWidth = 500
-				Me.ExistingHistory.MinimumSize = New System.Drawing.Size(0, DEFAULT_MAXROWS)
+				Me.ExistingHistory.MinimumSize = New System.Drawing.Size(0, iMaxRows)
 				Me.ExistingHistory.MaxHeight = 1000
 				Me.Width = iControlWidth
 				mzTooltip.SetToolTip(Me.ExistingHistoryBox, mzDisplayItem.HelpText)
