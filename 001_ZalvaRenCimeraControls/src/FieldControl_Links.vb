@@ -36,7 +36,7 @@ Public Class FieldControl_Links
             Me.lvwLinks.ContextMenuStrip = New ObjectSpecContextMenu
 
             If mzDisplayItem.ControlFormatSettings_IsOptionSet(FormDisplayItem.ControlFormatSettings_ValidLink.Ascending_Order) Then
-                Me.lvwLinks.Sorting = SortOrder.Descending
+                Me.lvwLinks.Sorting = SortOrder.Ascending
             End If
 
 
