@@ -387,7 +387,7 @@ Public Class FieldsAndFormItems
       Return False
     ElseIf rFdi.LabelWidth <> -1 Then
       Return False
-    ElseIf rFdi.ControlWidth <> -1 Then
+    ElseIf rFdi.SectionID <> "#I" Then
       Return False
     ElseIf rFdi.HideFromLists <> -1 Then
       Return False
