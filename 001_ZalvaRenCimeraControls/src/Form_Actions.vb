@@ -67,6 +67,7 @@ Public Class Form_Actions
         If lintResult > 0 Then
             Form_ErrorDisplay.Display(lzError)
             If lintResult > 4 Then
+                lzActionsForm.Dispose()
                 Exit Function
             End If
         End If
