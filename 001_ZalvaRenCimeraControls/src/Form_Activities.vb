@@ -70,9 +70,13 @@ Public Class Form_Activities
         If rzUserIDs Is Nothing OrElse rzUserIDs.Count = 0 Then
             lzQuery_User = New QueryCondition("FLD:A$ACVUSER", QueryCondition.QueryOperator.IsNoneOf, "blah blah blah")
         Else
-            ' The "ME" token from the callers is replaced with the current user's object ID in the
-            ' joined text, and the list is rebuilt from that text.
-            lzUserIDs = New Strings((rzUserIDs.ToString.Replace("ME", CimeraGlobal.gzSession.User.ObjectID)))
+            ' An entry that is exactly the "ME" token from the callers is replaced with the current
+            ' user's object ID, and the other entries are kept as they are.
+            lzUserIDs = New Strings
+            For Each lstrUserID As String In rzUserIDs
+                If lstrUserID = "ME" Then lstrUserID = CimeraGlobal.gzSession.User.ObjectID
+                lzUserIDs.AddIfNotPresent(lstrUserID)
+            Next
             lzQuery_User = New QueryCondition("FLD:A$ACVUSER", QueryCondition.QueryOperator.IsAnyOf, lzUserIDs)
         End If
 
@@ -160,8 +164,8 @@ Public Class Form_Activities
             lzDataRow.AddCell_FromValue(lstrUser, lzUser.DisplayName())
             lzDataRow.AddCell_FromValue(lstrAccessLevel, lzUser.AccessLevel.ToString)
             Dim lstrAdmin_value As String = ""
-            ' This also tests the session user, so for a system user every row shows "Admin".
-            If lzUser.IsAdminUser OrElse CimeraGlobal.gzSession.User.IsSystemUser Then
+            ' An admin or system user listed in the row is shown as "Admin".
+            If lzUser.IsAdminUser OrElse lzUser.IsSystemUser Then
                 lstrAdmin_value = "Admin"
             End If
             lzDataRow.AddCell_FromValue(lstrAdmin, lstrAdmin_value)
