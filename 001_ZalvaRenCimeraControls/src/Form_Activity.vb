@@ -20,8 +20,8 @@ Public Class Form_Activity
       Form_ErrorDisplay.Display(lzErrorInfo)
     End If
     ' Errors are shown whenever the count is above zero, but only a count above four stops here;
-    ' lower counts still go on to load the result.
-    If liErrors > 4 Then
+    ' lower counts still go on to load the result, when it holds one.
+    If liErrors > 4 OrElse lzResults Is Nothing OrElse lzResults.Count = 0 Then
       Return Nothing
     End If
 
