@@ -281,8 +281,11 @@ Partial Public Class Form_Admin_FieldDef
                     ' or an Item Field def id - if so continue looping
                     txtFieldID_Add.Text = rintFieldDefID.ToString
                     Dim rstrCandidateID As String = rstrFieldID & rintFieldDefID.ToString
-                    ' A candidate is accepted only if no item field, version field or local field
-                    ' already uses it; any hit draws another number.
+                    ' A candidate is accepted only if no item field, version field, link field or
+                    ' local field already uses it; any hit draws another number.
+                    If gzSession.Cache.Links.GetLinkUsingFieldDefId(rstrCandidateID, New KeyList) IsNot Nothing Then
+                        Continue Do ' already exists as a Link Field Def Id
+                    End If
                     If gzSession.Cache.CITypes.GetItemTypeUsingFieldDefId(rstrCandidateID, New KeyList) IsNot Nothing Then
                         Continue Do ' already exists as a Item Field Def Id
                     End If
@@ -685,8 +688,8 @@ Partial Public Class Form_Admin_FieldDef
 
         Select Case rzFieldType
             Case FieldDef.FieldType.Numeric
-                If lblRangeLow.Text = "" Then lblRangeLow.Text = "0"
-                If lblRangeHigh.Text = "" Then lblRangeHigh.Text = "999"
+                If txtRangeLow.Text = "" Then txtRangeLow.Text = "0"
+                If txtRangeHigh.Text = "" Then txtRangeHigh.Text = "999"
         End Select
 
     End Sub
