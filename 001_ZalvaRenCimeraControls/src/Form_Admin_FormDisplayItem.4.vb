@@ -684,7 +684,7 @@ Partial Public Class Form_Admin_FormDisplayItem
         If Form_Admin_SelectVLKKey.DisplayModal(lzKeys, mzFormDisplayItemsLocal.GetValidLinkKeys, False, _
                                                 "Select a Valid Link and Direction", "", _
                                                 lzSelectedKey) = DialogResult.OK Then
-            If Not lzSelectedKey Is Nothing And lzSelectedKey.Count > 0 Then
+            If Not lzSelectedKey Is Nothing AndAlso lzSelectedKey.Count > 0 Then
                 ' Only the first selected key is used.
                 PopulateFieldName_FLD_VLK_CA_RI(lzSelectedKey.Item(0))
                 ' The inherited values are loaded after the name is set, using the same key.
