@@ -92,6 +92,7 @@ Public Class Form_Admin_GroupUser
 
         ' The selection is read from the list views, so it must be taken before the Dispose below.
         Dim lrForm As New Form_Admin_GroupUser
+        Try
 
         ' One group plus any number of its role holders. The group list itself is not multi-select
         ' in this mode.
@@ -107,8 +108,10 @@ Public Class Form_Admin_GroupUser
             rzSelectedUsers = lrForm.GetSelectedUsers()
         End If
 
+        Finally
         lrForm.Dispose()
         lrForm = Nothing
+        End Try
     End Function
 
     ' PURPOSE: Displays the form modally and sets the references if user selects OK
