@@ -32,7 +32,7 @@ Partial Public Class Form_Admin_ItemType
             Return 4
         End If
 
-        Display(CimeraGlobal.gzSession.Cache.CITypes.Item(rstrItemTypeObjID), reMode)
+        Return Display(CimeraGlobal.gzSession.Cache.CITypes.Item(rstrItemTypeObjID), reMode)
 
     End Function
     Shared Shadows Function Display(ByVal rzItemType As ItemType, ByVal reMode As Form_Admin_ItemType.Mode) As Integer
@@ -344,6 +344,7 @@ Partial Public Class Form_Admin_ItemType
 
             PopulateAutoGenPrefix_Inherited("")
             PopulateLifecycle_Inherited("")
+            PopulateThresholds_Inherited(New ItemThresholds)
             PopulateIsFile_Inherited(False)
             PopulateIsChangeAgent_Inherited(False)
             PopulateObjectSpecItem_Inherited("")
