@@ -260,10 +260,10 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 		ByVal sender As Object, _
 		ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
-		' Display mode has nothing to save, and after a successful save the screen matches the
-		' stored type, so both close with OK without prompting.
+		' Display mode has nothing to save, and after a successful save with no later edits the
+		' screen matches the stored type, so both close with OK without prompting.
 		If meMode = Form_Admin_ItemType.Mode.eDisplay _
-			Or mblnUpdateOrCreateSuccessful Then
+			Or (mblnUpdateOrCreateSuccessful AndAlso Not mzItemTypePostInitialise.IsChanged(GetItemTypeFromScreen)) Then
 
 			Me.DialogResult = Windows.Forms.DialogResult.OK
 
@@ -297,7 +297,11 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 					Case MsgBoxResult.No
 
 						' Clicked No Button - Dont Want to save
-						Me.DialogResult = Windows.Forms.DialogResult.Cancel
+						If mblnUpdateOrCreateSuccessful Then
+							Me.DialogResult = Windows.Forms.DialogResult.OK
+						Else
+							Me.DialogResult = Windows.Forms.DialogResult.Cancel
+						End If
 
 				End Select
 
@@ -500,6 +504,7 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 			' later edits compare against what was saved.
 			mzRawItemTypeWorking = lzItemTypeOnScreen.Clone
 			mblnUpdateOrCreateSuccessful = True
+			mzItemTypePostInitialise = GetItemTypeFromScreen()
 
 			' Create ... ask the User whether the newly created Item Type
 			' should be added to one or more Buckets.
@@ -561,11 +566,11 @@ Partial Public Class Form_Admin_ItemType : Inherits CimeraForm : Implements IUpd
 		Catch lzException As Exception
 			' Something is horribly wrong
 			Form_ErrorDisplay.Display(ZalvaRen.Cimera.Common.CimeraError.CIM001(lzException))
+			Return 8
 		End Try
 
 		' The function's own result variable is never assigned in this method, so this returns
-		' 0 both after a full save and after a caught exception. Callers treat anything below
-		' 8 as success.
+		' 0 after a full save. Callers treat anything below 8 as success.
 		Return CreateOrUpdate
 
 	End Function
