@@ -240,7 +240,7 @@ Partial Public Class Form_Admin_LifeCycle
                 Case Mode.eAdd, Mode.eClone
                     frm.txtName.Focus()
                 Case Mode.eDisplay
-                    frm.cmdOK.Focus()
+                    frm.cmdCancel.Focus()
                 Case Mode.eUpdate
                     frm.cmdCancel.Focus()
             End Select
