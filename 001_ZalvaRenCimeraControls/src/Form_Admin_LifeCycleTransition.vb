@@ -296,6 +296,9 @@ Partial Public Class Form_Admin_LifeCycleTransition
 #End Region
 
   Private Sub cboStatusTo_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboStatusTo.ValueChanged
+    If cboStatusTo.SelectedItem Is Nothing Then
+      Exit Sub
+    End If
     Dim rstrStatusID As String = DirectCast(cboStatusTo.SelectedItem.DataValue, String)
     PopulateStatusTo(rstrStatusID)
   End Sub
