@@ -861,7 +861,7 @@ Public Class Form_Admin_Reports
                     Dim lstrPrefix2 As String = "CIV_"
 
                     If lzDisplayItem.DisplaysAValidLink Then
-                        Dim lstrVariableName As String = lstrValidLinkPrefix & lstrPrefix2 & lzDisplayItem.LabelText.Replace(" ", "")
+                        Dim lstrVariableName As String = lstrValidLinkPrefix & lstrPrefix2 & lzDisplayItem.LabelText.Replace(" ", "").Replace("&", "")
                         lzValidLinks.AddIfNotPresent(lstrVariableName)
                         zColumns.AddReplace(lzDisplayItem.LabelText, lstrVariableName)
                         lzCIValidLinks.Add("Public Const " & lstrVariableName & " As String = """ & lzDisplayItem.ObjectID & """")
@@ -869,7 +869,7 @@ Public Class Form_Admin_Reports
                     ElseIf lzDisplayItem.DisplaysACustomAction Then
 
                     Else
-                        Dim lstrVariableName As String = lstrFieldPrefix & lstrPrefix2 & lzDisplayItem.LabelText.Replace(" ", "")
+                        Dim lstrVariableName As String = lstrFieldPrefix & lstrPrefix2 & lzDisplayItem.LabelText.Replace(" ", "").Replace("&", "")
                         lzFields.AddIfNotPresent(lstrVariableName)
                         zColumns.AddReplace(lzDisplayItem.LabelText, lstrVariableName)
                         lzCIFields.Add("Public Const " & lstrVariableName & " As String = """ & lzDisplayItem.ObjectID & """")
@@ -1251,9 +1251,9 @@ Public Class Form_Admin_Reports
 
                     ' The declared type itself: an empty Part1Inherited marks its rows as not
                     ' inherited.
+                    lzValidLinkReportLine.Part1ObjType = zVLTC
                     If lzVLKPart1Type.IsCreatable OrElse rblnCreatableTypesOnly = False Then
                         lzValidLinkReportLine.Part1Inherited = ""
-                        lzValidLinkReportLine.Part1ObjType = zVLTC
                         lzValidLinkReportLine.Part1TypeID = lzVLKPart1Type.ObjectID
                         lzValidLinkReportLine.Part1TypeName = lzVLKPart1Type.Name
                         If zVLTC.CIObjType = CIObject.CIObjectType.Version Then
@@ -1485,10 +1485,15 @@ Public Class Form_Admin_Reports
 
             ' if Ancestor/Descendant then switch parents and children
             If rzVLKLine.Link.Type = Link.LinkType.ParentChild Then
-                ' This runs after the direction is chosen. Hierarchical links therefore join the
-                ' first view on SourceId and the second on TargetId in both directions.
-                lstrTable1FK = "SourceId"
-                lstrTable2FK = "TargetId"
+                ' This runs after the direction is chosen, so the source and target columns are
+                ' swapped for the backward direction as well.
+                If rForward Then
+                    lstrTable1FK = "SourceId"
+                    lstrTable2FK = "TargetId"
+                Else
+                    lstrTable1FK = "TargetId"
+                    lstrTable2FK = "SourceId"
+                End If
             End If
 
             zSQL.Append("SELECT * FROM")
