@@ -103,7 +103,7 @@ Partial Public Class Form_BulkUpdate
                 End If
 
                 'Update the status bar with the current item
-                staStatusBar.Panels(0).Text = "Updating Item " & xiCount & " of " & mzCIObjIDsToUpdate.Count
+                staStatusBar.Panels(0).Text = "Updating Item " & (xiCount + 1) & " of " & mzCIObjIDsToUpdate.Count
                 ' DoEvents lets the Stop button, the Close button and the Escape key be handled
                 ' while this loop runs on the UI thread. Without it the cancel flag could not be
                 ' set until the loop had finished.
@@ -145,7 +145,7 @@ Partial Public Class Form_BulkUpdate
         Catch xzException As Exception
 
             Form_ErrorDisplay.Display(CimeraError.CIM001(xzException))
-            cmdUpdate.Enabled = True
+            Me.SetScreenNotBusy()
 
             Exit Sub
 
