@@ -47,6 +47,8 @@ Public Class Form_CIList
         ' callers must handle Nothing.
         If zin.Initialize(rzCIQuery, rstrFormTitle) > 4 Then
 
+            CimeraGlobal.gzUpdateHandlers.Remove(zin)
+            zin.Dispose()
             Return Nothing
 
         Else
