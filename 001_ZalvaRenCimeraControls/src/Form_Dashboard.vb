@@ -16,6 +16,7 @@ Public Class Form_Dashboard
 
         f.Initialise(rzDashboard, blnUserCancelled)
         If blnUserCancelled Then
+            f.Dispose()
             Return Nothing
         Else
             f.Show()
