@@ -176,6 +176,7 @@ Public Class Form_DashboardEditor
             ' of 60 leave a 180 pixel panel.
             Dim lintHeight As Integer : lintHeight = sender.Height
             pnlEditor.Controls.Remove(sender)
+            sender.Dispose()
             pnlEditor.Height = (lintHeight * pnlEditor.Controls.Count)
 
         Catch ex As Exception
@@ -276,7 +277,7 @@ Public Class Form_DashboardEditor
                 ' The saved copy becomes the new baseline, so later change checks and Save work
                 ' against it.
                 mzOriginalDashboard = lzPublishableItem
-                mzPublishingOptions = mzOriginalDashboard.PublishingOptions
+                mzPublishingOptions = mzOriginalDashboard.PublishingOptions.Clone
                 Me.Text = mzPublishingOptions.Name
                 Me.ReadOnly = False
 
@@ -309,7 +310,7 @@ Public Class Form_DashboardEditor
                 lzPublishableItem.PublishingOptions = mzPublishingOptions
                 If Form_Publishing.Save(lzPublishableItem) = Windows.Forms.DialogResult.OK Then
                     mzOriginalDashboard = lzPublishableItem
-                    mzPublishingOptions = mzOriginalDashboard.PublishingOptions
+                    mzPublishingOptions = mzOriginalDashboard.PublishingOptions.Clone
                     Me.Text = mzPublishingOptions.Name
                     Me.ReadOnly = False
 
