@@ -99,7 +99,7 @@ Public Class Form_Dashboards
         If lintCount > 0 Then
             Form_ErrorDisplay.Display(lobjErrorInfo)
         End If
-        If (lintCount > 4) Then
+        If (lintCount > 4) OrElse lrefPublishableItems Is Nothing Then
             lobjResults = New PublishableItemCollection()
         Else
             lobjResults = lrefPublishableItems
