@@ -17,8 +17,11 @@ Public Class Form_DataEditor
 	Public Shared Sub Display(ByVal rzCimeraObjects As CimeraObjects)
 
 		Dim zForm As New Form_DataEditor
-		zForm.Initialise(rzCimeraObjects)
-		zForm.Show()
+		If zForm.Initialise(rzCimeraObjects) = 0 Then
+			zForm.Show()
+		Else
+			zForm.Dispose()
+		End If
 
 	End Sub
 
