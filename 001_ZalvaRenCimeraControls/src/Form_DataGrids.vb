@@ -31,6 +31,7 @@ Public Class Form_DataGrids
          rzDataView.Table = mzDataTable1
          Me.DataGrid1.DataSource = rzDataView
       Else
+         Me.DataGrid1.Dock = System.Windows.Forms.DockStyle.None
          Me.DataGrid1.Height = 0
       End If
 
