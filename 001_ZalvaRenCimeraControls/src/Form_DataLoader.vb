@@ -232,13 +232,13 @@ Public Class Form_DataLoader
             Next
         Next
 
-        ' This needs at least one column. A non-version type with no included fields or links has
-        ' none.
-        nLine1(0) = "//" + nLine1(0)
+        ' A non-version type with no included fields or links has no column, so the prefix is
+        ' only added when a column exists.
+        If nLine1.Count > 0 Then nLine1(0) = "//" + nLine1(0)
         ' The section row and name row are built with Chr(34) and "," passed to ToString. The ID
         ' row uses plain ToString.
         nLine.AppendLine(nLine1.ToString(Chr(34), ","))
-        nLine2(0) = "//" + nLine2(0)
+        If nLine2.Count > 0 Then nLine2(0) = "//" + nLine2(0)
         nLine.AppendLine(nLine2.ToString(Chr(34), ","))
         nLine.AppendLine(nLine3.ToString)
         ' The file name is the type name, with " Version" added for version templates.
