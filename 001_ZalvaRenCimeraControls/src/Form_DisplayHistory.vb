@@ -90,7 +90,14 @@ Public Class Form_DisplayHistory
             ' This could be complete nonsense because we could be getting history for a custom object
             ' but this usage will do to start with.
             If rstrObjectTypeID = "CI" OrElse rstrObjectTypeID = "CIV" OrElse rstrObjectTypeID = "CIS" Then
-                rzForm_DisplayHistory.Text = "History of " & CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzActivities(1).PrimaryObjectSpec)
+                ' Use an activity whose primary object is the input object. If none matches, the
+                ' default title is kept.
+                For Each rzActivity As Activity In rzActivities
+                    If rzActivity.PrimaryObjectID.ToUpper = rstrObjID.ToUpper Then
+                        rzForm_DisplayHistory.Text = "History of " & CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzActivity.PrimaryObjectSpec)
+                        Exit For
+                    End If
+                Next rzActivity
             ElseIf rstrObjectTypeID = "OLK" Then
                 Dim rzAction As ZalvaRen.Cimera.Common.Action = rzActivities(1).Actions.Find(Function(a) a.PrimaryObjectID.ToUpper = rstrObjID.ToUpper)
                 Dim rstrSecondaryObjectSpec1 As String = CimeraGlobal.gzSession.Cache.ResolveObjectReferences(rzAction.SecondaryObjectSpec1)
