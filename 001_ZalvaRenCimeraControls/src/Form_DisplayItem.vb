@@ -152,6 +152,7 @@ Public Class Form_DisplayItem
         If lnRC > 0 Then
             Form_ErrorDisplay.Display(lzErr)
             If lnRC > 4 Then
+                lzForm.Dispose()
                 Return Nothing
             End If
         End If
