@@ -63,7 +63,7 @@ Public Class Form_ExternalDataSource
         ' focus.
         Select Case reMode
             Case Mode.eDisplay
-                frm.cmdOK.Focus()
+                frm.cmdCancel.Focus()
             Case Mode.eUpdate
                 frm.txtName.Focus()
             Case Mode.eAdd
@@ -277,7 +277,7 @@ Public Class Form_ExternalDataSource
             riTimeZoneIndex = GetTimeZoneIndex()
             rstrSQL = txtSQL.Text.Trim
 
-            ErrorProvider1 = New ErrorProvider
+            ErrorProvider1.Clear()
 
             ' Validate the data
             bErrorsFound = False
