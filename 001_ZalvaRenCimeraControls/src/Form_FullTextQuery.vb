@@ -146,7 +146,7 @@ Public Class Form_FullTextQuery
         Private Function FindFieldInType(ByVal rzType As ItemType,
                                          ByVal rstrFieldName As String) As FieldDef
             Dim lzFieldDef As FieldDef = Nothing
-            Dim lstrSimpleCompareName As String = rstrFieldName.ToUpper
+            Dim lstrSimpleCompareName As String = SimplifyFieldName(rstrFieldName)
 
             For Each lzDisplayItems As FormDisplayItem In rzType.CIDisplayItems
                 If SimplifyFieldName(lzDisplayItems.LabelText) = lstrSimpleCompareName Then
@@ -725,7 +725,7 @@ Public Class Form_FullTextQuery
         Dim lzErrorInfo As New ErrorInfo
         Dim lintErrorReturn As Integer
 
-        lintErrorReturn = gzSession.GetAttachmentPreview(ResolveQueryString, rstrILMID, lstrPreview, lzErrorInfo)
+        lintErrorReturn = gzSession.GetAttachmentPreview(mstrResolvedQueryString, rstrILMID, lstrPreview, lzErrorInfo)
         If lintErrorReturn > 0 Then
             Form_ErrorDisplay.Display(lzErrorInfo)
             If lintErrorReturn > 4 Then
