@@ -196,6 +196,7 @@ Public Class Form_GridPrint
             ' Created only to borrow its icon.
             Dim lzErrorForm As New Form_ErrorDisplay
             e.PrintPreviewSettings.DialogIcon = lzErrorForm.Icon
+            lzErrorForm.Dispose()
             ' The preview fills the working area of the primary screen.
             e.PrintPreviewSettings.DialogLeft = (System.Windows.Forms.SystemInformation.WorkingArea.X)
             e.PrintPreviewSettings.DialogTop = (System.Windows.Forms.SystemInformation.WorkingArea.Y)
