@@ -119,7 +119,15 @@ Public Class Form_ImportLinks
             End If
 
             Dim zErr As New ErrorInfo
-            If CreateLinks(New ValidLinkKey(rastrValidLinks(0)), zErr) > 0 Then
+            cmdOK.Enabled = False
+            cmdCancel.Enabled = False
+            Try
+                intRC = CreateLinks(New ValidLinkKey(rastrValidLinks(0)), zErr)
+            Finally
+                cmdOK.Enabled = True
+                cmdCancel.Enabled = True
+            End Try
+            If intRC > 0 Then
                 Form_ErrorDisplay.Display(zErr)
             End If
 
