@@ -251,14 +251,18 @@ Public Partial Class Form_Pedigree
       'A Version could have been changed through becoming a member of this pedigree
       If reAction = ObjectAction.Create Then
         For Each lzCIV As LiveObject In mzCIVs
-          ' A new version is redrawn only if it is already in the last drawn set; otherwise it is
-          ' ignored until the next refresh.
+          ' A new version already in the last drawn set causes a redraw; otherwise its stem is
+          ' checked below.
           If lzCIV.ObjectID = rstrObjID Then
             'This created object is already in the pedigree
             Draw(False)
             Return
           End If
         Next
+        If CType(rzAffectedObject, CIVersion).CIStem = mstrCIStemID Then
+          'A new version of this stem.
+          Draw(False)
+        End If
       Else
         ' An update carries the CIVersion, a delete no object: a deleted version is known by its ID.
         If If(rzAffectedObject Is Nothing, mzCIVs.Exists(rstrObjID), CType(rzAffectedObject, CIVersion).CIStem = mstrCIStemID) Then
@@ -316,7 +320,7 @@ Public Partial Class Form_Pedigree
         'then setting up the EncoderParameters for this quality
         'Get the JPEG Codec information.
         Dim lzJpegEncoderInfo As ImageCodecInfo = Nothing
-        Dim lzAllEncoders() As ImageCodecInfo = ImageCodecInfo.GetImageDecoders()
+        Dim lzAllEncoders() As ImageCodecInfo = ImageCodecInfo.GetImageEncoders()
         Dim lzJpegEncoder As ImageCodecInfo
         For Each lzJpegEncoder In lzAllEncoders
           If lzJpegEncoder.FormatID = ImageFormat.Jpeg.Guid Then
