@@ -22,7 +22,7 @@ Public Class Form_Publishing
   'This version displays an element's publishing details.
   'It allows the user to modify these details if not rblnReadOnly.
   Public Shared Function DisplayPublishingDetails(ByRef rzPublishingOptions As PublishingOptions, ByVal rblnReadOnly As Boolean) As DialogResult
-    Dim lzForm As Form_Publishing = New Form_Publishing
+    Using lzForm As Form_Publishing = New Form_Publishing
     If rblnReadOnly Then
       lzForm.Initialise(rzPublishingOptions, Mode.DisplayPublishSettings)
     Else
@@ -32,16 +32,18 @@ Public Class Form_Publishing
     If leResult <> DialogResult.OK Then Return leResult
     rzPublishingOptions = lzForm.GetPublishingOptionsFromForm
     Return leResult
+    End Using
   End Function
 
   'This version provides for the elements details to be changed before being published.
   Public Shared Function SaveAs(ByRef rzPublishableItem As PublishableItem) As DialogResult
-    Dim lzForm As Form_Publishing = New Form_Publishing
+    Using lzForm As Form_Publishing = New Form_Publishing
     lzForm.Initialise(rzPublishableItem, Mode.SaveAs)
     Dim leResult As DialogResult = lzForm.ShowDialog
     If leResult <> DialogResult.OK Then Return leResult
     rzPublishableItem = lzForm.mzPublishableItem
     Return leResult
+    End Using
   End Function
 
   'This version allows the the item to be saved to the server after pre-saving checks.
@@ -61,7 +63,7 @@ Public Class Form_Publishing
     If lnResult > 4 Then
 
       'OK we have some info or something more seriouls, so get more information.
-      Dim lzForm As Form_Publishing = New Form_Publishing
+      Using lzForm As Form_Publishing = New Form_Publishing
       ' When the last error has this message ID, the dialog opens in SaveAs mode, so its button
       ' creates a new item instead of updating this one.
       If lzErrorInfo.Errors.GetLastError.MessageID = "CIS003E" Then
@@ -75,6 +77,7 @@ Public Class Form_Publishing
       'Continue to try to save the forms data i.e. changes made to the form ayay from the canvas.
       rzPublishableItem = lzForm.mzPublishableItem
       Return leResult
+      End Using
     End If
 
     'Item has been saved, and no changes have been made due to errors etc.
@@ -138,7 +141,8 @@ Public Class Form_Publishing
     ' depend on.
     Me.Initialise()
 
-    ' When no options are given, only the basic setup runs and both owner combos stay empty.
+    ' When no options are given in display mode, only the basic setup runs and both owner combos
+    ' stay empty.
     If Not rzPublishingOptions Is Nothing Then
       Me.txtName.Text = rzPublishingOptions.Name
       Me.txtDescription.Text = rzPublishingOptions.Description
@@ -223,6 +227,13 @@ Public Class Form_Publishing
           End If
       End Select
 
+    ElseIf Me.meMode <> Mode.DisplayPublishSettings Then
+      Me.BuildUserOwnerCombo()
+      If Me.mzGroupsICanPublishTo.Count > 0 Then
+        Me.BuildGroupOwnerComboAndPermittedGroupsList()
+      Else
+        Me.optType.Items.Remove(1)
+      End If
     End If
 
   End Sub
