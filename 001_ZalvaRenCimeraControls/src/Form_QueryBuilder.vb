@@ -404,11 +404,13 @@ Public Class Form_QueryBuilder
             MsgBox("Query Saved", MsgBoxStyle.Information)
         Catch ex As Exception
             Call Form_ErrorDisplay.Display(CimeraGUIError.CIG057(ex))
+            Return 8
         End Try
     End Function
 
     Private Sub cmdNewQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewQuery.Click
         meMode = Mode.NewQuery
+        mzQuery = Nothing
         txtQueryName.Text = ""
         ' Clearing the name above disables Save through ValueChanged.
         Call ShowQueryEditor()
