@@ -516,6 +516,7 @@ Public Class Form_QueryCQL
         Catch ex As Exception
 
             Form_ErrorDisplay.Display(CimeraGUIError.CIG057(ex))
+            Return 8
 
         End Try
 
