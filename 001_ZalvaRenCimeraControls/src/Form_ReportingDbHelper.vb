@@ -104,10 +104,10 @@ Public Class Form_ReportingDbHelper
 
     Private Sub UltraTree1_BeforeExpand(sender As Object, e As Infragistics.Win.UltraWinTree.CancelableNodeEventArgs) Handles UltraTree1.BeforeExpand
         Try
-            'Only auto-populate nodes if they have one node that has a nothing tag. If the node's tag has any other value
-            'then we simply leave the expand to do it's thing. If the node has previously been populated, 
+            'Only auto-populate nodes if their only child is the dummy node. Otherwise
+            'we simply leave the expand to do it's thing. If the node has previously been populated, 
             'then we simply need to leave the expand to do it's thing.
-            If e.TreeNode.Nodes.Count <> 1 OrElse e.TreeNode.Nodes(0).Tag IsNot Nothing Then Exit Sub
+            If HasNodeBeenExpanded(CType(e.TreeNode, ReportingTreeNode)) Then Exit Sub
             PopulateNode(CType(e.TreeNode, ReportingTreeNode))
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
@@ -192,10 +192,10 @@ Public Class Form_ReportingDbHelper
                                 ' CIObjType is tested as bit flags. Either of the two low bits
                                 ' adds the plain type node, and the bit with value 4 adds the
                                 ' version node. Both may be added.
-                                If (zValidTypeCriteria.CIObjType And 3) > 0 Then
+                                If (zValidTypeCriteria.CIObjType And 3) > 0 AndAlso Not rzNode.Nodes.Exists(rzNode.Key & "|" & zItemType.ObjectID) Then
                                     AddTypeNode(zItemType, False, rzNode)
                                 End If
-                                If (zValidTypeCriteria.CIObjType And 4) > 0 Then
+                                If (zValidTypeCriteria.CIObjType And 4) > 0 AndAlso Not rzNode.Nodes.Exists(rzNode.Key & "|" & zItemType.ObjectID & "V") Then
                                     AddTypeNode(zItemType, True, rzNode)
                                 End If
                             End If
