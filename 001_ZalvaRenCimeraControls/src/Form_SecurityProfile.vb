@@ -121,7 +121,7 @@ Inherits CimeraForm
         Try
             Dim lzProfile As ResourceAccessProfile = GetProfileFromScreen()
 
-            Me.ErrorProvider1 = New ErrorProvider
+            Me.ErrorProvider1.Clear()
 
             ' ******************************
             ' Perform Screen Data Validation
@@ -278,13 +278,15 @@ Inherits CimeraForm
             For Each lItem As ListViewItem In lvwAccessList.SelectedItems
                 Dim lzExistingACE As ResourceACLEntry = lItem.Tag
 
+                Dim lstrExistingKey As String = lzExistingACE.ToString.ToUpper
                 Dim lzNewAce As ResourceACLEntry = lzExistingACE
                 Dim lzTempProfile As ResourceAccessProfile = CreateTempProfileFromScreenValues(lzNewAce)
 
                 Dim leResult As DialogResult = Form_AccessListEntry.DisplayModal(lzNewAce, lzTempProfile)
                 If leResult = DialogResult.OK Then
                     ' Check for duplicate key
-                    If lvwAccessList.AllItems.KeyList.Contains(lzNewAce.ToString.ToUpper) Then
+                    If lzNewAce.ToString.ToUpper <> lstrExistingKey AndAlso _
+                       lvwAccessList.AllItems.KeyList.Contains(lzNewAce.ToString.ToUpper) Then
                         ' duplicate
                         Call Form_ErrorDisplay.Display(CimeraGUIError.CIG060)
                         ' Return also abandons any remaining selected items.
