@@ -384,8 +384,10 @@ Public Class Form_ValidLinkTypesSelector
 
           ' Ticking a state also ticks its type. AfterCheck is suppressed for that change, so the
           ' bold that the TypeNode branch would set is applied here.
-          CurrentStatusNode.Parent.CheckedState = System.Windows.Forms.CheckState.Checked
-          CurrentStatusNode.Parent.Override.NodeAppearance.FontData.Bold = DefaultableBoolean.True
+          If CurrentStatusNode.CheckedState = System.Windows.Forms.CheckState.Checked Then
+            CurrentStatusNode.Parent.CheckedState = System.Windows.Forms.CheckState.Checked
+            CurrentStatusNode.Parent.Override.NodeAppearance.FontData.Bold = DefaultableBoolean.True
+          End If
         End If
 
       ElseIf TypeOf (e.TreeNode) Is TypeNode Then
