@@ -481,9 +481,10 @@ Public Class Form_admin_ImportMetadata
             For Each lItem As CimeraListViewItem In lvwMTDObjects.SelectedItems
                 Dim lzTagStructure As TagStructure = CType(lItem.Tag, TagStructure)
 
-                ' Only the Status column is checked, so a row already set to Added or Updated is
-                ' never recreated.
-                If lItem.SubItems(4).Text = "" Then
+                ' Only New item type rows with an empty Status column are created, so a row already
+                ' set to Added or Updated, or already created here, is never recreated.
+                If lItem.SubItems(4).Text = "" AndAlso lzTagStructure.eCacheObjectCompare = CacheObjectCompare.New _
+                       AndAlso CacheBase.IsItemType(lzTagStructure.ImportedCacheObject.ObjectID) Then
 
                     ' A clone is stripped so that the imported object keeps its display items for
                     ' the later full update.
