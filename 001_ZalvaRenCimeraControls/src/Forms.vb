@@ -414,7 +414,7 @@ Public Class CimeraFormList
 
 	Public Function Add(ByRef rzForm As CimeraForm) As Integer
 
-		MyBase.Add(rzForm)
+		Return MyBase.Add(rzForm)
 	End Function
 
 	Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As CimeraForm
