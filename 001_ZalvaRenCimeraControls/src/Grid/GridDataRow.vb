@@ -67,7 +67,7 @@ Public Class GridDataRow
     Public Sub AddCell_ItemLookup(ByVal rstrFieldID As String, ByVal rstrQualifier As String, ByVal rstrDisplayText As String, ByVal rstrObjID As String)
         AddCell_FromValue(rstrFieldID, rstrQualifier, rstrDisplayText)
         ' The object ID is stored even when the display text is empty and no cell value was kept.
-        mzGridDataRow_GridCellLookupLinkObjectID.Add(rstrObjID, rstrQualifier & rstrFieldID)
+        mzGridDataRow_GridCellLookupLinkObjectID.Add(rstrObjID, (rstrQualifier & rstrFieldID).ToUpper)
     End Sub
     Property Appearance() As GridAppearance
         Get
@@ -132,7 +132,7 @@ Public Class GridDataRow
             End If
         End Get
         Set(ByVal Value As GridAppearance)
-            mzGridDataRow_GridCellAppearance.AddReplace(Value, rstrColumnID)
+            mzGridDataRow_GridCellAppearance.AddReplace(Value, rstrColumnID.ToUpper)
         End Set
     End Property
     Private mzGridDataRow_GridCellTag As New KeyedCollection
@@ -146,7 +146,7 @@ Public Class GridDataRow
             End If
         End Get
         Set(ByVal Value As Object)
-            mzGridDataRow_GridCellTag.AddReplace(Value, rstrColumnID)
+            mzGridDataRow_GridCellTag.AddReplace(Value, rstrColumnID.ToUpper)
         End Set
     End Property
     Public ReadOnly Property GetCellAppearanceColumnIDs() As KeyList
