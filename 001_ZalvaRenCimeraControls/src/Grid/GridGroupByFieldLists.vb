@@ -34,9 +34,9 @@ Public Class GridGroupByFieldLists
         mzGroupByFieldList.Add(lstrColumnID)
         ' The field list entry is the column followed by its title, e.g. "A.X Total_Cost".
         mzGroupByFieldList_ForFieldList.Add(lstrColumnID & " " & lstrTitle)
-        ' This checks the untrimmed title, so a title of spaces alone is not treated as empty. A
-        ' truly empty title makes the column ID stand in as its own title key.
-        If rstrColumnTitle = "" Then
+        ' This checks the trimmed title, so a title of spaces alone is treated as empty. An
+        ' empty title makes the column ID stand in as its own title key.
+        If lstrTitle = "" Then
             mzGroupByColumnIDsKeyedOnTitle.Add(lstrColumnID, lstrColumnID)
         Else
             mzGroupByColumnIDsKeyedOnTitle.Add(lstrColumnID, lstrTitle)
