@@ -122,11 +122,11 @@ Private Function WriteReport(ByVal rstrTemplateFileName As String, ByRef rzErr A
             zStreamWriter.Write(strHTML)
         Catch ex As IOException
             Return rzErr.AddError(CimeraGUIError.CIG005(strTempPath, ex))
+        Finally
+            'Close the file
+            zStreamWriter.Close()
+            zFileStream.Close()
         End Try
-
-        'Close the file
-        zStreamWriter.Close()
-        zFileStream.Close()
 
 
         ' Set only after the writer and stream are closed, so a partly written page is never
