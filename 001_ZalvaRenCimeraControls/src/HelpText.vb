@@ -168,7 +168,7 @@ Public Enum HelpTextElement As Integer
     <HelpTextElement(ExternalManual.AdminGuide, "VLKVLPRevisionsInherit", "Valid Link", "NonDirectionalInheritLink")>
     VLK_NonDirectionalInheritLink
 
-    <HelpTextElement(ExternalManual.AdminGuide, "VLKVLPCopyOnClone", "Valid Link", "NonDirectionalInheritLink")>
+    <HelpTextElement(ExternalManual.AdminGuide, "VLKVLPCopyOnClone", "Valid Link", "NonDirectionalCopyOnClone")>
     VLK_NonDirectionalCopyOnClone
 
     ''' <summary>
