@@ -7,7 +7,7 @@ Public Class HelpTextReader
 
     Public Shared Sub Display(ByVal rHelpTextElement As HelpTextElement, ByVal rTitle As String, ByVal rWebBrowser As GUIUtilities.WebBrowser)
 
-        ' The path is built under the current working directory, not the executable's folder.
+        ' The path is built under the executable's folder, not the current working directory.
         Dim rPath As String = GetLocalHelpFilePath(rHelpTextElement)
         ' If the file is missing, a message is shown in the browser instead of raising an
         ' error.
@@ -30,7 +30,7 @@ Public Class HelpTextReader
 
     Private Shared Function GetManualsDirectoryPath() As String
 
-        Return Environment.CurrentDirectory & "\Manuals"
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Manuals")
 
     End Function
 
