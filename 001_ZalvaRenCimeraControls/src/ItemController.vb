@@ -374,6 +374,7 @@ Public Class ItemController
         Dim rc As Integer = gzSession.Query(zQuery, zLiveObjects, zErr)
 
         If rc > 4 Then
+            rErr = zErr
             Return rc
         End If
 
