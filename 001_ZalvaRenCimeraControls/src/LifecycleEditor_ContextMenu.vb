@@ -296,7 +296,7 @@ Public Class LifecycleEditor_ContextMenu : Inherits CimeraContextMenu
                         If Not zStatusIDList.Contains(zStatusID) Then
                             Dim zTitle As String = mEditor.NetworkDiagram.Nodes.Item(zStatusID).Text
                             ' Title and ID are joined with "|" so sorting orders by title while
-                            ' keeping the ID; the split below relies on the title holding no "|".
+                            ' keeping the ID; the split below relies on the ID holding no "|".
                             zExistingStatusList.Add(zTitle & "|" & zStatusID)
                         End If
                     Next
@@ -308,7 +308,7 @@ Public Class LifecycleEditor_ContextMenu : Inherits CimeraContextMenu
                         ' deciding between equal titles.
                         If zExistingStatusList.Count > 1 Then zExistingStatusList.Sort()
                         For Each zStatusCombined As String In zExistingStatusList
-                            Dim zParts() As String = zStatusCombined.Split("|"c)
+                            Dim zParts() As String = {zStatusCombined.Substring(0, zStatusCombined.LastIndexOf("|"c)), zStatusCombined.Substring(zStatusCombined.LastIndexOf("|"c) + 1)}
                             Dim zNewMenuItem As New MenuItem_AddTransitionToExistingStatus(zParts(0))
                             zNewMenuItem.Tag = zParts(1)
                             zSubMenuEntry.DropDownItems.Add(zNewMenuItem)
