@@ -29,23 +29,23 @@ Public Class MenuItem_Clone
                 Case CimeraObjectType.Bucket
                     Form_Admin_Bucket.Display(lstrObjectID, Form_Admin_Bucket.Mode.eClone)
                 Case CimeraObjectType.Status
-                    ' Exit Sub ends the whole loop, so selected objects after a missing cache
-                    ' entry are not opened.
-                    If Not CimeraGlobal.gzSession.Cache.Statuses.Exists(lstrObjectID) Then Exit Sub
+                    ' Continue For skips only this object, so selected objects after a missing cache
+                    ' entry are still opened.
+                    If Not CimeraGlobal.gzSession.Cache.Statuses.Exists(lstrObjectID) Then Continue For
                     ' The editor receives a clone of the cached object in Create mode, so saving
                     ' creates a new object.
                     Form_StatusEditor.Display(CimeraGlobal.gzSession.Cache.Statuses(lstrObjectID).CreateClone, DisplayMode.Create)
                 Case CimeraObjectType.LifeCycle
-                    If Not CimeraGlobal.gzSession.Cache.LifeCycles.Exists(lstrObjectID) Then Exit Sub
+                    If Not CimeraGlobal.gzSession.Cache.LifeCycles.Exists(lstrObjectID) Then Continue For
                     Form_LifecycleEditor.Display(CimeraGlobal.gzSession.Cache.LifeCycles(lstrObjectID).CreateClone, DisplayMode.Create)
                 Case CimeraObjectType.Link
-                    If Not CimeraGlobal.gzSession.Cache.Links.Exists(lstrObjectID) Then Exit Sub
+                    If Not CimeraGlobal.gzSession.Cache.Links.Exists(lstrObjectID) Then Continue For
                     Form_LinkEditor.Display(CimeraGlobal.gzSession.Cache.Links(lstrObjectID).CreateClone, DisplayMode.Create)
                 Case CimeraObjectType.ValidLink
-                    If Not CimeraGlobal.gzSession.Cache.ValidLinks.Exists(lstrObjectID) Then Exit Sub
+                    If Not CimeraGlobal.gzSession.Cache.ValidLinks.Exists(lstrObjectID) Then Continue For
                     Form_ValidLinkEditor.Display(CimeraGlobal.gzSession.Cache.ValidLinks(lstrObjectID).CreateClone, DisplayMode.Create)
                 Case CimeraObjectType.ItemType
-                    If Not CimeraGlobal.gzSession.Cache.CITypes.RawItemTypes.Exists(lstrObjectID) Then Exit Sub
+                    If Not CimeraGlobal.gzSession.Cache.CITypes.RawItemTypes.Exists(lstrObjectID) Then Continue For
                     Form_ItemTypeEditor.Display(CimeraGlobal.gzSession.Cache.CITypes.RawItemTypes(lstrObjectID).CreateClone, DisplayMode.Create)
                 Case CimeraObjectType.SecurityProfile
                     Form_SecurityProfile.Display(lstrObjectID, Form_SecurityProfile.Mode.eClone)
