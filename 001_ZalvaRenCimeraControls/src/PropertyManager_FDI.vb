@@ -159,7 +159,7 @@ Public Class PropertyManager_FDI
         If lParentFdiExists AndAlso mParentFdi.Comments <> "" Then Me.PropertyGroup.Properties.Add(New PropString("Comments (parent)", mParentFdi.Comments, "", True, HelpTextElement.FDI_Comments_Parent))
         Me.PropertyGroup.Properties.Add(New PropString("Comments", mFdi.Comments, "", Me.Mode = DisplayMode.Display, HelpTextElement.FDI_Comments, AddressOf Me.CommentsChanged))
 
-        Me.PropertyGroup.Properties.Add(New PropString("ID", mFdi.ObjectID, "", True, HelpTextElement.FDI_Id))
+        If Not mFdi.DisplaysACustomAction Then Me.PropertyGroup.Properties.Add(New PropString("ID", mFdi.ObjectID, "", True, HelpTextElement.FDI_Id))
     End Sub
 
     ''' <summary>
