@@ -731,8 +731,8 @@ Public Class PropertyManager_ItemType
         Else
             tFields = ItemFieldsAndFormItems.GetCombinedFieldDefs()
         End If
-        ' The field name is looked up as typed. Only the error message trims it.
-        Dim tFieldName As String = tTokens(0)
+        ' The field name is trimmed before it is looked up.
+        Dim tFieldName As String = tTokens(0).Trim
         Dim tFieldDef As FieldDef = tFields.FindByName(tFieldName)
 
         If tFieldDef Is Nothing Then Return String.Format("Field '{0}' not found", tFieldName.Trim)
