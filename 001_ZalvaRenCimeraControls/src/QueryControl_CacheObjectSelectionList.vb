@@ -87,6 +87,8 @@ Public Class QueryControl_CacheObjectSelectionList
             For intIdx As Integer = 0 To ListBox.Items.Count - 1
                 Dim strID As String = CType(ListBox.Items(intIdx), ListBoxItem).Value
                 If value.Contains(strID) Then
+                    ' An item that is already checked raises no ItemCheck, so keep its ID here.
+                    If ListBox.GetItemChecked(intIdx) Then Call mzValues.Add(strID)
                     ListBox.SetItemChecked(intIdx, True)
                 Else
                     ListBox.SetItemChecked(intIdx, False)
