@@ -48,7 +48,7 @@ Public Class ScheduleViewer
         InitializeComponent()
 
         ' Standard initialisation
-        Initialize(New ContextList(rzContextList, New Context(Me)))
+        Initialize(rzContextList)
 
     End Sub
 
@@ -238,6 +238,8 @@ Public Class ScheduleViewer
             Next
             '--- Draw the final divider line. ---
             NewGridLine(pnlRows, New Point(0, lintTop), New Point(pnlRows.Width, lintTop))
+            lzColumnBrush.Dispose()
+            lzColumnTextBrush.Dispose()
 
         End If
     End Sub
@@ -291,6 +293,7 @@ Public Class ScheduleViewer
                     ToolTip1.SetToolTip(lzEntryLabel, lzEntry.HoverText)
 
                 Next
+                lzBrush.Dispose()
                 '--- Draw the Grid Again, to ensure Entry borders are behind the grid, if grid is requested. ---
                 If mblnEntryBoxBorder = True Then
                     DrawEntriesGrid()
@@ -411,10 +414,11 @@ Public Class ScheduleViewer
             Dim lintCurrentEndUnit As Integer = mzColumns.Count * mintUnitsPerColumn - 1  'Default to End of the day
 
             '--- Find closest cell entry, or full span if no cells ---
+            If Not mzScheduleEntries Is Nothing Then
             For Each lzEntry As ScheduleEntry In mzScheduleEntries
                 If lzEntry.Row = lintRow Then   'Same Row
 
-                    If lzEntry.EndUnit < lintUnit AndAlso lzEntry.EndUnit > lintCurrentStartUnit Then
+                    If lzEntry.EndUnit < lintUnit AndAlso lzEntry.EndUnit >= lintCurrentStartUnit Then
                         ' Overlapping entries share their boundary unit, so the free span begins
                         ' on the previous entry's end unit. In the example above it becomes 3-8.
                         If (mblnOverlappingStartEnd) Then
@@ -422,7 +426,7 @@ Public Class ScheduleViewer
                         Else
                             lintCurrentStartUnit = lzEntry.EndUnit + 1
                         End If
-                    ElseIf lzEntry.StartUnit > lintUnit AndAlso lzEntry.StartUnit < lintCurrentEndUnit Then
+                    ElseIf lzEntry.StartUnit > lintUnit AndAlso lzEntry.StartUnit <= lintCurrentEndUnit Then
                         If (mblnOverlappingStartEnd) Then
                             lintCurrentEndUnit = lzEntry.StartUnit
                         Else
@@ -431,6 +435,7 @@ Public Class ScheduleViewer
                     End If
                 End If
             Next
+            End If
 
             Dim lzAvailabilityArgs As New AvailabilityArgs
             lzAvailabilityArgs.ScheduleRow = mzRows.Item(lintRow)
@@ -568,7 +573,7 @@ Public Class ScheduleViewer
             mintPageCols = Int(e.BodyBounds.Width - mintRowHeaderWidth) \ (mintUnitWidth * mintUnitsPerColumn)
 
             'Next work out how many pages are needed.
-            mintVertPages = CInt(Math.Ceiling(mzRows.Count / mintPageRows))
+            mintVertPages = Math.Max(1, CInt(Math.Ceiling(mzRows.Count / mintPageRows)))
             mintHorizPages = CInt(Math.Ceiling(mzColumns.Count / mintPageCols))
 
             'Flag this setup as done for the following pages.
@@ -653,10 +658,11 @@ Public Class ScheduleViewer
 
         '--- Draw the Schedule Entries ---
         lzHeaderStringFormat.Alignment = StringAlignment.Near
+        If Not mzScheduleEntries Is Nothing Then
         For Each lzEntry As ScheduleEntry In mzScheduleEntries
 
             '--- If it's in range ---
-            If (lzEntry.EndUnit > lintLeftUnit) AndAlso (lzEntry.StartUnit < lintRightUnit) AndAlso
+            If (lzEntry.EndUnit >= lintLeftUnit) AndAlso (lzEntry.StartUnit <= lintRightUnit) AndAlso
                    (lzEntry.Row >= lintTopmostRow) AndAlso (lzEntry.Row <= lintBottommostRow) Then
 
                 ' Entries that run past the page edge are clipped to the page's units. They
@@ -685,7 +691,9 @@ Public Class ScheduleViewer
                 Dim lzEntryRect As New Rectangle(lintLeft, e.BodyBounds.Top + mintColumnHeaderHeight + (lzEntry.Row - lintTopmostRow) * mintRowHeight, lintWidth, mintRowHeight)
                 Dim lzEntryRectF As New RectangleF(lzEntryRect.Left, lzEntryRect.Top, lzEntryRect.Width, lzEntryRect.Height)
 
-                e.Graphics.FillRectangle(New SolidBrush(lzEntry.Colour), lzEntryRectF)
+                Using lzEntryBrush As New SolidBrush(lzEntry.Colour)
+                    e.Graphics.FillRectangle(lzEntryBrush, lzEntryRectF)
+                End Using
 
                 e.Graphics.DrawLine(mzBoxPen, lzEntryRect.Left, lzEntryRect.Top, lzEntryRect.Left + lzEntryRect.Width, lzEntryRect.Top)
                 e.Graphics.DrawLine(mzBoxPen, lzEntryRect.Left, lzEntryRect.Top + lzEntryRect.Height, lzEntryRect.Left + lzEntryRect.Width, lzEntryRect.Top + lzEntryRect.Height)
@@ -707,6 +715,7 @@ Public Class ScheduleViewer
 
             End If
         Next
+        End If
 
         '--- Dispose objects ---
         lzHeaderTextBrush.Dispose()
