@@ -96,7 +96,7 @@ Public Class SecProfileListView
         GetSelectedUsers = New Common.Strings
 
         For Each rzItem As ListViewItem In SelectedItems
-            GetSelectedUsers.Add(CType(rzItem.Tag, String))
+            GetSelectedUsers.Add(CType(rzItem.Tag, ResourceAccessProfile).ObjectID)
         Next
 
     End Function
