@@ -184,7 +184,7 @@ Public Class TextBoxWithSpellCheck
 
     Private Sub contextMenuSelectAll_Click(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            MyBase.Select(0, Me.MaxLength)
+            MyBase.Select(0, Me.TextLength)
         Catch lzException As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(lzException))
         End Try
@@ -286,7 +286,7 @@ Public Class TextBoxWithSpellCheck
         Dim lzFont As Font = Me.Controls(0).Font
 
         '' Add a few pixels of height for the border around the control.
-        Return CInt(CType(13, Single) * RequiredHeight) + 8
+        Return CInt(CType(lzFont.Height, Single) * RequiredHeight) + 8
     End Function
 
 
