@@ -149,10 +149,11 @@ Public Class UserControl_Admin_FieldDefs
             Next
 
             lvwList.ResizeColumnsToFit()
-            lvwList.EndUpdate()
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
+        Finally
+            lvwList.EndUpdate()
         End Try
 
         mblnInternalChange_NoEvent = False
