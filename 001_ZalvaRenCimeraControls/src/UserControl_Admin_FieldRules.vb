@@ -149,11 +149,14 @@ Public Class UserControl_Admin_FieldRules
                     Next
 
                     lvwList.ResizeColumnsToFit()
-                    lvwList.EndUpdate()
 
                 Catch ex As Exception
 
                     Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
+
+                Finally
+
+                    lvwList.EndUpdate()
 
                 End Try
 
