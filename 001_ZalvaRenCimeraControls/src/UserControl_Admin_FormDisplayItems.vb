@@ -194,10 +194,11 @@ Partial Public Class UserControl_Admin_FormDisplayItems
             ' Columns are resized after all rows exist, so widths fit the widest value in each
             ' column.
             lvwList.ResizeColumnsToFit()
-            lvwList.EndUpdate()
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
+        Finally
+            lvwList.EndUpdate()
         End Try
 
         mblnInternalChange_NoEvent = False
@@ -380,10 +381,14 @@ Partial Public Class UserControl_Admin_FormDisplayItems
             zListViewItem.Font = New System.Drawing.Font(zListViewItem.Font, FontStyle.Regular)
             zListViewItem.ForeColor = Color.DarkBlue
         Else
-            ' An unrecognised ID shows a message and adds no row, and bolError is not set.
-            ' Moves and updates assume one row per collection entry in the same order, and
-            ' this is the only path that adds none.
+            ' An unrecognised ID shows a message and adds a row naming it, and bolError is not set.
+            ' Moves and updates assume one row per collection entry in the same order. Its
+            ' inherited settings cannot be looked up, so the row ends here.
             MsgBox("Invalid Field/Valid Link ID of '" & rzFormDisplayItem.ObjectID & "' passed to LoadFormDisplayItem")
+            zListViewItem = New ListViewItem(strTempFormDisplayItemLabelText)
+            zListViewItem.SubItems.Add("Unknown ID '" & rzFormDisplayItem.ObjectID & "'")
+            zListViewItem.Tag = rzFormDisplayItem
+            lvwList.Items.Add(zListViewItem)
             Exit Sub
         End If
 
