@@ -13,9 +13,10 @@ Public Class UserControl_Admin_Panel
     End Sub
     Private Sub cmdMore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMore.Click
         Try
-            ' Before any Less click the stored height is 0, so More then collapses the body
-            ' instead of restoring it.
-            Me.pnlMain.Height = mintPanelMainHeight
+            ' Before any Less click no height is stored, and the body is left as it is.
+            If mintPanelMainHeight > 0 Then
+                Me.pnlMain.Height = mintPanelMainHeight
+            End If
 
         Catch objException As System.Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(objException))
@@ -24,8 +25,10 @@ Public Class UserControl_Admin_Panel
 
     Private Sub cmdLess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLess.Click
         Try
-            ' Clicking this twice in a row stores 0, so a later More leaves the body collapsed.
-            mintPanelMainHeight = Me.pnlMain.Height
+            ' When the body is already collapsed, the stored height is kept.
+            If Me.pnlMain.Height > 0 Then
+                mintPanelMainHeight = Me.pnlMain.Height
+            End If
             Me.pnlMain.Height = 0
 
         Catch objException As System.Exception
