@@ -93,7 +93,7 @@ Public Class UserControl_Admin_Role_Summary
 
         If CacheBase.IsRole(rstrObjID) Then
 
-            If reAction = ObjectAction.Delete Then
+            If reAction = ObjectAction.Delete AndAlso rstrObjID = mstrRoleID Then
                 Populate("")
             ElseIf reAction = ObjectAction.Create Then
                 ' A newly created role becomes the shown one.
