@@ -133,10 +133,10 @@ Public Class UserControl_Admin_ValidLinkPart
 			Next
 			lvwValidLinkTypes.ResizeColumnsToFit()
 
-			lvwValidLinkTypes.EndUpdate()
-
 		Catch ex As Exception
 			Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
+		Finally
+			lvwValidLinkTypes.EndUpdate()
 		End Try
 
 		mblnInternalChange_NoEvent = False
