@@ -182,7 +182,6 @@ Partial Public Class UserControl_BucketTypeTree
                     lzBucketNode = New Infragistics.Win.UltraWinTree.UltraTreeNode(lzBucket.ObjectID, lzBucket.Name)
                     lzBucketNode.Tag = lzBucket
                     lzBucketNode.Override.NodeAppearance.Image = CInt(ImageListEntries.Bucket)
-                    Me.tvwBucketsTypes.Nodes.Add(lzBucketNode)
 
                     'Populate the root bucket node with it's subordinate CI Types
                     For Each lstrTypeObjID As String In lzBucket.ValidItemTypes
@@ -193,9 +192,10 @@ Partial Public Class UserControl_BucketTypeTree
                             lzTypeNode.Tag = lzCIType
                             lzTypeNode.Override.NodeAppearance.Image = CInt(ImageListEntries.ItemType)
                             lzTypeNode.Override.SelectedNodeAppearance.Image = CInt(ImageListEntries.ItemType)
-                            lzBucketNode.Nodes.Add(lzTypeNode)
+                            If lzCIType.IsCreatable Then lzBucketNode.Nodes.Add(lzTypeNode)
                         End If
                     Next
+                    If lzBucketNode.Nodes.Count > 0 Then Me.tvwBucketsTypes.Nodes.Add(lzBucketNode)
                 End If
 
             End If
@@ -242,7 +242,7 @@ Partial Public Class UserControl_BucketTypeTree
                                     End If
                                 Next
 
-                                If lzUniqueNode = True Then
+                                If lzUniqueNode = True AndAlso CimeraGlobal.gzSession.Cache.CITypes.Item(lstrTypeObjID).IsCreatable Then
                                     Dim lzCIType As ItemType = CimeraGlobal.gzSession.Cache.CITypes.Item(lstrTypeObjID)
                                     Dim lzTypeNode As Infragistics.Win.UltraWinTree.UltraTreeNode
                                     lzTypeNode = New Infragistics.Win.UltraWinTree.UltraTreeNode(lzNewBucket.ObjectID & "/" & lzCIType.ObjectID, lzCIType.Name)
@@ -265,6 +265,7 @@ Partial Public Class UserControl_BucketTypeTree
                             If reAction = ObjectAction.Delete Then
                                 'deletion of the type
                                 lzTypeNode.Remove()
+                                Exit For
                             Else
                                 'modification of the type
                                 Dim lzNewType As ItemType = DirectCast(rzCimeraObject, ItemType)
@@ -373,6 +374,7 @@ Partial Public Class UserControl_BucketTypeTree
 
         Dim lzDlgResult As DialogResult = lzFilterForm.ShowDialog()
         If lzDlgResult <> Windows.Forms.DialogResult.OK Then
+            lzFilterForm.Dispose()
             Return lzDlgResult
         End If
 
