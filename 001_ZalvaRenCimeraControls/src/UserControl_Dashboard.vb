@@ -36,10 +36,12 @@ Public Class UserControl_Dashboard
                 pnlDashboard.Controls.Add(lzUserControl_DashboardElement)
                 RunQuery(lzDashboardElement, lzUserControl_DashboardElement.QueryResults, rblnUserCancelled)
                 If rblnUserCancelled Then
-                    ' On cancel this returns at once, so the cursor reset, sizing and scroll reset
-                    ' below are not run.
-                    Exit Sub
+                    ' On cancel this leaves the loop at once, so the remaining elements are not
+                    ' run.
+                    Exit For
                 End If
+            Else
+                lzUserControl_DashboardElement.Dispose()
             End If
         Next
         CimeraGlobal.SetCursorNotBusy()
@@ -84,6 +86,7 @@ Public Class UserControl_Dashboard
                 ' A graphical query is deserialised and passed through the editor control to
                 ' produce the query that actually runs.
                 lzCIQuery = lzQueryControl.BuildQuery(True)
+                lzQueryControl.Dispose()
 
                 lintError = rzQueryResults.RunQueryBuilderQuery(lzCIQuery)
             Case UserQuery.QueryType.eDirectCql
