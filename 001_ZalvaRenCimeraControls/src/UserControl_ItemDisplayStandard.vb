@@ -23,6 +23,7 @@ Public Class UserControl_ItemDisplayStandard
 	Public Sub New(ByVal rblnDisplayNavBar As Boolean)
 		Me.New()
     mblnDisplayNavBar = rblnDisplayNavBar
+    Me.NavBar.Visible = rblnDisplayNavBar
     pnlDetails.AutoSize = True
   End Sub
 #End Region
@@ -41,7 +42,9 @@ Public Class UserControl_ItemDisplayStandard
       Me.ItemDisplayInfo.ClearAllControls()
       'Clear panel
       While Me.pnlDetails.Controls.Count > 0
+        Dim ctlOld As Control = Me.pnlDetails.Controls(0)
         Me.pnlDetails.Controls.RemoveAt(0)
+        ctlOld.Dispose()
       End While
 
       If TypeOf Me.ItemDisplayInfo.Object Is CIObject Then
@@ -86,7 +89,7 @@ Public Class UserControl_ItemDisplayStandard
       pnlScrollingArea.AutoScrollMinSize = pnlDetails.MinimumSize
       ' With a 150 nav bar, zero padding and a widest section of 600, the width is 150 + 600 + 20
       ' = 770.
-      mzPreferredSize = New Size(Me.NavBar.Width + pnlClientArea.DockPadding.Left + intWidth + pnlClientArea.DockPadding.Right + SCROLLBAR_WIDTH,
+      mzPreferredSize = New Size(If(mblnDisplayNavBar, Me.NavBar.Width, 0) + pnlClientArea.DockPadding.Left + intWidth + pnlClientArea.DockPadding.Right + SCROLLBAR_WIDTH,
                                  pnlClientArea.DockPadding.Top + pnlDetails.Height + pnlClientArea.DockPadding.Bottom)
 
       Return rzErr.RC
