@@ -46,11 +46,13 @@ Public Class UserControl_ReadOnlyCheckBox
     End Property
     '--------------------------------------------------------------------------------------------------------------------------
     Protected Overrides Sub OnCheckedValueChanged()
-        If mblnReadOnly Then
+        If mblnReadOnly AndAlso MyBase.Checked <> mblnChecked Then
             ' Cleared so the change raised by restoring the value is ignored instead of recursing.
             mblnReadOnly = False
             MyBase.Checked = mblnChecked
             mblnReadOnly = True
+        Else
+            MyBase.OnCheckedValueChanged()
         End If
     End Sub
 End Class
