@@ -72,6 +72,7 @@ Public Class UserControl_ReadOnlyOptionSet
                 ' Cleared so the handler does not undo this index set by code.
                 mblnReadOnly = False
                 MyBase.CheckedIndex = Value
+                moValue = MyBase.Value
                 mblnReadOnly = True
             Else
                 MyBase.CheckedIndex = Value
