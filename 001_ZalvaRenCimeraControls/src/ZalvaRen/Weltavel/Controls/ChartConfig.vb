@@ -583,7 +583,9 @@ Namespace Global.ZalvaRen.Weltavel.Controls
 					End If
 
 					' Get length of item strings
-					DataSetHelper.FindLongestEntryInColumn(mzChartControl.DataTable, "", 0, mzChartControl.Chart.Axis.X.Labels.Font, mzChartControl.Chart.CreateGraphics, intItemMaxPixelSize, 0, intSeriesMaxPixelSize, 0, True)
+					Using zGraphics As Graphics = mzChartControl.Chart.CreateGraphics
+						DataSetHelper.FindLongestEntryInColumn(mzChartControl.DataTable, "", 0, mzChartControl.Chart.Axis.X.Labels.Font, zGraphics, intItemMaxPixelSize, 0, intSeriesMaxPixelSize, 0, True)
+					End Using
 
 					' Adds a fixed 20 pixels when the data value is drawn after the item label.
 					If Axis_BarOrColumn_DataValue_AfterItem Then
