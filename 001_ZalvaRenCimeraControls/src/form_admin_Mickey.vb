@@ -76,6 +76,8 @@ Public Class Form_Admin_Mickey
 
         Try
             Dim rzErr As New Common.ErrorInfo
+            cmdClose.Enabled = False
+            cmdGoCreate.Enabled = False
             Dim rzCIs As New Common.LiveObjects
             Dim rintRC As Integer = GetAllItemsOfItemType("TYP:1", rzCIs, rzErr)
             ' The log is replaced before the first entry, so View Log only shows the most recent
@@ -104,6 +106,8 @@ Public Class Form_Admin_Mickey
         Catch ex As Exception
             Form_ErrorDisplay.Display(Common.CimeraError.CIM001(ex))
         Finally
+            cmdClose.Enabled = True
+            cmdGoCreate.Enabled = True
             txtProgress.Text = "Processing Complete"
             mzLog.DisplayLogFile()
         End Try
