@@ -25,6 +25,9 @@ Public Class uc_FDI
             ' Without a parent the padlock is taken out of the layout, so only inherited tiles
             ' show it.
             Controls.Remove(PadlockBox)
+            Dim padlockImage As Image = PadlockBox.Image
+            PadlockBox.Dispose()
+            If padlockImage IsNot Nothing Then padlockImage.Dispose()
         End If
         Fdi = rFdi
         Tag = Fdi.ObjectID
