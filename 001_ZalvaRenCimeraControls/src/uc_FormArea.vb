@@ -92,10 +92,18 @@ Public Class uc_FormArea
 
     Public Sub Delete(ByVal rSection As uc_Section)
         rSection.Deselect()
+        Dim ctlSeparatorBelow As Control = rSection.Parent.Controls(rSection.Parent.Controls.GetChildIndex(rSection) + 1)
         ' RemoveSection runs while the section is still in the collection, and the ID lookup runs
         ' after it.
         Me.RemoveSection(rSection)
         mLayoutManager.FieldsAndFormItems.Sections.Remove(rSection.Section.ID)
+        ctlSeparatorBelow.Dispose()
+        For Each ucaArea As uc_SectionArea In {rSection.SectionTop, rSection.SectionMiddle, rSection.SectionBottom}
+            For Each ctlInArea As Control In ucaArea.FDIs.Controls
+                mLayoutManager.UnRegisterControl(ctlInArea)
+            Next
+        Next
+        rSection.Dispose()
     End Sub
 
     Public Sub AddSection(ByVal rSectionControl As uc_Section, ByVal rAfterSeparator As uc_SeparatorSection)
