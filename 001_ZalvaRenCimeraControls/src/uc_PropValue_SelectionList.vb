@@ -111,9 +111,6 @@ Public Class uc_PropValue_SelectionList
                 End If
             Next
             SetBoldIfNotDefault()
-            ' Raised on every call that is not skipped, including both calls in Initialise, even
-            ' if the selection did not change.
-            OnPropChanged()
         End If
     End Sub
 
