@@ -93,8 +93,10 @@ Public Class uc_SectionArea
                 rPrecedingSeparator = rFdi.Parent.Controls.Item(curFDIIndex - 1)
                 ' The separator below is removed before the FDI, so curFDIIndex still points at
                 ' the FDI for the second removal.
-                mLayoutManager.UnRegisterControl(rFdi.Parent.Controls.Item(curFDIIndex + 1))
+                Dim rFollowingSeparator As Control = rFdi.Parent.Controls.Item(curFDIIndex + 1)
+                mLayoutManager.UnRegisterControl(rFollowingSeparator)
                 rFdi.Parent.Controls.RemoveAt(curFDIIndex + 1)
+                rFollowingSeparator.Dispose()
                 mLayoutManager.UnRegisterControl(rFdi.Parent.Controls.Item(curFDIIndex))
                 rFdi.Parent.Controls.RemoveAt(curFDIIndex)
                 rFdi.SectionArea = Nothing
@@ -221,6 +223,7 @@ Public Class uc_SectionArea
             Case Else
                 mLayoutManager.FieldsAndFormItems.Fdis.Remove(rFdi.Fdi.ObjectID)
         End Select
+        rFdi.Dispose()
     End Sub
 
     Public Sub ResizeToContents()
