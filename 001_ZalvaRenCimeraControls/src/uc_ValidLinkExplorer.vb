@@ -172,6 +172,9 @@ Public Class uc_ValidLinkExplorer
                                 mHistory.RemoveAt(lint)
                             End If
                         Next
+                        If Not mCurrentItemTypeKey Is Nothing AndAlso mCurrentItemTypeKey.ItemTypeId = rstrObjID Then
+                            mCurrentItemTypeKey = Nothing
+                        End If
                         If mHistory.Count = 0 Then
                             cmdBack.Enabled = False
                         End If
