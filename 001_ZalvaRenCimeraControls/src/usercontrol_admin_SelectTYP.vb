@@ -201,7 +201,8 @@ Public Class usercontrol_admin_SelectTYP
     Private Sub ExcludeItemType(ByVal rzItemType As Common.ItemType)
 
         mlvwType_Selected.RemoveItem(rzItemType)
-        mlvwType_Candidates.AddItem(rzItemType)
+        ' A type on the exclusion list leaves the selected list but is not offered as a candidate.
+        If Not mzItemTypeIDs_ToExclude.Contains(rzItemType.ObjectID) Then mlvwType_Candidates.AddItem(rzItemType)
 
     End Sub
 
