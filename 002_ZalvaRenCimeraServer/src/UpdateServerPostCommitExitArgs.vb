@@ -14,6 +14,7 @@ Public Class UpdateServerPostCommitExitArgs
 	''' </summary>
 	Private mzUserCreds As UserCredentials
 	Private mstrSessionID As String
+	Private miDataManager As ICimeraDataManager
 	Private mzServerRequests As ServerRequests
 	Private mzNotifications As NotificationList
 	Private mzReason As ReasonInfo
@@ -33,6 +34,7 @@ Public Class UpdateServerPostCommitExitArgs
 		MyBase.New(rzExitData)
 		mzUserCreds = rzUserCreds
 		mstrSessionID = rstrSessionID
+		miDataManager = riDataManager
 		mzServerRequests = rzServerRequests
 		mzNotifications = rzNotifications
 		mzReason = rzReason
@@ -56,6 +58,16 @@ Public Class UpdateServerPostCommitExitArgs
 	Public ReadOnly Property SessionID() As String
 		Get
 			Return mstrSessionID
+		End Get
+	End Property
+	''' <summary>
+	''' A reference to the CimeraDataManager object.
+	''' </summary>
+	''' <returns></returns>
+	''' <remarks></remarks>
+	Public ReadOnly Property CimeraDataManager() As ICimeraDataManager
+		Get
+			Return miDataManager
 		End Get
 	End Property
 	''' <summary>
