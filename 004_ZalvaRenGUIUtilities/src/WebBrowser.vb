@@ -10,6 +10,7 @@ Public Class WebBrowser
     Private mHistoryPos As Integer
     Private mShowHeader As Boolean = True
     Private mblnManualNavigation As Boolean = False
+    Private mintManualFromPos As Integer
 
     Const DISABLE_SOUNDS = 21
 
@@ -95,6 +96,7 @@ Public Class WebBrowser
 
     Public Sub NavigateBack()
         If mHistoryPos > 0 Then
+            mintManualFromPos = mHistoryPos
             mHistoryPos -= 1
             mblnManualNavigation = True
             BrowserControl.Navigate(mHistory(mHistoryPos))
@@ -102,6 +104,7 @@ Public Class WebBrowser
     End Sub
     Public Sub NavigateForward()
         If mHistoryPos < mHistory.Count - 1 Then
+            mintManualFromPos = mHistoryPos
             mHistoryPos += 1
             mblnManualNavigation = True
             BrowserControl.Navigate(mHistory(mHistoryPos))
@@ -141,7 +144,7 @@ Public Class WebBrowser
                     mHistoryPos += 1
                     If mHistoryPos < 0 OrElse mHistoryPos > mHistory.Count - 1 OrElse mHistory(mHistoryPos) <> e.Url.OriginalString Then
                         Do While mHistoryPos <= mHistory.Count - 1
-                            mHistory.Remove(mHistory(mHistoryPos))
+                            mHistory.RemoveAt(mHistoryPos)
                         Loop
                         mHistory.Add(e.Url.OriginalString)
                     End If
@@ -149,6 +152,9 @@ Public Class WebBrowser
                     cmdBack.Visible = mHistoryPos > 0
                     cmdForward.Visible = mHistoryPos < mHistory.Count - 1
                 End Try
+            ElseIf mblnManualNavigation Then
+                mblnManualNavigation = False
+                mHistoryPos = mintManualFromPos
             End If
         End If
     End Sub
@@ -245,7 +251,7 @@ Public Class WebBrowser
         iHTMLDoc3 = CType(BrowserControl.Document.DomDocument, IHTMLDocument3)
         iHTMLElement2 = CType(iHTMLDoc2.body, IHTMLElement2)
 
-        If iHTMLElement2 Is Nothing Then Return 0
+        If iHTMLElement2 Is Nothing Then Return RequiredHeight
 
         iHTMLElementRoot2 = CType(iHTMLDoc3.documentElement, IHTMLElement2)
 
