@@ -130,6 +130,7 @@ Public Class Session
                 zPrintDocument.DefaultPageSettings.Margins.Bottom = 40
                 zPrintDocument.DefaultPageSettings.Margins.Left = 40
                 zPrintDocument.DefaultPageSettings.Margins.Right = 40
+                mzPrintDocument = zPrintDocument
                 Return zPrintDocument
             Else
                 Return mzPrintDocument
@@ -842,6 +843,7 @@ Public Class Session
         mstrUpdateServerName = ""
         mstrQueryServerName = ""
         mstrIndexingServerName = ""
+        mstrReportingServerName = ""
         mblnUseWindowsAuthentication = False
         mstrAuthenticatedUser = ""
         mzWindowsCredentials = Nothing
@@ -1604,6 +1606,7 @@ Public Class Session
                 CloseProxy(zDownloadServer)
 
             Catch exFNF As ServiceModel.FaultException(Of IO.FileNotFoundException)
+                AbortProxy(zDownloadServer)
                 Return rzErr.AddError(CimeraUiError.CIU320(rstrFileDisplayName, rstrServerFilePath))
 
             Catch ex As Exception
@@ -3316,6 +3319,9 @@ Public Class Session
                     If ProcessCommonServerCallExceptions(zIndexingServer, ex, zPartErr) > RC_OK Then
                         rzSystemInfo.IndexingManagerError = "Unable to retrieve Indexing Manager details."
                         rzSystemInfo.IndexingManagerErrorDetails = zPartErr.ToString()
+                    Else
+                        rzSystemInfo.IndexingManagerError = "Unable to retrieve Indexing Manager details."
+                        rzSystemInfo.IndexingManagerErrorDetails = ex.ToString()
                     End If
                 End Try
 
@@ -3603,6 +3609,9 @@ Public Class Session
             Dim zServerRequest As ServerRequest = New ServerRequest_CreateUser(rzNewUser, rzNewUserPrivs, rstrInitialPswd, mstrSessionKey)
             Dim zServerRequests As ServerRequests = New ServerRequests(zServerRequest)
             Dim eRC As Integer = ProcessUpdateServerRequests(zServerRequests, rzReason, rzErr)
+            If eRC > RC_WARNING Then
+                Return eRC
+            End If
             rzNewUser = CType(CType(zServerRequests(0), ServerRequest_CreateUser).NewCacheObject, User)
             Return eRC
 
