@@ -28,6 +28,7 @@ Public Class ReadOnlyRemoteFile : Implements IDisposable
   Public Sub Save(ByVal rstrLocalPath As String, ByVal rstrFileTransferMsg As String)
     Dim zChunk() As Byte
     Dim zLocalFile As IO.FileStream = IO.File.Create(rstrLocalPath)
+    Try
     Dim lngTotalSize As Integer = miReadOnlyRemoteFile.GetTotalSize()
     Dim lngChunkSize As Integer = 65500
     Dim lngDataRemaining As Integer = lngTotalSize
@@ -38,12 +39,14 @@ Public Class ReadOnlyRemoteFile : Implements IDisposable
       'Transfer the file down
       zChunk = miReadOnlyRemoteFile.GetChunk(lngChunkSize)
       zLocalFile.Write(zChunk, 0, zChunk.Length)
-      lngDataRemaining -= lngChunkSize
+      lngDataRemaining -= Math.Min(lngChunkSize, lngDataRemaining)
       ' Example: with 131000 bytes, one chunk leaves 65500, so progress is 100 - 50 = 50.
       RaiseEvent FileTransferProgress(rstrFileTransferMsg, 100 - Convert.ToInt32(lngDataRemaining / lngTotalSize * 100.0))
     Loop
     RaiseEvent FileTransferProgress(rstrFileTransferMsg, 100)
+    Finally
     zLocalFile.Close()
+    End Try
     zLocalFile = Nothing
     ' The stream is closed first because flushing writes would otherwise change the last write
     ' time set here.
