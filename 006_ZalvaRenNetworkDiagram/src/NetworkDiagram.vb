@@ -68,6 +68,7 @@ Public Class NetworkDiagram
         mblnScrollRequiredToHighlitNode = rblnScrollHighlitNodeIntoView
 
         Draw(rzGraphic)
+        rzGraphic.Dispose()
 
     End Sub
 
@@ -385,6 +386,8 @@ Public Class NetworkDiagram
                     RaiseEvent SelectionChanged()
                 End If
             End If
+
+            rzGraphics.Dispose()
 
         End If
 
