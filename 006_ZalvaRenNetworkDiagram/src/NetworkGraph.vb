@@ -112,8 +112,8 @@ Public Class NetworkGraph
     ''' </summary>
     Public Function AddNode(rNode As Node) As Node
         ' Dictionary.Add throws ArgumentException for a name already present.
-        DrawingDocument.ActiveLayer.AddChild(rNode.Shape)
         mNodes.Add(rNode.Name, rNode)
+        DrawingDocument.ActiveLayer.AddChild(rNode.Shape)
         Return rNode
     End Function
 
