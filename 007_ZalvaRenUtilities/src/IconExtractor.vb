@@ -8,12 +8,12 @@ Public Class IconExtractor
 
 #Region "Declares"
 
-    Private Structure SHFILEINFO
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> Private Structure SHFILEINFO
         Public hIcon As IntPtr
         Public iIcon As Integer
         Public dwAttributes As Integer
-        <MarshalAs(UnmanagedType.LPStr)> Public szDisplayName As String
-        <MarshalAs(UnmanagedType.LPStr)> Public szTypeName As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> Public szDisplayName As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)> Public szTypeName As String
 
         ''' <summary>
         ''' The argument is ignored; a Structure cannot declare a parameterless Sub New.
