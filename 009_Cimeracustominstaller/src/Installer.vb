@@ -51,9 +51,9 @@ Imports System.IO
 
             MyBase.Install(savedState)
 
-            ' Backslashes are trimmed from both ends so that appending "\databases" gives exactly
+            ' Trailing backslashes are trimmed so that appending "\databases" gives exactly
             ' one separator.
-            Dim lstrSourceDir As String = Me.Context.Parameters("SourceDir").Trim(New Char() {"\"c})
+            Dim lstrSourceDir As String = Me.Context.Parameters("SourceDir").TrimEnd(New Char() {"\"c})
 
             Dim lstrCommonDir As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\ZalvaRen\Cimera"
             Dim lstrClientDir As String = lstrCommonDir & "\Client"
