@@ -512,11 +512,13 @@ Public Class ChartControl
     Private Sub cboGroupByField2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboGroupByField2.ValueChanged
         DisableSwapIfNoGroup2()
         If mblnInternalChange_NoEvent Then Exit Sub
+        If cboGroupByField2.SelectedItem Is Nothing Then Exit Sub
         GroupBy_Field2 = CType(cboGroupByField2.SelectedItem.DataValue, String)
         SummarizeData_LoadChart()
     End Sub
     Private Sub cboDatePeriod_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDatePeriod.ValueChanged
         If mblnInternalChange_NoEvent Then Exit Sub
+        If cboDatePeriod.SelectedItem Is Nothing Then Exit Sub
         DateGroupingPeriod = CType(cboDatePeriod.SelectedItem.DataValue, CimeraCommonFunctions.eDateGroupingPeriod)
 
         ' The date period is applied when live objects are turned into the base table, so a change
@@ -580,7 +582,7 @@ Public Class ChartControl
         SummarizeData_LoadChart()
     End Sub
     Private Sub NewWindow()
-        If cboGroupByField1.SelectedItem Is Nothing Then Exit Sub
+        If cboGroupByField1.SelectedItem Is Nothing OrElse cboGroupByField2.SelectedItem Is Nothing OrElse cboChartType.SelectedItem Is Nothing Then Exit Sub
         Dim leType As ChartUserConfig.ChartType
         Select Case CType(cboChartType.SelectedItem.DataValue, ChartConfigure.eChartType)
             Case ChartConfigure.eChartType.BarChart : leType = ChartUserConfig.ChartType.Bar
@@ -653,6 +655,7 @@ Public Class ChartControl
     End Sub
     Private Sub cboChartType_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboChartType.ValueChanged
         If mblnInternalChange_NoEvent Then Exit Sub
+        If cboChartType.SelectedItem Is Nothing Then Exit Sub
         mzChartConfig.ChartType = CType(cboChartType.SelectedItem.DataValue, ChartConfigure.eChartType)
         AdjustControlsBasedOnValues()
         SummarizeData_LoadChart()
