@@ -180,8 +180,10 @@ Public Class ConfigExplorerTreeViewComparer
         Else
             If GeneralCimeraFunctions.CompareStrings_Is_A_gt_B(rsItemXText, rsItemYText) Then
                 Return 1
-            Else
+            ElseIf GeneralCimeraFunctions.CompareStrings_Is_A_gt_B(rsItemYText, rsItemXText) Then
                 Return -1
+            Else
+                Return 0
             End If
         End If
     End Function
