@@ -71,6 +71,7 @@ Public Class UserControl_CiExplorer
                 items.EnsurePanesEqualLayout()
 
             Finally
+                pnlCIArea.Controls.Remove(lblRetrieving)
                 SetCursorNotBusy()
             End Try
 
