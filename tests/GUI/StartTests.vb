@@ -22,6 +22,13 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub CommandLineTakesQuotedConfigNamesWithSpaces()
+        Dim lstrDir As String = IO.Directory.CreateDirectory(IO.Path.Combine(mstrDir, "my dir")).FullName
+        Assert.Equal("my client.config", New CommandLineParameters("/cf ""my client.config"" /d CIMERA").ClientCommConfigFilename)
+        Assert.Equal(lstrDir, New CommandLineParameters("/d CIMERA /cd """ & lstrDir & """").ClientCommConfigDir)
+    End Sub
+
+    <Fact>
     Public Sub WindowSwitchOpensTheProcessModeller()
         LogOn()
         Call New CommandLineParameters("/w PROCESSMODELLER").OpenWindow()

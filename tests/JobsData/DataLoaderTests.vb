@@ -193,4 +193,10 @@ Public Class DataLoaderTests
             Assert.Equal(2, Part(Of ListView)(lzList, "lvwVersions").Items.Count)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CsvEndingInsideAQuotedValueIsRefused()
+        LogOn()
+        Assert.Contains("inside a quoted value", RunLoader(String.Join(vbCrLf, "$$ROLE", """Tester"), True))
+    End Sub
 End Class

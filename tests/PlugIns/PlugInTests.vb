@@ -178,6 +178,13 @@ Public Class PlugInTests
     End Sub
 
     <Fact>
+    Public Sub CustomActionWithOnlyAButtonTextLoads()
+        Dim lzControl As New FieldControl_CustomAction
+        lzControl.Initialise(Nothing, DisplayItem("Go"), Nothing, Nothing, New ToolTip)
+        Assert.Equal("Go", lzControl.ButtonText)
+    End Sub
+
+    <Fact>
     Public Sub ValidLinkAddItemsPlugInSuppliesTheTargets()
         OpenMainWithSample()
         Dim lzWeb As CIObject = NewItem("web02"), lzErr As New ErrorInfo
