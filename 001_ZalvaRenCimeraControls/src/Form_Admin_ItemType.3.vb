@@ -76,7 +76,7 @@ Partial Public Class Form_Admin_ItemType
             Case Form_Admin_ItemType.Mode.eAdd, Form_Admin_ItemType.Mode.eClone
                 uForm.txtName.Focus()
             Case Form_Admin_ItemType.Mode.eDisplay
-                uForm.cmdOK.Focus()
+                uForm.cmdCancel.Focus()
             Case Form_Admin_ItemType.Mode.eUpdate
                 uForm.cmdCancel.Focus()
         End Select

@@ -91,7 +91,7 @@ Public Class Form_Admin_Link
             Case Form_Admin_Link.Mode.eAdd, Form_Admin_Link.Mode.eClone
                 zForm.txtName.Focus()
             Case Form_Admin_Link.Mode.eDisplay
-                zForm.cmdOK.Focus()
+                zForm.cmdCancel.Focus()
             Case Form_Admin_Link.Mode.eUpdate
                 zForm.cmdCancel.Focus()
         End Select

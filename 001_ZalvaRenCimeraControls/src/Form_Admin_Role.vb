@@ -61,7 +61,7 @@ Public Class Form_Admin_Role
                 frmScreen.txtName.Focus()
 
             Case Form_Admin_Role.Mode.eDisplay
-                frmScreen.cmdOK.Focus()
+                frmScreen.cmdCancel.Focus()
 
             Case Form_Admin_Role.Mode.eUpdate
                 frmScreen.cmdCancel.Focus()

@@ -59,7 +59,7 @@ Public Class Form_Admin_Status
             Case Mode.eUpdate
                 frmAdminStatus.cmdCancel.Focus()
             Case Mode.eDisplay
-                frmAdminStatus.cmdOK.Focus()
+                frmAdminStatus.cmdCancel.Focus()
         End Select
 
     End Function
