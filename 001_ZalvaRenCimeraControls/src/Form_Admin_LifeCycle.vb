@@ -204,7 +204,7 @@ Partial Public Class Form_Admin_LifeCycle
             Return 4
         End If
 
-        Display(gzSession.Cache.LifeCycles(rstrLifeCycleObjID), reMode)
+        Return Display(gzSession.Cache.LifeCycles(rstrLifeCycleObjID), reMode)
 
     End Function
 

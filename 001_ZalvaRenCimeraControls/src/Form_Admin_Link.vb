@@ -41,8 +41,8 @@ Public Class Form_Admin_Link
     End Function
 
     ''' <summary>
-    ''' Returns 4 after reporting the error when the ID is not in the cache. Otherwise it falls
-    ''' through to 0.
+    ''' Returns 4 after reporting the error when the ID is not in the cache. Otherwise it returns
+    ''' what Display returns for the cached link.
     ''' </summary>
     Public Shared Function Display(ByVal rstrLinkObjID As String, _
                                    ByVal reMode As Mode) As Integer
@@ -52,7 +52,7 @@ Public Class Form_Admin_Link
             Return 4
         End If
 
-        Display(CimeraGlobal.gzSession.Cache.Links.Item(rstrLinkObjID), reMode)
+        Return Display(CimeraGlobal.gzSession.Cache.Links.Item(rstrLinkObjID), reMode)
 
     End Function
 
