@@ -22,6 +22,7 @@ Public Class Form_Activity
     ' Errors are shown whenever the count is above zero, but only a count above four stops here;
     ' lower counts still go on to load the result, when it holds one.
     If liErrors > 4 OrElse lzResults Is Nothing OrElse lzResults.Count = 0 Then
+      frmActivity.Dispose()
       Return Nothing
     End If
 
