@@ -241,4 +241,19 @@ Public Class FormTests
         Assert.Equal("SEC:SERVER", gzSession.Cache.CITypes("TYP:SERVER").CIDisplayItems("FLD:O$CIOWNER").SectionID)
     End Sub
 
+    <Fact>
+    Public Sub ItemTypeEditedAfterApplyAsksToSaveOnClose()
+        OpenMain()
+        Form_Admin_ItemType.Display("TYP:SERVER", Form_Admin_ItemType.Mode.eUpdate)
+        Dim lzForm As Form_Admin_ItemType = Opened(Of Form_Admin_ItemType)()
+        Part(Of Control)(lzForm, "txtDescription").Text = "Applied"
+        Part(Of UltraButton)(lzForm, "cmdApply").PerformClick()
+        Part(Of Control)(lzForm, "txtDescription").Text = "Saved on close"
+        AnswerMessageBox("Yes")
+        Part(Of UltraButton)(lzForm, "cmdCancel").PerformClick()
+        Application.DoEvents()
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+        Assert.Equal("Saved on close", gzSession.Cache.CITypes("TYP:SERVER").Description)
+    End Sub
+
 End Class

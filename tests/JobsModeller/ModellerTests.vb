@@ -399,6 +399,21 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub ItemTypeEditorExportKeepsAnInheritedFieldMovedToAnotherSection()
+        OpenMain()
+        Dim lzServer As ItemType = gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER")
+        Dim lzFields As New FieldsAndFormItems(lzServer.ContainerTypeObjId, lzServer.SupplementalTypesObjIds, lzServer, False)
+        ' An override that only moves an inherited field into the type's own section.
+        Dim lzMoved As FormDisplayItem = FormDisplayItem.NewOverrideSkeleton(lzFields.InheritedFdis.Cast(Of FormDisplayItem).First.ObjectID)
+        lzMoved.SectionID = "SEC:SERVER"
+        lzFields.Fdis.AddReplace(lzMoved)
+        Dim lzFdis As New FormDisplayItemCollection
+        lzFields.ExportFieldsAndFormItems(New FieldDefCollection, New FieldRuleCollection, New FormSectionCollection, lzFdis)
+        Assert.True(lzFdis.Exists(lzMoved.ObjectID))
+        Assert.Equal("SEC:SERVER", lzFdis(lzMoved.ObjectID).SectionID)
+    End Sub
+
+    <Fact>
     Public Sub ValidLinksReportListsAPeerRuleWithItsTypeAtBothEnds()
         OpenMain()
         ' A peer rule as New Valid Link to Peer builds it: Server in Part1, no Part2.
@@ -411,6 +426,23 @@ Public Class ModellerTests
         Dim lzTable As Data.DataTable = Part(Of UserControl_Grid)(Application.OpenForms.OfType(Of Form_Grid).Single, "uc_Grid").UltraGrid.DataSource
         Assert.Equal({"Server|Server|F", "Server|Server|B"}, lzTable.Select("[VLK Name] = 'Srv depends Srv'").Select(Function(r) r("Part1Type") & "|" & r("Part2Type") & "|" & r("Dir")))
         Assert.Equal(2, lzTable.Select("[VLK Name] = 'History'").Length)
+    End Sub
+
+    <Fact>
+    Public Sub ValidLinksReportListsDescendantsOfAContainerWithParentChildJoins()
+        OpenMain()
+        ' A parent-child rule from the non-creatable root type to Server: its rows are the root's creatable descendants.
+        Dim lzPart1 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 0, False, False), lzPart2 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 0, False, False)
+        lzPart1.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, ItemType.ROOT_UNVERSIONED, Nothing))
+        lzPart2.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzErr As New ErrorInfo, lzLink As CacheObject = New Link("", "Holds", "", "holds", "is held by", Link.LinkType.ParentChild, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New ValidLink("", "Any holds Srv", "", lzLink.ObjectID, ValidLink.LinkType.Normal, False, CIObject.CIObjectType.None, "", lzPart1, lzPart2, 0), Nothing, lzErr))
+        Dim lzTable As Data.DataTable = Form_Admin_Reports.ValidLinksReportToDataTable.GenerateDataTable(True)
+        Assert.Empty(ErrorsShown)
+        ' Backward, the Server view (part 2) joins the link's target column and part 1 its source column.
+        Dim lstrSQL As String = lzTable.Select("[VLK Name] = 'Any holds Srv' AND Dir = 'B' AND Part2Type = 'Server'").Single()("Reporting DB Example SELECT SQL")
+        Assert.Matches("CIOBJID = \S+\.TargetId\r\nINNER JOIN \S+ ON  \S+\.SourceId = ", lstrSQL)
     End Sub
 
     <Fact>
