@@ -505,7 +505,7 @@ Public Class Form_Query
             End If
 
             mzOriginalQuery = DirectCast(zUser, UserQuery)
-            mzPublishingOptions = mzOriginalQuery.PublishingOptions
+            mzPublishingOptions = mzOriginalQuery.PublishingOptions.Clone
             mzSymbolics = mzOriginalQuery.Symbolics
             Me.Text = mzPublishingOptions.Name
             ' After Save As the form edits the newly saved item, so it is no longer read-only.
@@ -551,7 +551,7 @@ Public Class Form_Query
             End If
 
             mzOriginalQuery = DirectCast(zQuery, UserQuery)
-            mzPublishingOptions = mzOriginalQuery.PublishingOptions
+            mzPublishingOptions = mzOriginalQuery.PublishingOptions.Clone
             Me.Text = mzPublishingOptions.Name
             Me.ReadOnly = False
 
