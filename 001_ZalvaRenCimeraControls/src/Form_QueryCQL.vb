@@ -523,11 +523,12 @@ Public Class Form_QueryCQL
     End Function
 
     ''' <summary>
-    ''' Clears the name, CQL and results. mzQuery and the snapshots are left unchanged.
+    ''' Clears the query, name, CQL and results. The snapshots are left unchanged.
     ''' </summary>
     Private Sub cmdNewQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewQuery.Click
 
         meMode = Mode.NewQuery
+        mzQuery = Nothing
         txtQueryName.Text = ""
         txtCQL.Text = ""
         QueryResults.Clear()
