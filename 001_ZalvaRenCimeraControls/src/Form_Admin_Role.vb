@@ -289,7 +289,7 @@ Public Class Form_Admin_Role
 
         zRole = GetRoleFromScreen()
 
-        ErrorProvider1 = New ErrorProvider
+        ErrorProvider1.Clear()
 
         zError = New ErrorInfo
 

@@ -226,7 +226,7 @@ Public Class Form_Admin_Status
 
         zStatusAfter = GetStatusFromScreen()
 
-        ErrorProvider1 = New ErrorProvider
+        ErrorProvider1.Clear()
         blnError = False
 
         If zStatusAfter.Name = "" Then
