@@ -433,6 +433,32 @@ Public Class QueryJobsTests
     End Sub
 
     <Fact>
+    Public Sub FullTextSearchTakesAFieldNameInSquareBrackets()
+        OpenMainWithServers()
+        Call New MenuItem_QueryTypeFullText("Full text query", "BKT:GENERAL", "TYP:SERVER").PerformClick()
+        Dim lzForm As Form_FullTextQuery = Application.OpenForms.OfType(Of Form_FullTextQuery).Single
+        Part(Of Control)(lzForm, "cboQueryString").Text = "[Name](web02)"
+        Part(Of Object)(lzForm, "cmdSearch").PerformClick()
+        Dim lzPage As IndexQueryPage = Nothing
+        Assert.Equal(RC_OK, gzSession.QueryFullTextIndex(Part(Of String)(lzForm, "mstrResolvedQueryString"), 0, 10, lzPage, New ErrorInfo))
+        Assert.Equal("[Server] web02 (Exists)", CType(lzPage.Results.Single, IndexQueryResult_Item).ObjectSpec)
+    End Sub
+
+    <Fact>
+    Public Sub ReportingAssistantKeepsAnUntickedFieldWhenATypeIsExpandedAgain()
+        OpenMainWithServers()
+        Dim lzHelper As Form_ReportingDbHelper = Form_ReportingDbHelper.Display()
+        Dim lzServer As Infragistics.Win.UltraWinTree.UltraTreeNode = Part(Of Infragistics.Win.UltraWinTree.UltraTree)(lzHelper, "UltraTree1").Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).First(Function(n) n.Text = "Server")
+        lzServer.Expanded = True
+        Dim lzField As Infragistics.Win.UltraWinTree.UltraTreeNode = lzServer.Nodes(0).Nodes(0)
+        lzField.CheckedState = CheckState.Unchecked
+        lzServer.Expanded = False
+        lzServer.Expanded = True
+        Assert.Equal(CheckState.Unchecked, lzServer.Nodes(0).Nodes(0).CheckedState)
+        Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown))
+    End Sub
+
+    <Fact>
     Public Sub MyQueueAndGroupQueueListTheWorkflowItemsAssignedToMeAndToMyGroupAndDropOneReassigned()
         LogOn()
         Dim lzErr As New ErrorInfo
