@@ -752,11 +752,10 @@ Public Class GridClasses
 
         Public Sub AddCell_ItemLookup(ByVal rstrFieldID As String, ByVal rstrQualifier As String, ByVal rstrDisplayText As String, ByVal rstrObjID As String)
             AddCell_FromValue(rstrFieldID, rstrQualifier, rstrDisplayText)
-            ' The link is stored under the qualifier and field ID as passed, while
-            ' CellItemLookupObjID upper-cases before looking up. Pass them in upper case for the
-            ' link to be found. The link is stored even when the display text is empty and no
-            ' value cell is kept.
-            mzGridDataRow_GridCellLookupLinkObjectID.Add(rstrObjID, rstrQualifier & rstrFieldID)
+            ' The link is stored under the upper-cased column ID, as CellItemLookupObjID looks it
+            ' up. The link is stored even when the display text is empty and no value cell is
+            ' kept.
+            mzGridDataRow_GridCellLookupLinkObjectID.Add(rstrObjID, (rstrQualifier & rstrFieldID).ToUpper)
         End Sub
 
         Public Property Appearance() As GridClasses.GridAppearance
@@ -829,9 +828,7 @@ Public Class GridClasses
                 End If
             End Get
             Set(ByVal Value As GridClasses.GridAppearance)
-                ' The key is stored as passed, but the getter upper-cases before looking up, so
-                ' pass upper-case IDs when setting directly.
-                mzGridDataRow_GridCellAppearance.AddReplace(Value, rstrColumnID)
+                mzGridDataRow_GridCellAppearance.AddReplace(Value, rstrColumnID.ToUpper)
             End Set
         End Property
 
@@ -846,9 +843,7 @@ Public Class GridClasses
                 End If
             End Get
             Set(ByVal Value As Object)
-                ' Stored under the key as passed; the getter upper-cases, so set it with
-                ' upper-case IDs.
-                mzGridDataRow_GridCellTag.AddReplace(Value, rstrColumnID)
+                mzGridDataRow_GridCellTag.AddReplace(Value, rstrColumnID.ToUpper)
             End Set
         End Property
 
