@@ -1140,10 +1140,9 @@ Public Class GridClasses
             Dim lstrResultSetHeading As String = rstrColumnTitle.Trim.Replace(" ", "_")
             mzGroupByFieldList.Add(lstrColumnID)
             mzGroupByFieldList_ForFieldList.Add(lstrColumnID & " " & lstrResultSetHeading)
-            ' The test uses the untrimmed title. An empty title keys the column ID on itself and
-            ' leaves the entry as the ID plus a trailing space. A title of only spaces gives an
-            ' empty heading.
-            If rstrColumnTitle = "" Then
+            ' The test uses the trimmed heading, so an empty title or one of only spaces keys the
+            ' column ID on itself and leaves the entry as the ID plus a trailing space.
+            If lstrResultSetHeading = "" Then
                 mzGroupByColumnIDsKeyedOnTitle.Add(lstrColumnID, lstrColumnID)
             Else
                 ' The ID is keyed on the same heading used in the field list, so callers can find
