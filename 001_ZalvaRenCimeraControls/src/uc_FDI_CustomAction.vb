@@ -10,7 +10,7 @@ Public Class uc_FDI_CustomAction
         ' This call is required by the designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
-        IconBox.Load(IO.Path.Combine("resources", "CustomAction.png"))
+        IconBox.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "resources", "CustomAction.png"))
     End Sub
     Public Overrides Sub SetTitle()
 

@@ -13,7 +13,7 @@ Public Class uc_FDI_Field
         ' This call is required by the designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
-        IconBox.Load(IO.Path.Combine(System.Environment.CurrentDirectory, "resources", "Attribute.png"))
+        IconBox.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "resources", "Attribute.png"))
     End Sub
 
     Public Overrides Sub SetTitle()
