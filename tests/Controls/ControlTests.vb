@@ -207,6 +207,24 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub FormLayoutTilesAndHelpPagesAreFoundWhenStartedFromAnotherFolder()
+        OpenMain()
+        Dim lstrStartedIn As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.GetTempPath
+        Try
+            Dim lzEditor As Form_ItemTypeEditor = Form_ItemTypeEditor.Display("TYP:SERVER", DisplayMode.Update)
+            Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzEditor, "PropsAndFields")
+            lzTabs.SelectedTab = lzTabs.Tabs(1)
+            Application.DoEvents()
+            Assert.True(ErrorsShown.Count = 0, String.Join(vbLf, ErrorsShown).Split(CChar(vbLf))(0))
+            Assert.Contains(AllControls(Part(Of uc_FormLayout)(lzEditor, "ItemFieldsLayout")).OfType(Of uc_FDI), Function(f) f.Fdi.ObjectID = "FLD:A$CINAME")
+            Assert.StartsWith(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Manuals"), HelpTextReader.GetLocalHelpFilePath(HelpTextElement.STA_Name))
+        Finally
+            Environment.CurrentDirectory = lstrStartedIn
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ValidLinkEditorShowsItsPartsAndRenamesItThroughItsPropertyManager()
         OpenMain()
         Dim lzPart1 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False), lzPart2 As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
