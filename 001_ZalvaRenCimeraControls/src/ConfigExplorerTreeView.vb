@@ -50,9 +50,10 @@ Public Class ConfigExplorerTreeView
             ' Every node in this tree is expected to be a ConfigExplorerNode; any other node type
             ' fails the cast and the error is shown.
             CType(e.TreeNode, ConfigExplorerNode).Expand()
-            EndUpdate()
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
+        Finally
+            EndUpdate()
         End Try
     End Sub
 

@@ -163,10 +163,10 @@ Public Class UserControl_Admin_FormSections
 
             lvwList.ResizeColumnsToFit()
 
-            lvwList.EndUpdate()
-
         Catch lzException As Exception
             Form_ErrorDisplay.Display(ZalvaRen.Cimera.Common.CimeraError.CIM001(lzException))
+        Finally
+            lvwList.EndUpdate()
         End Try
 
         ' This runs after the Try, so the flag is cleared even when loading throws.
