@@ -603,7 +603,9 @@ Public Class ChartConfigure
       Dim lintLongestItemLabel As Integer
       ' Text is measured with the font currently on the chart's X-axis labels and with graphics
       ' from the chart held in mzUltraChart, whichever axis the result is used for.
-      mzDSHelper.FindLongestEntryInColumn(DataTable, "", 0, mzUltraChart.Axis.X.Labels.Font, Me.UltraChart.CreateGraphics, lintLongestEntryInColumn, lintLongestDataValue, lintLongestSeriesLabel, lintLongestItemLabel, True)
+      Using lzGraphics As Graphics = Me.UltraChart.CreateGraphics
+        mzDSHelper.FindLongestEntryInColumn(DataTable, "", 0, mzUltraChart.Axis.X.Labels.Font, lzGraphics, lintLongestEntryInColumn, lintLongestDataValue, lintLongestSeriesLabel, lintLongestItemLabel, True)
+      End Using
 
       ' Leaves 20 more for the " (<DATA_VALUE>)" suffix that DrawChart appends to item labels when
       ' this flag is on.
