@@ -125,6 +125,7 @@ Public Class BucketTypeTree
         zForm_Filter.Initialize(mzSelectedBucketObjIDs, mzSelectedTypeObjIDs)
 
         eDialogResult = zForm_Filter.ShowDialog()
+        If eDialogResult <> DialogResult.OK Then zForm_Filter.Dispose()
 
         ' Selections and their saved copies change only on OK. Their serialized text is what
         ' Initialize reads back.
@@ -256,9 +257,6 @@ Public Class BucketTypeTree
                         zBucketNode = New Infragistics.Win.UltraWinTree.UltraTreeNode(zIICIBucket.ObjectID, zIICIBucket.Name)
                         zBucketNode.Tag = zIICIBucket
                         zBucketNode.Override.NodeAppearance.Image = 0
-                        ' The node is added before its children, so it appears even when no type
-                        ' passes the checks.
-                        tvwBucketsTypes.Nodes.Add(zBucketNode)
 
                         For Each strCITypeID In zIICIBucket.ValidItemTypes
                             If (Not mblnFiltered) OrElse (mzSelectedTypeObjIDs.Contains(strCITypeID)) Then
@@ -268,10 +266,12 @@ Public Class BucketTypeTree
                                     zCITypeNode.Tag = zCIType_Add
                                     zCITypeNode.Override.NodeAppearance.Image = 1
                                     zCITypeNode.Override.SelectedNodeAppearance.Image = 1
-                                    zBucketNode.Nodes.Add(zCITypeNode)
+                                    If zCIType_Add.IsCreatable Then zBucketNode.Nodes.Add(zCITypeNode)
                                 End If
                             End If
                         Next
+                        ' As in BuildTree, the bucket shows only with at least one creatable type.
+                        If zBucketNode.Nodes.Count > 0 Then tvwBucketsTypes.Nodes.Add(zBucketNode)
                     End If
                 End If
             End If
@@ -315,7 +315,7 @@ Public Class BucketTypeTree
                                         End If
                                     Next
 
-                                    If blnAddNode Then
+                                    If blnAddNode AndAlso gzSession.Cache.CITypes(strCITypeID).IsCreatable Then
                                         zNewCIType = gzSession.Cache.CITypes(strCITypeID)
                                         zCITypeNode = New Infragistics.Win.UltraWinTree.UltraTreeNode(zNewBucket.ObjectID & "/" & zNewCIType.ObjectID, zNewCIType.Name)
                                         zCITypeNode.Tag = zNewCIType
@@ -338,6 +338,7 @@ Public Class BucketTypeTree
                     If DirectCast(zNode_ItemType.Tag, ItemType).ObjectID = rstrObjID Then
                         If reAction = ObjectAction.Delete Then
                             zNode_ItemType.Remove()
+                            Exit For
                         Else
                             zIICIType_Added = rzCimeraObject
                             zNode_ItemType.Text = zIICIType_Added.Name
