@@ -266,6 +266,18 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub ItemExplorerOffersOnlyCreatableTypesOfABucketMadeElsewhere()
+        Dim lzTree As Infragistics.Win.UltraWinTree.UltraTree = Part(Of Infragistics.Win.UltraWinTree.UltraTree)(Part(Of Control)(Part(Of Control)(OpenMain(), "CIExplorer1"), "BucketTypeTree1"), "tvwBucketsTypes")
+        Dim lzHardware As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lzErr As New ErrorInfo
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New Bucket("BKT:RACKS", "Racks", "", New KeyList({"TYP:SERVER", lzHardware.ObjectID}), 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New Bucket("BKT:SPARES", "Spares", "", New KeyList({lzHardware.ObjectID}), 0), Nothing, lzErr))
+        Assert.Equal({"Server"}, lzTree.Nodes("BKT:RACKS").Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).Select(Function(n) n.Text))
+        Assert.DoesNotContain("BKT:SPARES", lzTree.Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).Select(Function(n) n.Key))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
     Public Sub ItemTypesListOffersNewInheritedTypesOnAContainer()
         OpenMain()
         Dim lzList As New ListView_Admin_ItemTypes With {.ContextMenuStrip = New ContextMenu_Listview_ItemTypes}
