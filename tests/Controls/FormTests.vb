@@ -256,4 +256,26 @@ Public Class FormTests
         Assert.Equal("Saved on close", gzSession.Cache.CITypes("TYP:SERVER").Description)
     End Sub
 
+    <Fact>
+    Public Sub DisplayItemMovedUpPastALabelSwapsTheTwo()
+        OpenMain()
+        Form_Admin_ItemType.Display("TYP:SERVER", Form_Admin_ItemType.Mode.eUpdate)
+        Dim lzType As Form_Admin_ItemType = Opened(Of Form_Admin_ItemType)()
+        Dim lzTabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Part(Of Infragistics.Win.UltraWinTabControl.UltraTabControl)(lzType, "UltraTabControl1")
+        lzTabs.SelectedTab = lzTabs.Tabs("ITEM")
+        Dim lzItems As UserControl_Admin_FormDisplayItems = Part(Of UserControl_Admin_FormDisplayItems)(Part(Of Object)(lzType, "mUC_CIFieldSectionSet"), "mUC_FormDisplayItems_Local")
+        Dim lzName As FormDisplayItem = lzItems.GetFormDisplayItems.Cast(Of FormDisplayItem).Single
+        Dim lzLabel As FormDisplayItem = lzName.Clone
+        lzLabel.ObjectID = "LBL:NOTE"
+        lzItems.ClearFormDisplayItems()
+        AnswerMessageBox("OK")
+        lzItems.AddFormDisplayItems(New FormDisplayItemCollection From {lzLabel, lzName})
+        Dim lzList As ListView = Part(Of ListView)(lzItems, "lvwList")
+        lzList.Items.Cast(Of ListViewItem).Single(Function(i) i.Tag Is lzName).Selected = True
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lzList, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Part(Of UltraButton)(lzItems, "cmdMoveDisplayItemUp1").PerformClick()
+        Assert.Equal({lzName.ObjectID, "LBL:NOTE"}, lzItems.GetFormDisplayItems.Cast(Of FormDisplayItem).Select(Function(i) i.ObjectID))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
 End Class
