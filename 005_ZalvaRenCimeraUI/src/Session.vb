@@ -3351,6 +3351,9 @@ Public Class Session
                     If ProcessCommonServerCallExceptions(zReportingServer, ex, zPartErr) > RC_OK Then
                         rzSystemInfo.ReportingManagerError = "Unable to retrieve Reporting Manager details."
                         rzSystemInfo.ReportingManagerErrorDetails = zPartErr.ToString()
+                    Else
+                        rzSystemInfo.ReportingManagerError = "Unable to retrieve Reporting Manager details."
+                        rzSystemInfo.ReportingManagerErrorDetails = ex.ToString()
                     End If
                 End Try
 
@@ -3741,6 +3744,9 @@ Public Class Session
             Dim zServerRequest As ServerRequest = New ServerRequest_CreateGroup(rzNewGroup, rzNewGroupPrivs)
             Dim zServerRequests As New ServerRequests(zServerRequest)
             Dim eRC As Integer = ProcessUpdateServerRequests(zServerRequests, rzReason, rzErr)
+            If eRC > RC_WARNING Then
+                Return eRC
+            End If
             rzNewGroup = CType(CType(zServerRequests(0), ServerRequest_CreateGroup).NewCacheObject, Group)
             Return eRC
 
@@ -3756,6 +3762,9 @@ Public Class Session
             Dim zServerRequest As ServerRequest = New ServerRequest_CreateRole(rzNewRole)
             Dim zServerRequests As New ServerRequests(zServerRequest)
             Dim eRC As Integer = ProcessUpdateServerRequests(zServerRequests, rzReason, rzErr)
+            If eRC > RC_WARNING Then
+                Return eRC
+            End If
             rzNewRole = CType(CType(zServerRequests(0), ServerRequest_CreateRole).NewCacheObject, Role)
             Return eRC
 
