@@ -31,6 +31,9 @@ Public Class uc_Section
         If Me.ParentSection Is Nothing Then
             ' The padlock is kept only on inherited sections.
             pnlHeader.Controls.Remove(PadlockBox)
+            Dim padlockImage As Image = PadlockBox.Image
+            PadlockBox.Dispose()
+            If padlockImage IsNot Nothing Then padlockImage.Dispose()
         End If
 
         SetTitle()
