@@ -86,4 +86,26 @@ Public Class InstallerTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SourceDirGivenWithBackslashesIsKeptRooted()
+        Dim lstrName As String = "Test" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim lstrSource As String = Path.Combine(Path.GetTempPath(), "CimeraInstallerTest_" & lstrName)
+        Directory.CreateDirectory(Path.Combine(lstrSource, "CommonApplicationData"))
+        File.WriteAllText(Path.Combine(lstrSource, "CommonApplicationData", lstrName & ".txt"), "c")
+        Dim lstrCopied As String = Path.Combine(mstrCimeraDir, lstrName & ".txt")
+        Dim lblnHadZalvaRen As Boolean = Directory.Exists(mstrZalvaRenDir)
+        Try
+            ' As the host gives a network share (\\server\share\): rooted, with a closing backslash.
+            NewInstaller(lstrSource.Replace("/"c, "\"c) & "\", "client").Install(New Hashtable)
+            Assert.True(File.Exists(lstrCopied))
+        Finally
+            Directory.Delete(lstrSource, True)
+            If Not lblnHadZalvaRen Then
+                If Directory.Exists(mstrZalvaRenDir) Then Directory.Delete(mstrZalvaRenDir, True)
+            Else
+                File.Delete(lstrCopied)
+            End If
+        End Try
+    End Sub
+
 End Class
