@@ -50,9 +50,10 @@ Public Class ConfigExplorerTreeView
             ' Every node in this tree is expected to be a ConfigExplorerNode; any other node type
             ' fails the cast and the error is shown.
             CType(e.TreeNode, ConfigExplorerNode).Expand()
-            EndUpdate()
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraError.CIM001(ex))
+        Finally
+            EndUpdate()
         End Try
     End Sub
 
@@ -180,8 +181,10 @@ Public Class ConfigExplorerTreeViewComparer
         Else
             If GeneralCimeraFunctions.CompareStrings_Is_A_gt_B(rsItemXText, rsItemYText) Then
                 Return 1
-            Else
+            ElseIf GeneralCimeraFunctions.CompareStrings_Is_A_gt_B(rsItemYText, rsItemXText) Then
                 Return -1
+            Else
+                Return 0
             End If
         End If
     End Function

@@ -61,7 +61,7 @@ Public Class Form_Admin_Role
                 frmScreen.txtName.Focus()
 
             Case Form_Admin_Role.Mode.eDisplay
-                frmScreen.cmdOK.Focus()
+                frmScreen.cmdCancel.Focus()
 
             Case Form_Admin_Role.Mode.eUpdate
                 frmScreen.cmdCancel.Focus()
@@ -289,7 +289,7 @@ Public Class Form_Admin_Role
 
         zRole = GetRoleFromScreen()
 
-        ErrorProvider1 = New ErrorProvider
+        ErrorProvider1.Clear()
 
         zError = New ErrorInfo
 

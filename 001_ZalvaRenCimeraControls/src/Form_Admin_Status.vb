@@ -59,7 +59,7 @@ Public Class Form_Admin_Status
             Case Mode.eUpdate
                 frmAdminStatus.cmdCancel.Focus()
             Case Mode.eDisplay
-                frmAdminStatus.cmdOK.Focus()
+                frmAdminStatus.cmdCancel.Focus()
         End Select
 
     End Function
@@ -226,7 +226,7 @@ Public Class Form_Admin_Status
 
         zStatusAfter = GetStatusFromScreen()
 
-        ErrorProvider1 = New ErrorProvider
+        ErrorProvider1.Clear()
         blnError = False
 
         If zStatusAfter.Name = "" Then

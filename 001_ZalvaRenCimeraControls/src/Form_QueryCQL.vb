@@ -516,17 +516,19 @@ Public Class Form_QueryCQL
         Catch ex As Exception
 
             Form_ErrorDisplay.Display(CimeraGUIError.CIG057(ex))
+            Return 8
 
         End Try
 
     End Function
 
     ''' <summary>
-    ''' Clears the name, CQL and results. mzQuery and the snapshots are left unchanged.
+    ''' Clears the query, name, CQL and results. The snapshots are left unchanged.
     ''' </summary>
     Private Sub cmdNewQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewQuery.Click
 
         meMode = Mode.NewQuery
+        mzQuery = Nothing
         txtQueryName.Text = ""
         txtCQL.Text = ""
         QueryResults.Clear()
