@@ -29,7 +29,6 @@ Public Class ContextList
     '<Method name="New" type="Public Sub">
     '
     ' Summary:      A Constructor
-    ' Changed:      CM-465 ContextList Constructor checks if passed list is null
     '</Method>
     '--------------------------------------------------------------------
     Public Sub New(ByVal rzExistingList As ContextList)
@@ -47,7 +46,6 @@ Public Class ContextList
     '<Method name="New" type="Public Sub">
     '
     ' Summary:      A Constructor
-    ' Changed:      CM-465 ContextList Constructor checks if passed list is null
     '</Method>
     '--------------------------------------------------------------------
     Public Sub New(ByVal rzExistingList As ContextList, ByVal rzNewContext As ZalvaRen.Cimera.Controls.Context)
@@ -76,7 +74,6 @@ Public Class ContextList
     '<Property Name="Item" type="public ReadOnly Property Get">
     '
     ' Summary:  
-    ' Changed:  CM-068 Allow negative index to represent top down list
     '</Property>
     '************************************************************************
     Default Public ReadOnly Property Item(ByVal rintIndex As Integer) As Context

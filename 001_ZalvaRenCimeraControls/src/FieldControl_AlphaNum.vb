@@ -184,8 +184,7 @@ Public Class FieldControl_AlphaNum
 #Region "Event Handlers"
     Private Sub AlphanumTextBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextEditor.Leave
         Try
-            '[CIMS-206] added value change condition and update the data model.
-            'set selection start and length zero to show beginning of text and avoid bug 40279.
+            'set selection start and length zero to show beginning of text.
             TextBox.Select(0, 0)
             ' The selection reset above runs first, so read-only fields still show their text from
             ' the start even though they never write back.
@@ -257,10 +256,10 @@ Public Class FieldControl_AlphaNum
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    ''' <remarks>Bug 48078, shouldn't select text for non-editable fields so that nothing is selected.</remarks>
+    ''' <remarks>Shouldn't select text for non-editable fields so that nothing is selected.</remarks>
     Private Sub FieldControl_AlphaNum_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
-        'CIMSPS-866 Setting textbox caret to end when entering control.
-        'When data doesn't fit into control it would be rendered centeric and not entirely visible and edit box opens and closes it's contents causing unwanted event to fire. Bug 72196.
+        'Setting textbox caret to end when entering control.
+        'When data doesn't fit into control it would be rendered centeric and not entirely visible and edit box opens and closes it's contents causing unwanted event to fire.
         If TextBox.ReadOnly Then
             TextBox.Select(0, 0)
         Else

@@ -283,7 +283,7 @@ Public Class FieldControl_GroupUser
 
         End If
 
-        ' This is the appropiate place to do this as using this line elsewhere results in cboGroupUserList.SelectedItem always returning nothing for display type fields which no longer display a dropdown.  CIG-419
+        ' This is the appropiate place to do this as using this line elsewhere results in cboGroupUserList.SelectedItem always returning nothing for display type fields which no longer display a dropdown.
         If cboGroupUserList.SelectedItem Is Nothing Then
             ' If the item wasnt in the list cause it is hidden due to home group, look for it a bit further
             Dim GroupUserDataValueEnumerator As Infragistics.Win.ValueListItemEnumerator = cboGroupUserList.Items.GetEnumerator

@@ -14,7 +14,6 @@ Public Class Form_ActivitiesPrompt
             ' Initialise the form variables
             mzForm.Initialise()
             'Development Build     : Nov 2008
-            'Reference No.         : CIM-12660
             'Description           : Added check so only return dialog result if form returns OK.
             Dim mDialogueResult As DialogResult = mzForm.ShowDialog()
             ' The ByRef arguments are written only on OK. After Cancel, the caller's own values
@@ -67,7 +66,6 @@ Public Class Form_ActivitiesPrompt
             Dim mzUserFound = CimeraGlobal.gzSession.Cache.Users.GetUsersFromUserNameOrIDs(zStrings, False)
 
             'Development Build     : May 2008
-            'Reference No.         : CIM-12560
             'Description           : Check Users() but NOTMATCHED() rather than MATCHED()
             If mzUserFound.NotMatched.Count > 0 Then
                 MsgBox("Please provide a valid Userids or Names : " & vbNewLine & mzUserFound.NotMatched.ToStringCRLF)
@@ -79,11 +77,9 @@ Public Class Form_ActivitiesPrompt
                 ' A selection is stored only when every entered name or id matched a known user.
                 mzSelectedUsers = mzUserFound.Matched
                 '++Development Build     : Sep 2009
-                '++Reference No.         : CIM-33448
                 '++Description           : Close form OK properly
                 Me.DialogResult = DialogResult.OK
                 '--e--Development Build     : Sep 2009
-                '--e--Reference No.         : CIM-33448
                 '--e--Description           : Close form OK properly
             End If
         Catch ex As Exception

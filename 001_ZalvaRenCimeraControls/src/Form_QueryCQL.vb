@@ -328,7 +328,7 @@ Public Class Form_QueryCQL
         Me.Controls.Remove(pnlQuery)
         Me.Controls.Add(pnlDictionary)
         Me.Controls.Add(SplitterDictionary)
-        ' CIMS-528: restore to the min width
+        ' restore to the min width
         pnlQuery.Dock = DockStyle.Left
         ' 560 is the width the query panel's buttons are laid out for; MaintainMinimumQuerySize
         ' enforces the same minimum.
@@ -357,7 +357,6 @@ Public Class Form_QueryCQL
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
 
-        ' CIMS-346
         Me.Close()
 
     End Sub
@@ -369,7 +368,7 @@ Public Class Form_QueryCQL
     ''' </summary>
     Private Sub Form_QueryCQL_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
-        ' CIMS-324 also track if CQL is deleted
+        ' also track if CQL is deleted
         If txtCQL.Text.Trim <> mstrInitialCQL.Trim Then
 
             ' Brings the form to the front so the question is shown over the window it relates to.
@@ -426,7 +425,7 @@ Public Class Form_QueryCQL
 
             Dim lstrName As String = txtQueryName.Text.Trim
 
-            ' CIMS-366 do not permit the name Standard:xxxxxx
+            ' do not permit the name Standard:xxxxxx
             '          as these are reserved for internal use
 
             If lstrName = "" Then
@@ -471,7 +470,6 @@ Public Class Form_QueryCQL
                         MsgBox("A query already exists with the name """ & lstrName & """. Please choose a different name")
                         txtQueryName.Select()
 
-                        ' CIMS-439
                         Return 8
 
                     End If
@@ -1273,14 +1271,12 @@ Public Class Form_QueryCQL
 
     Private Sub SplitterDictionary_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitterDictionary.SplitterMoved
 
-        ' CIMS-346
         Me.MaintainMinimumQuerySize()
 
     End Sub
 
     Private Sub Form_QueryCQL_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
 
-        ' CIMS-346
         Me.MaintainMinimumQuerySize()
 
     End Sub
@@ -1290,7 +1286,7 @@ Public Class Form_QueryCQL
     ''' </summary>
     Private Sub MaintainMinimumQuerySize()
 
-        ' CIMS-528 use the min size
+        ' use the min size
         If pnlQuery.Width < 560 Then
 
             pnlQuery.Width = 560

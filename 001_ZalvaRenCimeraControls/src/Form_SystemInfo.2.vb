@@ -275,7 +275,7 @@ Partial Public Class Form_SystemInfo
         ' Heap
 
         Me.DisplayMemoryInUse()
-        ' #27756 - The collect garbage button should only be visible in elevated admin mode
+        ' The collect garbage button should only be visible in elevated admin mode
         If Not gzSession.IsElevatedAdminMode Then
             ' The garbage-collection button is offered only in elevated admin mode.
             cmdCollectGarbage.Visible = False
@@ -388,7 +388,6 @@ Partial Public Class Form_SystemInfo
             Dim strTempFileName As String
             ' If we can get a file name then write the appropriate string info to it.
 
-            ' ISSUE  #20991 Modify TempFilename to include required extention and parameters
             strTempFileName = CimeraCommonFunctions.GetCimeraTempFileName("Temp", "IndexingLogHistory", "txt")
 
             ' The text written is the history captured when the form was opened. Pressing the
@@ -408,7 +407,6 @@ Partial Public Class Form_SystemInfo
             Dim strTempFileName As String
             ' If we can get a file name then write the appropriate string info to it.
 
-            ' ISSUE  #20991 Modify TempFilename to include required extention and parameters
             strTempFileName = CimeraCommonFunctions.GetCimeraTempFileName("Temp", "IndexingEmailLogHistory", "txt")
 
             ' This writes the email log snapshot from form open, not a fresh fetch.
@@ -425,7 +423,6 @@ Partial Public Class Form_SystemInfo
 
             Dim strTempFileName As String
 
-            ' ISSUE  #20991 Modify TempFilename to include required extention and parameters
             strTempFileName = CimeraCommonFunctions.GetCimeraTempFileName("Temp", "ReportingLogHistory", "txt")
 
             ' This writes the reporting log snapshot from form open.
@@ -443,7 +440,6 @@ Partial Public Class Form_SystemInfo
             Dim strTempFileName As String
             ' If we can get a file name then write the appropriate string info to it.
 
-            ' ISSUE  #20991 Modify TempFilename to include required extention and parameters
             strTempFileName = CimeraCommonFunctions.GetCimeraTempFileName("Temp", "ReportingEmailLogHistory", "txt")
 
             ' This writes the reporting email log snapshot from form open.
@@ -460,7 +456,6 @@ Partial Public Class Form_SystemInfo
             Dim strTempFileName As String
             ' If we can get a file name then write the appropriate string info to it.
 
-            ' ISSUE  #20991 Modify TempFilename to include required extention and parameters
             strTempFileName = CimeraCommonFunctions.GetCimeraTempFileName("Temp", "SchedulerLogHistory", "txt")
 
             ' This writes the scheduler log snapshot from form open. The refresh and start/stop
@@ -481,7 +476,6 @@ Partial Public Class Form_SystemInfo
             Dim strTempFileName As String
             ' If we can get a file name then write the appropriate string info to it.
 
-            ' ISSUE  #20991 Modify TempFilename to include required extention and parameters
             strTempFileName = CimeraCommonFunctions.GetCimeraTempFileName("Temp", "IndexingInfoRetrieveError", "txt")
 
             ' This button is hidden when the details are empty, so it only writes a non-empty
@@ -500,7 +494,6 @@ Partial Public Class Form_SystemInfo
             Dim strTempFileName As String
             ' If we can get a file name then write the appropriate string info to it.
 
-            ' ISSUE  #20991 Modify TempFilename to include required extention and parameters
             strTempFileName = CimeraCommonFunctions.GetCimeraTempFileName("Temp", "ReportingInfoRetrieveError", "txt")
 
             ' This button is hidden when the details are empty, so it only writes a non-empty

@@ -100,7 +100,7 @@ Public Class ObjectSpecContextMenu
         Me.Items.Add(New MenuItem_DisplayStemsOfVersion)
         Me.Items.Add(New MenuItem_ListVersionsOfStem)
         Me.Items.Add(New ToolStripSeparator)
-        Me.Items.Add(New MenuItem_CopyToCimeraClipboard) ' Bug 20146
+        Me.Items.Add(New MenuItem_CopyToCimeraClipboard)
         Me.Items.Add(New ToolStripSeparator)
         Me.DefaultItem = MenuItemEntry.ITEM_DISPLAY
 
@@ -175,7 +175,7 @@ Public Class ObjectSpecContextMenu
             End If
         End If
 
-        Me.Items(MenuItemEntry.ITEM_HISTORY).Visible = True         ' Bug 3044  By adding this line
+        Me.Items(MenuItemEntry.ITEM_HISTORY).Visible = True
         Me.Items(MenuItemEntry.ITEM_PRINT).Visible = True
         Me.Items(MenuItemEntry.ITEM_REPORT).Visible = True
         Me.Items(MenuItemEntry.ITEM_LIST).Visible = True
@@ -200,7 +200,7 @@ Public Class ObjectSpecContextMenu
             Items(MenuItemEntry.ITEM_PROMOTE_SINGLE).Visible = False
             Items(MenuItemEntry.ITEM_UPDATE).Visible = False
             Items(MenuItemEntry.ITEM_CLIPBOARD_SEP).Visible = False
-            Items(MenuItemEntry.ITEM_COPYTOCLIPBOARD).Visible = False ' Bug 20146
+            Items(MenuItemEntry.ITEM_COPYTOCLIPBOARD).Visible = False
         End If
     End Sub
 

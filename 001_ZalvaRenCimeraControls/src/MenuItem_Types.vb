@@ -18,7 +18,6 @@ Public Class MenuItem_SetPassword
 
     Protected Overrides Sub Click_Handler(ByRef rzContextMenu As CimeraContextMenu)
 
-        ' Bug 20288 - Created
         For Each zUser As User In rzContextMenu.SelectedItems
             Form_SetPassword.DisplayModal(zUser.ObjectID)
         Next
@@ -40,15 +39,13 @@ Public Class MenuItem_Template
     End Sub
 
     Protected Overrides Sub Click_Handler(ByRef rzContextMenu As CimeraContextMenu)
-        ' Begin TT#1771 Enable the creation of templates using multiple selected items.
-        ' * Most of the code in this function under TT#1771
+        ' Enable the creation of templates using multiple selected items.
         Dim zCIs As New CimeraObjects()
         For Each selectedItem As CimeraObject In rzContextMenu.SelectedItems
             zCIs.Add(selectedItem)
         Next
 
         Call CimeraCommonFunctions.FillTemplate(mzTemplate, zCIs)
-        ' End TT#1771
 
     End Sub
 
@@ -214,9 +211,7 @@ Public Class MenuItem_UpdateItem
                         Form_SecurityProfile.Display(zKey, Form_SecurityProfile.Mode.eUpdate)
                     ' Any object type not listed above opens in the XML editor.
                     Case Else
-                        ' Begin TT#4154 - Can Update Item on User Query but Not Update (XML) Item
                         Form_UpdateXML.Display(zCimeraObject.ObjectID, DisplayMode.Update)
-                        ' End TT#4154
                 End Select
             Next
         End If
@@ -254,9 +249,7 @@ Public Class MenuItem_UpdateItemXML
                 Case "USR"
                     Form_Admin_User.Display(zKey, Form_Admin_User.Mode.Update)
                 Case Else
-                    ' Begin TT#4154 - Can Update Item on User Query but Not Update (XML) Item
                     Form_UpdateXML.Display(zCimeraObject.ObjectID, DisplayMode.Update)
-                    ' End TT#4154
             End Select
         Next
 

@@ -271,7 +271,6 @@ Public Class UserControl_Admin_FieldRules
             lzListView_FieldRule.ForeColor = Color.Blue
         End If
 
-        ' SAS11145 (Bug 6988)
         If meInheritedOrLocal = CimeraCommonFunctions.eInheritedOrLocal.Local Then
             ' A local rule is shown in green when its field is also inherited, including fields
             ' inherited through an abstract type.
@@ -418,7 +417,6 @@ Public Class UserControl_Admin_FieldRules
         ' Each row's Tag holds the FieldRule it was built from in LoadFieldRule.
         lzFieldRule = CType(lvwList.SelectedItems(0).Tag, FieldRule)
 
-        '   SP-76 Added Param
         If Form_Admin_FieldRule.DisplayModal(Form_Admin_FieldRule.Mode.eDisplay, _
                                               Me.meItemVersionLink, _
                                               mzParentFieldSectionSet.GetHostObjectID, _
@@ -521,7 +519,7 @@ Public Class UserControl_Admin_FieldRules
             Exit Sub
         End If
 
-        ' #70 - If the FieldRule name or right menu options are changed, the changes are saved and are also replected instantly in the Preview environment.
+        ' If the FieldRule name or right menu options are changed, the changes are saved and are also replected instantly in the Preview environment.
         mzFieldRules.Remove(lzFieldRule_Original.FieldId)
         ' After the original is removed, adding after position lintListViewIndex puts the new rule
         ' back at the same place. For example, row 2 is position 3, and adding after position 2
@@ -565,7 +563,7 @@ Public Class UserControl_Admin_FieldRules
         If MsgBox(lstrMsg, MsgBoxStyle.YesNo, "Delete Confirmation") = MsgBoxResult.No Then Exit Sub
 
 
-        ' #70 - If the FieldRule name or right menu options are changed, the changes are saved and are also replected instantly in the Preview environment.
+        ' If the FieldRule name or right menu options are changed, the changes are saved and are also replected instantly in the Preview environment.
         mzFieldRules.Remove(lzFieldRule.FieldId)
         SortOutScreenAfterUpdates()
 

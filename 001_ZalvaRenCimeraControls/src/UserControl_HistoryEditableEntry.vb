@@ -137,7 +137,6 @@ Public Class UserControl_HistoryEditableEntry
             MsgBox("The file being added : " & vbCrLf & rstrPath & vbCrLf & "is too long (" & rstrPath.Length & " chars). " & vbCrLf & "Maximum path/filename length is 256 characters.", MsgBoxStyle.Critical, "Error!")
             Exit Sub
         End If
-        ' BUG#4325 
         Dim AlreadyAdded As Boolean = False
         ' A file counts as a duplicate if the collection already has its path. It also counts if
         ' an entry has the same path, size and UTC last-write time, with the times compared
@@ -172,7 +171,7 @@ Public Class UserControl_HistoryEditableEntry
         HistoryEntry.Text = TextEditor.Text.Trim(" "c, ControlChars.Cr, ControlChars.Lf)
     End Sub
 
-    ' BUG#4873 Fxd: Add capability to paste mutiple pics / files in discussion windows
+    ' Add capability to paste mutiple pics / files in discussion windows
     Private Sub PasteButton_Click(sender As Object, e As EventArgs) Handles PasteButton.Click
         Try
             ButtonStrip.Focus()
@@ -220,7 +219,6 @@ Public Class UserControl_HistoryEditableEntry
                 AddFile(strPath)
             Next
         Else
-            'BUG#4873 Fix: Add capability to paste mutiple pics / files in discussion windows
             Return False
         End If
         ' This returns True for any recognised format, even if AddFile rejected every file.
