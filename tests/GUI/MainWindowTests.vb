@@ -3,7 +3,7 @@ Imports ZalvaRen.Cimera.Controls
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' The main window's own jobs (JOBS.md group B), through its menus.
+''' The main window's own jobs, through its menus.
 ''' </summary>
 Public Class MainWindowTests
     Inherits GuiTest

@@ -3,7 +3,7 @@ Imports ZalvaRen.Cimera.Controls
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' CimeraGUI's start path (JOBS.md group A): command line, splash, logon, plug-ins, main window.
+''' CimeraGUI's start path: command line, splash, logon, plug-ins, main window.
 ''' </summary>
 Public Class StartTests
     Inherits GuiTest

@@ -1,7 +1,7 @@
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Controls
 
-''' <summary>Bulk update of assignee (JOBS.md job 52): Form_BulkUpdater on two selected items.</summary>
+''' <summary>Bulk update of assignee: Form_BulkUpdater on two selected items.</summary>
 Public Class BulkUpdaterTests
     Inherits DataJobsTest
 

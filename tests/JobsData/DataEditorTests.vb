@@ -2,7 +2,7 @@ Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Controls
 Imports Infragistics.Win.UltraWinGrid
 
-''' <summary>The data editor (JOBS.md job 53): a grid of the selected items; an edited cell is saved by Update.</summary>
+''' <summary>The data editor: a grid of the selected items; an edited cell is saved by Update.</summary>
 Public Class DataEditorTests
     Inherits DataJobsTest
 

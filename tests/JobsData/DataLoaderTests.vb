@@ -3,7 +3,7 @@ Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Controls
 
 ''' <summary>
-''' The data loader (JOBS.md job 54): Data Loader form, validate and load of a CSV made for the run.
+''' The data loader: Data Loader form, validate and load of a CSV made for the run.
 ''' </summary>
 Public Class DataLoaderTests
     Inherits GuiTest

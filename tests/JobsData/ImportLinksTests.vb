@@ -4,7 +4,7 @@ Imports ZalvaRen.Cimera.Controls
 Imports Infragistics.Win.UltraWinEditors
 
 ''' <summary>
-''' Import of relationships (JOBS.md job 55): Admin, Import Relationships, Run SQL on a spreadsheet.
+''' Import of relationships: Admin, Import Relationships, Run SQL on a spreadsheet.
 ''' OLE DB (Jet) is Windows only: here the failure is reported and the program goes on.
 ''' </summary>
 Public Class ImportLinksTests

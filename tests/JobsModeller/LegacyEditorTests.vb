@@ -3,7 +3,7 @@ Imports ZalvaRen.Cimera.Controls
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' The older field and layout editors (JOBS.md job 67, issue 12), opened as
+''' The older field and layout editors, opened as
 ''' UserControl_Admin_FormDisplayItems opens them, on a type of the starter database.
 ''' </summary>
 Public Class LegacyEditorTests

@@ -2,7 +2,7 @@ Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Controls
 Imports ZalvaRen.Cimera.UI
 
-''' <summary>Process Modeller faults of issue 34, through the same editors and helpers as ModellerTests.</summary>
+''' <summary>Process Modeller faults, through the same editors and helpers as ModellerTests.</summary>
 Partial Public Class ModellerTests
 
     <Fact>

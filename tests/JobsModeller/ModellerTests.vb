@@ -3,7 +3,7 @@ Imports ZalvaRen.Cimera.Controls
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' The Process Modeller and metadata administration (JOBS.md group H, jobs 71 and 79-82).
+''' The Process Modeller and metadata administration.
 ''' </summary>
 Public Class ModellerTests
     Inherits GuiTest

@@ -6,7 +6,7 @@ Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
 ''' Audit, system information, the job scheduler, external data sources and the developer forms
-''' (JOBS.md groups G and J), run through their forms as the starter administrator.
+''' run through their forms as the starter administrator.
 ''' </summary>
 Public Class SystemJobsTests
     Inherits GuiTest

@@ -3,7 +3,7 @@ Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Controls
 
 ''' <summary>
-''' Plug-ins (JOBS.md group K): the sample plug-in assembly (tests/PlugInSample, built on its own as
+''' Plug-ins: the sample plug-in assembly (tests/PlugInSample, built on its own as
 ''' a customer builds one) is put in the server's plug-in folder; each hook writes a line to Log.
 ''' </summary>
 Public Class PlugInTests

@@ -4,7 +4,7 @@ Imports ZalvaRen.Cimera.UI
 Imports ZalvaRen.Cimera.ServerHost
 
 ''' <summary>
-''' Finding items, queries, charts, dashboards and grids (JOBS.md groups C and F) on three servers
+''' Finding items, queries, charts, dashboards and grids on three servers
 ''' made for the run: web01 and web02 (a CQL condition selects them) and db01 (it does not).
 ''' </summary>
 Public Class QueryJobsTests

@@ -4,7 +4,7 @@ Imports ZalvaRen.Cimera.UI
 Imports Infragistics.Win.Misc
 
 ''' <summary>
-''' Admin security (JOBS.md group I, jobs 72-75): users, groups and memberships, roles and
+''' Admin security: users, groups and memberships, roles and
 ''' security profiles, made through their screens by the starter administrator.
 ''' </summary>
 Public Class SecurityJobTests
