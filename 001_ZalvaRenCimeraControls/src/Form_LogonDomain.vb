@@ -20,27 +20,27 @@ Public Class Form_LogonDomain
     ''' out. Abort is returned for any code above 8.
     ''' </summary>
     Public Shared Function DisplayModal(rzCommSettings As Common.CimeraSettings, rzCommandLineParms As CommandLineParameters) As DialogResult
-        Dim i As Integer
+        Dim lintRC As Integer
 
-        Using o As New Form_LogonDomain()
-            o.Initialise(rzCommSettings, rzCommandLineParms)
+        Using lzForm As New Form_LogonDomain()
+            lzForm.Initialise(rzCommSettings, rzCommandLineParms)
 
             If rzCommandLineParms.AllLogInParms Then 'Logon with the parameters supplied on the command line
-                i = o.Logon(rzCommandLineParms.UserID, rzCommandLineParms.Password, True)
+                lintRC = lzForm.Logon(rzCommandLineParms.UserID, rzCommandLineParms.Password, True)
             ElseIf (ModifierKeys And Keys.Shift) = 0 Then 'shift key used to go directly to manual selection
-                i = o.Logon("", "", True)
+                lintRC = lzForm.Logon("", "", True)
             End If
             
-            If i > 8 Then
+            If lintRC > 8 Then
                 Return DialogResult.Abort
             ElseIf CimeraGlobal.gzSession.IsLoggedIn Then
                 Return DialogResult.OK
             Else
                 'Show the form only if not automatic one-click start
                 'First, select the input control (once shown: showing and hiding it first leaves it disabled under Mono)
-                AddHandler o.Shown, Sub() o.SetFocus()
+                AddHandler lzForm.Shown, Sub() lzForm.SetFocus()
 
-                Dim d As DialogResult = o.ShowDialog()
+                Dim d As DialogResult = lzForm.ShowDialog()
                 Return d
             End If
         End Using
