@@ -40,8 +40,7 @@ Public Class Form_LogonDomain
                 'First, select the input control (once shown: showing and hiding it first leaves it disabled under Mono)
                 AddHandler lzForm.Shown, Sub() lzForm.SetFocus()
 
-                Dim d As DialogResult = lzForm.ShowDialog()
-                Return d
+                Return lzForm.ShowDialog()
             End If
         End Using
     End Function
