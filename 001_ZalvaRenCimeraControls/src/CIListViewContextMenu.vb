@@ -119,7 +119,7 @@ Partial Public Class CIListViewContextMenu
         MyBase.Items.Add(New ToolStripSeparator)
 
         ' Index 0 is ITEM_DISPLAY.
-        Me.DefaultItem = 0
+        Me.DefaultItem = MenuItemEntry.ITEM_DISPLAY
 
     End Sub
 

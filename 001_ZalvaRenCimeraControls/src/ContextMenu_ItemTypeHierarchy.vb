@@ -76,7 +76,7 @@ Public Class ContextMenu_ItemTypeHierarchy
         '
         ' Default item set to first item
         '
-        DefaultItem = 0
+        DefaultItem = MenuItemEntry.ITEM_DISPLAYItemType
     End Sub
 
     Public Sub BuildMenu(ByVal rItemType As ItemType)

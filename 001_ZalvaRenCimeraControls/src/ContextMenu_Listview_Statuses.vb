@@ -49,7 +49,7 @@ Public Class ContextMenu_Listview_Statuses
         Me.Items.Add(New MenuItem_CloneXML())
         Me.Items.Add(New ToolStripSeparator)
         ' Index 0 is the Display item.
-        DefaultItem = 0
+        DefaultItem = MenuItemEntry.ITEM_DISPLAYStatus
 
     End Sub
 

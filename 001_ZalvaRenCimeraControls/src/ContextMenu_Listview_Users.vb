@@ -48,7 +48,7 @@ Public Class ContextMenu_Listview_Users
         MyBase.Items.Add(New ToolStripSeparator)
 
         ' Index 0 is the display-user item.
-        Me.DefaultItem = 0
+        Me.DefaultItem = MenuItemEntry.ITEM_DISPLAYUSER
     End Sub
 
 

@@ -47,7 +47,7 @@ Public Class VersionPedigreeContextMenu
         Items.Add(New ToolStripSeparator)                 'Separator
 
         ' Index 0 is the Display item.
-        DefaultItem = 0
+        DefaultItem = MenuItemEntry.ITEM_DISPLAY
 
     End Sub
 
