@@ -145,7 +145,7 @@ Partial Public Class CIListViewContextMenu
 
         Dim alSelectedCimeraObjects As New ArrayList
 
-        alSelectedCimeraObjects.Add(CType(rzLiveObject, LiveObject))
+        alSelectedCimeraObjects.Add(rzLiveObject)
 
         ' The ObjectID prefix decides the content: "CIV:" is a version, "CIS:" a stem, "CI:" a
         ' plain CI. The casts below require the object's class to match its prefix. Any other

@@ -57,7 +57,7 @@ Public Class ContextMenu_Listview_Buckets
 		End With
 
 		' Display is the default action.
-		DefaultItem = CType(MenuItemEntry.ITEM_DISPLAYBucket, Integer)
+		DefaultItem = MenuItemEntry.ITEM_DISPLAYBucket
 
 	End Sub
 
@@ -73,7 +73,7 @@ Public Class ContextMenu_Listview_Buckets
 
 		' This is set before the selection check, so Create shows for administrators even with
 		' nothing selected.
-		Items(CType(MenuItemEntry.ITEM_NEWBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+		Items(MenuItemEntry.ITEM_NEWBucket).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
 		' Add relevant items to selected items list
 		SelectedItems = New ArrayList
@@ -93,25 +93,25 @@ Public Class ContextMenu_Listview_Buckets
 		' Enable/Disable menu items relevant to the current situation
 		If SelectedItems.Count > 0 Then
 			' Select All is offered only when the list holds more than one item.
-			Items(CType(MenuItemEntry.ITEM_SELECTAllItems, Integer)).Visible = (CType(SourceControl, ListView).Items.Count > 1)
-			Items(CType(MenuItemEntry.ITEM_DISPLAYBucket, Integer)).Visible = True
+			Items(MenuItemEntry.ITEM_SELECTAllItems).Visible = (CType(SourceControl, ListView).Items.Count > 1)
+			Items(MenuItemEntry.ITEM_DISPLAYBucket).Visible = True
 			' Update, Delete and XML Update need an administrator. A selection holding any system
 			' object also needs a system user.
-			Items(CType(MenuItemEntry.ITEM_UPDATEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
-			Items(CType(MenuItemEntry.ITEM_CLONEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-			Items(CType(MenuItemEntry.ITEM_DELETEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
-			Items(CType(MenuItemEntry.ITEM_DISPLAYHISTORY, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-			Items(CType(MenuItemEntry.ITEM_FINDITEMS, Integer)).Visible = True
-			Items(CType(MenuItemEntry.ITEM_NEWBucket_SEP, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-			Items(CType(MenuItemEntry.ITEM_VALIDATE, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(MenuItemEntry.ITEM_UPDATEBucket).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+			Items(MenuItemEntry.ITEM_CLONEBucket).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(MenuItemEntry.ITEM_DELETEBucket).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+			Items(MenuItemEntry.ITEM_DISPLAYHISTORY).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(MenuItemEntry.ITEM_FINDITEMS).Visible = True
+			Items(MenuItemEntry.ITEM_NEWBucket_SEP).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(MenuItemEntry.ITEM_VALIDATE).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
-			Items(CType(MenuItemEntry.ITEM_XML_SEP, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-			Items(CType(MenuItemEntry.ITEM_XMLDISPLAYBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Items(CType(MenuItemEntry.ITEM_XMLUPDATEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
-			Items(CType(MenuItemEntry.ITEM_XMLCLONEBucket, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(MenuItemEntry.ITEM_XML_SEP).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+			Items(MenuItemEntry.ITEM_XMLDISPLAYBucket).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_XMLUPDATEBucket).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not blnContainsSystemObjects OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+			Items(MenuItemEntry.ITEM_XMLCLONEBucket).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 		End If
 
 		' Add custom items at the end (at the bottom)
-		Items(CType(MenuItemEntry.ITEM_CUSTOM_SEP, Integer)).Visible = AddCustomItemsToMenu()
+		Items(MenuItemEntry.ITEM_CUSTOM_SEP).Visible = AddCustomItemsToMenu()
 	End Sub
 End Class

@@ -45,7 +45,7 @@ Public Class ContextMenu_Listview_ValidLinkKeys
         Me.Items.Add(New Controls.MenuItem_CloneXML())
         Me.Items.Add(New System.Windows.Forms.ToolStripSeparator())
 
-        DefaultItem = CInt(MenuItemEntry.ITEM_DISPLAYValidLink)
+        DefaultItem = MenuItemEntry.ITEM_DISPLAYValidLink
 
     End Sub
     Public Overrides Sub BuildMenu(ByVal rzSelectedListViewItems As ListView.SelectedListViewItemCollection)
@@ -61,20 +61,20 @@ Public Class ContextMenu_Listview_ValidLinkKeys
         Next
 
         If SelectedItems.Count > 0 Then
-            Me.Items(CInt(MenuItemEntry.ITEM_SELECTAllItems)).Visible = CType(MyBase.SourceControl, System.Windows.Forms.ListView).Items.Count > 1
-            Me.Items(CInt(MenuItemEntry.ITEM_DISPLAYValidLink)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_UPDATEValidLink)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_CLONEValidLink)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_DELETEValidLink)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_DISPLAYHISTORY)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_FINDITEMS)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_XML_SEP)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_XMLDISPLAY)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_XMLUPDATE)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
-            Me.Items(CInt(MenuItemEntry.ITEM_XMLCLONE)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_VALIDATE)).Visible = True
+            Me.Items(MenuItemEntry.ITEM_SELECTAllItems).Visible = CType(MyBase.SourceControl, System.Windows.Forms.ListView).Items.Count > 1
+            Me.Items(MenuItemEntry.ITEM_DISPLAYValidLink).Visible = True
+            Me.Items(MenuItemEntry.ITEM_UPDATEValidLink).Visible = True
+            Me.Items(MenuItemEntry.ITEM_CLONEValidLink).Visible = True
+            Me.Items(MenuItemEntry.ITEM_DELETEValidLink).Visible = True
+            Me.Items(MenuItemEntry.ITEM_DISPLAYHISTORY).Visible = True
+            Me.Items(MenuItemEntry.ITEM_FINDITEMS).Visible = True
+            Me.Items(MenuItemEntry.ITEM_XML_SEP).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_XMLDISPLAY).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_XMLUPDATE).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+            Me.Items(MenuItemEntry.ITEM_XMLCLONE).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_VALIDATE).Visible = True
         End If
         ' This part of the sub adds any customItems defined in the user settings or application layout file
-        Me.Items(CInt(MenuItemEntry.ITEM_CUSTOM_SEP)).Visible = Me.AddCustomItemsToMenu()
+        Me.Items(MenuItemEntry.ITEM_CUSTOM_SEP).Visible = Me.AddCustomItemsToMenu()
     End Sub
 End Class

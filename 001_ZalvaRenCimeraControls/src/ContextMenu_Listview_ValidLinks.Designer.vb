@@ -49,7 +49,7 @@ Public Class ContextMenu_Listview_ValidLinks
         Me.Items.Add(New Controls.MenuItem_CloneXML())
         Me.Items.Add(New System.Windows.Forms.ToolStripSeparator())
 
-        DefaultItem = CInt(MenuItemEntry.ITEM_DISPLAYValidLink)
+        DefaultItem = MenuItemEntry.ITEM_DISPLAYValidLink
 
     End Sub
     Public Overrides Sub BuildMenu(ByVal rzSelectedListViewItems As ListView.SelectedListViewItemCollection)
@@ -66,29 +66,29 @@ Public Class ContextMenu_Listview_ValidLinks
         Next
 
         If SelectedItems.Count > 0 Then
-            Me.Items(CInt(MenuItemEntry.ITEM_SELECTAllItems)).Visible = CType(MyBase.SourceControl, System.Windows.Forms.ListView).Items.Count > 1
-            Me.Items(CInt(MenuItemEntry.ITEM_DISPLAYValidLink)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_UPDATEValidLink)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
-            Me.Items(CInt(MenuItemEntry.ITEM_CLONEValidLink)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_DELETEValidLink)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
-            Me.Items(CInt(MenuItemEntry.ITEM_DISPLAYHISTORY)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_FINDITEMS)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_VALIDATE)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_CHECKINTEGRITY)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_XML_SEP)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_XMLDISPLAY)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Me.Items(CInt(MenuItemEntry.ITEM_XMLUPDATE)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
-            Me.Items(CInt(MenuItemEntry.ITEM_XMLCLONE)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_SELECTAllItems).Visible = CType(MyBase.SourceControl, System.Windows.Forms.ListView).Items.Count > 1
+            Me.Items(MenuItemEntry.ITEM_DISPLAYValidLink).Visible = True
+            Me.Items(MenuItemEntry.ITEM_UPDATEValidLink).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+            Me.Items(MenuItemEntry.ITEM_CLONEValidLink).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_DELETEValidLink).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+            Me.Items(MenuItemEntry.ITEM_DISPLAYHISTORY).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_FINDITEMS).Visible = True
+            Me.Items(MenuItemEntry.ITEM_VALIDATE).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_CHECKINTEGRITY).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_XML_SEP).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_XMLDISPLAY).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Me.Items(MenuItemEntry.ITEM_XMLUPDATE).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (blnAnySystem = False OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+            Me.Items(MenuItemEntry.ITEM_XMLCLONE).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
             If SelectedItems.Count = 1 Then
                 Dim rzValidLink As Common.ValidLink = CType(SelectedItems(0), Common.ValidLink)
                 If rzValidLink.Type = Common.ValidLink.LinkType.InterType AndAlso rzValidLink.Part2.MinLinks = 1 AndAlso rzValidLink.Part2.MaxLinks = 1 Then
-                    Me.Items(CInt(MenuItemEntry.ITEM_UPGRADE_TO_PARENT_OWNER)).Visible = True
+                    Me.Items(MenuItemEntry.ITEM_UPGRADE_TO_PARENT_OWNER).Visible = True
                 End If
             End If
         End If
         ' This part of the sub adds any customItems defined in the user settings or application layout file
-        Me.Items(CInt(MenuItemEntry.ITEM_CUSTOM_SEP)).Visible = Me.AddCustomItemsToMenu()
+        Me.Items(MenuItemEntry.ITEM_CUSTOM_SEP).Visible = Me.AddCustomItemsToMenu()
 
     End Sub
 End Class

@@ -60,41 +60,41 @@ Public Class ContextMenu_ValidLinkExplorer_ItemType
             ' Only allow sub-owner links if no owner has been defined above it for the original itemtype
             '
             If gzSession.Cache.ValidLinks.FindOwningParentValidLinkForItemType(rinfo.ItemType.ObjectID, gzSession.Cache) Is Nothing Then
-                Items(CInt(MenuItemEntry.ITEM_NEW_PARENTOWNER_VALIDLINK)).Visible = lblnAllowUpdate
+                Items(MenuItemEntry.ITEM_NEW_PARENTOWNER_VALIDLINK).Visible = lblnAllowUpdate
                 ' Each creation entry needs the source key to know which type the new link starts
                 ' from.
-                DirectCast(Items(CInt(MenuItemEntry.ITEM_NEW_PARENTOWNER_VALIDLINK)), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
+                DirectCast(Items(MenuItemEntry.ITEM_NEW_PARENTOWNER_VALIDLINK), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
             End If
 
-            Items(CInt(MenuItemEntry.ITEM_NEW_CHILDOWNER_VALIDLINK)).Visible = lblnAllowUpdate
-            DirectCast(Items(CInt(MenuItemEntry.ITEM_NEW_CHILDOWNER_VALIDLINK)), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
+            Items(MenuItemEntry.ITEM_NEW_CHILDOWNER_VALIDLINK).Visible = lblnAllowUpdate
+            DirectCast(Items(MenuItemEntry.ITEM_NEW_CHILDOWNER_VALIDLINK), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
 
-            Items(CInt(MenuItemEntry.ITEM_NEW_PARENT_VALIDLINK)).Visible = lblnAllowUpdate
-            DirectCast(Items(CInt(MenuItemEntry.ITEM_NEW_PARENT_VALIDLINK)), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
+            Items(MenuItemEntry.ITEM_NEW_PARENT_VALIDLINK).Visible = lblnAllowUpdate
+            DirectCast(Items(MenuItemEntry.ITEM_NEW_PARENT_VALIDLINK), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
 
-            Items(CInt(MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK)).Visible = lblnAllowUpdate
-            DirectCast(Items(CInt(MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK)), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
+            Items(MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK).Visible = lblnAllowUpdate
+            DirectCast(Items(MenuItemEntry.ITEM_NEW_CHILD_VALIDLINK), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
 
-            Items(CInt(MenuItemEntry.ITEM_NEW_PEER_VALIDLINK)).Visible = lblnAllowUpdate
-            DirectCast(Items(CInt(MenuItemEntry.ITEM_NEW_PEER_VALIDLINK)), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
+            Items(MenuItemEntry.ITEM_NEW_PEER_VALIDLINK).Visible = lblnAllowUpdate
+            DirectCast(Items(MenuItemEntry.ITEM_NEW_PEER_VALIDLINK), MenuItem_CreateValidLinkBase).SourceItemTypeKey = rinfo.ItemTypeKey
 
-            Items(CInt(MenuItemEntry.ITEM_VALIDLINK_SEP)).Visible = lblnAllowUpdate
+            Items(MenuItemEntry.ITEM_VALIDLINK_SEP).Visible = lblnAllowUpdate
         End If
 
-        Items(CInt(MenuItemEntry.ITEM_DISPLAYItemType)).Visible = True
+        Items(MenuItemEntry.ITEM_DISPLAYItemType).Visible = True
         ' System item types can be updated or deleted only by the system user. Other item types
         ' can be changed by administrators.
         If rinfo.ItemType.IsSystem Then
-            Items(CInt(MenuItemEntry.ITEM_UPDATEItemType)).Visible = gzSession.User.IsSystemUser
-            Items(CInt(MenuItemEntry.ITEM_DELETEItemType)).Visible = gzSession.User.IsSystemUser
+            Items(MenuItemEntry.ITEM_UPDATEItemType).Visible = gzSession.User.IsSystemUser
+            Items(MenuItemEntry.ITEM_DELETEItemType).Visible = gzSession.User.IsSystemUser
         Else
-            Items(CInt(MenuItemEntry.ITEM_UPDATEItemType)).Visible = lblnAllowUpdate
-            Items(CInt(MenuItemEntry.ITEM_DELETEItemType)).Visible = lblnAllowUpdate
+            Items(MenuItemEntry.ITEM_UPDATEItemType).Visible = lblnAllowUpdate
+            Items(MenuItemEntry.ITEM_DELETEItemType).Visible = lblnAllowUpdate
         End If
 
-        Items(CInt(MenuItemEntry.ITEM_CLONEItemType)).Visible = lblnAllowUpdate
-        Items(CInt(MenuItemEntry.ITEM_DISPLAYHISTORY)).Visible = lblnAllowUpdate
-        Items(CInt(MenuItemEntry.ITEM_FINDITEMS)).Visible = True
+        Items(MenuItemEntry.ITEM_CLONEItemType).Visible = lblnAllowUpdate
+        Items(MenuItemEntry.ITEM_DISPLAYHISTORY).Visible = lblnAllowUpdate
+        Items(MenuItemEntry.ITEM_FINDITEMS).Visible = True
 
     End Sub
     Private Sub SelectAll_MenuItem_Click_Handler(sender As Object, e As EventArgs)

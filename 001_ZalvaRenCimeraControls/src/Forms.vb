@@ -295,7 +295,7 @@ Public Class LinkControlContextMenu
 		Items.Add(New ToolStripSeparator) 'CUSTOM SEPARATOR
 
 		' DefaultItem is an index into Items, so Display (index 0) is the default action.
-		DefaultItem = CInt(MenuItemEntry.ITEM_DISPLAYITEM)
+		DefaultItem = MenuItemEntry.ITEM_DISPLAYITEM
 
 	End Sub
 
@@ -326,10 +326,10 @@ Public Class LinkControlContextMenu
 			SelectedItems.Add(DirectCast(zListItem.Tag, CimeraObject))
 		Next
 
-		Items.Item(CInt(MenuItemEntry.ITEM_DISPLAYITEM)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_EXPLOREITEM)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_UPDATEITEM)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_DELETEITEM)).Visible = True
+		Items.Item(MenuItemEntry.ITEM_DISPLAYITEM).Visible = True
+		Items.Item(MenuItemEntry.ITEM_EXPLOREITEM).Visible = True
+		Items.Item(MenuItemEntry.ITEM_UPDATEITEM).Visible = True
+		Items.Item(MenuItemEntry.ITEM_DELETEITEM).Visible = True
 
 		' Each of these loops shows its item if any one selected link matches, so a mixed
 		' selection shows the union. Selecting one "CIS:" link and one "CIV:" link shows
@@ -338,7 +338,7 @@ Public Class LinkControlContextMenu
 		For Each rzSelectedCILink In rzSelectedListviewItems
 			' Promote is shown unless every selected target ID starts with "CIS:".
 			If Not DirectCast(rzSelectedCILink.Tag, CILink).TargetObjectID.StartsWith("CIS:") Then
-				Items.Item(CInt(MenuItemEntry.ITEM_PROMOTEITEM)).Visible = True
+				Items.Item(MenuItemEntry.ITEM_PROMOTEITEM).Visible = True
 			End If
 		Next
 
@@ -347,54 +347,54 @@ Public Class LinkControlContextMenu
 			' prefix does not show it.
 			If DirectCast(rzSelectedCILink.Tag, CILink).TargetObjectID.StartsWith("CIS:") _
 			Or DirectCast(rzSelectedCILink.Tag, CILink).TargetObjectID.StartsWith("CIV:") Then
-				Items.Item(CInt(MenuItemEntry.ITEM_VERSIONPEDIGREE)).Visible = True
+				Items.Item(MenuItemEntry.ITEM_VERSIONPEDIGREE).Visible = True
 			End If
 		Next
 
 		For Each zSelectedLink In rzSelectedListviewItems
 			If DirectCast(zSelectedLink.Tag, CILink).TargetObjectID.StartsWith("CIV:") Then
-				Items.Item(CInt(MenuItemEntry.ITEM_DISPLAYSTEM)).Visible = True
+				Items.Item(MenuItemEntry.ITEM_DISPLAYSTEM).Visible = True
 			End If
 		Next
 
 		For Each zSelectedLink In rzSelectedListviewItems
 			If DirectCast(zSelectedLink.Tag, CILink).TargetObjectID.StartsWith("CIS:") Then
-				Items.Item(CInt(MenuItemEntry.ITEM_LISTVERSIONSOFSTEM)).Visible = True
+				Items.Item(MenuItemEntry.ITEM_LISTVERSIONSOFSTEM).Visible = True
 			End If
 		Next
 
 		For Each zSelectedLink In rzSelectedListviewItems
 			If DirectCast(zSelectedLink.Tag, CILink).TargetObjectID.StartsWith("CIV:") Then
-				Items.Item(CInt(MenuItemEntry.ITEM_LISTALLVERSIONS)).Visible = True
+				Items.Item(MenuItemEntry.ITEM_LISTALLVERSIONS).Visible = True
 			End If
 		Next
 
-		Items.Item(CInt(MenuItemEntry.ITEM_HISTORYITEM)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_PRINTITEMS)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_PRINTITEMSALL)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_REPORTITEMS)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_REPORTITEMSALL)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_LISTITEMS)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_LISTITEMSALL)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_LISTSEPARATOR)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_LISTITEMSRELATED)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR)).Visible = True
-		Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARD)).Visible = True
+		Items.Item(MenuItemEntry.ITEM_HISTORYITEM).Visible = True
+		Items.Item(MenuItemEntry.ITEM_PRINTITEMS).Visible = True
+		Items.Item(MenuItemEntry.ITEM_PRINTITEMSALL).Visible = True
+		Items.Item(MenuItemEntry.ITEM_REPORTITEMS).Visible = True
+		Items.Item(MenuItemEntry.ITEM_REPORTITEMSALL).Visible = True
+		Items.Item(MenuItemEntry.ITEM_LISTITEMS).Visible = True
+		Items.Item(MenuItemEntry.ITEM_LISTITEMSALL).Visible = True
+		Items.Item(MenuItemEntry.ITEM_LISTSEPARATOR).Visible = True
+		Items.Item(MenuItemEntry.ITEM_LISTITEMSRELATED).Visible = True
+		Items.Item(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR).Visible = True
+		Items.Item(MenuItemEntry.ITEM_COPYTOCLIPBOARD).Visible = True
 
 		' This block must stay after the loops above, because they can set Promote to visible.
 		' Moving it earlier would let a guest see Promote again.
 		If CimeraGlobal.gzSession.User.AccessLevel = User.eAccessLevel.[ReadOnly] Then
-			Items.Item(CInt(MenuItemEntry.ITEM_UPDATEITEM)).Visible = False
-			Items.Item(CInt(MenuItemEntry.ITEM_DELETEITEM)).Visible = False
-			Items.Item(CInt(MenuItemEntry.ITEM_PROMOTEITEM)).Visible = False
+			Items.Item(MenuItemEntry.ITEM_UPDATEITEM).Visible = False
+			Items.Item(MenuItemEntry.ITEM_DELETEITEM).Visible = False
+			Items.Item(MenuItemEntry.ITEM_PROMOTEITEM).Visible = False
 
-			Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR)).Visible = False
-			Items.Item(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARD)).Visible = False
+			Items.Item(MenuItemEntry.ITEM_COPYTOCLIPBOARDSEPARATOR).Visible = False
+			Items.Item(MenuItemEntry.ITEM_COPYTOCLIPBOARD).Visible = False
 
 		End If
 
 		' The custom separator is shown only when AddCustomItemsToMenu returns True.
-		Items.Item(CInt(MenuItemEntry.ITEM_CUSTOM_SEP)).Visible = Me.AddCustomItemsToMenu()
+		Items.Item(MenuItemEntry.ITEM_CUSTOM_SEP).Visible = Me.AddCustomItemsToMenu()
 
 
 	End Sub

@@ -330,10 +330,10 @@ Inherits CimeraObjectListViewContextMenu
         If Not mblnRestrictNewLinkType OrElse mzRestrictedLinkType = Link.LinkType.ParentChild Then
             ' This runs before the selection check, so the new link items appear even with nothing
             ' selected. When restricted, only the item matching the allowed type is set here.
-            Items(CType(MenuItemEntry.ITEM_NEWLink_ParentChild, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_NEWLink_ParentChild).Visible = CimeraGlobal.gzSession.User.IsAdministrator
         End If
         If Not mblnRestrictNewLinkType OrElse mzRestrictedLinkType = Link.LinkType.PeerPeer Then
-            Items(CType(MenuItemEntry.ITEM_NEWLink_Peer, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_NEWLink_Peer).Visible = CimeraGlobal.gzSession.User.IsAdministrator
         End If
 
         'Initialize the array
@@ -353,37 +353,37 @@ Inherits CimeraObjectListViewContextMenu
         If SelectedItems.Count > 0 Then
 
             'Allow to select all items if there are at least 2
-            Items(CType(MenuItemEntry.ITEM_SELECTAllItems, Integer)).Visible = (CType(SourceControl, ListView).Items.Count > 1)
+            Items(MenuItemEntry.ITEM_SELECTAllItems).Visible = (CType(SourceControl, ListView).Items.Count > 1)
 
             'Allow XML update if the only object selected is a system object and the user is a system user or
             'if the object is not a system one.
-            Items(CType(MenuItemEntry.ITEM_XMLUPDATE, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+            Items(MenuItemEntry.ITEM_XMLUPDATE).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser)
 
             ' Same rule as XML update: the user must be an administrator, and for system objects
             ' also a system user.
-            Items(CType(MenuItemEntry.ITEM_UPDATELink, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+            Items(MenuItemEntry.ITEM_UPDATELink).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser)
 
-            Items(CType(MenuItemEntry.ITEM_DELETELink, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser)
+            Items(MenuItemEntry.ITEM_DELETELink).Visible = CimeraGlobal.gzSession.User.IsAdministrator AndAlso (Not IsSystem OrElse CimeraGlobal.gzSession.User.IsSystemUser)
 
-            Items(CType(MenuItemEntry.ITEM_DISPLAYLink, Integer)).Visible = True
+            Items(MenuItemEntry.ITEM_DISPLAYLink).Visible = True
 
-            Items(CType(MenuItemEntry.ITEM_CLONELink, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_CLONELink).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
-            Items(CType(MenuItemEntry.ITEM_DISPLAYHISTORY, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_DISPLAYHISTORY).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
-            Items(CType(MenuItemEntry.ITEM_NEWLink_SEP, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
-            Items(CType(MenuItemEntry.ITEM_VALIDATE, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_NEWLink_SEP).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_VALIDATE).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
-            Items(CType(MenuItemEntry.ITEM_XML_SEP, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_XML_SEP).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
-            Items(CType(MenuItemEntry.ITEM_XMLDISPLAY, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_XMLDISPLAY).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
-            Items(CType(MenuItemEntry.ITEM_XMLCLONE, Integer)).Visible = CimeraGlobal.gzSession.User.IsAdministrator
+            Items(MenuItemEntry.ITEM_XMLCLONE).Visible = CimeraGlobal.gzSession.User.IsAdministrator
 
         End If
 
         ' The separator shows only when custom items were added.
-        Items(CType(MenuItemEntry.ITEM_CUSTOM_SEP, Integer)).Visible = AddCustomItemsToMenu()
+        Items(MenuItemEntry.ITEM_CUSTOM_SEP).Visible = AddCustomItemsToMenu()
 
     End Sub
 

@@ -62,17 +62,17 @@ Public Class VersionPedigreeContextMenu
         ' With no selection, nothing is made visible here.
         If rzSelectedNodes.Count <> 0 Then
 
-            Me.Items(CInt(MenuItemEntry.ITEM_DISPLAY)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_CONFIGEXPLORE)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_UPDATE)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_DELETE)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_HISTORY)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_RELATED_SEP)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_LIST_RELATED)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_CREATE_SEP)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_CREATEVERSION)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_CLIPBOARD_SEP)).Visible = True
-            Me.Items(CInt(MenuItemEntry.ITEM_COPYTOCLIPBOARD)).Visible = True
+            Me.Items(MenuItemEntry.ITEM_DISPLAY).Visible = True
+            Me.Items(MenuItemEntry.ITEM_CONFIGEXPLORE).Visible = True
+            Me.Items(MenuItemEntry.ITEM_UPDATE).Visible = True
+            Me.Items(MenuItemEntry.ITEM_DELETE).Visible = True
+            Me.Items(MenuItemEntry.ITEM_HISTORY).Visible = True
+            Me.Items(MenuItemEntry.ITEM_RELATED_SEP).Visible = True
+            Me.Items(MenuItemEntry.ITEM_LIST_RELATED).Visible = True
+            Me.Items(MenuItemEntry.ITEM_CREATE_SEP).Visible = True
+            Me.Items(MenuItemEntry.ITEM_CREATEVERSION).Visible = True
+            Me.Items(MenuItemEntry.ITEM_CLIPBOARD_SEP).Visible = True
+            Me.Items(MenuItemEntry.ITEM_COPYTOCLIPBOARD).Visible = True
 
             SelectedItems = New ArrayList
             For Each lzNetworkNode In rzSelectedNodes
@@ -97,19 +97,19 @@ Public Class VersionPedigreeContextMenu
             ' A single CI gets its own promote submenu. Several CIs get the multiple promote only
             ' when they all share a non-empty type.
             If SelectedItems.Count = 1 Then
-                Items(CInt(MenuItemEntry.ITEM_PROMOTE_SINGLE)).Visible = True
-                CimeraCommonFunctions.LoadPromoteSubmenu(CType(Items(CInt(MenuItemEntry.ITEM_PROMOTE_SINGLE)), ToolStripMenuItem), lzCIObject.ToObjectSpec)
+                Items(MenuItemEntry.ITEM_PROMOTE_SINGLE).Visible = True
+                CimeraCommonFunctions.LoadPromoteSubmenu(CType(Items(MenuItemEntry.ITEM_PROMOTE_SINGLE), ToolStripMenuItem), lzCIObject.ToObjectSpec)
 
             ElseIf lzPreviousCIType <> "" Then
                 ' disallow promotion of multiple CIs of different types #LS:801
 
-                Items(CInt(MenuItemEntry.ITEM_PROMOTE_MULTIPLE)).Visible = True
+                Items(MenuItemEntry.ITEM_PROMOTE_MULTIPLE).Visible = True
             Else
                 ' All other items are invisible
             End If
 
             ' The custom separator shows only when AddCustomItemsToMenu returns True.
-            Items(CInt(MenuItemEntry.ITEM_CUSTOM_SEP)).Visible = AddCustomItemsToMenu()
+            Items(MenuItemEntry.ITEM_CUSTOM_SEP).Visible = AddCustomItemsToMenu()
 
         End If
 
