@@ -1,4 +1,4 @@
-' Stand-in for the mshtml interop interfaces that 004's WebBrowser reads a page's height through:
+' Stand-in for the mshtml interop interfaces that ZalvaRenGUIUtilities' WebBrowser reads a page's height through:
 ' IHTMLDocument2 (body), IHTMLDocument3 (documentElement) and IHTMLElement2 (scrollHeight).
 ' Mono's WebBrowser control has no browser engine here: its Document stays Nothing, so nothing
 ' implements these at run time and the caller falls back to the header height.

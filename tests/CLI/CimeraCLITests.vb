@@ -5,7 +5,7 @@ Imports ZalvaRen.Cimera.Server
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' 008: CimeraCLI in LOCAL mode against a fresh starter database in a folder of its own.
+''' CimeraCLI in LOCAL mode against a fresh starter database in a folder of its own.
 ''' </summary>
 <Collection("CimeraServer")>
 Public Class CimeraCLITests

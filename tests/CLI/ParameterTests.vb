@@ -1,7 +1,7 @@
 Imports Cimera_CLI
 Imports ZalvaRen.Cimera.Common
 
-''' <summary>008: the argument rules of CimeraCLI's Parameter.</summary>
+''' <summary>The argument rules of CimeraCLI's Parameter.</summary>
 Public Class ParameterTests
 
     <Fact>

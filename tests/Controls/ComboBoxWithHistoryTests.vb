@@ -1,6 +1,6 @@
 Imports ZalvaRen.Cimera.Controls
 
-''' <summary>001: the search box that keeps the texts committed in it, most recent first.</summary>
+''' <summary>The search box that keeps the texts committed in it, most recent first.</summary>
 Public Class ComboBoxWithHistoryTests
     Inherits GuiTest
 

@@ -5,7 +5,7 @@ Imports ZalvaRen.Cimera.UI
 Imports Infragistics.Win.Misc
 
 ''' <summary>
-''' The user controls that 001's screens embed, each doing its part in its screen with data from the starter
+''' The user controls that ZalvaRenCimeraControls' screens embed, each doing its part in its screen with data from the starter
 ''' database: servers web01, web02 and db01 are made for the run.
 ''' </summary>
 Public Class ControlTests

@@ -1,7 +1,7 @@
 Imports ZalvaRen.Cimera.Common
 Imports ZalvaRen.Cimera.Controls
 
-''' <summary>001: the attribute row the display-item, section and field editors are made of.</summary>
+''' <summary>The attribute row the display-item, section and field editors are made of.</summary>
 Public Class AttributeMaintainTests
 
     <Fact>

@@ -3,7 +3,7 @@ Imports System.Configuration.Install
 Imports System.IO
 Imports System.Xml
 
-''' <summary>009: the custom install action, run through the Installer class as the host runs it.</summary>
+''' <summary>Cimeracustominstaller: the custom install action, run through the Installer class as the host runs it.</summary>
 Public Class InstallerTests
 
     ' Where the installer writes: under Mono always /usr/share\ZalvaRen\Cimera (not taken from the

@@ -5,7 +5,7 @@ Imports ZalvaRen.Cimera.Server
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' Working with an item through 001's functions and forms, LOCAL mode, a fresh
+''' Working with an item through ZalvaRenCimeraControls' functions and forms, LOCAL mode, a fresh
 ''' starter database. Forms are made on the test thread (xvfb); modal dialogs are answered on Idle.
 ''' </summary>
 <Collection("CimeraServer")>

@@ -1,6 +1,6 @@
 Imports ZalvaRen.GUIUtilities
 
-''' <summary>004 GUIUtilities: the browser pane (Mono renders no page) and the navigation bar.</summary>
+''' <summary>ZalvaRenGUIUtilities: the browser pane (Mono renders no page) and the navigation bar.</summary>
 Public Class GUIUtilitiesTests
 
     <Fact>

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports ZalvaRen.NetworkDiagram
 
-''' <summary>006 NetworkGrid and NetworkDiagram (the version pedigree): placement, cycles, clicks.</summary>
+''' <summary>ZalvaRenNetworkDiagram's NetworkGrid and NetworkDiagram (the version pedigree): placement, cycles, clicks.</summary>
 Public Class NetworkDiagramTests
 
     ''' <summary>A, E roots; B, C after A; D after B and C; F after E.</summary>

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports ZalvaRen.NetworkDiagram
 
-''' <summary>006 NetworkGraph (the lifecycle diagram) on the Nevron stand-in: layout and clicks.</summary>
+''' <summary>ZalvaRenNetworkDiagram's NetworkGraph (the lifecycle diagram) on the Nevron stand-in: layout and clicks.</summary>
 Public Class NetworkGraphTests
 
     Private Shared Function NewGraph(ByVal ParamArray rstrNames() As String) As NetworkGraph

@@ -1,6 +1,6 @@
 Imports ZalvaRen.Utilities
 
-''' <summary>007 Utilities: chart/grid summaries, command-line switches and temp files.</summary>
+''' <summary>ZalvaRenUtilities: chart/grid summaries, command-line switches and temp files.</summary>
 Public Class UtilitiesTests
 
     Private Shared Function Items() As DataTable

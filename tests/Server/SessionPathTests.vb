@@ -4,7 +4,7 @@ Imports ZalvaRen.Cimera.Server
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' The servers as 005's Session drives them in LOCAL mode, on a fresh starter database.
+''' The servers as ZalvaRenCimeraUI's Session drives them in LOCAL mode, on a fresh starter database.
 ''' </summary>
 <Collection("CimeraServer")>
 Public Class SessionPathTests

@@ -7,7 +7,7 @@ Imports ZalvaRen.Cimera.Server
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' The background services through 005's Session in LOCAL mode, on a fresh starter database: the
+''' The background services through ZalvaRenCimeraUI's Session in LOCAL mode, on a fresh starter database: the
 ''' full-text index, the reporting database, scheduled jobs and their logs, external data
 ''' sources through ODBC, and mail.
 ''' </summary>

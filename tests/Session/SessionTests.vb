@@ -4,7 +4,7 @@ Imports ZalvaRen.Cimera.Server
 Imports ZalvaRen.Cimera.UI
 
 ''' <summary>
-''' 005: Session in LOCAL mode against a fresh starter database in a folder of its own.
+''' ZalvaRenCimeraUI's Session in LOCAL mode against a fresh starter database in a folder of its own.
 ''' </summary>
 <Collection("CimeraServer")>
 Public Class SessionTests
