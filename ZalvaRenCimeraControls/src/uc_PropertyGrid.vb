@@ -307,7 +307,7 @@ Public Class uc_PropertyGrid
     ''' <summary>
     ''' Regaining focus restores the full selected look that Leave dimmed.
     ''' </summary>
-    Private Sub uc_PropertyGrid_GotFocus(sender As Object, e As EventArgs) Handles Me.Enter
+    Private Sub uc_PropertyGrid_Enter(sender As Object, e As EventArgs) Handles Me.Enter
         Try
             If Not mSelectedLabel Is Nothing Then mSelectedLabel.ShowSelected()
         Catch ex As Exception
