@@ -192,10 +192,10 @@ Public Class Form_ReportingDbHelper
                                 ' CIObjType is tested as bit flags. Either of the two low bits
                                 ' adds the plain type node, and the bit with value 4 adds the
                                 ' version node. Both may be added.
-                                If (zValidTypeCriteria.CIObjType And 3) > 0 AndAlso Not rzNode.Nodes.Exists(rzNode.Key & "|" & zItemType.ObjectID) Then
+                                If (zValidTypeCriteria.CIObjType And 3) > 0 Then
                                     AddTypeNode(zItemType, False, rzNode)
                                 End If
-                                If (zValidTypeCriteria.CIObjType And 4) > 0 AndAlso Not rzNode.Nodes.Exists(rzNode.Key & "|" & zItemType.ObjectID & "V") Then
+                                If (zValidTypeCriteria.CIObjType And 4) > 0 Then
                                     AddTypeNode(zItemType, True, rzNode)
                                 End If
                             End If
@@ -395,6 +395,8 @@ Public Class Form_ReportingDbHelper
         End If
         Dim zReportingNodeChild As ReportingTreeNode = Nothing
         If rzToNode IsNot Nothing Then strKey = rzToNode.Key & "|" & strKey
+        ' Two valid types of a link may share descendants; such a type is listed once under the link.
+        If rzToNode IsNot Nothing AndAlso rzToNode.Nodes.Exists(strKey) Then Return CType(rzToNode.Nodes(strKey), ReportingTreeNode)
         ' A non-creatable type is shown in italics, with the sorted names of its exclusive
         ' descendants added to its text.
         If rzType.IsCreatable Then
