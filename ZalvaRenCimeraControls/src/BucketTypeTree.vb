@@ -238,8 +238,10 @@ Public Class BucketTypeTree
         Dim zIICIType_NodeRelated As ItemType
         Dim zIICIType_Added As ItemType
 
+        ' A Nothing ID names no bucket or type, so the tree is left as it is.
+        If rstrObjID Is Nothing Then Exit Sub
         ' Non-delete actions with an ID go on only for bucket ("BKT:") or type ("TYP:") objects.
-        ' Deletes and Nothing IDs skip this check and fall through to the tree walk below.
+        ' Deletes and empty IDs skip this check and fall through to the tree walk below.
         If (reAction <> ObjectAction.Delete) AndAlso (rstrObjID <> Nothing) Then
             If Not ((rstrObjID.StartsWith("BKT:")) OrElse (rstrObjID.StartsWith("TYP:"))) Then
                 Exit Sub

@@ -167,8 +167,8 @@ Partial Public Class UserControl_BucketTypeTree
 
     Public Sub UpdateHandler(reAction As ObjectAction, rstrObjID As String, rzCimeraObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
         ' Only buckets and item types matter here, and they are recognized by their "BKT:" and
-        ' "TYP:" ID prefixes. All other objects are ignored.
-        If Not (rstrObjID.StartsWith("BKT:") OrElse rstrObjID.StartsWith("TYP:")) Then Exit Sub
+        ' "TYP:" ID prefixes. All other objects, and a Nothing ID, are ignored.
+        If rstrObjID Is Nothing OrElse Not (rstrObjID.StartsWith("BKT:") OrElse rstrObjID.StartsWith("TYP:")) Then Exit Sub
 
         ' Creating a type adds nothing. A type node appears only when a bucket that lists it is
         ' created or modified.

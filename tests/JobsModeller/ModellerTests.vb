@@ -278,6 +278,17 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub BucketTreesLeaveTheirNodesForAnUpdateWithoutAnId()
+        Dim lzOldTree As New BucketTypeTree
+        Dim lzTree As Control = Part(Of Control)(Part(Of Control)(OpenMain(), "CIExplorer1"), "BucketTypeTree1")
+        lzOldTree.Initialize()
+        For Each lzShown As IUpdateHandler In {lzOldTree, lzTree}
+            lzShown.UpdateHandler(ObjectAction.Update, Nothing, Nothing)
+            Assert.Contains("BKT:GENERAL", Part(Of Infragistics.Win.UltraWinTree.UltraTree)(lzShown, "tvwBucketsTypes").Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).Select(Function(n) n.Key))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ItemTypesListOffersNewInheritedTypesOnAContainer()
         OpenMain()
         Dim lzList As New ListView_Admin_ItemTypes With {.ContextMenuStrip = New ContextMenu_Listview_ItemTypes}
