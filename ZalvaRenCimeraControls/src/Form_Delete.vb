@@ -60,12 +60,14 @@ Public Class Form_Delete
     Private Function Initialize(ByRef rzCimeraObjects As CimeraObjects, ByRef rzContextList As ContextList) As Integer
         mzContextList = New ContextList(rzContextList, New Context(Me))
         Dim lblnHasCI As Boolean = False
+        Dim lzFirstCI As CimeraObject = Nothing
         'Get CI
         For Each lzCimeraObject As CimeraObject In rzCimeraObjects
             Dim lstrList As String = ""
             If TypeOf lzCimeraObject Is CIObject OrElse TypeOf lzCimeraObject Is ObjectSpec Then
                 lstrList = gzSession.Cache.ResolveObjectReferences(lzCimeraObject.ToString)
                 lblnHasCI = True
+                If lzFirstCI Is Nothing Then lzFirstCI = lzCimeraObject
             Else
                 lstrList = lzCimeraObject.ToString
             End If
@@ -74,16 +76,16 @@ Public Class Form_Delete
         Next
 
         If lblnHasCI Then
-            ' The reason rule comes from item 1 only, and the reason given applies to every listed
-            ' item.
-            If TypeOf rzCimeraObjects(1) Is ObjectSpec Then
+            ' The reason rule comes from the first CI or ObjectSpec listed only, and the reason
+            ' given applies to every listed item.
+            If TypeOf lzFirstCI Is ObjectSpec Then
                 Dim lzErr As New ErrorInfo
                 'Get CI
-                Dim lintRC As Integer = gzSession.GetCI(rzCimeraObjects(1).ObjectID, mzCI, lzErr, ge_CIDetail.WithLinks, False, True, Nothing)
+                Dim lintRC As Integer = gzSession.GetCI(lzFirstCI.ObjectID, mzCI, lzErr, ge_CIDetail.WithLinks, False, True, Nothing)
                 If lzErr.RC > 0 Then Form_ErrorDisplay.Display(lzErr)
                 If lintRC > 4 Then Return 8
             Else
-                mzCI = rzCimeraObjects(1)
+                mzCI = lzFirstCI
             End If
 
             SetReasonMandatoryness(mzCI)

@@ -167,6 +167,18 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeleteDialogForAnItemListedAfterALinkOpensWithItsReasonButton()
+        CreateServer("eta")
+        mzDialog = Sub(f)
+                       If TypeOf f Is Form_Delete Then Click(f, "cmdDelete_Click")
+                   End Sub
+        Dim lzReason As ReasonInfo = Nothing, lzObjects As New CimeraObjects
+        lzObjects.Add(New CILink("OLK:1", ge_CILinkDetail.Standard, "VLK:1:F", "CI:1", "CI:2", "", ""))
+        lzObjects.Add(Find("eta").GetLiveObject(1))
+        Assert.Equal(DialogResult.OK, Form_Delete.DisplayModal(lzObjects, lzReason, Nothing))
+    End Sub
+
+    <Fact>
     Public Sub HistoryOfAnItem()
         Dim lstrID As String = CreateServer("zeta")
         CimeraCommonFunctions.DisplayActionHistory(lstrID, Nothing)
