@@ -277,8 +277,8 @@ Public Class Form_admin_ImportMetadata
                 Case CacheObjectCompare.New
                     lItem.ForeColor = Color.Green
                     If CacheBase.IsUser(rzImportCacheObject.ObjectID) Then
-                        ' Matches the fixed password passed to CreateUser in CreateOrUpdate.
-                        lItem.SubItems(5).Text = "Users are created with a password of 'change'"
+                        ' Matches the random password passed to CreateUser in CreateOrUpdate.
+                        lItem.SubItems(5).Text = "Users are created with a random password; an administrator sets it with Set Password"
                     End If
                 Case CacheObjectCompare.NoChange
                     lItem.ForeColor = Color.Black
@@ -544,9 +544,9 @@ Public Class Form_admin_ImportMetadata
                     Case CacheObjectCompare.Updated, CacheObjectCompare.NoChange
 
                     Case CacheObjectCompare.New
-                        ' New users always get the password "change", as shown in the Notes
-                        ' column.
-                        Return CimeraGlobal.gzSession.CreateUser(CType(lzCO, User), New MemberPrivileges, "change", Nothing, rzErr)
+                        ' New users get a random password, as a user added on the user form who cannot
+                        ' log on does, and as shown in the Notes column; an administrator sets it.
+                        Return CimeraGlobal.gzSession.CreateUser(CType(lzCO, User), New MemberPrivileges, Guid.NewGuid().ToString().Substring(1, 20), Nothing, rzErr)
 
 
                 End Select

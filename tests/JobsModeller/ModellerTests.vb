@@ -546,6 +546,39 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub MetadataImportCreatesADeletedUserWhoLogsOnWithThePasswordAnAdministratorSets()
+        OpenMain()
+        Dim lzErr As New ErrorInfo
+        Dim lzJane As New User("", "JANE", "Jane", "Doe", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
+        Assert.Equal(RC_OK, gzSession.CreateUser(lzJane, New MemberPrivileges, "pw1", Nothing, lzErr))
+        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Export", "CIMERA")
+        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
+        AnswerMessageBox("No")
+        Form_CacheAdministration.Admin_MetadataExport()
+        Assert.Equal(RC_OK, gzSession.DeleteSecurityCacheObject(lzJane.ObjectID, Nothing, lzErr))
+        Dim lzForm As Form_admin_ImportMetadata = Form_admin_ImportMetadata.Display()
+        GetType(Form_admin_ImportMetadata).GetField("mstrSelectFilesInitialDir", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzForm, Assert.Single(IO.Directory.GetDirectories(lstrDir)))
+        WhenShown(Of Form)(Function(f) f.GetType.Name = "DialogForm", Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
+        Part(Of Button)(lzForm, "cmdSelectDir").PerformClick()
+        Dim lzRow As ListViewItem = Part(Of CimeraListView)(lzForm, "lvwMTDObjects").Items.Cast(Of ListViewItem).Single(Function(r) r.SubItems(3).Text = lzJane.ObjectID)
+        Assert.Equal("New", lzRow.SubItems(2).Text)
+        lzRow.Selected = True
+        lzForm.mnuAddOrUpdate(Nothing, EventArgs.Empty)
+        Assert.Empty(ErrorsShown)
+        ' The Notes column used to promise every imported user the password "change".
+        Dim lzRefused As New ErrorInfo, lzJaneSession As New Session
+        lzJaneSession.Connect(lzRefused)
+        lzJaneSession.Logon("CIMERA", "JANE", "change", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzRefused)
+        lzJaneSession.Disconnect()
+        Assert.True(lzRefused.RC > RC_WARNING)
+        Assert.Equal(RC_OK, gzSession.SetPassword(lzJane.ObjectID, "", "pw2", lzErr))
+        lzJaneSession = New Session
+        lzJaneSession.Connect(lzErr)
+        Assert.True(lzJaneSession.Logon("CIMERA", "JANE", "pw2", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
+        lzJaneSession.Disconnect()
+    End Sub
+
+    <Fact>
     Public Sub NewLinkAfterAnImportedLinkGetsAnUnusedId()
         OpenMain()
         ' Import Metadata adds a link from another database with that database's ID.
