@@ -196,6 +196,7 @@ Public Class UserControl_HistoryEditableEntry
         If rzData.GetDataPresent("CimeraFileAttachments") Then
             Dim objFiles As List(Of FileAttachmentsEntry) = DirectCast(rzData.GetData("CimeraFileAttachments"), List(Of FileAttachmentsEntry))
             For Each objFile As FileAttachmentsEntry In objFiles
+                HistoryEntry.Attachments.Add(objFile)
                 AddAttachment(objFile)
             Next
         ElseIf rzData.GetDataPresent(System.Windows.Forms.DataFormats.Bitmap) Then

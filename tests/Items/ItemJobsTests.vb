@@ -662,6 +662,17 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub AttachmentsDroppedFromAnAttachmentsFieldIntoAHistoryEntryAreInTheEntry()
+        Dim lzEntry As New UserControl_HistoryEditableEntry
+        lzEntry.Initialize(New HistoryEntry("UTC"))
+        ' The attachments field's own format, as its copy or drag puts it on the data.
+        Dim lzData As New DataObject
+        lzData.SetData("CimeraFileAttachments", New List(Of FileAttachmentsEntry) From {New FileAttachmentsEntry("note.txt", "FIL:note", "note.txt", 5, Nothing)})
+        GetType(UserControl_HistoryEditableEntry).GetMethod("ProcessData", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzEntry, {lzData})
+        Assert.Equal({"FIL:note"}, lzEntry.HistoryEntry.Attachments.Select(Function(lzFile) lzFile.ItemLibraryID))
+    End Sub
+
+    <Fact>
     Public Sub CustomActionButtonCallsItsPlugIn()
         Dim lzType As New ItemType("", "Job", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
         lzType.CISections.Add(New FormSection("SEC:JOB", "Job"))
