@@ -453,6 +453,7 @@ Partial Public Class CimeraListView
             End If
 
             If mblnSelectionIndexChanging Then
+                mblnSelectionIndexChanging = False
                 MyBase.OnSelectedIndexChanged(System.EventArgs.Empty)
             End If
 
@@ -466,6 +467,7 @@ Partial Public Class CimeraListView
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
         Try
             If mblnSelectionIndexChanging Then
+                mblnSelectionIndexChanging = False
                 MyBase.OnSelectedIndexChanged(System.EventArgs.Empty)
             End If
             MyBase.OnMouseUp(e)

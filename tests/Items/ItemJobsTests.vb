@@ -569,6 +569,27 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ListRaisesSelectionChangedOnlyAfterTheSelectionChanged()
+        Using lzHost As New Form
+            Dim lzList As New CimeraListView, lintRaised As Integer
+            lzHost.Controls.Add(lzList)
+            lzHost.Show()
+            lzList.Columns.Add("Name")
+            lzList.Items.Add("one")
+            lzList.Items.Add("two")
+            AddHandler lzList.SelectedIndexChanged, Sub() lintRaised += 1
+            Dim lzUp = Sub(n As String, a As EventArgs) GetType(CimeraListView).GetMethod(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {a})
+            lzList.Items(0).Selected = True
+            lzUp("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Assert.Equal(1, lintRaised)
+            ' A later key or click that leaves the selection as it is raises nothing.
+            lzUp("OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
+            lzUp("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Assert.Equal(1, lintRaised)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FileAttachmentGoesUpWithTheItemAndComesBack()
         ' A type whose form shows a file attachments field.
         Dim lzType As New ItemType("", "Document", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
