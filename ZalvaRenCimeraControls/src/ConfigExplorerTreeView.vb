@@ -88,11 +88,12 @@ Public Class ConfigExplorerTreeView
     End Sub
 
     ''' <summary>
-    ''' Only Delete is handled; Add and Modify notifications are ignored. The tree must hold a root
-    ''' item node at index 0.
+    ''' Only Delete is handled; Add and Modify notifications are ignored, and so is any notification
+    ''' to an empty tree (its root deleted, or nothing explored yet). Otherwise index 0 holds the
+    ''' root item node.
     ''' </summary>
     Public Sub UpdateHandler(ByVal reAction As ObjectAction, ByVal rstrObjID As String, ByVal rzAffectedObject As CimeraObject) Implements IUpdateHandler.UpdateHandler
-        If reAction = Common.ObjectAction.Delete Then
+        If reAction = Common.ObjectAction.Delete AndAlso Me.Nodes.Count > 0 Then
             If CType(Me.Nodes.Item(0), ConfigExplorerNode_Item).ItemObjSpec.ObjectID = rstrObjID Then
                 'We're deleting the root item, so clear the tree.
                 Me.Nodes.Clear()

@@ -301,6 +301,15 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeleteReachingTheExplorersTreeAfterItsRootWasDeletedIsNoError()
+        Dim lstrRoot As String = CreateServer("sigma"), lstrOther As String = CreateServer("omega")
+        Dim lzTree As ConfigExplorerTreeView = AllControls(Form_ConfigExplorer.Display(lstrRoot)).OfType(Of ConfigExplorerTreeView).Single
+        lzTree.UpdateHandler(ObjectAction.Delete, lstrRoot, Nothing)
+        Assert.Equal(0, lzTree.Nodes.Count)
+        lzTree.UpdateHandler(ObjectAction.Delete, lstrOther, Nothing)
+    End Sub
+
+    <Fact>
     Public Sub ShowingItemsInFinalStateInTheConfigurationExplorerRedrawsItsTree()
         Dim lstrStem As String = CreateApplicationWithVersion("wiki")
         Dim lzVersion As CIObject = TakeFirstVersionToDead(lstrStem)
