@@ -313,6 +313,15 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeleteReachingTheExplorersTreeAfterItsRootWasDeletedIsNoError()
+        Dim lstrRoot As String = CreateServer("sigma"), lstrOther As String = CreateServer("omega")
+        Dim lzTree As ConfigExplorerTreeView = AllControls(Form_ConfigExplorer.Display(lstrRoot)).OfType(Of ConfigExplorerTreeView).Single
+        lzTree.UpdateHandler(ObjectAction.Delete, lstrRoot, Nothing)
+        Assert.Equal(0, lzTree.Nodes.Count)
+        lzTree.UpdateHandler(ObjectAction.Delete, lstrOther, Nothing)
+    End Sub
+
+    <Fact>
     Public Sub ShowingItemsInFinalStateInTheConfigurationExplorerRedrawsItsTree()
         Dim lstrStem As String = CreateApplicationWithVersion("wiki")
         Dim lzVersion As CIObject = TakeFirstVersionToDead(lstrStem)
@@ -581,6 +590,27 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub ListRaisesSelectionChangedOnlyAfterTheSelectionChanged()
+        Using lzHost As New Form
+            Dim lzList As New CimeraListView, lintRaised As Integer
+            lzHost.Controls.Add(lzList)
+            lzHost.Show()
+            lzList.Columns.Add("Name")
+            lzList.Items.Add("one")
+            lzList.Items.Add("two")
+            AddHandler lzList.SelectedIndexChanged, Sub() lintRaised += 1
+            Dim lzUp = Sub(n As String, a As EventArgs) GetType(CimeraListView).GetMethod(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzList, {a})
+            lzList.Items(0).Selected = True
+            lzUp("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Assert.Equal(1, lintRaised)
+            ' A later key or click that leaves the selection as it is raises nothing.
+            lzUp("OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
+            lzUp("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Assert.Equal(1, lintRaised)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FileAttachmentGoesUpWithTheItemAndComesBack()
         ' A type whose form shows a file attachments field.
         Dim lzType As New ItemType("", "Document", "", ItemType.CategoryType.Creatable, "TYP:$NONVER", Nothing, False, "LCY:$SINGLESTATE", 0)
@@ -671,6 +701,17 @@ Public Class ItemJobsTests
         Dim lzHistory As New HistoryEntryList(Find("nu 2").GetCIObject(1).Fields.GetValue("FLD:HNOTES"))
         Assert.Equal({"Ann Smith", lzWritten.ToString, "First", "Second"}, {lzHistory(0).OriginalUserName, lzHistory(0).OriginalTimestamp.ToString, lzHistory(0).Text, lzHistory(lzHistory.Count - 1).Text})
         Assert.True(lzHistory.Count = 2 AndAlso lzHistory(1).OriginalUserName.Contains("ADMIN") AndAlso lzHistory(1).OriginalTimestamp.IsNotNull, String.Join(vbLf, mzSeen))
+    End Sub
+
+    <Fact>
+    Public Sub AttachmentsDroppedFromAnAttachmentsFieldIntoAHistoryEntryAreInTheEntry()
+        Dim lzEntry As New UserControl_HistoryEditableEntry
+        lzEntry.Initialize(New HistoryEntry("UTC"))
+        ' The attachments field's own format, as its copy or drag puts it on the data.
+        Dim lzData As New DataObject
+        lzData.SetData("CimeraFileAttachments", New List(Of FileAttachmentsEntry) From {New FileAttachmentsEntry("note.txt", "FIL:note", "note.txt", 5, Nothing)})
+        GetType(UserControl_HistoryEditableEntry).GetMethod("ProcessData", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lzEntry, {lzData})
+        Assert.Equal({"FIL:note"}, lzEntry.HistoryEntry.Attachments.Select(Function(lzFile) lzFile.ItemLibraryID))
     End Sub
 
     <Fact>
