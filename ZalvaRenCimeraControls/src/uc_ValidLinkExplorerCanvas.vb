@@ -79,8 +79,9 @@ Public Class uc_ValidLinkExplorerCanvas
 				For Each zValidLink As ValidLink In CimeraGlobal.gzSession.Cache.ValidLinks
 					' For a Primary rule, a match on Part1 makes Part2's types children; a match
 					' on Part2 makes Part1's types parents. A rule matching on both sides adds to
-					' both lists. Peer rules are tested on Part1 only, and Part1's types become
-					' the peers.
+					' both lists. Peer rules likewise take the other side's types as peers; a
+					' MutuallyExclusive rule names its types in Part1 alone, which is its own
+					' other side.
 					Select Case CimeraGlobal.gzSession.Cache.Links(zValidLink.LinkObjectID).Type
 						Case Link.LinkType.ParentChild
 							If zValidLink.Part1.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
@@ -91,6 +92,9 @@ Public Class uc_ValidLinkExplorerCanvas
 							End If
 						Case Link.LinkType.PeerPeer
 							If zValidLink.Part1.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
+								zPeers.Add(New LinkedItemType(zValidLink.TargetPart(ValidLink.Direction.Forward), zValidLink.ObjectID))
+							End If
+							If zValidLink.Part2.ValidLinkTypes.GetTypeCriteria(zObjectType, zAncestorIDs) IsNot Nothing Then
 								zPeers.Add(New LinkedItemType(zValidLink.Part1, zValidLink.ObjectID))
 							End If
 					End Select

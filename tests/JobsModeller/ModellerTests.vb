@@ -224,6 +224,29 @@ Public Class ModellerTests
     End Sub
 
     <Fact>
+    Public Sub ValidLinkExplorerShowsTheOtherSideOfAPeerRuleAsPeers()
+        OpenMain()
+        Dim lzRack As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
+        ' Under a peer link: Rack in Part1 and Server in Part2 of a Normal rule, and Server alone in a MutuallyExclusive rule.
+        Dim lzParts As ValidLinkPart() = {New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False), New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)}
+        lzParts(0).ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, lzRack.ObjectID, Nothing))
+        lzParts(1).ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        Dim lzErr As New ErrorInfo, lzLink As CacheObject = New Link("", "Cabling", "", "is cabled to", "is cabled from", Link.LinkType.PeerPeer, 0)
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(lzLink, Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New ValidLink("", "Rack cabled to server", "", lzLink.ObjectID, ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzParts(0), lzParts(1), 0), Nothing, lzErr))
+        Assert.Equal(RC_OK, gzSession.CreateCacheObject(New ValidLink("", "Srv cabled to srv", "", lzLink.ObjectID, ValidLink.LinkType.MutuallyExclusive, True, CIObject.CIObjectType.None, "", lzParts(1), Nothing, 0), Nothing, lzErr))
+        ' The boxes drawn: the peers and the type viewed.
+        Dim lzBoxes = Function(rstrTypeID As String)
+                          Dim lzCanvas As New uc_ValidLinkExplorerCanvas
+                          lzCanvas.Draw(New ItemTypeKey(rstrTypeID, False))
+                          Return String.Join("|", lzCanvas.Controls.OfType(Of Infragistics.Win.Misc.UltraLabel).Select(Function(c) c.Text).OrderBy(Function(t) t))
+                      End Function
+        Assert.Equal("Rack|Server", lzBoxes(lzRack.ObjectID))
+        Assert.Equal("Rack|Server|Server", lzBoxes("TYP:SERVER"))
+        Assert.Empty(ErrorsShown)
+    End Sub
+
+    <Fact>
     Public Sub BucketsTabCreatesABucketThatANewTypeJoins()
         OpenMain()
         Dim lzRack As ItemType = CreateItemType("Rack", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.eCreatable, False)
