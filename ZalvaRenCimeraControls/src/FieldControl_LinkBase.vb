@@ -820,16 +820,16 @@ ExitSub:
                         reListType = Form_CISelect.eListType.SimpleQuery
                 End Select
 
-                'Disabled buttons already tell the user that they cannot add
-                'more than the maximum link count.
-                Select Case rzVtc.CIObjType
-                    Case CIObject.CIObjectType.NonVersionable, CIObject.CIObjectType.Stem
-                        reDisplayMode = Form_CISelect.DisplayMode.CI
-                    Case CIObject.CIObjectType.Version
-                        reDisplayMode = Form_CISelect.DisplayMode.Version
-                End Select
-
             End If
+
+            'Disabled buttons already tell the user that they cannot add
+            'more than the maximum link count.
+            Select Case rzVtc.CIObjType
+                Case CIObject.CIObjectType.NonVersionable, CIObject.CIObjectType.Stem
+                    reDisplayMode = Form_CISelect.DisplayMode.CI
+                Case CIObject.CIObjectType.Version
+                    reDisplayMode = Form_CISelect.DisplayMode.Version
+            End Select
 
             If reListType = Form_CISelect.eListType.SimpleQuery Then
 

@@ -826,6 +826,28 @@ Public Class ItemJobsTests
     End Sub
 
     <Fact>
+    Public Sub AddingExistingItemsToALinkOfVersionsListsTheVersions()
+        ' The Server form shows a link to Application versions; the type allows listing all its items and no plug-in is set.
+        CreateVersions(CreateApplication("payroll"), "1.0")
+        Dim lzServer As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False), lzVersion As New ValidLinkPart(ge_AccessLevel.eUpdate, 0, 10, True, False)
+        lzServer.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.NonVersionable, "TYP:SERVER", Nothing))
+        lzVersion.ValidLinkTypes.Add(New ValidTypeCriteria(CIObject.CIObjectType.Version, gzSession.Cache.CITypes.BuiltItemTypes.ToList.Single(Function(t) t.Name = "Application").ObjectID, Nothing))
+        Dim lstrValidLink As String = CreateObject(New ValidLink("", "Server runs version", "", CreateObject(New Link("", "Running", "", "runs", "runs on", Link.LinkType.PeerPeer, 0)), ValidLink.LinkType.Normal, True, CIObject.CIObjectType.None, "", lzServer, lzVersion, 0))
+        Dim lzType = DirectCast(gzSession.Cache.CITypes.RawItemTypes("TYP:SERVER"), ItemType)
+        lzType.CIDisplayItems.Add(New FormDisplayItem("SEC:SERVER", lstrValidLink & ":F", 0, 0, "Runs", "", "", PreferredPositionEnum.NotSet, PositionNegotiationEnum.doNotMind, FormDisplayItem.InheritableBoolean.Yes,
+                                                      FormDisplayItem.InheritableHorizontalAlignment.Left, -2, -2, -2, 1, FormDisplayItem.InheritableBoolean.No, FormDisplayItem.InheritableBoolean.No, "", ""))
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.UpdateCacheObject(lzType, Nothing, lzErr) <= RC_WARNING, lzErr.ToString)
+        Dim lzForm As Form_DisplayItem = Form_DisplayItem.Display(NewServer("kappa"), Nothing, Form_DisplayItem.DisplayMode.Create, Nothing)
+        Dim lstrListed As String = Nothing
+        mzDialog = Sub(f)
+                       If TypeOf f Is Form_CISelect Then lstrListed = String.Join("|", AllControls(f).OfType(Of ListView).SelectMany(Function(l) l.Items.Cast(Of ListViewItem)).Select(Function(i) i.Text))
+                   End Sub
+        AllControls(AllControls(lzForm).OfType(Of FieldControl_Links).Single).OfType(Of ToolStrip).Single.Items.OfType(Of ToolStripButton).Single(Function(b) b.Text = "Add").PerformClick()
+        Assert.True(lstrListed = "1.0", lstrListed & vbLf & String.Join(vbLf, mzSeen))
+    End Sub
+
+    <Fact>
     Public Sub HistoryOfALinkBetweenTwoItemsNamesTheLink()
         Dim lzKey As ValidLinkKey = CreateHostsLink()
         Dim lstrHost As String = CreateServer("sigma")
