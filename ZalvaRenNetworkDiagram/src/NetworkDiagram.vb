@@ -271,8 +271,8 @@ Public Class NetworkDiagram
         ' The link ends 3 pixels left of the successor, clear of its border lines.
         Y2 = (mzCellSize.Height * (rzNode2.GridY - 1)) + mintMarginY + CInt(mzBoxSize.Height / 2)
 
-        ' Every link is drawn black and 1 pixel wide.
-        Using rzPen As New Pen(Color.Black, 1)
+        ' Each link is drawn in its predecessor's line colour and width.
+        Using rzPen As New Pen(rzLineColour, rintWidth)
             rzGraphics.DrawLine(rzPen, New Point(X1, Y1), New Point(X2, Y2))
         End Using
 

@@ -64,4 +64,20 @@ Public Class NetworkDiagramTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LinkIsDrawnInItsPredecessorsColourAndWidth()
+        Using lzForm As New Form, lzDiagram As New NetworkDiagram With {.Dock = DockStyle.Fill}
+            lzForm.Controls.Add(lzDiagram)
+            lzForm.Show()
+            Dim lzNodes As New NetworkNodeCollection
+            lzNodes.Add(New NetworkNode("A", "A"))
+            lzNodes.Add(New NetworkNode("B", "B", New NetworkNodePredecessor("A") With {.LineColour = Color.Red, .LineWidth = 3}))
+            lzDiagram.Draw(lzNodes, False)
+            ' Default 100 x 50 boxes with 20-pixel margins: the link from A to B runs along y = 45, from x = 122 to 157.
+            Using lzImage As Bitmap = lzDiagram.GetImage()
+                Assert.Equal({Color.Red.ToArgb, Color.Red.ToArgb, Color.Red.ToArgb}, {44, 45, 46}.Select(Function(y) lzImage.GetPixel(140, y).ToArgb))
+            End Using
+        End Using
+    End Sub
+
 End Class
