@@ -71,6 +71,20 @@ Public MustInherit Class GuiTest
         Assert.True(gzSession.Logon("CIMERA", "ADMIN", "admin", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
     End Sub
 
+    Protected Shared Function NewUser(rstrUserid As String, rstrPassword As String, Optional rzPrivileges As MemberPrivileges = Nothing) As User
+        Dim lzUser As New User("", rstrUserid, "Jane", "Doe", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
+        Dim lzErr As New ErrorInfo
+        Assert.True(gzSession.CreateUser(lzUser, If(rzPrivileges, New MemberPrivileges), rstrPassword, Nothing, lzErr) = RC_OK, lzErr.ToString)
+        Return lzUser
+    End Function
+
+    Protected Shared Function Logon(rstrUserid As String, rstrPassword As String, rzErr As ErrorInfo) As Session
+        Dim lzSession As New Session
+        lzSession.Connect(rzErr)
+        lzSession.Logon("CIMERA", rstrUserid, rstrPassword, LocalCacheMemory.INMEMORY_CACHE_KEYWORD, rzErr)
+        Return lzSession
+    End Function
+
     ''' <summary>Logs on, loads the plug-ins and opens the main window, as Main does.</summary>
     Protected Function OpenMain() As Form_Main
         LogOn()

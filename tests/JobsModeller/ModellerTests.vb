@@ -419,14 +419,29 @@ Public Class ModellerTests
         Assert.Contains("Name is already in use", String.Join("|", ErrorsShown))
     End Sub
 
-    <Fact>
-    Public Sub MetadataExportWritesOneFilePerCacheObject()
-        OpenMain()
-        Dim lzType As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+    ''' <summary>Exports the metadata as the Cache Administration menu does (no folder opened); returns the export folder.</summary>
+    Private Function ExportMetadata() As String
         Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Export", "CIMERA")
         If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
         AnswerMessageBox("No")
         Form_CacheAdministration.Admin_MetadataExport()
+        Return lstrDir
+    End Function
+
+    ''' <summary>Opens the metadata import form and selects the export in lstrDir.</summary>
+    Private Function OpenMetadataImport(lstrDir As String) As Form_admin_ImportMetadata
+        Dim lzForm As Form_admin_ImportMetadata = Form_admin_ImportMetadata.Display()
+        GetType(Form_admin_ImportMetadata).GetField("mstrSelectFilesInitialDir", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzForm, Assert.Single(IO.Directory.GetDirectories(lstrDir)))
+        WhenShown(Of Form)(Function(f) f.GetType.Name = "DialogForm", Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
+        Part(Of Button)(lzForm, "cmdSelectDir").PerformClick()
+        Return lzForm
+    End Function
+
+    <Fact>
+    Public Sub MetadataExportWritesOneFilePerCacheObject()
+        OpenMain()
+        Dim lzType As ItemType = CreateItemType("Hardware", ItemType.ROOT_UNVERSIONED, ItemType.CategoryType.Container, False)
+        Dim lstrDir As String = ExportMetadata()
         Assert.Empty(ErrorsShown)
         Dim lzFiles As String() = IO.Directory.GetFiles(Assert.Single(IO.Directory.GetDirectories(lstrDir))).Select(Function(f) IO.Path.GetFileName(f)).ToArray
         Assert.Contains(lzType.ObjectID.Replace(":", "-") & ".xml", lzFiles)
@@ -557,17 +572,11 @@ Public Class ModellerTests
     <Fact>
     Public Sub MetadataImportPutsBackAChangedObjectFromItsExport()
         OpenMain()
-        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Export", "CIMERA")
-        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
-        AnswerMessageBox("No")
-        Form_CacheAdministration.Admin_MetadataExport()
+        Dim lstrDir As String = ExportMetadata()
         Dim lzBucket As CacheObject = gzSession.Cache.GetCachedObject("BKT:GENERAL").Clone
         lzBucket.Description = "Changed"
         Assert.Equal(RC_OK, gzSession.UpdateCacheObject(lzBucket, Nothing, New ErrorInfo))
-        Dim lzForm As Form_admin_ImportMetadata = Form_admin_ImportMetadata.Display()
-        GetType(Form_admin_ImportMetadata).GetField("mstrSelectFilesInitialDir", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzForm, Assert.Single(IO.Directory.GetDirectories(lstrDir)))
-        WhenShown(Of Form)(Function(f) f.GetType.Name = "DialogForm", Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
-        Part(Of Button)(lzForm, "cmdSelectDir").PerformClick()
+        Dim lzForm As Form_admin_ImportMetadata = OpenMetadataImport(lstrDir)
         Dim lzList As CimeraListView = Part(Of CimeraListView)(lzForm, "lvwMTDObjects")
         Assert.Equal("NoChange", lzList.Items.Cast(Of ListViewItem).Single(Function(r) r.SubItems(3).Text = "STA:$EXISTS").SubItems(2).Text)
         Part(Of Button)(lzForm, "cmdRemoveNoChanges").PerformClick()
@@ -582,33 +591,22 @@ Public Class ModellerTests
     <Fact>
     Public Sub MetadataImportCreatesADeletedUserWhoLogsOnWithThePasswordAnAdministratorSets()
         OpenMain()
-        Dim lzErr As New ErrorInfo
-        Dim lzJane As New User("", "JANE", "Jane", "Doe", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
-        Assert.Equal(RC_OK, gzSession.CreateUser(lzJane, New MemberPrivileges, "pw1", Nothing, lzErr))
-        Dim lstrDir As String = IO.Path.Combine(IO.Path.GetTempPath, "Cimera", "Admin Metadata Export", "CIMERA")
-        If IO.Directory.Exists(lstrDir) Then IO.Directory.Delete(lstrDir, True)
-        AnswerMessageBox("No")
-        Form_CacheAdministration.Admin_MetadataExport()
+        Dim lzErr As New ErrorInfo, lzJane As User = NewUser("JANE", "pw1")
+        Dim lstrDir As String = ExportMetadata()
         Assert.Equal(RC_OK, gzSession.DeleteSecurityCacheObject(lzJane.ObjectID, Nothing, lzErr))
-        Dim lzForm As Form_admin_ImportMetadata = Form_admin_ImportMetadata.Display()
-        GetType(Form_admin_ImportMetadata).GetField("mstrSelectFilesInitialDir", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lzForm, Assert.Single(IO.Directory.GetDirectories(lstrDir)))
-        WhenShown(Of Form)(Function(f) f.GetType.Name = "DialogForm", Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
-        Part(Of Button)(lzForm, "cmdSelectDir").PerformClick()
+        Dim lzForm As Form_admin_ImportMetadata = OpenMetadataImport(lstrDir)
         Dim lzRow As ListViewItem = Part(Of CimeraListView)(lzForm, "lvwMTDObjects").Items.Cast(Of ListViewItem).Single(Function(r) r.SubItems(3).Text = lzJane.ObjectID)
         Assert.Equal("New", lzRow.SubItems(2).Text)
         lzRow.Selected = True
         lzForm.mnuAddOrUpdate(Nothing, EventArgs.Empty)
         Assert.Empty(ErrorsShown)
         ' The Notes column used to promise every imported user the password "change".
-        Dim lzRefused As New ErrorInfo, lzJaneSession As New Session
-        lzJaneSession.Connect(lzRefused)
-        lzJaneSession.Logon("CIMERA", "JANE", "change", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzRefused)
-        lzJaneSession.Disconnect()
+        Dim lzRefused As New ErrorInfo
+        Logon("JANE", "change", lzRefused).Disconnect()
         Assert.True(lzRefused.RC > RC_WARNING)
         Assert.Equal(RC_OK, gzSession.SetPassword(lzJane.ObjectID, "", "pw2", lzErr))
-        lzJaneSession = New Session
-        lzJaneSession.Connect(lzErr)
-        Assert.True(lzJaneSession.Logon("CIMERA", "JANE", "pw2", LocalCacheMemory.INMEMORY_CACHE_KEYWORD, lzErr) = RC_OK, lzErr.ToString)
+        Dim lzJaneSession As Session = Logon("JANE", "pw2", lzErr)
+        Assert.True(lzErr.RC = RC_OK, lzErr.ToString)
         lzJaneSession.Disconnect()
     End Sub
 

@@ -10,20 +10,6 @@ Imports Infragistics.Win.Misc
 Public Class SecurityJobTests
     Inherits GuiTest
 
-    Private Shared Function NewUser(rstrUserid As String, rstrPassword As String, Optional rzPrivileges As MemberPrivileges = Nothing) As User
-        Dim lzUser As New User("", rstrUserid, "Jane", "Doe", "", "", "", "", "", "", "", "", "", False, True, User.eAccessLevel.FullAccess, 0)
-        Dim lzErr As New ErrorInfo
-        Assert.True(gzSession.CreateUser(lzUser, If(rzPrivileges, New MemberPrivileges), rstrPassword, Nothing, lzErr) = RC_OK, lzErr.ToString)
-        Return lzUser
-    End Function
-
-    Private Shared Function Logon(rstrUserid As String, rstrPassword As String, rzErr As ErrorInfo) As Session
-        Dim lzSession As New Session
-        lzSession.Connect(rzErr)
-        lzSession.Logon("CIMERA", rstrUserid, rstrPassword, LocalCacheMemory.INMEMORY_CACHE_KEYWORD, rzErr)
-        Return lzSession
-    End Function
-
     ''' <summary>A Server of that name in General.</summary>
     Private Shared Sub CreateServer(rstrName As String)
         Dim lzErr As New ErrorInfo, lzCI As CIObject = Nothing
